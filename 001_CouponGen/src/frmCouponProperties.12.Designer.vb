@@ -1,0 +1,55 @@
+Partial Class frmCouponProperties
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuItem_RestorePropertiesToDefaults_DELTA_L3_Only As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox_CouponStyle_ATLAS_DELTA_L3_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_DELTA_L3_FibreWeave_Short As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_DELTA_L3_FibreWeave_Medium As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_DELTA_L3_FibreWeave_Long As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox_CouponStyle_2_3_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_Style2_3_ShowTextOnInnerLayers As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_CouponStyle_Style1_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_SPP_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_CouponStyle_Style_ATLAS_GGB_SET2DIL_REV3_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_CouponStyle_StyleIngun_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_CouponStyle_StyleSMA2_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_CouponStyle_StyleSMA1_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_CouponStyle4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_CouponStyle_Style4_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents lblStyle4_ImpedanceTextSize As System.Windows.Forms.Label
+    Friend WithEvents lblStyle4_ImpedanceTextAdditionalCharSpacing As System.Windows.Forms.Label
+    Friend WithEvents lblStyle4_ImpedanceTextStrokeSize As System.Windows.Forms.Label
+    Friend WithEvents txtStyle4_ImpedanceTextSize As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_ImpedanceTextStrokeSize As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_ImpedanceTextAdditionalCharSpacing As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_Via_Hole_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_Anti_Pad_Additional_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_Ground_Pad_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_Signal_Pad_Size As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle4_Via_Hole_Size As System.Windows.Forms.Label
+    Friend WithEvents lblStyle4_Anti_Pad_Additional_Size As System.Windows.Forms.Label
+    Friend WithEvents lblStyle4_Ground_Pad_Size As System.Windows.Forms.Label
+    Friend WithEvents lblStyle4_Signal_Pad_Size As System.Windows.Forms.Label
+    Friend WithEvents chk_Style4_CouponAutoWidth As System.Windows.Forms.CheckBox
+    Friend WithEvents txtStyle4_CouponWidth As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle4_CouponWidth As System.Windows.Forms.Label
+    Friend WithEvents txtStyle4_CouponLength As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle4_CouponLength As System.Windows.Forms.Label
+    Friend WithEvents chk_Style4_UseGuardRails As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_Style4_LaunchPadsAtBothEnds As System.Windows.Forms.CheckBox
+    Friend WithEvents lblStyle4_LaunchPadOffsetY_FromCenter As System.Windows.Forms.Label
+    Friend WithEvents txtStyle4_LaunchPadOffsetY_FromCenter As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle4_GuardTraceSeparation As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle4_GuardTraceSeparation As System.Windows.Forms.Label
+    Friend WithEvents txtStyle4_SpaceBetweenStructures As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle4_SpaceBetweenStructures As System.Windows.Forms.Label
+    Friend WithEvents lblStyle4_LaunchPadOffsetX_FromEdge As System.Windows.Forms.Label
+    Friend WithEvents txtStyle4_LaunchPadOffsetX_FromEdge As System.Windows.Forms.TextBox
+    Friend WithEvents RadioButton_SPP_ViaStubMode_OFF As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents chk_Style2_3_ShowTextOnInnerLayers_RelevantStructsOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_Style2_3_StructPlacementPattern As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDisplayImpedanceTolerance As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmCouponProperties
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabPage_CouponStyle_ATLAS_DELTA_L4 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox_CouponStyle_ATLAS_DELTA_L4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_Style_ATLAS_DELTA_L4_ImpedanceText As System.Windows.Forms.GroupBox
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_ImpedanceTextAdditionalCharSpacing As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_ImpedanceTextAdditionalCharSpacing As System.Windows.Forms.Label
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_ImpedanceTextStrokeSize As System.Windows.Forms.Label
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_ImpedanceTextSize As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_ImpedanceTextSize As System.Windows.Forms.Label
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_ImpedanceTextStrokeSize As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox_Style_ATLAS_DELTA_L4_NumOfLines As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_DELTA_L4_3_Line As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_DELTA_L4_2_Line As System.Windows.Forms.RadioButton
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_TestTraceLength_Long As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_TestTraceLength_Long As System.Windows.Forms.Label
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_TestTraceLength_Med As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_TestTraceLength_Medium As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_Style_ATLAS_DELTA_L4_ViaStubMode As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioButton_DELTA_L4_ViaStubMode_None As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_DELTA_L4_ViaStubMode_MaxLength As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton_DELTA_L4_ViaStubMode_MinLength As System.Windows.Forms.RadioButton
+    Friend WithEvents chk_Style_ATLAS_DELTA_L4_Coupon_AutoWidth As System.Windows.Forms.CheckBox
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_Coupon_Width As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_Coupon_Width As System.Windows.Forms.Label
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_Coupon_Length As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_Coupon_Length As System.Windows.Forms.Label
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_FirstStructureOffsetY As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_FirstStructureOffsetY As System.Windows.Forms.Label
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_FirstStructureOffsetX As System.Windows.Forms.Label
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_FirstStructureOffsetX As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle_ATLAS_DELTA_L4_TestTraceLength_Short As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle_ATLAS_DELTA_L4_TestTraceLength_Short As System.Windows.Forms.Label
+    Friend WithEvents MenuItem_RestorePropertiesToDefaults_DELTA_L4_Only As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnMoreInfo_DeltaL4_Fiberweave As Button
+    Friend WithEvents TabPage_CouponStyle1M As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox_CouponStyle1M As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblStyle1M_ImpedanceTextSize As System.Windows.Forms.Label
+    Friend WithEvents lblStyle1M_ImpedanceTextOffsetY As System.Windows.Forms.Label
+    Friend WithEvents lblStyle1M_ImpedanceTextOffsetX As System.Windows.Forms.Label
+    Friend WithEvents txtStyle1M_ImpedanceTextOffsetY As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_ImpedanceTextOffsetX As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle1M_ImpedanceTextAdditionalCharSpacing As System.Windows.Forms.Label
+    Friend WithEvents lblStyle1M_ImpedanceTextStrokeSize As System.Windows.Forms.Label
+    Friend WithEvents txtStyle1M_ImpedanceTextSize As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_ImpedanceTextStrokeSize As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_ImpedanceTextAdditionalCharSpacing As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_Via_Hole_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_Anti_Pad_Additional_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_Ground_Pad_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtStyle1M_Signal_Pad_Size As System.Windows.Forms.TextBox
+    Friend WithEvents lblStyle1M_Via_Hole_Size As System.Windows.Forms.Label
+    Friend WithEvents lblStyle1M_Anti_Pad_Additional_Size As System.Windows.Forms.Label
+End Class

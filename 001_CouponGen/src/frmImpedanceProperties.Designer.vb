@@ -1,0 +1,65 @@
+Partial Class frmImpedanceProperties
+    Inherits System.Windows.Forms.Form
+
+
+    Friend WithEvents dgvStructures As System.Windows.Forms.DataGridView
+    Friend WithEvents lblZoZDiff_long As System.Windows.Forms.Label
+    Friend WithEvents txtZoZDiff As System.Windows.Forms.TextBox
+    Friend WithEvents lblW1 As System.Windows.Forms.Label
+    Friend WithEvents txtW1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtS1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblS1 As System.Windows.Forms.Label
+    Friend WithEvents btnAdd As System.Windows.Forms.Button
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents MenuItem_cbo_StructureCategoryList As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents btnImportStructureFromSiApp As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents txtD1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblD1 As System.Windows.Forms.Label
+    Friend WithEvents txtG1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblG1 As System.Windows.Forms.Label
+    Friend WithEvents lblBroadside2ndLayer As System.Windows.Forms.Label
+    Friend WithEvents txtO1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblO1 As System.Windows.Forms.Label
+    Friend WithEvents cboBroadside2ndLayer As System.Windows.Forms.ComboBox
+    Friend WithEvents lblZoZDiff As System.Windows.Forms.Label
+    Friend WithEvents lblW1_long As System.Windows.Forms.Label
+    Friend WithEvents lblS1_long As System.Windows.Forms.Label
+    Friend WithEvents lblG1_long As System.Windows.Forms.Label
+    Friend WithEvents lblD1_long As System.Windows.Forms.Label
+    Friend WithEvents lblO1_long As System.Windows.Forms.Label
+    Friend WithEvents txtTargetTolerance As System.Windows.Forms.TextBox
+    Friend WithEvents lblTargetTolerance As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_Main As System.Windows.Forms.GroupBox
+    Friend WithEvents SIC As SI_ImageControl_DLL.SI_ImageControl
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetAllStructureParametersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportStructureSi8000Si9000ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkFilterStructures As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_Loss_Params_SET2DIL_SET2SEIL As System.Windows.Forms.GroupBox
+    Friend WithEvents txtLoss_TraceWidth_ProbeExit As System.Windows.Forms.TextBox
+    Friend WithEvents lblLoss_TraceWidth_ProbeExit As System.Windows.Forms.Label
+    Friend WithEvents txtLoss_SignalPad_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtLoss_TraceWidth_LeadIn As System.Windows.Forms.TextBox
+    Friend WithEvents lblLoss_SignalPad_Size As System.Windows.Forms.Label
+    Friend WithEvents lblLoss_TraceWidth_LeadIn As System.Windows.Forms.Label
+    Friend WithEvents txtLoss_ViaHole_Size As System.Windows.Forms.TextBox
+    Friend WithEvents txtLoss_AntiPad_Additional As System.Windows.Forms.TextBox
+    Friend WithEvents lblLoss_ViaHole_Size As System.Windows.Forms.Label
+    Friend WithEvents lblLoss_AntiPad_Additional As System.Windows.Forms.Label
+    Friend WithEvents PictureBox_ChainLink As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox_FieldLink As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox_Loss_ViaHole_Param As System.Windows.Forms.GroupBox
+    Friend WithEvents ComboBox_Loss_ViaHole_EndLayer As System.Windows.Forms.ComboBox
+    Friend WithEvents lblLoss_ViaHole_StartLayer As System.Windows.Forms.Label
+    Friend WithEvents lblLoss_ViaHole_EndLayer As System.Windows.Forms.Label
+    Friend WithEvents ComboBox_Loss_ViaHole_StartLayer As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox_Loss_SignalPad_Params As System.Windows.Forms.GroupBox
+    Friend WithEvents lblTargetTolerance_Long As System.Windows.Forms.Label
+    Friend WithEvents lblLoss_SET2SEIL_TraceSeparation As System.Windows.Forms.Label
+    Friend WithEvents txtLoss_SET2SEIL_TraceSeparation As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_RefPlaneLower As System.Windows.Forms.Label
+    Friend WithEvents lbl_RefPlaneUpper As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,387 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Math
+
+Imports StringTools
+
+Partial Public NotInheritable Class CStyleEngine_Style_01M
+
+
+#Region " Generate Differential Structure "
+
+    ''' <summary>
+    ''' Emits one layer's artwork for a four-pad differential structure. The near signal pads use
+    ''' pintSignalID and +2, the far ones +1 and +3, and the ground pads follow the same pattern
+    ''' from pintGroundID. Callers must therefore reserve four consecutive IDs of each kind.
+    ''' </summary>
+    Private Sub Generate_DifferentialStructure_4_Pin(ByVal pintSignalID As Integer,
+                                                 ByVal pintGroundID As Integer,
+                                                 ByVal pintStructureIndex As Integer,
+                                                 ByVal pLayer As StackLayerData.CLayer,
+                                                 ByVal ppntSignalPadPosition As PointF)
+
+        Dim sngStructuresRightExtent As Single = 0.0F
+
+        ' Footprint positions are in file units and are scaled by this factor before use.
+        Dim sngConvert As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
+
+        '*** Generate the START pad and the END pad
+        ppntSignalPadPosition.Y += System.Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngConvert)
+
+        '*** Get the hole start and end layers
+        Dim structHoleLayerData As MConstants_MISC.structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
+
+        '*** Get the relative position of the pad based on the footprint file.
+        Dim pntSignalPad1_RelativePosition As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngConvert,
+                                                       CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngConvert)
+
+        '*** Get the relative position of the pad based on the footprint file.
+        Dim pntSignalPad2_RelativePosition As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(3).Position.X * sngConvert,
+                                                       CEngineRef.Probe.ProbeFootPrintArray_Differential(3).Position.Y * sngConvert)
+
+        ' ppntSignalPadPosition was shifted down by |footprint(2).Y| above. PointF is a structure
+        ' passed ByVal, so the caller's point is unchanged, and every position below, including
+        ' the text anchors, uses the shifted value.
+        Dim eLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType
+        Dim intLayerNumber As Integer = pLayer.LayerNumber
+        ' Vertical distance between the two near signal pads. Example: footprint Y values 0 and 40
+        ' at factor 1 put pad 3 40 units below pad 1 and the trace centre 20 units below pad 1.
+        Dim sngRelativeOffset As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert -
+                                        CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConvert
+
+        ' Holes are added only on the layer whose number equals the first entry of LayersList, so
+        ' each plated hole reaches the drill data once rather than once per layer.
+        Dim intLastLayerNumber As Integer = _CEngineRef.StackupRef.LayersList(0).LayerNumber
+
+        ' On the structure's SignalLayer1 the pads carry Structure_ID itself. On every other layer
+        ' they carry -1000 - Structure_ID, so ID 7 becomes -1007, and for any non-negative ID this
+        ' value cannot equal a SignalLayer1 ID.
+        Dim intStructure_ID As Integer
+
+        '*** If this layer is an end pad layer then make the structure ID positive or negative based on signal layer
+        If (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber) Then
+            intStructure_ID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+        Else
+            intStructure_ID = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+        End If
+
+        '*** Center y of signal trace.
+        Dim sngCenterY As Single = ppntSignalPadPosition.Y + sngRelativeOffset / 2
+
+        ' The two tracks sit at centre Y plus and minus half this sum, so their centre-to-centre
+        ' pitch is W1 + S1 and the copper gap between them is S1. Example: W1 = 5 and S1 = 7 put
+        ' the tracks at centre Y ± 6, leaving an edge gap of 12 - 5 = 7.
+        Dim sngTotalStructureWidth As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(
+                pintStructureIndex).Structure_W1 +
+                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+
+        '*** Get the position of the pads.
+        Dim pntPad1CenterPosition As New PointF(ppntSignalPadPosition.X,
+                                                    ppntSignalPadPosition.Y)
+        Dim pntPad2CenterPosition As New PointF(ppntSignalPadPosition.X + pntSignalPad1_RelativePosition.X,
+                                                    ppntSignalPadPosition.Y + pntSignalPad1_RelativePosition.Y)
+        Dim pntPad3CenterPosition As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngRelativeOffset)
+        Dim pntPad4CenterPosition As New PointF(ppntSignalPadPosition.X + pntSignalPad2_RelativePosition.X,
+                                                    ppntSignalPadPosition.Y + pntSignalPad2_RelativePosition.Y)
+
+        '*** Output signal pads
+        '*** If this is a reference plane then put an anti-pad.
+        If (eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
+            eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso
+            CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) = True) Then
+            ' AndAlso binds tighter than OrElse, so a PLANE layer always gets these anti-pads,
+            ' while a MIXED layer gets them only when it is a reference plane of this structure.
+            ' Each clearance is the signal pad size plus the anti-pad addition size.
+            CEngineRef.Add_AntiPad(pntPad1CenterPosition, MConstants_MISC.eSHAPE.ROUND, pintSignalID,
+                                   CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size,
+                                   intLayerNumber)
+            CEngineRef.Add_AntiPad(pntPad3CenterPosition, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 2,
+                                   CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size,
+                                   intLayerNumber)
+        End If
+
+        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID, pntPad1CenterPosition,
+                                 MConstants_MISC.eSHAPE.ROUND,
+                                 CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
+
+        '*** Add a ground pad (always square for now....)
+        Dim GroundPad1 As New CCouponPad_Ground(pintGroundID, pntPad2CenterPosition, MConstants_MISC.eSHAPE.SQUARE,
+                                                MConstants_MISC.ePADTYPE.GROUND,
+                                                New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size,
+                                                           CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(GroundPad1)
+
+
+        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 2, pntPad3CenterPosition,
+                                 MConstants_MISC.eSHAPE.ROUND,
+                                 CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
+
+        '*** Add a ground pad (always square for now....)
+        Dim GroundPad2 As New CCouponPad_Ground(pintGroundID + 2, pntPad4CenterPosition,
+                                                MConstants_MISC.eSHAPE.SQUARE,
+                                                MConstants_MISC.ePADTYPE.GROUND,
+                                                New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size,
+                                                           CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(GroundPad2)
+
+        ' This local extent is the left edge of the near top ground pad when its relative X is
+        ' positive. It is only handed to the text generators and is separate from the
+        ' _sngStructuresRightExtent field.
+        sngStructuresRightExtent = ppntSignalPadPosition.X + pntSignalPad1_RelativePosition.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2.0F
+
+        '*** Add the holes to the drill file IF this is the last layer because these are plated-thru holes.
+        If (intLayerNumber = intLastLayerNumber) Then
+            ' All eight holes share one via size and the start and end layers from
+            ' Get_DrillHole_StartEnd_Layer.
+            CEngineRef.AddHole(pntPad1CenterPosition, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntPad2CenterPosition, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntPad3CenterPosition, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntPad4CenterPosition, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+        End If
+
+        '*** Add the trace
+        '*** This is the top of the rectangular STRUCTURE.
+
+        Dim sngTraceStart_Y As Single = sngCenterY - sngTotalStructureWidth / 2.0F
+        Dim sngTraceEnd_Y As Single = sngCenterY + sngTotalStructureWidth / 2.0F
+        Dim sngSlantedTraceHeight As Single = sngTraceStart_Y - ppntSignalPadPosition.Y
+        ' The width is pad X plus the height, so each end segment runs as far across as it drops,
+        ' a 45 degree slant. Example: pad at (100, 50), offset 40 and W1 + S1 = 12 give centre Y
+        ' 70, start Y 64, end Y 76 and height 14. The upper slant then runs from (100, 50) to
+        ' (114, 64), and the lower one from (100, 90) to (114, 76). The height stays positive only
+        ' while W1 + S1 is less than the pad offset.
+        Dim sngSlantedTraceWidth As Single = ppntSignalPadPosition.X + sngSlantedTraceHeight
+
+        '*** Line 1 start of the TRACE
+        Dim pntTrace1_Line1_Start As PointF = pntPad1CenterPosition,
+            pntTrace1_Line1_End As New PointF(sngSlantedTraceWidth,
+                                                sngTraceStart_Y)
+
+        '*** Trace 2 start and end
+        Dim pntTrace2_Line1_Start As New PointF(pntTrace1_Line1_End.X,
+                                                  pntTrace1_Line1_End.Y),
+            pntTrace2_Line1_End As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength -
+                                                  sngSlantedTraceHeight,
+                                                  sngTraceStart_Y)
+
+        '*** Trace 3 start and end
+        Dim pntTrace3_Line1_Start As New PointF(pntTrace2_Line1_End.X, pntTrace2_Line1_End.Y),
+            pntTrace3_Line1_End As New PointF(pntTrace2_Line1_End.X + sngSlantedTraceHeight,
+                                                ppntSignalPadPosition.Y)
+
+        '*** Trace 4 start and end
+        Dim pntTrace4_Line1_Start As PointF = pntPad3CenterPosition,
+            pntTrace4_Line1_End As New PointF(sngSlantedTraceWidth,
+                                                sngTraceEnd_Y)
+
+        '*** Trace 5 start and end
+        Dim pntTrace5_Line1_Start As New PointF(pntTrace4_Line1_End.X, pntTrace4_Line1_End.Y),
+            pntTrace5_Line1_End As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength -
+                                                  sngSlantedTraceHeight,
+                                                  sngTraceEnd_Y)
+
+        '*** Trace 6 start and end
+        Dim pntTrace6_Line1_Start As New PointF(pntTrace5_Line1_End.X, pntTrace5_Line1_End.Y),
+            pntTrace6_Line1_End As New PointF(pntTrace5_Line1_End.X + sngSlantedTraceHeight,
+                                                ppntSignalPadPosition.Y + sngRelativeOffset)
+
+        ' The straight segments stop one slant height short of pad X + TraceLength, so the closing
+        ' slants land exactly there. With TraceLength 500 and the numbers above, trace 2 ends at X
+        ' 586 and trace 3 ends at (600, 50). A TraceLength under twice the slant height makes the
+        ' straight segments run backwards. Tracks are drawn only on this structure's signal layer
+        ' when it is SIGNAL or MIXED, while pads are added on every layer.
+        If (CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True AndAlso
+            (eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse
+             eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED)) Then
+            ' The tracks are tagged with the raw Structure_ID, not intStructure_ID.
+            Dim intLocalSignalLayer As Integer = Me.CEngineRef.ImpStructuresRef.StructuresUsedList(
+                                                pintStructureIndex).Structure_ID
+            CEngineRef.AddTrace(intLocalSignalLayer,
+                                pntTrace1_Line1_Start,
+                                pntTrace1_Line1_End,
+                                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
+                                intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(intLocalSignalLayer,
+                                pntTrace2_Line1_Start,
+                                pntTrace2_Line1_End,
+                                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
+                                intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(intLocalSignalLayer,
+                                pntTrace3_Line1_Start,
+                                pntTrace3_Line1_End,
+                                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
+                                intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(intLocalSignalLayer,
+                                pntTrace4_Line1_Start,
+                                pntTrace4_Line1_End,
+                                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
+                                intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(intLocalSignalLayer,
+                                pntTrace5_Line1_Start,
+                                pntTrace5_Line1_End,
+                                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
+                                intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(intLocalSignalLayer,
+                                pntTrace6_Line1_Start,
+                                pntTrace6_Line1_End,
+                                CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
+                                intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+        End If
+
+        '*** Output the GROUND launches traces
+        Dim pntTrace7_Line1_Start As New PointF(pntTrace3_Line1_End.X, pntTrace3_Line1_End.Y),
+            pntTrace7_Line1_End As New PointF(pntTrace3_Line1_End.X + Abs(pntSignalPad1_RelativePosition.X),
+                                                ppntSignalPadPosition.Y + pntSignalPad1_RelativePosition.Y)
+
+        ' The points of traces 7 and 8 are never passed to AddTrace. They only place the far
+        ' signal pads at the slant ends (pad X + TraceLength) and the far ground pads |relative X|
+        ' further right.
+        Dim pntTrace8_Line1_Start As New PointF(pntTrace6_Line1_End.X, pntTrace6_Line1_End.Y),
+            pntTrace8_Line1_End As New PointF(pntTrace6_Line1_End.X + Abs(pntSignalPad2_RelativePosition.X),
+                                                ppntSignalPadPosition.Y + Abs(pntSignalPad2_RelativePosition.Y))
+
+        '*** If this is a reference plane then put an anti-pad.
+        If (eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
+            eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso
+            CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) = True) Then
+
+            ' The same precedence applies as for the near anti-pads; these clear the far signal
+            ' pads +1 and +3.
+            CEngineRef.Add_AntiPad(pntTrace7_Line1_Start, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1,
+                                   CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size,
+                                   intLayerNumber)
+            CEngineRef.Add_AntiPad(pntTrace8_Line1_Start, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3,
+                                   CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size,
+                                   intLayerNumber)
+
+        End If
+
+        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 1, pntTrace7_Line1_Start,
+                                 MConstants_MISC.eSHAPE.ROUND,
+                                 CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
+
+        '*** Add a ground pad (always square for now....)
+        Dim GroundPad3 As New CCouponPad_Ground(pintGroundID + 1, pntTrace7_Line1_End, MConstants_MISC.eSHAPE.SQUARE,
+                                                MConstants_MISC.ePADTYPE.GROUND,
+                                                New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size,
+                                                           CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(GroundPad3)
+
+
+        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 3, pntTrace8_Line1_Start,
+                                 MConstants_MISC.eSHAPE.ROUND,
+                                 CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
+
+        '*** Add a ground pad (always square for now....)
+        Dim GroundPad4 As New CCouponPad_Ground(pintGroundID + 3, pntTrace8_Line1_End, MConstants_MISC.eSHAPE.SQUARE,
+                                                MConstants_MISC.ePADTYPE.GROUND,
+                                                New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size,
+                                                           CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(GroundPad4)
+
+        '*** Add the holes to the drill file.
+        If (intLayerNumber = intLastLayerNumber) Then
+            CEngineRef.AddHole(pntTrace7_Line1_Start, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntTrace7_Line1_End, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntTrace8_Line1_Start, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntTrace8_Line1_End, CEngineRef.STYLE1M_Via_Hole_Size,
+                               structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
+                               MConstants_MISC.eHOLE_TYPE.NORMAL)
+        End If
+
+        '*** Keep track of where the structures end in X.
+        If (pntPad2CenterPosition.X >= _sngStructuresRightExtent) Then
+            ' The field keeps the largest pad-centre X across all calls and is never reset here,
+            ' so it covers every structure generated so far. It measures pad centres, not pad
+            ' edges.
+            _sngStructuresRightExtent = pntPad2CenterPosition.X
+        End If
+        If (pntTrace7_Line1_End.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntTrace7_Line1_End.X
+        End If
+        If (pntPad4CenterPosition.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntPad4CenterPosition.X
+        End If
+        If (pntTrace8_Line1_End.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntTrace8_Line1_End.X
+        End If
+
+        '*** Add the impedance text and structure name for this structure.
+        '*** The layer name is the name of the first layer
+        '*** This is at the beginning of the traces (already shifted).
+        If (CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber) Then
+            ' Upper-surface text is placed only on FirstLayerNumber, but the label is always built
+            ' from SignalLayer1.
+            Dim strImpedanceString As String = GenerateImpedanceString(pintStructureIndex,
+                                                                       CEngineRef.ImpStructuresRef.StructuresUsedList(
+                                                                           pintStructureIndex).SignalLayer1, 0)
+
+            Dim sngImpedanceString_X As Single = GenerateGerberStringLines(
+                    New PointF(ppntSignalPadPosition.X,
+                                ppntSignalPadPosition.Y), strImpedanceString,
+                    intStructure_ID, sngStructuresRightExtent, intLayerNumber)
+
+            Dim strArrowString As String = "->"
+            ' The arrow starts at the X returned by the string generator, so it follows the end of
+            ' the impedance text.
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngImpedanceString_X,
+                                                               ppntSignalPadPosition.Y), strArrowString,
+                                      intStructure_ID, sngStructuresRightExtent, intLayerNumber)
+        End If
+
+        '*** Add the impedance text and structure name for this structure.
+        '*** The layer name is the name of the last layer
+        '*** This is at the beginning of the traces (already shifted).
+        If (CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerNumber = CEngineRef.StackupRef.LastLayerNumber) Then
+            Dim strImpedanceString As String = GenerateImpedanceString(pintStructureIndex,
+                                                                       CEngineRef.ImpStructuresRef.StructuresUsedList(
+                                                                           pintStructureIndex).SignalLayer1, 0)
+
+            ' The lower-surface text is generated reversed, and unlike the upper-surface call no
+            ' layer number is passed.
+            Dim sngImpedanceString_X As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X,
+                                                                                               ppntSignalPadPosition.Y),
+                                                                                    strImpedanceString,
+                                                                                    intStructure_ID,
+                                                                                    sngStructuresRightExtent)
+
+            Dim strArrowString As String = "->"
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngImpedanceString_X,
+                                                             ppntSignalPadPosition.Y), strArrowString,
+                                                  intStructure_ID, sngStructuresRightExtent, intLayerNumber)
+        End If
+
+        '*** Add an impedance strings on all the ground layers
+        If (CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers = True) Then
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber,
+                                                     pintStructureIndex,
+                                                     ppntSignalPadPosition,
+                                                     intStructure_ID,
+                                                     sngStructuresRightExtent)
+        End If
+
+
+        ' This is overwritten on every call, so it holds the near bottom ground pad's centre Y
+        ' from the latest call only.
+        _sngLastStructureYExtent = pntPad4CenterPosition.Y
+
+    End Sub
+
+#End Region
+
+End Class
