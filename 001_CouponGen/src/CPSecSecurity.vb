@@ -55,9 +55,9 @@ Public Class CPSecSecurity
     '                      that the FLEXlm call fails, else no system pop-up message will occur.
     ' Returns: Boolean value - True if successful, else False
     '''''''''''''''''''''''''''''''''''''''''''''
-    Private Declare Function PSecGetFlexLicence Lib "PSec.dll" Alias "PSecGetFlexLicence" (ByRef strFeature As String, _
-                             ByRef strFeatureMinVer As String, _
-                             ByRef strLicenceFileList As String, _
+    Private Declare Function PSecGetFlexLicence Lib "PSec.dll" Alias "PSecGetFlexLicence" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String, _
+                             <MarshalAs(UnmanagedType.LPStr)> ByRef strFeatureMinVer As String, _
+                             <MarshalAs(UnmanagedType.LPStr)> ByRef strLicenceFileList As String, _
                              ByVal bQuietOnError As Boolean) As <MarshalAs(UnmanagedType.I1)> Boolean
 
     '''''''''''''''''''''''''''''''''''''''''''''
@@ -72,7 +72,7 @@ Public Class CPSecSecurity
     ' Returns: Boolean value - True if successful, else False
     '''''''''''''''''''''''''''''''''''''''''''''
 
-    Private Declare Function PSecReleaseFlexLicence Lib "PSec.dll" Alias "PSecReleaseFlexLicence" (ByRef strFeature As String) As <MarshalAs(UnmanagedType.I1)> Boolean
+    Private Declare Function PSecReleaseFlexLicence Lib "PSec.dll" Alias "PSecReleaseFlexLicence" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String) As <MarshalAs(UnmanagedType.I1)> Boolean
 
 
     '''''''''''''''''''''''''''''''''''''''''''''
@@ -88,7 +88,7 @@ Public Class CPSecSecurity
     ' Returns: Boolean value - True if license for named feature has been
     '          previously obtained, else False.
     '''''''''''''''''''''''''''''''''''''''''''''
-    Private Declare Function PSecHasClaimedFlexLicence Lib "PSec.dll" Alias "PSecHasClaimedFlexLicence" (ByRef strFeature As String) As <MarshalAs(UnmanagedType.I1)> Boolean
+    Private Declare Function PSecHasClaimedFlexLicence Lib "PSec.dll" Alias "PSecHasClaimedFlexLicence" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String) As <MarshalAs(UnmanagedType.I1)> Boolean
 
     '''''''''''''''''''''''''''''''''''''''''''''
     ' FLEXlm
@@ -108,7 +108,7 @@ Public Class CPSecSecurity
     '       is equal to this nStrTargetSizeMax  parameter
     ' Returns: Boolean value - True if parameters are non-zero else false
     '''''''''''''''''''''''''''''''''''''''''''''
-    Private Declare Function PSecGetFlexLicenceeName Lib "PSec.dll" Alias "PSecGetFlexLicenceeName" (ByRef strFeature As String, ByRef pStrTarget As Byte, ByVal nStrTargetSizeMax As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
+    Private Declare Function PSecGetFlexLicenceeName Lib "PSec.dll" Alias "PSecGetFlexLicenceeName" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String, ByRef pStrTarget As Byte, ByVal nStrTargetSizeMax As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
     '''''''''''''''''''''''''''''''''''''''''''''
     ' FLEXlm
     ' Windows DLL called functions
@@ -126,7 +126,7 @@ Public Class CPSecSecurity
     '       is equal to this nStrTargetSizeMax  parameter
     ' Returns: Boolean value - True if parameters are non-zero else false
     '''''''''''''''''''''''''''''''''''''''''''''
-    Private Declare Function PSecGetFlexLicenceData Lib "PSec.dll" Alias "PSecGetFlexLicenceData" (ByRef strFeature As String, ByRef pStrTarget As Byte, ByVal nStrTargetSizeMax As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
+    Private Declare Function PSecGetFlexLicenceData Lib "PSec.dll" Alias "PSecGetFlexLicenceData" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String, ByRef pStrTarget As Byte, ByVal nStrTargetSizeMax As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
 
 
     '''''''''''''''''''''''''''''''''''''''''''''
@@ -146,10 +146,10 @@ Public Class CPSecSecurity
     ' No pop-up error occurs.
     '''''''''''''''''''''''''''''''''''''''''''''
 
-    Private Declare Function PSecGetFlexLicenceDaysRemaining Lib "PSec.dll" Alias "PSecGetFlexLicenceDaysRemaining" (ByRef strFeature As String, ByRef pnDays As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
+    Private Declare Function PSecGetFlexLicenceDaysRemaining Lib "PSec.dll" Alias "PSecGetFlexLicenceDaysRemaining" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String, ByRef pnDays As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
 
 
-    Private Declare Function PSecIsFlexDemonstrationLicence Lib "PSec.dll" Alias "PSecIsFlexDemonstrationLicence" (ByRef strFeature As String, ByRef pnDemoFlag As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
+    Private Declare Function PSecIsFlexDemonstrationLicence Lib "PSec.dll" Alias "PSecIsFlexDemonstrationLicence" (<MarshalAs(UnmanagedType.LPStr)> ByRef strFeature As String, ByRef pnDemoFlag As Integer) As <MarshalAs(UnmanagedType.I1)> Boolean
 
 
     ' WBRef: PSecResetFlexLicenceSearchPathList()
