@@ -297,7 +297,7 @@ Partial Public Class CStructure
             End If
         Next
     End Function
-    Public Function UnHighlightAllParameters()
+    Public Sub UnHighlightAllParameters()
         Dim intLoop As Integer
         '------------------------------------------------------------------
         'PURPOSE:       Un-Highlights all parameters
@@ -308,7 +308,7 @@ Partial Public Class CStructure
         For intLoop = 0 To UBound(Parameters) - 1
             Parameters(intLoop).ParameterIsHighlighted = False
         Next
-    End Function
+    End Sub
 
     Public Property StructureName() As String
         Get

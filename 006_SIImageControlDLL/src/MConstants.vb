@@ -12,6 +12,19 @@ Public Module MConstants
     Public Enum eCoplanarType As Integer
         GROUNDSTRIPS = 0
         WAVEGUIDE = 1
+        GROUND_STRIPS = 0
+        withGroundStRIP = 0
+    End Enum
+
+    ''' <summary>
+    ''' Values for _intLineStyle of udtLineCoordinateType; they match CParamLabel's line styles
+    ''' (SOLIDLINE, DASHLINE, SOLID_SINGLEARROWCAP, SOLID_DOUBLEARROWCAP).
+    ''' </summary>
+    Public Enum eLineType As Integer
+        PlainLine = 0
+        DashedLine = 1
+        ArrowOptions = 2
+        TailArrowOption = 3
     End Enum
 
     Public Enum eStructureGroup As Integer
