@@ -173,7 +173,7 @@ Public Class frmCITS_Export
 
                 ' A structure that is neither regular single-ended nor differential or broadside
                 ' gets no <Test Type>, <Channel Setup> or <Differential Unbalance> line.
-                If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularSingleEnded(aStructure.Structure_MainType).First Then
+                If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularSingleEnded(aStructure.Structure_MainType).Item1 Then
                     strTestType = "Single Ended"
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
@@ -191,7 +191,7 @@ Public Class frmCITS_Export
                     End Select
                     sw.WriteLine("<Channel Setup> " & probeChannelSetup.ToString())
 
-                ElseIf ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(aStructure.Structure_MainType).First OrElse ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyBroadside(aStructure.Structure_MainType) Then
+                ElseIf ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(aStructure.Structure_MainType).Item1 OrElse ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyBroadside(aStructure.Structure_MainType) Then
                     strTestType = "Differential"
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
@@ -271,7 +271,7 @@ Public Class frmCITS_Export
                 Dim strTestType As String = ""
                 Dim strHorizTestMethod As String = ""
 
-                If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularSingleEnded(aStructure.Structure_MainType).First Then
+                If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularSingleEnded(aStructure.Structure_MainType).Item1 Then
                     strTestType = "Single Ended"
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
@@ -287,7 +287,7 @@ Public Class frmCITS_Export
                     End Select
                     sw.WriteLine("<Channel Setup> " & probeChannelSetup.ToString())
 
-                ElseIf ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(aStructure.Structure_MainType).First OrElse ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyBroadside(aStructure.Structure_MainType) Then
+                ElseIf ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(aStructure.Structure_MainType).Item1 OrElse ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyBroadside(aStructure.Structure_MainType) Then
                     strTestType = "Differential"
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
@@ -385,7 +385,7 @@ Public Class frmCITS_Export
                 Dim strTestType As String = ""
                 Dim strHorizTestMethod As String = ""
 
-                If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularSingleEnded(aStructure.Structure_MainType).First Then
+                If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularSingleEnded(aStructure.Structure_MainType).Item1 Then
                     strTestType = "Single Ended"
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
@@ -401,7 +401,7 @@ Public Class frmCITS_Export
                     End Select
                     sw.WriteLine("<Channel Setup> " & probeChannelSetup.ToString())
 
-                ElseIf ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(aStructure.Structure_MainType).First OrElse ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyBroadside(aStructure.Structure_MainType) Then
+                ElseIf ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(aStructure.Structure_MainType).Item1 OrElse ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyBroadside(aStructure.Structure_MainType) Then
                     strTestType = "Differential"
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer

@@ -88,11 +88,123 @@ Public Module MConstants
     Public Enum eSTRUCTURE_SORT_TYPE
         SingleEnded = 1
         Differential = 2
+        SORT_TYPE_SINGLE_ENDED = SingleEnded
+        SORT_TYPE_DIFFERENTIAL = Differential
+    End Enum
+
+    ''' <summary>
+    ''' The structure numbers. They are stored in structures.svf as STRUCTURE_NUMBER, so each value
+    ''' is fixed and distinct.
+    ''' </summary>
+    Public Enum eSTRUCTURE
+        BroadsideStripline2S = 1132
+        BroadsideStripline3S = 1133
+        CoatedCoplanarStrips1B = 851
+        CoatedCoplanarStrips2B = 852
+        CoatedCoplanarStripsWithGround2B = 452
+        CoatedCoplanarStripsWithGround1B = 451
+        CoatedCoplanarWaveguide1B = 651
+        CoatedCoplanarWaveguide2B = 652
+        CoatedCoplanarWaveguideWithGround1B = 251
+        CoatedCoplanarWaveguideWithGround2B = 252
+        CoatedMicrostrip1B = 51
+        CoatedMicrostrip2B = 52
+        DiffCoatedCoplanarStrips1B = 951
+        DiffCoatedCoplanarStrips2B = 952
+        DiffCoatedCoplanarStripsWithGround1B = 551
+        DiffCoatedCoplanarStripsWithGround2B = 552
+        DiffCoatedCoplanarWaveguide1B = 751
+        DiffCoatedCoplanarWaveguide2B = 752
+        DiffCoatedCoplanarWaveguideWithGround1B = 351
+        DiffCoatedCoplanarWaveguideWithGround2B = 352
+        DiffEmbeddedCoplanarStrips1B1A = 922
+        DiffEmbeddedCoplanarStrips2B1A = 923
+        DiffEmbeddedCoplanarStripsWithGround1B1A = 522
+        DiffEmbeddedCoplanarStripsWithGround2B1A = 523
+        DiffEmbeddedCoplanarWaveguide1B1A = 722
+        DiffEmbeddedCoplanarWaveguide2B1A = 723
+        DiffEmbeddedCoplanarWaveguideWithGround1B1A = 322
+        DiffEmbeddedCoplanarWaveguideWithGround2B1A = 323
+        DiffOffsetCoplanarStrips1B1A = 532
+        DiffOffsetCoplanarStrips2B1A = 533
+        DiffOffsetCoplanarStrips1B2A = 534
+        DiffOffsetCoplanarStrips2B2A = 535
+        DiffOffsetCoplanarWaveguide1B1A = 332
+        DiffOffsetCoplanarWaveguide2B1A = 333
+        DiffOffsetCoplanarWaveguide1B2A = 334
+        DiffOffsetCoplanarWaveguide2B2A = 335
+        DiffSurfaceCoplanarStrips1B = 911
+        DiffSurfaceCoplanarStrips2B = 912
+        DiffSurfaceCoplanarStripsWithGround1B = 511
+        DiffSurfaceCoplanarStripsWithGround2B = 512
+        DiffSurfaceCoplanarWaveguide1B = 711
+        DiffSurfaceCoplanarWaveguide2B = 712
+        DiffSurfaceCoplanarWaveguideWithGround1B = 311
+        DiffSurfaceCoplanarWaveguideWithGround2B = 312
+        EdgeCoupledCoatedMicrostrip1B = 151
+        EdgeCoupledCoatedMicrostrip2B = 152
+        EdgeCoupledEmbeddedMicrostrip1B1A = 122
+        EdgeCoupledEmbeddedMicrostrip1B1A1R = 128
+        EdgeCoupledEmbeddedMicrostrip1B2A = 125
+        EdgeCoupledEmbeddedMicrostrip1E1B2A = 165
+        EdgeCoupledEmbeddedMicrostrip2B1A = 123
+        EdgeCoupledEmbeddedMicrostrip2B1A1R = 129
+        EdgeCoupledEmbeddedMicrostrip2B2A = 124
+        EdgeCoupledEmbeddedMicrostrip2B2A1R = 194
+        EdgeCoupledOffsetStripline1B1A = 132
+        EdgeCoupledOffsetStripline1B1A1R = 137
+        EdgeCoupledOffsetStripline1B2A = 135
+        EdgeCoupledOffsetStripline1B2A1R = 139
+        EdgeCoupledOffsetStripline2B1A = 133
+        EdgeCoupledOffsetStripline2B1A1R = 138
+        EdgeCoupledOffsetStripline2B2A = 134
+        EdgeCoupledSurfaceMicrostrip1B = 111
+        EdgeCoupledSurfaceMicrostrip2B = 112
+        EdgeCoupledEmbeddedMicrostrip1B2A1R = 127
+        EdgeCoupledEmbeddedMicrostrip1E1B1A = 164
+        EmbeddedCoplanarStrips1B1A = 822
+        EmbeddedCoplanarStrips2B1A = 823
+        EmbeddedCoplanarStripsWithGround1B1A = 422
+        EmbeddedCoplanarStripsWithGround2B1A = 423
+        EmbeddedCoplanarWaveguide1B1A = 622
+        EmbeddedCoplanarWaveguide2B1A = 623
+        EmbeddedCoplanarWaveguideWithGround1B1A = 222
+        EmbeddedCoplanarWaveguideWithGround2B1A = 223
+        EmbeddedMicrostrip1B1A = 22
+        EmbeddedMicrostrip1B2A = 25
+        EmbeddedMicrostrip1E1B1A = 64
+        EmbeddedMicrostrip1E1B2A = 65
+        EmbeddedMicrostrip2B1A = 23
+        EmbeddedMicrostrip2B2A = 24
+        OffsetCoplanarStrips1B1A = 432
+        OffsetCoplanarStrips2B1A = 433
+        OffsetCoplanarStrips1B2A = 434
+        OffsetCoplanarStrips2B2A = 435
+        OffsetCoplanarWaveguide1B1A = 232
+        OffsetCoplanarWaveguide2B1A = 233
+        OffsetCoplanarWaveguide1B2A = 234
+        OffsetCoplanarWaveguide2B2A = 235
+        OffsetStripline1B1A = 32
+        OffsetStripline1B2A = 35
+        OffsetStripline2B1A = 33
+        OffsetStripline2B2A = 34
+        SurfaceCoplanarStrips1B = 811
+        SurfaceCoplanarStrips2B = 812
+        SurfaceCoplanarStripsWithGround1B = 411
+        SurfaceCoplanarStripsWithGround2B = 412
+        SurfaceCoplanarWaveguide1B = 611
+        SurfaceCoplanarWaveguide2B = 612
+        SurfaceCoplanarWaveguideWithGround1B = 211
+        SurfaceCoplanarWaveguideWithGround2B = 212
+        SurfaceMicrostrip1B = 11
+        SurfaceMicrostrip2B = 12
     End Enum
 
     Public Enum eCITS_PROBE_TEST_TYPE
         SINGLE_ENDED = 0
         DIFFERENTIAL = 1
+        eCITS_PT_SINGLE_ENDED = SINGLE_ENDED
+        eCITS_PT_DIFFERENTIAL = DIFFERENTIAL
         ''' <summary>
         ''' NONE is 100 in each CITS enum, clear of the real members, so members added below 100
         ''' stay distinct from it.
@@ -111,12 +223,36 @@ Public Module MConstants
         ''' </summary>
         CH1_AND_CH2 = 12
         CH3_AND_CH4 = 34
+        eCITS_PCS_1 = CH1
+        eCITS_PCS_2 = CH2
+        eCITS_PCS_3 = CH3
+        eCITS_PCS_4 = CH4
+        eCITS_PCS_12 = CH1_AND_CH2
+        eCITS_PCS_34 = CH3_AND_CH4
+        PROBE_S1 = CH1
+        PROBE_S2 = CH2
+        PROBE_S3 = CH3
+        PROBE_S4 = CH4
+        PROBE_S1PlusS2 = CH1_AND_CH2
+        PROBE_S3PlusS4 = CH3_AND_CH4
+        Ch12 = CH1_AND_CH2
+        Ch34 = CH3_AND_CH4
+        ' The Ingun style names the channels by probe row.
+        SINGLE_ENDED_CHANNEL_ROW_1 = CH1
+        SINGLE_ENDED_CHANNEL_ROW_2 = CH2
+        SINGLE_ENDED_CHANNEL_ROW_3 = CH3
+        SINGLE_ENDED_CHANNEL_ROW_4 = CH4
+        ROW_1_PAIRS = CH1_AND_CH2
+        ROW_2_PAIRS = CH3_AND_CH4
         NONE = 100
     End Enum
 
     Public Enum eCITS_TOLERANCE_MODE
         PERCENTAGE = 0
         OHMS = 1
+        eCITS_TOLERANCE_MODE_PERCENT = PERCENTAGE
+        eCITS_TOLERANCE_MODE_OHM = OHMS
+        Percent = PERCENTAGE
         NONE = 100
     End Enum
 
@@ -127,12 +263,31 @@ Public Module MConstants
         MILLIMETER = 3
         NANO_SECOND = 4
         PICO_SECOND = 5
+        eCITS_UNIT_FEET = FEET
+        eCITS_UNIT_INCH = INCH
+        eCITS_UNIT_METRE = METRE
+        eCITS_UNIT_MILLIMETER = MILLIMETER
+        eCITS_UNIT_NANO_SECOND = NANO_SECOND
+        eCITS_UNIT_PICO_SECOND = PICO_SECOND
+        HORIZONTAL_UNIT_FEET = FEET
+        HORIZONTAL_UNIT_INCHES = INCH
+        HORIZONTAL_UNIT_METRES = METRE
+        HORIZONTAL_UNIT_MILLIMETRES = MILLIMETER
+        HORIZONTAL_UNIT_NanoSeconds = NANO_SECOND
+        HORIZONTAL_UNIT_PicoSeconds = PICO_SECOND
+        Millimetre = MILLIMETER
+        Nanosecond = NANO_SECOND
+        Picosecond = PICO_SECOND
         NONE = 100
     End Enum
 
     Public Enum eCITS_HORIZONTAL_TEST_METHOD
         AVERAGE = 0
         ABSOLUTE = 1
+        eCITS_TM_AVERAGE = AVERAGE
+        eCITS_TM_ABSOLUTE = ABSOLUTE
+        HORIZONTAL_TEST_AVERAGE = AVERAGE
+        HORIZONTAL_TEST_ABSOLUTE = ABSOLUTE
         NONE = 100
     End Enum
 #End Region
