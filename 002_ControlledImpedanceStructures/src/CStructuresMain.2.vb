@@ -406,4 +406,12 @@ Partial Public Class CStructuresMain
         Next
     End Sub
 
+    ''' <summary>
+    ''' Puts the parameters of the master collection back to their defaults, in a_eUnits.
+    ''' </summary>
+    Public Sub ResetAllStructureParameters(ByVal a_eUnits As Metrics.CUnits.eUNITS)
+        SetMasterCollectionStructureParameterDefaults()
+        ConvertUnits_MasterCollectionStructures(Metrics.CUnits.eUNITS.eUNITS_INCHES, a_eUnits)
+    End Sub
+
 End Class

@@ -260,18 +260,18 @@ Partial Public Class CCouponEngine
 
         Dim sngFactor As Single = 1.0F
 
-        ' Factors are microns per unit of the current Units: 1 inch = 25400, 1 mil = 25.4, 1
-        ' mm = 1000. UNKNOWN and any unlisted value fall back to 1, which treats them as
-        ' microns.
+        ' Factors are units per inch of the current Units, the multiplier the inch-based sizes
+        ' are scaled by: 25400 microns, 1 inch, 1000 mils, 25.4 mm. UNKNOWN and any unlisted value
+        ' fall back to 1, which treats them as inches.
         Select Case Units
             Case Metrics.CUnits.eUNITS.MICRONS
-                sngFactor = 1.0F
-            Case Metrics.CUnits.eUNITS.INCHES
                 sngFactor = 25400.0F
+            Case Metrics.CUnits.eUNITS.INCHES
+                sngFactor = 1.0F
             Case Metrics.CUnits.eUNITS.MILS
-                sngFactor = 25.4F
-            Case Metrics.CUnits.eUNITS.MM
                 sngFactor = 1000.0F
+            Case Metrics.CUnits.eUNITS.MM
+                sngFactor = 25.4F
             Case Metrics.CUnits.eUNITS.UNKNOWN
                 sngFactor = 1.0F
             Case Else
@@ -292,13 +292,13 @@ Partial Public Class CCouponEngine
         ' change together.
         Select Case peUnits
             Case Metrics.CUnits.eUNITS.MICRONS
-                sngFactor = 1.0F
-            Case Metrics.CUnits.eUNITS.INCHES
                 sngFactor = 25400.0F
+            Case Metrics.CUnits.eUNITS.INCHES
+                sngFactor = 1.0F
             Case Metrics.CUnits.eUNITS.MILS
-                sngFactor = 25.4F
-            Case Metrics.CUnits.eUNITS.MM
                 sngFactor = 1000.0F
+            Case Metrics.CUnits.eUNITS.MM
+                sngFactor = 25.4F
             Case Metrics.CUnits.eUNITS.UNKNOWN
                 sngFactor = 1.0F
             Case Else

@@ -26,7 +26,7 @@ Partial Public Class CCouponEngine
                 If l_GerberString.Layer <> a_CurrentLayerOnView Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                l_GerberString.Draw(a_gfx:=a_gfx, reference_to_coupon_engine_class_object:=Me, a_IMPEDANCE_TEXT_RENDER_MODE:=Me.Text_RenderMode)
+                l_GerberString.Draw(a_gfx, Me, Me.Text_RenderMode)
             Next
 
         Else
@@ -47,7 +47,7 @@ Partial Public Class CCouponEngine
                     If Me.GerberStringList(i).Layer = a_CurrentLayerOnView Then
 
                         'If the Pad is on the currently seen layer, then draw it with normal color
-                        Me.GerberStringList(i).Draw(a_gfx:=a_gfx, reference_to_coupon_engine_class_object:=Me, a_IMPEDANCE_TEXT_RENDER_MODE:=Me.Text_RenderMode)
+                        Me.GerberStringList(i).Draw(a_gfx, Me, Me.Text_RenderMode)
 
                     Else
 
@@ -57,11 +57,11 @@ Partial Public Class CCouponEngine
                             ' Hidden signal layers, and mixed layers processed as signal, use
                             ' three fixed colors at alpha 100 out of 255, one each for traces,
                             ' planes and anti-pads.
-                            Me.GerberStringList(i).DrawTransparencyMode(a_gfx:=a_gfx,
-                                                                        TransparencyCOLOR_Trace:=Color.FromArgb(alpha:=100, baseColor:=Color.Plum),
-                                                                        TransparencyCOLOR_Plane:=Color.FromArgb(alpha:=100, baseColor:=Color.Ivory),
-                                                                        TransparencyCOLOR_Antipad:=Color.FromArgb(alpha:=100, baseColor:=Color.MediumOrchid),
-                                                                        a_IMPEDANCE_TEXT_RENDER_MODE:=Me.Text_RenderMode)
+                            Me.GerberStringList(i).DrawTransparencyMode(a_gfx,
+                                                                        Color.FromArgb(alpha:=100, baseColor:=Color.Plum),
+                                                                        Color.FromArgb(alpha:=100, baseColor:=Color.Ivory),
+                                                                        Color.FromArgb(alpha:=100, baseColor:=Color.MediumOrchid),
+                                                                        Me.Text_RenderMode)
                             ' Skipping the rest of the pass keeps a string whose layer counts as
                             ' both signal and plane from being drawn a second time with the plane
                             ' colors.
@@ -76,11 +76,11 @@ Partial Public Class CCouponEngine
                         ' is neither signal nor plane is not drawn at all. The trace color here is
                         ' the surface background color, so traces on hidden plane layers are
                         ' painted with the background color.
-                        Me.GerberStringList(i).DrawTransparencyMode(a_gfx:=a_gfx,
-                                                                    TransparencyCOLOR_Trace:=Me.Color_DrawSurfaceBackground,
-                                                                    TransparencyCOLOR_Plane:=Color.FromArgb(alpha:=100, baseColor:=Color.PapayaWhip),
-                                                                    TransparencyCOLOR_Antipad:=Color.FromArgb(alpha:=100, baseColor:=Color.Olive),
-                                                                    a_IMPEDANCE_TEXT_RENDER_MODE:=Me.Text_RenderMode)
+                        Me.GerberStringList(i).DrawTransparencyMode(a_gfx,
+                                                                    Me.Color_DrawSurfaceBackground,
+                                                                    Color.FromArgb(alpha:=100, baseColor:=Color.PapayaWhip),
+                                                                    Color.FromArgb(alpha:=100, baseColor:=Color.Olive),
+                                                                    Me.Text_RenderMode)
 
                     End If
                 Next
@@ -108,7 +108,7 @@ Partial Public Class CCouponEngine
                 If Me.CoplanarGroundPadList(i).PadType <> MConstants_MISC.ePADTYPE.COPLANAR_GROUND Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                Me.CoplanarGroundPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper)
+                Me.CoplanarGroundPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper)
 
             Next
 
@@ -129,7 +129,7 @@ Partial Public Class CCouponEngine
                         'If the Pad is on the currently seen layer, then draw it with normal color
                         If Me.CoplanarGroundPadList(i).PadType <> MConstants_MISC.ePADTYPE.COPLANAR_GROUND Then Continue For
 
-                        Me.CoplanarGroundPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper)
+                        Me.CoplanarGroundPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper)
 
                     Else
 
@@ -138,7 +138,7 @@ Partial Public Class CCouponEngine
 
                         ' Hidden coplanar ground pads get a single fixed color at alpha 100 out of
                         ' 255, so lower layers still show through.
-                        Me.CoplanarGroundPadList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Color.FromArgb(alpha:=100, baseColor:=Color.SlateBlue))
+                        Me.CoplanarGroundPadList(i).DrawTransparencyMode(a_gfx, Color.FromArgb(alpha:=100, baseColor:=Color.SlateBlue))
 
                     End If
                 Next
@@ -166,7 +166,7 @@ Partial Public Class CCouponEngine
                 If Me.AntiPadList(i).PadType <> MConstants_MISC.ePADTYPE.ANTIPAD Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                Me.AntiPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_AntiPad_AntiTrace)
+                Me.AntiPadList(i).Draw(a_gfx, Me.Color_Coupon_AntiPad_AntiTrace)
 
             Next
 
@@ -187,7 +187,7 @@ Partial Public Class CCouponEngine
                         'If the Pad is on the currently seen layer, then draw it with normal color
                         If Me.AntiPadList(i).PadType <> MConstants_MISC.ePADTYPE.ANTIPAD Then Continue For
 
-                        Me.AntiPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_AntiPad_AntiTrace)
+                        Me.AntiPadList(i).Draw(a_gfx, Me.Color_Coupon_AntiPad_AntiTrace)
 
                     Else
 
@@ -195,7 +195,7 @@ Partial Public Class CCouponEngine
                         If Me.AntiPadList(i).PadType <> MConstants_MISC.ePADTYPE.ANTIPAD Then Continue For
 
                         ' Hidden anti-pads are drawn in a fixed color at alpha 100.
-                        Me.AntiPadList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Color.FromArgb(alpha:=100, baseColor:=Color.Sienna))
+                        Me.AntiPadList(i).DrawTransparencyMode(a_gfx, Color.FromArgb(alpha:=100, baseColor:=Color.Sienna))
 
                     End If
                 Next
@@ -217,7 +217,7 @@ Partial Public Class CCouponEngine
                 If Me.SignalPadList(i).PadLayer <> a_CurrentLayerOnView Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                Me.SignalPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper, a_AntiTraceColor:=Me.Color_Coupon_Structure_Highlight)
+                Me.SignalPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper, Me.Color_Coupon_Structure_Highlight)
 
             Next
 
@@ -237,12 +237,12 @@ Partial Public Class CCouponEngine
                     If Me.SignalPadList(i).PadLayer = a_CurrentLayerOnView Then
 
                         'If the Pad is on the currently seen layer, then draw it with normal color
-                        Me.SignalPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper, a_AntiTraceColor:=Me.Color_Coupon_Structure_Highlight)
+                        Me.SignalPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper, Me.Color_Coupon_Structure_Highlight)
 
                     Else
 
                         'If the Pad is NOT on the current seen layer, then it is drawn with the normal color as well
-                        Me.SignalPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper, a_AntiTraceColor:=Me.Color_Coupon_Structure_Highlight)
+                        Me.SignalPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper, Me.Color_Coupon_Structure_Highlight)
 
                     End If
                 Next
@@ -269,7 +269,7 @@ Partial Public Class CCouponEngine
                 If Me.GroundContactPadList(i).Layer <> a_CurrentLayerOnView Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                Me.GroundContactPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Ground3)
+                Me.GroundContactPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Ground3)
 
             Next
 
@@ -288,12 +288,12 @@ Partial Public Class CCouponEngine
                     If Me.GroundContactPadList(i).Layer = a_CurrentLayerOnView Then
 
                         'If the Pad is on the currently seen layer, then draw it with normal color
-                        Me.GroundContactPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Ground3)
+                        Me.GroundContactPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Ground3)
 
                     Else
 
                         'If the Pad is NOT on the current seen layer, then draw it with a transparent color
-                        Me.GroundContactPadList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Color.FromArgb(alpha:=100, baseColor:=Color.Linen))
+                        Me.GroundContactPadList(i).DrawTransparencyMode(a_gfx, Color.FromArgb(alpha:=100, baseColor:=Color.Linen))
 
                     End If
                 Next
@@ -318,7 +318,7 @@ Partial Public Class CCouponEngine
                 If Me.SPP_GroundContactTraceList(i).Layer <> a_CurrentLayerOnView Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                Me.SPP_GroundContactTraceList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Ground1)
+                Me.SPP_GroundContactTraceList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Ground1)
 
             Next
 
@@ -337,12 +337,12 @@ Partial Public Class CCouponEngine
                     If Me.SPP_GroundContactTraceList(i).Layer = a_CurrentLayerOnView Then
 
                         'If the Pad is on the currently seen layer, then draw it with normal color
-                        Me.SPP_GroundContactTraceList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Ground1)
+                        Me.SPP_GroundContactTraceList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Ground1)
 
                     Else
 
                         'If the Pad is NOT on the current seen layer, then draw it with a transparent color
-                        Me.SPP_GroundContactTraceList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Color.FromArgb(alpha:=100, baseColor:=Color.Red))
+                        Me.SPP_GroundContactTraceList(i).DrawTransparencyMode(a_gfx, Color.FromArgb(alpha:=100, baseColor:=Color.Red))
 
                     End If
                 Next
@@ -370,11 +370,11 @@ Partial Public Class CCouponEngine
                 'Draw the Pad by giving up my property - THIS object
                 If Me.GroundPadList(i).PadType = MConstants_MISC.ePADTYPE.GROUND Then
 
-                    Me.GroundPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Ground1)
+                    Me.GroundPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Ground1)
 
                 Else
 
-                    Me.GroundPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_DrawSurfaceBackground)
+                    Me.GroundPadList(i).Draw(a_gfx, Me.Color_DrawSurfaceBackground)
 
                 End If
 
@@ -397,11 +397,11 @@ Partial Public Class CCouponEngine
                         'If the Pad is on the currently seen layer, then draw it with normal color
                         If Me.GroundPadList(i).PadType = MConstants_MISC.ePADTYPE.GROUND Then
 
-                            Me.GroundPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Ground1)
+                            Me.GroundPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Ground1)
 
                         Else
 
-                            Me.GroundPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_DrawSurfaceBackground)
+                            Me.GroundPadList(i).Draw(a_gfx, Me.Color_DrawSurfaceBackground)
 
                         End If
 
@@ -412,14 +412,14 @@ Partial Public Class CCouponEngine
 
                             ' GROUND pads on hidden layers are drawn in a fixed color at alpha
                             ' 100.
-                            Me.GroundPadList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Color.FromArgb(alpha:=100, baseColor:=Color.Tan))
+                            Me.GroundPadList(i).DrawTransparencyMode(a_gfx, Color.FromArgb(alpha:=100, baseColor:=Color.Tan))
 
                         Else
 
                             ' A non-GROUND pad on a hidden layer is also drawn in the background
                             ' color, at that color's own alpha rather than 100. It can hide copper
                             ' drawn earlier from other layers.
-                            Me.GroundPadList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Me.Color_DrawSurfaceBackground)
+                            Me.GroundPadList(i).DrawTransparencyMode(a_gfx, Me.Color_DrawSurfaceBackground)
 
                         End If
                     End If
@@ -445,7 +445,7 @@ Partial Public Class CCouponEngine
                 If Me.ThievingPadList(i).PadLayer <> a_CurrentLayerOnView Then Continue For
 
                 'Draw the Pad by giving up my property - THIS object
-                Me.ThievingPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Thieving)
+                Me.ThievingPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Thieving)
 
             Next
 
@@ -458,12 +458,12 @@ Partial Public Class CCouponEngine
                 If Me.ThievingPadList(i).PadLayer = a_CurrentLayerOnView Then
 
                     'If the Pad is on the currently seen layer, then draw it with normal color
-                    Me.ThievingPadList(i).Draw(a_gfx:=a_gfx, a_TraceColor:=Me.Color_Coupon_Copper_Thieving)
+                    Me.ThievingPadList(i).Draw(a_gfx, Me.Color_Coupon_Copper_Thieving)
 
                 Else
 
                     'If the Pad is NOT on the current seen layer, then draw it with a transparent color
-                    Me.ThievingPadList(i).DrawTransparencyMode(a_gfx:=a_gfx, TransparencyColor:=Color.FromArgb(alpha:=100, baseColor:=Color.PeachPuff))
+                    Me.ThievingPadList(i).DrawTransparencyMode(a_gfx, Color.FromArgb(alpha:=100, baseColor:=Color.PeachPuff))
 
                 End If
             Next
@@ -486,7 +486,7 @@ Partial Public Class CCouponEngine
             'Check if the Hole is on the currently visaed coupon layer
             If a_CurrentLayerOnView >= Me.HoleList(i).StartLayer AndAlso a_CurrentLayerOnView <= Me.HoleList(i).EndLayer Then
 
-                Me.HoleList(i).Draw(a_gfx:=a_gfx, a_HoleColor:=Me.Color_Coupon_Hole)
+                Me.HoleList(i).Draw(a_gfx, Me.Color_Coupon_Hole)
 
             End If
         Next

@@ -99,7 +99,7 @@ Partial Public Class CCouponEngine
 
 	End Sub
 
-	Public Sub AddGroundContactTrace(GCT As CCouponSPPGroundContactTrace)
+	Public Sub AddGroundContactTrace(GCT As CCouponGroundContactTrace)
 		SPP_GroundContactTraceList.Add(GCT)
 
 	End Sub
@@ -166,7 +166,7 @@ Partial Public Class CCouponEngine
 
 	End Sub
 
-	Public Sub AddHole(ByRef a_pntPosition As PointF, ByRef a_sngHoleSize As Single, ByRef a_intStartLayer As Integer, ByRef a_intEndLayer As Integer, ByRef a_eHoleType As eHOLE_TYPE)
+	Public Sub AddHole(ByRef a_pntPosition As PointF, ByRef a_sngHoleSize As Single, ByRef a_intStartLayer As Integer, ByRef a_intEndLayer As Integer, Optional ByRef a_eHoleType As eHOLE_TYPE = eHOLE_TYPE.NORMAL)
 		Dim pHoleObj As New CCouponHole(Nothing, a_pntPosition, New SizeF(a_sngHoleSize, a_sngHoleSize), a_intStartLayer, a_intEndLayer, a_eHoleType)
 		HoleList.Add(pHoleObj)
 	End Sub

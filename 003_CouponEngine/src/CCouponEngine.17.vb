@@ -584,12 +584,12 @@ CHECK_LAST_LAYER:
         regAccumuText_InThouScale.MakeEmpty()
         ' In any other render mode this method adds no impedance-text keep-out to the master list
         ' at all.
-        If Text_RenderMode = MConstants_MISC.eTEXTRENDERMODE.TEXT_NORMAL Then
+        If Text_RenderMode = MConstants_MISC.eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
             For Each gerberstring As CCouponGerberString In GerberStringList
                 ' Only strings on the requested layer count. The user-text and RIE-text generators
                 ' do not filter by layer.
                 If Not gerberstring.Layer = pintLayerNumber Then Continue For
-                If gerberstring.TextType = MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT_STANDARD OrElse
+                If gerberstring.TextType = MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT OrElse
                    gerberstring.TextType = MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT_ARROW Then
                     ' The stroke width comes from each string here, while user and RIE text use
                     ' the single UserCouponTextStrokeSize.

@@ -348,7 +348,7 @@ Partial Public Class CCouponEngine
                         ' Absolute differences are passed in, so the angle does not depend on
                         ' which end is the start. Swapping the ends below leaves mDeltaX and
                         ' mDeltaY unchanged.
-                        pTrig2.Calc_Triangle_With_a_And_b_Sides(CDbl(Math.Abs(mTraceStart.X - mTraceEnd.X)), CDbl(Math.Abs(mTraceStart.Y - mTraceEnd.Y)))
+                        pTrig2.Calc_Triangle_With_a_And_b_Sides(CSng(Math.Abs(mTraceStart.X - mTraceEnd.X)), CSng(Math.Abs(mTraceStart.Y - mTraceEnd.Y)))
                         Dim mTheta As Single = ToRadian(pTrig2.Get_Angle_A)
                         Dim mDeltaY As Single = CSng((SPP_GroundContactTraceList(pindex).TraceWidth / 2 + CopperThievingMinClearance) * System.Math.Sin(CDbl(mTheta)))
                         Dim mDeltaX As Single = CSng(mDeltaY / System.Math.Tan(CDbl(mTheta)))
@@ -454,7 +454,7 @@ Partial Public Class CCouponEngine
                             mPolyStructEnd = mPointF
                         End If
                         Dim pTrig2 As New CTrig2
-                        pTrig2.Calc_Triangle_With_a_And_b_Sides(CDbl(Math.Abs(mPolyStructStart.X - mPolyStructEnd.X)), CDbl(Math.Abs(mPolyStructStart.Y - mPolyStructEnd.Y)))
+                        pTrig2.Calc_Triangle_With_a_And_b_Sides(CSng(Math.Abs(mPolyStructStart.X - mPolyStructEnd.X)), CSng(Math.Abs(mPolyStructStart.Y - mPolyStructEnd.Y)))
                         Dim mTheta As Single
                         mTheta = ToRadian(pTrig2.Get_Angle_B)
 
@@ -859,27 +859,25 @@ Partial Public Class CCouponEngine
     Private Sub Transform_Region_Thou_Scale(ByRef pKeepOutRegion As Region)
 
         ' The region is scaled in place about the origin, so position changes as well as size. The
-        ' factors are Milli 1, Microns 1000, Thou 39.3701 and Inch 0.0393701, the ratios of one
-        ' millimetre to each unit. For example, a 2 by 2 square at (1, 1) becomes 2000 by 2000 at
-        ' (1000, 1000) under Microns. A Units value with no Case leaves the region unchanged.
+        ' factors are Milli 1, Microns 1, Thou 0.0393701 and Inch 39.3701, the same scale
+        ' Generate_Copper_Thieving_For_Layers applies to the thieving pad rectangles tested against
+        ' these regions. For example, a 200 by 200 mil square at (100, 100) becomes 7.87 by 7.87 at
+        ' (3.94, 3.94) under Thou. A Units value with no Case leaves the region unchanged.
         Dim mTransformMatrix As Drawing2D.Matrix
 
-        'All rectangles (regions) are built in thou scale (1 thou = .001 inch)
-        'pKeepoutRegion (in thou scale)is transformed to the local units specifiied by the
-        'user (on the stackup page).
         Select Case Units
             Case Metrics.CUnits.eUNITS.Milli
                 ' The identity matrix leaves the region as built.
                 mTransformMatrix = New Drawing2D.Matrix(1, 0, 0, 1, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
             Case Metrics.CUnits.eUNITS.Microns
-                mTransformMatrix = New Drawing2D.Matrix(1000, 0, 0, 1000, 0, 0)
+                mTransformMatrix = New Drawing2D.Matrix(1, 0, 0, 1, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
             Case Metrics.CUnits.eUNITS.Thou
-                mTransformMatrix = New Drawing2D.Matrix(39.3701, 0, 0, 39.3701, 0, 0)
+                mTransformMatrix = New Drawing2D.Matrix(0.0393701, 0, 0, 0.0393701, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
             Case Metrics.CUnits.eUNITS.Inch
-                mTransformMatrix = New Drawing2D.Matrix(0.0393701, 0, 0, 0.0393701, 0, 0)
+                mTransformMatrix = New Drawing2D.Matrix(39.3701, 0, 0, 39.3701, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
         End Select
 

@@ -44,7 +44,7 @@ Partial Public Class CCouponEngine
     Private _SignalPadList As New List(Of CCouponPad_Signal)            '(pad design layer also used to plottrace)
     Private _AntiPadList As New List(Of CCouponPad_Antipad)
     Private _GroundContactPadList As New List(Of CCouponGroundContactPad)
-    Private _GroundContactTraceList As New List(Of CCouponSPPGroundContactTrace)
+    Private _GroundContactTraceList As New List(Of CCouponGroundContactTrace)
     '******************************************************************************************************
     Private _GroundPadList As New List(Of CCouponPad_Ground)
     Private _ThievingPadList As New List(Of CCouponPad_Thieving)
@@ -120,7 +120,7 @@ Partial Public Class CCouponEngine
             Return (_GroundContactPadList)
         End Get
     End Property
-    Public ReadOnly Property SPP_GroundContactTraceList() As List(Of CCouponSPPGroundContactTrace)
+    Public ReadOnly Property SPP_GroundContactTraceList() As List(Of CCouponGroundContactTrace)
         Get
             Return (_GroundContactTraceList)
         End Get

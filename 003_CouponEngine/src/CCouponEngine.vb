@@ -436,16 +436,6 @@ Partial Public Class CCouponEngine
 #Region "Properties"
 
     ''' <summary>
-    ''' This hands out the live list. Callers can change its contents but cannot replace the list
-    ''' through this property.
-    ''' </summary>
-    Public ReadOnly Property IncompatibleStructuresList As List(Of CUnGeneratedStructure)
-        Get
-            Return _IncompatibleStructuresList
-        End Get
-    End Property
-
-    ''' <summary>
     ''' The getter returns the stored list itself, not a copy, and the setter keeps the caller's
     ''' reference. Later edits by either side are therefore seen by both. Nothing is accepted and
     ''' stored as is, and replacing the list does not raise the redraw flag.

@@ -533,11 +533,11 @@ Public NotInheritable Class CExportEngine_Gerber_A
         Dim sngMultiplicationFactor As Single
         If _CEngineRef.Units = Metrics.CUnits.eUNITS.INCHES Then
             sngMultiplicationFactor = 25.4F 'convert to mm (Gerber is reading Metric file)
-        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MILLIMETERS Then
+        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MICRONS Then
             sngMultiplicationFactor = 0.001F
-        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.METERS Then
+        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MILS Then
             sngMultiplicationFactor = 0.0254F
-        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.ENGLISH_MILS Then
+        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MILLIMETERS Then
             sngMultiplicationFactor = 1.0F
         End If
         Return sngMultiplicationFactor
@@ -1369,7 +1369,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
     ''' Soldermask_Pad_Oversize in both directions, stroked along the trace.
     ''' </summary>
     Private Function Process_Soldermask_PadsDrawnAsTraces(ByVal a_intDCode As Integer) As Integer
-        Dim alTrace As List(Of CCouponSPPGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
+        Dim alTrace As List(Of CCouponGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
         Dim blnAddNewDCode As Boolean = False
         For j As Integer = 0 To alTrace.Count - 1
             Dim index As Integer = CheckAperture_DCode_AlreadyAdded(New SizeF(alTrace(j).TraceWidth + _CEngineRef.Soldermask_Pad_Oversize, alTrace(j).TraceWidth + _CEngineRef.Soldermask_Pad_Oversize), alTrace(j).TracePenShape)
@@ -1714,7 +1714,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
 
 
     Private Function Process_GroundContactTraces(ByVal a_intDCode As Integer) As Integer
-        Dim alCouponTraces As List(Of CCouponSPPGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
+        Dim alCouponTraces As List(Of CCouponGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
 
         Dim blnAddNewDCode As Boolean = False
         For j As Integer = 0 To alCouponTraces.Count - 1

@@ -989,8 +989,8 @@ Public NotInheritable Class CExportEngine_Gerber_B
         ' coordinates use the same factor, so they stay in the same units as each other.
         Dim sngMultiplicationFactor As Single
 
-        ' A stored value of 0.5 becomes 0.5 × 25.4 = 12.7 in the files when the units are metric.
-        If _CEngineRef.Units = CUnits.eUNITS.metric Then
+        ' A stored value of 0.5 becomes 0.5 × 25.4 = 12.7 in the files when the units are inches.
+        If _CEngineRef.Units = CUnits.eUNITS.INCHES Then
             sngMultiplicationFactor = 25.4F
         ElseIf _CEngineRef.Units = CUnits.eUNITS.microns Then
             ' A stored value of 250 becomes 250 × 0.001 = 0.25 in the files when the units are
@@ -999,7 +999,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         ElseIf _CEngineRef.Units = CUnits.eUNITS.mils Then
             '1 mil equals 0.0254 mm 
             sngMultiplicationFactor = 0.0254F
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.microinches Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MILLIMETERS Then
             sngMultiplicationFactor = 1.0F
 
         End If
@@ -2044,7 +2044,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         'pads that are drawn as traces needs to be added to the aperture list as it is not yet there.
 
         'create a list that is equvalent to the  .PadList in the ground position of the structure of the SPP CCoupon classes
-        Dim List_GroundContactTraces As List(Of CCouponSPPGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
+        Dim List_GroundContactTraces As List(Of CCouponGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
 
         'add the groundContact Traces as apertures in case they are one of the shapes that can be converted to an aperture and only add it to
         'the aperture_Dcode list if it is not already in there, 
@@ -2617,7 +2617,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         'this function
 
         'this is a direct copy from the old process one function wiht the params changed to those that are unique for the ground contact traces and the list name
-        Dim List_GroundContactTraces As List(Of CCouponSPPGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
+        Dim List_GroundContactTraces As List(Of CCouponGroundContactTrace) = _CEngineRef.SPP_GroundContactTraceList
 
         'add the GroundContactTraces as apertures in case they are one of the shapes that can be converted to an aperture and only add it to
         'the aperture_Dcode list if it is not already in there, 

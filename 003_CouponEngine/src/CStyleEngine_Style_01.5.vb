@@ -92,12 +92,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If player.LayerType = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(player.LayerNumber) Then
 
             CEngineRef.Add_AntiPad(pntStartTrackCorner,
-                                   CConstants.eSHAPE.CIRCLE,
+                                   MConstants_MISC.eSHAPE.CIRCLE,
                                    pintSignalID,
                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 
             CEngineRef.Add_AntiPad(pntStartTrack_2,
-                                    CConstants.eSHAPE.CIRCLE,
+                                    MConstants_MISC.eSHAPE.CIRCLE,
                                     pintSignalID + 2,
                                     CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 
@@ -243,12 +243,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             ' Far-end anti-pads use IDs +1 and +3 to pair with the far signal pads below.
             CEngineRef.Add_AntiPad(pntPin1Origin_ExitVia,
-                                    CConstants.eSHAPE.CIRCLE,
+                                    MConstants_MISC.eSHAPE.CIRCLE,
                                     pintSignalID + 1,
                                     CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 
             CEngineRef.Add_AntiPad(pntPin2Origin_ExitVia,
-                                    CConstants.eSHAPE.CIRCLE,
+                                    MConstants_MISC.eSHAPE.CIRCLE,
                                     pintSignalID + 3,
                                     CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 

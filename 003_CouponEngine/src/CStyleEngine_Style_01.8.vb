@@ -9,14 +9,6 @@ Imports System.Math
 Partial Public NotInheritable Class CStyleEngine_Style_01
     'local reference variables
 
-#Region " CCouponBase "
-    Public ReadOnly Property CEngineRef() As CCouponEngine
-        Get
-            Return _CEngineRef
-        End Get
-    End Property
-#End Region
-
 #Region " Differential Probe Footprint Structures "
     ''' <summary>
     ''' Lays out one three-pin differential coplanar-strip structure on one layer. Call it once

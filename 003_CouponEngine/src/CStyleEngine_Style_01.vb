@@ -390,7 +390,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim FREQ As Single
         Dim PRB_SIG_LAYER_ID As Integer
 
-        Dim pEnum_ProbeType As ePROBE_SIGNAL
+        Dim pEnum_ProbeType As ePROBE_TYPE
         Dim pintProbeGroundCount As Integer
         Dim pintProbeSignalCount As Integer
 

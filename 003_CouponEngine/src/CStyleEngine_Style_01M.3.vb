@@ -382,6 +382,55 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
     End Sub
 
+    ''' <summary>
+    ''' The 4-pin differential structure with a G1 wide coplanar ground strip D1 outside each trace
+    ''' along the straight run, on the structure's signal layer. Each strip is grounded through a
+    ''' coplanar ground hole at both ends, with a capture pad where the strip is too narrow to hold
+    ''' the hole, as in the 3-pin coplanar strips structure.
+    ''' </summary>
+    Private Sub Generate_DifferentialCoplanarStripsStructure_4_Pin(ByVal pintSignalID As Integer,
+                                                              ByVal pintGroundID As Integer,
+                                                              ByVal pintStructureIndex As Integer,
+                                                              ByVal pLayer As StackLayerData.CLayer,
+                                                              ByVal ppntSignalPadPosition As PointF)
+
+        Generate_DifferentialStructure_4_Pin(pintSignalID, pintGroundID, pintStructureIndex, pLayer, ppntSignalPadPosition)
+
+        Dim objStructure As ControlledImpedanceStructures.CStructure = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex)
+        Dim intLayerNumber As Integer = pLayer.LayerNumber
+        If Not (CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) AndAlso
+                (pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED)) Then
+            Exit Sub
+        End If
+
+        ' The same straight run as Generate_DifferentialStructure_4_Pin lays its traces 2 and 5 on.
+        Dim sngConvert As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
+        Dim sngPadY As Single = ppntSignalPadPosition.Y + Abs(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngConvert)
+        Dim sngRelativeOffset As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert -
+                                          CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConvert
+        Dim sngCenterY As Single = sngPadY + sngRelativeOffset / 2
+        Dim sngHalfPairWidth As Single = (objStructure.Structure_W1 + objStructure.Structure_S1) / 2.0F
+        Dim sngSlantedTraceHeight As Single = sngCenterY - sngHalfPairWidth - sngPadY
+        Dim sngRunStart_X As Single = ppntSignalPadPosition.X + sngSlantedTraceHeight
+        Dim sngRunEnd_X As Single = ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngSlantedTraceHeight
+        ' Strip centres: half a trace, the gap D1 and half a strip outside each trace centre.
+        Dim sngStripOffset As Single = sngHalfPairWidth + objStructure.Structure_W1 / 2.0F + objStructure.Structure_D1 + objStructure.Structure_G1 / 2.0F
+        Dim structHoleLayerData As MConstants_MISC.structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
+
+        For Each sngStripY As Single In New Single() {sngCenterY - sngStripOffset, sngCenterY + sngStripOffset}
+            Dim pntStripStart As New PointF(sngRunStart_X, sngStripY)
+            Dim pntStripEnd As New PointF(sngRunEnd_X, sngStripY)
+            CEngineRef.AddTrace(objStructure.Structure_ID, pntStripStart, pntStripEnd, objStructure.Structure_G1, intLayerNumber, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+            For Each pntHole As PointF In New PointF() {pntStripStart, pntStripEnd}
+                CEngineRef.AddHole(pntHole, CEngineRef.STYLE1M_CoplanarGroundHoleSize, structHoleLayerData.StartLayer, structHoleLayerData.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+                If objStructure.Structure_G1 < CEngineRef.STYLE1M_CoplanarGroundHoleSize * 1.5 Then
+                    CEngineRef.AddPad_CoplanarGroundPad(objStructure.Structure_ID, pntHole, CEngineRef.STYLE1M_CoplanarGroundPadSize, intLayerNumber)
+                End If
+            Next
+        Next
+
+    End Sub
+
 #End Region
 
 End Class

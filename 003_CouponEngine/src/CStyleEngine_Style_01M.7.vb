@@ -203,7 +203,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                 Dim sngMaxX As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
                                                  strProbe_ImpedanceTrace, intTracePadNumber, sngImpedanceTraceTextAngle, _
                                                  intLayerNumber)
-                Dim strArrowSymbol As String = GenerateGerberStringLines_ArrowSymbol(New PointF(sngMaxX, ppntSignalPadPosition.Y), _
+                GenerateGerberStringLines_ArrowSymbol(New PointF(sngMaxX, ppntSignalPadPosition.Y), _
                                                                                     "->", _
                                                                                      intTracePadNumber, sngImpedanceTraceTextAngle, intLayerNumber)
             End If
@@ -215,7 +215,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
                 Dim sngMinX As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
                                                   strProbe_ImpedanceTrace, intTracePadNumber, sngImpedanceTraceTextAngle)
-                Dim strArrowSymbol As String = GenerateGerberStringLines_ArrowSymbol(New PointF(sngMinX, ppntSignalPadPosition.Y), _
+                GenerateGerberStringLines_ArrowSymbol(New PointF(sngMinX, ppntSignalPadPosition.Y), _
                                                                                      "->", _
                                                                                      intTracePadNumber, sngImpedanceTraceTextAngle, intLayerNumber)
             End If

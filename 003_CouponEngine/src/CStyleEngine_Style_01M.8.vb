@@ -1,4 +1,4 @@
-Imports CouponEngine.StackLayerData.CConstants
+Imports StackLayerData.CConstants
 Imports CouponEngine.ApplicationSettings.MessageLog
 Imports System.Math
 Imports CouponEngine.MConstants_MISC

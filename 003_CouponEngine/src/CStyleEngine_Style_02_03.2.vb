@@ -71,6 +71,76 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
  End Sub
 
  ''' <summary>
+ ''' One entry per label and structure, in the order their signal pads were laid out (layer by
+ ''' layer), taken from the label and structure IDs the Add_Structure routines set on the pads.
+ ''' </summary>
+ Private Function GetLayers_And_Structures_Data_Array() As ArrayList
+
+  Dim arrLayersAndStructures As New ArrayList
+  Dim structLabelLayerData As structLABEL_STRUCTURE_LAYER_DATA
+
+  For Each objPad As CCouponPad_Signal In CEngineRef.SignalPadList
+   If objPad.LabelingID > 0 AndAlso objPad.StructureID > 0 Then
+    structLabelLayerData.Label_ID = objPad.LabelingID
+    structLabelLayerData.StructureIndex = Get_Structure_Index(objPad.StructureID)
+    structLabelLayerData.LayerNumber_First = CEngineRef.ImpStructuresRef.StructuresUsedList(structLabelLayerData.StructureIndex).SignalLayer1
+    structLabelLayerData.LayerNumber_Second = CEngineRef.ImpStructuresRef.StructuresUsedList(structLabelLayerData.StructureIndex).SignalLayer2
+    If Not CheckLabelStructureAlreadyAdded(structLabelLayerData, arrLayersAndStructures) Then arrLayersAndStructures.Add(structLabelLayerData)
+   End If
+  Next
+
+  Return arrLayersAndStructures
+
+ End Function
+
+ Private Sub GenerateText_PadIndexLabels_TopLayer()
+  GenerateText_PadIndexLabels(_CEngineRef.StackupRef.FirstLayerNumber, False)
+ End Sub
+
+ Private Sub GenerateText_PadIndexLabels_BottomLayer()
+  GenerateText_PadIndexLabels(_CEngineRef.StackupRef.LastLayerNumber, True)
+ End Sub
+
+ ''' <summary>
+ ''' The same layers as the inner impedance labels: signal and plane layers between the surfaces,
+ ''' mirrored where the layer inverts its text.
+ ''' </summary>
+ Private Sub GenerateText_PadIndexLabels_InnerLayers()
+  For H As Integer = 1 To _CEngineRef.StackupRef.LayersList.Count - 2
+   Dim intLayerNumber As Integer = _CEngineRef.StackupRef.LayersList(H).LayerNumber
+   If CEngineRef.IsSignalLayer(intLayerNumber) OrElse CEngineRef.IsMixedLayerProcessedAsSignal(intLayerNumber) OrElse _
+      CEngineRef.IsPlaneLayer(intLayerNumber) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(intLayerNumber) Then
+    GenerateText_PadIndexLabels(intLayerNumber, _CEngineRef.StackupRef.LayersList(H).InvertText)
+   End If
+  Next
+ End Sub
+
+ ''' <summary>
+ ''' Writes the label ID of every labelled signal pad on the layer, centred on the pad: above the
+ ''' pads of the upper row and below those of the lower row, so the text stays clear of the traces.
+ ''' </summary>
+ Private Sub GenerateText_PadIndexLabels(ByVal pintLayerNumber As Integer, ByVal pblnReversed As Boolean)
+
+  For Each objPad As CCouponPad_Signal In CEngineRef.SignalPadList
+   If objPad.PadLayer = pintLayerNumber AndAlso objPad.LabelingID > 0 Then
+    Dim strText As String = CStr(objPad.LabelingID)
+    Dim sizeText As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+    Dim sngY As Single = objPad.PadCenterPoint.Y + objPad.PadSize.Height
+    If IsSignalAboveOrBelowGND(objPad.SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.BELOWGND Then
+     sngY = objPad.PadCenterPoint.Y - objPad.PadSize.Height - sizeText.Height
+    End If
+    Dim pointTextLocation As New PointF(objPad.PadCenterPoint.X - sizeText.Width / 2, sngY)
+    If pblnReversed Then
+     GenerateGerberStringLines_InnerLayer_Reversed(pointTextLocation, strText, objPad.StructureID, MConstants_MISC.eTEXTTYPE.IMPEDANCE_INDEX_TEXT, pintLayerNumber)
+    Else
+     GenerateGerberStringLines_InnerLayer(pointTextLocation, strText, objPad.StructureID, MConstants_MISC.eTEXTTYPE.IMPEDANCE_INDEX_TEXT, pintLayerNumber)
+    End If
+   End If
+  Next
+
+ End Sub
+
+ ''' <summary>
  ''' Builds one label per entry of GetLayers_And_Structures_Data_Array and draws the labels
  ''' left-aligned on the top layer, in columns inside the centre text area.
  ''' </summary>

@@ -202,6 +202,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
         CEngineRef.AddGerberString_And_Lines(objString)
     End Sub
 
+    ''' <summary>
+    ''' Text on the top layer, read from above.
+    ''' </summary>
+    Public Sub GenerateGerberStringLines_TopLayer(ByVal ppntOrigin As PointF, ByVal pstrText As String, ByVal pintStructureID As Integer, ByVal peTextType As eTEXTTYPE)
+        GenerateGerberStringLines_InnerLayer(ppntOrigin, pstrText, pintStructureID, peTextType, _CEngineRef.StackupRef.FirstLayerNumber)
+    End Sub
+
+    ''' <summary>
+    ''' Mirrored text on the bottom layer, so it reads correctly from below the board.
+    ''' </summary>
+    Public Sub GenerateGerberStringLines_BottomLayer_Reversed(ByVal ppntOrigin As PointF, ByVal pstrText As String, ByVal pintStructureID As Integer, ByVal peTextType As eTEXTTYPE)
+        GenerateGerberStringLines_InnerLayer_Reversed(ppntOrigin, pstrText, pintStructureID, peTextType, _CEngineRef.StackupRef.LastLayerNumber)
+    End Sub
+
 #End Region
 
     ''' <summary>

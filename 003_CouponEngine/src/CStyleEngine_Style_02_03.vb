@@ -433,7 +433,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
     ''' by PowerPlane_Edge_Cutback. It reads CouponSize, which Style3_Generate has set by the
     ''' time this runs. Example: Height 1.0 and a cutback of 0.05 give a plane height of 0.9.
     ''' </summary>
-    Private Sub Generate_Plane_Layers()
+    Friend Sub Generate_Plane_Layers()
 
         ' 12/22/2020 Rev 427: replaced inline If statement
         For i = 0 To CEngineRef.StackupRef.LayersList.Count - 1

@@ -234,7 +234,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
         Dim intLastLayerNumber As Integer = CEngineRef.StackupRef.LastLayerNumber()
         Dim pintStructureLaunchLayer As Integer
 
-        If _cEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.OPTIMUM_STUB_LENGTH Then
+        If _cEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB Then
 
             If pintStructureLayer = intFirstLayerNumber Then
                 pintStructureLaunchLayer = intFirstLayerNumber
@@ -2116,7 +2116,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
                 If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(eMainType).Item1 Then
                     .Append(" S1=" & Format(sngS1, strLengthFormatString))
                 End If
-                If eMainType = eSTRUCTURE_MAINTYPE.TRIPLATE_OFFSET_STRIPLINE_WIDE Then
+                If ControlledImpedanceStructures.CStructuresMain.IsTypeAnyOffset(eMainType) Then
                     .Append(" O1=" & Format(sngO1, strLengthFormatString))
                 End If
                 .Append(")")
@@ -2130,7 +2130,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
                 If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(eMainType).Item1 Then
                     .Append(" S1=" & Format(sngS1, strLengthFormatString))
                 End If
-                If eMainType = eSTRUCTURE_MAINTYPE.TRIPLATE_OFFSET_STRIPLINE_WIDE Then
+                If ControlledImpedanceStructures.CStructuresMain.IsTypeAnyOffset(eMainType) Then
                     .Append(" O1=" & Format(sngO1, strLengthFormatString))
                 End If
                 .Append(")")
@@ -2142,7 +2142,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
                 If ControlledImpedanceStructures.CStructuresMain.IsTypeOnlyRegularDifferential(eMainType).Item1 Then
                     .Append(" S1=" & Format(sngS1, strLengthFormatString))
                 End If
-                If eMainType = eSTRUCTURE_MAINTYPE.TRIPLATE_OFFSET_STRIPLINE_WIDE Then
+                If ControlledImpedanceStructures.CStructuresMain.IsTypeAnyOffset(eMainType) Then
                     .Append(" O1=" & Format(sngO1, strLengthFormatString))
                 End If
                 .Append(")")

@@ -94,14 +94,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         Dim LastLayer As Integer = _cEngineRef.StackupRef.LastLayerNumber 'check for last layer number
         If layer > FirstLayer AndAlso layer < LastLayer Then
             blnSupported = True
-            If eType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED Or
-               eType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_SPECIAL_XSECT Or
-            eType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_SPECIAL_MS_BROADSIDE_COUPLED_OPPOSITE_VIA_PAIR_CONNECTED Or
-            eType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_SPECIAL_ST_BROADSIDE_COUPLED Or
-            eType = eSTRUCTURE_MAINTYPE.SINGLE_ENDED_EDGECOUPLED_SIMPLE Or
-            eType = eSTRUCTURE_MAINTYPE.SINGLE_ENDED_EDGECOUPLED_SIMPLE_SPECIAL_MS_BROADSIDE_COUPLED_OPPOSITE_VIA_PAIR_CONNECTED Or
-            eType = eSTRUCTURE_MAINTYPE.SINGLE_ENDED_EDGECOUPLED_SIMPLE_SPECIAL_ST_BROADSIDE_COUPLED Or
-            eType = eSTRUCTURE_MAINTYPE.SINGLE_ENDED_MICROSTRIP_MODE_VIA_PAIR_CONNECTED Then
+            If CStructuresMain.IsTypeAnySingleEnded(eType) OrElse CStructuresMain.IsTypeAnyDifferential(eType) Then
                 blnSupported = True
             Else
                 blnSupported = False
@@ -1496,7 +1489,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             If CStructuresMain.IsTypeOnlyRegularDifferential(enmStructMainType).Item1 Then
                 strImpedanceText.Append(" S1=" & Format(sngS1, sngFormat))
             End If
-            If enmStructMainType = eSTRUCTURE_MAINTYPE.CPW_SINGLE_ENDED Then
+            If CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(enmStructMainType).isOffset Then
                 strImpedanceText.Append(" O1=" & Format(sngO1, sngFormat))
             End If
             strImpedanceText.Append(")")
@@ -1508,7 +1501,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             If CStructuresMain.IsTypeOnlyRegularDifferential(enmStructMainType).Item1 Then
                 strImpedanceText.Append(" S1=" & Format(sngS1, sngFormat))
             End If
-            If enmStructMainType = eSTRUCTURE_MAINTYPE.CPW_SINGLE_ENDED Then
+            If CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(enmStructMainType).isOffset Then
                 strImpedanceText.Append(" O1=" & Format(sngO1, sngFormat))
             End If
             strImpedanceText.Append(")")
@@ -1519,7 +1512,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             If CStructuresMain.IsTypeOnlyRegularDifferential(enmStructMainType).Item1 Then
                 strImpedanceText.Append(" S1=" & Format(sngS1, sngFormat))
             End If
-            If enmStructMainType = eSTRUCTURE_MAINTYPE.CPW_SINGLE_ENDED Then
+            If CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(enmStructMainType).isOffset Then
                 strImpedanceText.Append(" O1=" & Format(sngO1, sngFormat))
             End If
             strImpedanceText.Append(")")

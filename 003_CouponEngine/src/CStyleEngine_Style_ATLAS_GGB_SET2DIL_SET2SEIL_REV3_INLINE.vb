@@ -1521,7 +1521,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                 sb.Append(" S1=" & Format(sngS1, strFormatUnits))
             End If
 
-            If eStructMainType = MConstants.eSTRUCTURE_MAINTYPE.eBS_SH Then
+            If CStructuresMain.IsTypeOnlyBroadside(eStructMainType) Then
                 sb.Append(" O1=" & Format(sngO1, strFormatUnits))
             End If
 
@@ -1537,7 +1537,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                 sb.Append(" S1=" & Format(sngS1, strFormatUnits))
             End If
 
-            If eStructMainType = MConstants.eSTRUCTURE_MAINTYPE.eBS_SH Then
+            If CStructuresMain.IsTypeOnlyBroadside(eStructMainType) Then
                 sb.Append(" O1=" & Format(sngO1, strFormatUnits))
             End If
 
@@ -1553,7 +1553,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                 sb.Append(" S1=" & Format(sngS1, strFormatUnits))
             End If
 
-            If eStructMainType = MConstants.eSTRUCTURE_MAINTYPE.eBS_SH Then
+            If CStructuresMain.IsTypeOnlyBroadside(eStructMainType) Then
                 sb.Append(" O1=" & Format(sngO1, strFormatUnits))
             End If
 

@@ -74,17 +74,15 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
     End Sub
 
     ''' <summary>
-    ''' True only for a layer strictly between the first and last layer numbers with one of the
-    ''' listed ST_SE_* or ST_DIFF_BR_* main types. A surface layer is rejected whatever its
-    ''' type.
+    ''' True only for a layer strictly between the first and last layer numbers with a regular
+    ''' single-ended or differential main type. A surface layer is rejected whatever its type.
     ''' </summary>
     Private Function IsTypeSPPSupportedStructure(ByVal eType As MConstants.eSTRUCTURE_MAINTYPE, ByVal layer As Integer) As Boolean
         Dim blnGood As Boolean = True
 
         If layer > _cEngineRef.StackupRef.FirstLayerNumber() AndAlso layer < _cEngineRef.StackupRef.LastLayerNumber() Then
             blnGood = True
-            If eType = MConstants.eSTRUCTURE_MAINTYPE.ST_SE_X OrElse eType = MConstants.eSTRUCTURE_MAINTYPE.ST_SE_STACK OrElse eType = MConstants.eSTRUCTURE_MAINTYPE.ST_SE_VSS OrElse eType = MConstants.eSTRUCTURE_MAINTYPE.ST_SE_VDD _
-              OrElse eType = MConstants.eSTRUCTURE_MAINTYPE.ST_DIFF_BR_X OrElse eType = MConstants.eSTRUCTURE_MAINTYPE.ST_DIFF_BR_STACK Or eType = MConstants.eSTRUCTURE_MAINTYPE.ST_DIFF_BR_VSS OrElse eType = MConstants.eSTRUCTURE_MAINTYPE.ST_DIFF_BR_VDD Then
+            If CStructuresMain.IsTypeOnlyRegularSingleEnded(eType).Item1 OrElse CStructuresMain.IsTypeOnlyRegularDifferential(eType).Item1 Then
                 blnGood = True
             Else
                 blnGood = False
@@ -816,7 +814,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
             If (intCurrentPlaneLayer = intFirstLayer Or intCurrentPlaneLayer = intLastLayer) Then
                 Dim sngSoldermaskAntiPadSize As Single = 0.15 * sngCurrentUnitsConversionFactor
                 'GENERATING GROUND CONTACT BODY AND PADS---------------------------------------------------
-                CEngineRef.AddGroundContactTrace(New CCouponSPPGroundContactTrace(0, pRefLaunch_LowerLeft.GroundContactBodyStart, pRefLaunch_LowerLeft.GroundContactBodyEnd, sngSoldermaskAntiPadSize, intCurrentPlaneLayer, MConstants_MISC.eTRACETYPE.ATLAS_SPP_GND_CONTACT_BODY))
+                CEngineRef.AddGroundContactTrace(New CCouponGroundContactTrace(0, pRefLaunch_LowerLeft.GroundContactBodyStart, pRefLaunch_LowerLeft.GroundContactBodyEnd, sngSoldermaskAntiPadSize, intCurrentPlaneLayer, MConstants_MISC.eTRACETYPE.ATLAS_SPP_GND_CONTACT_BODY))
 
 
                 Dim sngGroundContactPadSize As New SizeF(0.15 * sngCurrentUnitsConversionFactor, 0.15 * sngCurrentUnitsConversionFactor)
@@ -1232,7 +1230,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
                 intLaunchLayer = intFirstLayer
             End If
 
-        ElseIf _cEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.NO_STUB Then
+        ElseIf _cEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB Then
             If pintStructureLayer <= intLastLayer / 2 Then
                 intLaunchLayer = intLastLayer
             ElseIf pintStructureLayer > intLastLayer / 2 Then

@@ -2135,7 +2135,7 @@ Label_CANNOT_BE_GENERATED_4:
                 '*** SIGNAL
                 If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFONLYBELOW OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFABOVEBELOW OrElse CEngineRef.IsMixedLayerProcessedAsSignal(oLayer.LayerNumber) = True Then
                     '** These Layer Types you CAN generate the Ground Pads for
-                    CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
+                    CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intPadID, CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
 
 
                 End If
@@ -2181,7 +2181,7 @@ Label_CANNOT_BE_GENERATED_4:
                 '*** SIGNAL
                 If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFONLYBELOW OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFABOVEBELOW OrElse CEngineRef.IsMixedLayerProcessedAsPlane(oLayer.LayerNumber) = True Then
                     '** These Layer Types you CAN generate the Ground Pads for
-                    CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
+                    CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intPadID, CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
                 End If
                 padSignal = New CCouponPad_Signal(0, intPadID, ppntSignalPadPosition, eSHAPE.ROUND, ePADTYPE.SIGNAL, szSigPadSize, oLayer.LayerNumber)
                 CEngineRef.AddPad_Signal(padSignal)

@@ -355,10 +355,10 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                 'ANTIPADS ARE ONLY GENERATED ON PLANE LAYERS
                 If CEngineRef.StackupRef.LayersList(intStackLayerIndex).LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(intStackLayerIndex).LayerNumber) Then
                     'ANTIPADS
-                    CEngineRef.Add_AntiPad(tmpSignalPoint1, CConstants.eSHAPE.RECTANGLE, pintSignalID, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
+                    CEngineRef.Add_AntiPad(tmpSignalPoint1, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
                     ' Only the two signal pins get antipads, at pad size plus the addition. The
                     ' ground pins get none on planes, so their copper stays joined to the plane.
-                    CEngineRef.Add_AntiPad(tmpSignalPoint2, CConstants.eSHAPE.RECTANGLE, pintSignalID + 1, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
+                    CEngineRef.Add_AntiPad(tmpSignalPoint2, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID + 1, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
                 End If
 
                 'GENERATE THE FIRST GROUND AND SIGNAL PINS ON THE PROPER LAYER
@@ -575,8 +575,8 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                 'ANTIPADS ARE ONLY GENERATED ON PLANE LAYERS
                 If CEngineRef.StackupRef.LayersList(intStackLayerIndex).LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(intStackLayerIndex).LayerNumber) Then
                     'ANTIPADS
-                    CEngineRef.Add_AntiPad(tmpSignalPoint1, CConstants.eSHAPE.RECTANGLE, pintSignalID, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
-                    CEngineRef.Add_AntiPad(tmpSignalPoint2, CConstants.eSHAPE.RECTANGLE, pintSignalID + 1, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
+                    CEngineRef.Add_AntiPad(tmpSignalPoint1, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
+                    CEngineRef.Add_AntiPad(tmpSignalPoint2, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID + 1, CEngineRef.STYLE_RIE_Signal_Pad_Size + CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size, tmpCurrentLayerNumber)
                 End If
 
                 'GENERATE THE FIRST GROUND AND SIGNAL PINS ON THE PROPER LAYER

@@ -191,4 +191,33 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
     End Sub
 
+    ''' <summary>
+    ''' The differential structure with its pair run as a coplanar waveguide. Pads, holes, text and
+    ''' the move to the next structure are those of the differential structure. As for the
+    ''' single-ended waveguide, when the structure's layer is a mixed layer processed as a plane
+    ''' both traces are cut out of the plane copper with a clearance of D1 on each side.
+    ''' </summary>
+    Private Sub Generate_SMA2_DifferentialCoplanarWaveguideStructure(ByRef a_intSignalID As Integer, ByRef a_intGroundID As Integer, ByRef a_intStructureIndex As Integer, ByRef a_pntFirstSignalPin As PointF, ByRef a_intLayerIndex As Integer)
+        Dim sngUnitsConversionFactor As Single = GetUnitsConversionFactor()
+        Dim pntSMAPort1Center As New PointF(a_pntFirstSignalPin.X + CEngineRef.Probe.ProbeFootPrintArray_SMA(0).Position.X * sngUnitsConversionFactor,
+                                            a_pntFirstSignalPin.Y + CEngineRef.Probe.ProbeFootPrintArray_SMA(0).Position.Y * sngUnitsConversionFactor)
+        ' The same gap between the two legs as the differential structure uses.
+        Dim sngLegSpacing As Single = Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.X * sngUnitsConversionFactor) +
+                                      Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.X * sngUnitsConversionFactor)
+        If Not CEngineRef.STYLE_SMA2_Intermediate_Signal_Pads Then sngLegSpacing *= 2
+
+        Generate_SMA2_DifferentialStructure(a_intSignalID, a_intGroundID, a_intStructureIndex, a_pntFirstSignalPin, a_intLayerIndex)
+
+        Dim intLayerNumber As Integer = CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber
+        Dim objStructure As ControlledImpedanceStructures.CStructure = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex)
+        If objStructure.SignalLayer1 = intLayerNumber AndAlso CEngineRef.IsMixedLayerProcessedAsPlane(intLayerNumber) Then
+            For Each sngLegY As Single In New Single() {pntSMAPort1Center.Y, pntSMAPort1Center.Y + sngLegSpacing}
+                Dim pntLegStart As New PointF(pntSMAPort1Center.X, sngLegY)
+                Dim pntLegEnd As New PointF(pntSMAPort1Center.X + CEngineRef.STYLE_SMA2_TraceLength, sngLegY)
+                CEngineRef.AddAntiTrace(pntLegStart, pntLegEnd, objStructure.Structure_W1 + (objStructure.Structure_D1 * 2), intLayerNumber, MConstants_MISC.eTRACE_PEN_SHAPE.ROUND, False)
+                CEngineRef.AddTrace(objStructure.Structure_ID, pntLegStart, pntLegEnd, objStructure.Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            Next
+        End If
+    End Sub
+
 End Class

@@ -298,7 +298,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ''' Builds the label, for example "L3:  50Ω (W1=5.5 S1=4)" followed by " Tol:10%" when tolerance
     ''' display is on. The index is only read.
     ''' </summary>
-    Private Function GenerateImpedanceString(ByRef intStructureIndex As Integer, ByVal intStructLayerNum As Integer) As String
+    Friend Function GenerateImpedanceString(ByRef intStructureIndex As Integer, ByVal intStructLayerNum As Integer) As String
 
         Dim locStructType As ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE = Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(intStructureIndex).Structure_MainType
 
@@ -329,7 +329,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             If CStructuresMain.IsTypeAnyDifferential(locStructType) = True Then bldImpedanceText.Append(" S1=" & Format$(sngS1_Value, "##0.##"))
 
             'O1
-            If locStructType = ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE.OFFSET_STRIPLINE Then
+            If CStructuresMain.IsTypeAnyOffset(locStructType) Then
                 bldImpedanceText.Append(" O1=" & Format$(sngO1_Value, "##0.##"))
             End If
 
@@ -346,7 +346,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             If CStructuresMain.IsTypeAnyDifferential(locStructType) = True Then bldImpedanceText.Append(" S1=" & Format$(sngS1_Value, "##0.##"))
 
             'O1
-            If locStructType = ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE.OFFSET_STRIPLINE Then
+            If CStructuresMain.IsTypeAnyOffset(locStructType) Then
                 bldImpedanceText.Append(" O1=" & Format$(sngO1_Value, "##0.##"))
             End If
 
@@ -363,7 +363,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             If CStructuresMain.IsTypeAnyDifferential(locStructType) = True Then bldImpedanceText.Append(" S1=" & Format$(sngS1_Value, "##0.##"))
 
             'O1
-            If locStructType = ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE.OFFSET_STRIPLINE Then
+            If CStructuresMain.IsTypeAnyOffset(locStructType) Then
                 bldImpedanceText.Append(" O1=" & Format$(sngO1_Value, "##0.##"))
             End If
 
@@ -486,11 +486,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             Case CUnits.eUNITS.INCH
                 sngTempConversionFactor = 1.0
             Case CUnits.eUNITS.MIL
-                sngTempConversionFactor = 25400.0
+                sngTempConversionFactor = 1000.0
             Case CUnits.eUNITS.MM
                 sngTempConversionFactor = 25.4
             Case CUnits.eUNITS.MICRON
-                sngTempConversionFactor = 1000.0
+                sngTempConversionFactor = 25400.0
             Case CUnits.eUNITS.NANOMETER
                 sngTempConversionFactor = 1.0
 

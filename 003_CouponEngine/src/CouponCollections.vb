@@ -514,3 +514,22 @@ Public NotInheritable Class CCouponCopperThieving_KeepOut_Collection
         Loop
     End Sub
 End Class
+
+''' <summary>
+''' The errors a style engine's CheckForErrors returns, in the order they were found.
+''' </summary>
+Public NotInheritable Class CCouponError_Collection
+    Inherits CollectionBase
+    Default Public Property Item(ByVal Index As Integer) As CCouponError
+        Get
+            Return CType(List.Item(Index), CCouponError)
+        End Get
+        Set(ByVal Value As CCouponError)
+            List.Item(Index) = Value
+        End Set
+    End Property
+
+    Public Function Add(ByVal Item As CCouponError) As Integer
+        Return List.Add(Item)
+    End Function 'Add
+End Class 'CCouponError_Collection

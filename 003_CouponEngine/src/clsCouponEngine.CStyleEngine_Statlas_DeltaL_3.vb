@@ -121,7 +121,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 '--------------------------------------------------------------------------------------------
                 'Structure_2_Differential
                 '--------------------------------------------------------------------------------------------
-                If CStructuresMain.IsTypeOnlyRegularDifferential(eStructureType).blnIsTrue Then
+                If CStructuresMain.IsTypeOnlyRegularDifferential(eStructureType).Item1 Then
                     'A differential structure on the first or last layer is only generated
                     'when that layer is a signal layer (or a mixed layer processed as signal)
                     '-----------------------------------------------------------------------------------------
@@ -831,10 +831,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             sbImpedance.Append("   " & sngTargetImedance.ToString & "Ω")
             sbImpedance.Append(" (")
             sbImpedance.Append("W1=" & Format(CType(sngW1, Single), strFormat))
-            If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).blnIsTrue Then
+            If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).Item1 Then
                 sbImpedance.Append(" S1=" & Format(CType(sngS1, Single), strFormat))
             End If
-            If eStructType = MConstants.eSTRUCTURE_MAINTYPE.SE_OFFSET_STRIPLINE Then
+            If CStructuresMain.IsTypeAnyOffset(eStructType) Then
                 sbImpedance.Append(" O1=" & Format(CType(sngO1, Single), strFormat))
             End If
             sbImpedance.Append(")")
@@ -842,10 +842,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             sbImpedance.Append("  " & sngTargetImedance.ToString & "Ω")
             sbImpedance.Append(" (")
             sbImpedance.Append("W1=" & Format(CType(sngW1, Single), strFormat))
-            If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).blnIsTrue Then
+            If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).Item1 Then
                 sbImpedance.Append(" S1=" & Format(CType(sngS1, Single), strFormat))
             End If
-            If eStructType = MConstants.eSTRUCTURE_MAINTYPE.SE_OFFSET_STRIPLINE Then
+            If CStructuresMain.IsTypeAnyOffset(eStructType) Then
                 sbImpedance.Append(" O1=" & Format(CType(sngO1, Single), strFormat))
             End If
             sbImpedance.Append(")")
@@ -853,10 +853,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             sbImpedance.Append(" " & sngTargetImedance.ToString & "Ω")
             sbImpedance.Append(" (")
             sbImpedance.Append("W1=" & Format(CType(sngW1, Single), strFormat))
-            If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).blnIsTrue Then
+            If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).Item1 Then
                 sbImpedance.Append(" S1=" & Format(CType(sngS1, Single), strFormat))
             End If
-            If eStructType = MConstants.eSTRUCTURE_MAINTYPE.SE_OFFSET_STRIPLINE Then
+            If CStructuresMain.IsTypeAnyOffset(eStructType) Then
                 sbImpedance.Append(" O1=" & Format(CType(sngO1, Single), strFormat))
             End If
             sbImpedance.Append(")")
@@ -1894,7 +1894,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         Dim returnColl As New List(Of CUnGeneratedStructure)
         For intIndex = 0 To CEngineRef.ImpStructuresRef.StructuresUsedList.Count - 1
             Dim objStruct As CStructure = CEngineRef.ImpStructuresRef.StructuresUsedList(intIndex)
-            If CStructuresMain.IsTypeOnlyRegularDifferential(objStruct.Structure_MainType).blnIsTrue = False Then
+            If CStructuresMain.IsTypeOnlyRegularDifferential(objStruct.Structure_MainType).Item1 = False Then
                 returnColl.Add(New CUnGeneratedStructure(intIndex, objStruct.Structure_ID, objStruct.Structure_Name, objStruct.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.OnlyStandard_Diff_StructuresForThisStyle))
             End If
         Next

@@ -21,6 +21,7 @@ Public Module MConstants_MISC
     Public Const _strATLAS_DELTA_L4 As String = "ATLAS DELTA-L 4"
     Public Const _strATLAS_POLAR_S21 As String = "ATLAS POLAR S21"
     Public Const _strDEFAULT_CONFIG_FILENAME As String = "defaultconfig.ccg"
+    Public Const PREF_OPTION_BALANCED_CROSSOVER_MIXED_SINGLEENDED As Boolean = True   'style 1 treats a mixed layer as the type it is processed as, like the other style 1 steps do
     ''' <summary>
     ''' The literal """" holds a single double-quote character.
     ''' </summary>
@@ -51,6 +52,9 @@ Public Module MConstants_MISC
         ROUND = 1
         SQUARE = 2
         RECTANGLE = 6
+    End Enum
+    Public Enum eGERBER_RETURN_CODES                'returned by the aperture look-ups when no aperture of that size and shape exists yet
+        NO_APERTURE_FOUND = -1
     End Enum
     Public Enum eCOATING_TYPE
         NONE                        'comes out dark grey in microzed
@@ -101,6 +105,24 @@ Public Module MConstants_MISC
         STYLE_ATLAS_DELTA_L4 = 231 'alpha V1.5 - added top reference pad
         STYLE_ATLAS_DELTA_L4_BETA = 231 'beta V2
         STYLE_ATLAS_DELTA_L4_FINAL = 232 'beta V2
+        'other spellings the callers use for the same styles
+        NOT_SELECTED = NONE
+        STYLE_01 = STYLE1 : COUPON_STYLE_01 = STYLE1 : COUPON_STYLE1 = STYLE1
+        COUPON_STYLE_01M = STYLE1M : COUPON_STYLE1M = STYLE1M
+        STYLE_02 = STYLE2 : COUPON_STYLE_02 = STYLE2 : COUPON_STYLE2 = STYLE2 : COUPON_STYLE_2 = STYLE2 : iStyle2 = STYLE2 : COUPON2 = STYLE2
+        STYLE_03 = STYLE3 : COUPON_STYLE_03 = STYLE3 : COUPON_STYLE3 = STYLE3 : COUPON_STYLE_3 = STYLE3 : iStyle3 = STYLE3 : COUPON3 = STYLE3
+        STYLE_04 = STYLE4 : COUPON_STYLE_04 = STYLE4 : COUPON_STYLE4 = STYLE4
+        STYLE_SMA1 = STYLE_SMA_1 : STYLE_SMA_01 = STYLE_SMA_1 : COUPON_STYLE_SMA_01 = STYLE_SMA_1 : COUPON_STYLE_SMA1 = STYLE_SMA_1 : STYLE_SMA_50OHMS = STYLE_SMA_1
+        STYLE_SMA2 = STYLE_SMA_2 : STYLE_SMA_02 = STYLE_SMA_2 : COUPON_STYLE_SMA_02 = STYLE_SMA_2 : COUPON_STYLE_SMA2 = STYLE_SMA_2 : STYLE_SMA_75OHMS = STYLE_SMA_2
+        STYLE_RIE_Style3_Style4 = STYLE_RIE : COUPON_STYLE_RIE = STYLE_RIE
+        COUPON_STYLE_INGUN = STYLE_INGUN
+        ATLAS_GGB_SET2DIL = STYLE_ATLAS_GGB_SET2DIL : ATLAS_GGB_SET2DIL_REV1 = STYLE_ATLAS_GGB_SET2DIL : ATLAS_GGB_SET2DIL_REV2 = STYLE_ATLAS_GGB_SET2DIL_REV2
+        ATLAS_GGB_SET2DIL_REV3 = STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 : STYLE_ATLAS_GGB_SET2DIL_REV3 = STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
+        COUPON_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 = STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 : STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_INLINE_REWORK = STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
+        ATLAS_SPP = STYLE_ATLAS_SPP : COUPON_ATLAS_SPP = STYLE_ATLAS_SPP
+        ATLAS_Delta_L_3 = STYLE_ATLAS_DELTA_L3 : COUPON_ATLAS_DELTA_L3 = STYLE_ATLAS_DELTA_L3
+        STYLE_ATLAS_DELTA_L_REV2 = STYLE_ATLAS_DELTA_L4 : STYLE_ATLAS_DELTA_L_REV3 = STYLE_ATLAS_DELTA_L4_FINAL
+        ATLAS_Delta_L_4_FINAL = STYLE_ATLAS_DELTA_L4_FINAL : COUPON_ATLAS_DELTA_L4_2LINE = STYLE_ATLAS_DELTA_L4_FINAL : COUPON_ATLAS_DELTA_L4_3LINE = STYLE_ATLAS_DELTA_L4_FINAL
     End Enum
     Public Enum eCOUPLING
         DIFF
@@ -148,6 +170,9 @@ Public Module MConstants_MISC
     Public Enum eIMPEDANCE_TEXT_RENDER_MODE
         COPPER = 0
         IDENT = 1
+        'other spellings the callers use for the same modes
+        TEXT = COPPER : APERTURE = COPPER : COPPER_TRACE_TEXT = COPPER : NORMAL_COPPER = COPPER
+        IDENT_LAYER_TEXT = IDENT : IDENTIFICATION = IDENT
     End Enum
     Public Enum eLANGUAGE
         ENGLISH
@@ -193,6 +218,7 @@ Public Module MConstants_MISC
     Public Enum ePLANE_DRAW_MODE
         AS_TRACE = 0
         AS_FLASH_PAD = 1
+        TRACE = AS_TRACE
     End Enum
     Public Enum eLAYER_WHICH_HALF
         TOP_HALF
@@ -225,6 +251,7 @@ Public Module MConstants_MISC
         ROUND = 1
         SQUARE = 2
         RECTANGLE = 6
+        CIRCLE = ROUND
     End Enum
     Public Enum eLINE_PEN_SHAPE
         ROUND = 1
