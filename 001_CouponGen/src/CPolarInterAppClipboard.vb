@@ -293,7 +293,7 @@ Public Class CPolarInterAppClipboard
     ''' </summary>
     Public Function SpeedstackClipboard_Version_PreCheck() As CouponEngine.MConstants_MISC.eSPEEDSTACK_IMPORT_ERROR
         Dim errorCode As eSPEEDSTACK_IMPORT_ERROR
-        errorCode = eSPEEDSTACK_IMPORT_ERROR.eNO_ERROR
+        errorCode = eSPEEDSTACK_IMPORT_ERROR.NO_ERROR
 
         Try
 
@@ -307,18 +307,18 @@ Public Class CPolarInterAppClipboard
                 Dim ClipboardCRLFSplit() As String = Split(strFromClipboard, "*")
 
                 If ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V10_01" Then
-                    errorCode = eSPEEDSTACK_IMPORT_ERROR.eNO_ERROR
+                    errorCode = eSPEEDSTACK_IMPORT_ERROR.NO_ERROR
                 ElseIf ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V3_2" Then
-                    errorCode = eSPEEDSTACK_IMPORT_ERROR.eOLD_VERSION_COUPONGEN
+                    errorCode = eSPEEDSTACK_IMPORT_ERROR.OLDER_FORMAT
                 ElseIf ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN" Then
-                    errorCode = eSPEEDSTACK_IMPORT_ERROR.eOLD_VERSION_COUPONGEN
+                    errorCode = eSPEEDSTACK_IMPORT_ERROR.OLDER_FORMAT
                 Else
-                    errorCode = eSPEEDSTACK_IMPORT_ERROR.ePOLAR_WRONG_FILE_FORMAT
+                    errorCode = eSPEEDSTACK_IMPORT_ERROR.UNRECOGNISED_FORMAT
                 End If
 
             Else
                 'nothing in clipboard with the Text format
-                errorCode = eSPEEDSTACK_IMPORT_ERROR.eNO_TEXT_IN_CLIPBOARD
+                errorCode = eSPEEDSTACK_IMPORT_ERROR.NOT_TEXT_DATA
             End If
 
             Return errorCode

@@ -5,8 +5,8 @@ Public Class CUserDataMigration
     End Sub
     Private Sub CheckUserAppDataRoamingFolder()
         ' CodeBase is a file URI, and LocalPath turns it back into a plain local path. The
-        ' trailing "\" lets file names be appended directly.
-        Dim strAppSrcPath As String = New System.Uri(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.CodeBase) + "\").LocalPath
+        ' trailing separator lets file names be appended directly.
+        Dim strAppSrcPath As String = System.IO.Path.GetDirectoryName(New System.Uri(System.Reflection.Assembly.GetExecutingAssembly.CodeBase).LocalPath) + System.IO.Path.DirectorySeparatorChar
 
         ' Copying runs only when the folder is missing. A user who deletes one file but keeps the
         ' folder does not get that file back.

@@ -67,25 +67,25 @@ Public Class frmCITS_TestEditPerStructure
         ' mapping in btnOK_Click. A unit not listed leaves the index at -1, and OK then leaves the
         ' stored unit unchanged.
         Select Case _structBeingEdited.CITSTEST_Horizontal_Units
-            Case MConstants.eCITS_HORIZONTAL_UNITS.Feet
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Feet
                 ComboBox_Units.SelectedIndex = 0
-            Case MConstants.eCITS_HORIZONTAL_UNITS.Inch
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Inch
                 ComboBox_Units.SelectedIndex = 1
-            Case MConstants.eCITS_HORIZONTAL_UNITS.Metre
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Metre
                 ComboBox_Units.SelectedIndex = 2
-            Case MConstants.eCITS_HORIZONTAL_UNITS.Millimetre
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Millimetre
                 ComboBox_Units.SelectedIndex = 3
-            Case MConstants.eCITS_HORIZONTAL_UNITS.Nanosecond
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Nanosecond
                 ComboBox_Units.SelectedIndex = 4
-            Case MConstants.eCITS_HORIZONTAL_UNITS.Picosecond
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Picosecond
                 ComboBox_Units.SelectedIndex = 5
         End Select
         txtTestFrom.Text = _structBeingEdited.CITSTEST_Horizontal_TestFrom.ToString
         txtTestTo.Text = _structBeingEdited.CITSTEST_Horizontal_TestTo.ToString
         Select Case _structBeingEdited.CITSTEST_Horizontal_TestMethod
-            Case MConstants.eCITS_HORIZONTAL_TEST_METHOD.Average
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.Average
                 RadioButton_TestMethod_Average.Checked = True
-            Case MConstants.eCITS_HORIZONTAL_TEST_METHOD.Absolute
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.Absolute
                 RadioButton_TestMethod_Absolute.Checked = True
         End Select
 
@@ -108,24 +108,24 @@ Public Class frmCITS_TestEditPerStructure
 
         ' Setting Checked raises the matching CheckedChanged handler, which shows the right combo
         ' and selects from the structure's channel. The Select below sets the same index again.
-        If _structBeingEdited.CITSTEST_ProbeTestType = MConstants.eCITS_PROBE_TEST_TYPE.Single_Ended Then
+        If _structBeingEdited.CITSTEST_ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.Single_Ended Then
             RadioButton_ProbeChannelSelect_SE.Checked = True
             Select Case _structBeingEdited.CITSTEST_ProbeChannelSelection
-                Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch1
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch1
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 0
-                Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch2
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch2
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 1
-                Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch3
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch3
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 2
-                Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 3
             End Select
-        ElseIf _structBeingEdited.CITSTEST_ProbeTestType = MConstants.eCITS_PROBE_TEST_TYPE.Differential Then
+        ElseIf _structBeingEdited.CITSTEST_ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.Differential Then
             RadioButton_ProbeChannelSelect_Diff.Checked = True
             Select Case _structBeingEdited.CITSTEST_ProbeChannelSelection
-                Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
                     ComboBoxProbeChannelSelect_Differential.SelectedIndex = 0
-                Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
                     ComboBoxProbeChannelSelect_Differential.SelectedIndex = 1
             End Select
         End If
@@ -138,9 +138,9 @@ Public Class frmCITS_TestEditPerStructure
         _structBeingEdited.CITSTEST_ToleranceLocked = True
 
         Select Case _structBeingEdited.CITSTEST_ToleranceMode
-            Case MConstants.eCITS_TOLERANCE_MODE.Percent
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Percent
                 RadioButton_Tolerance_Percent.Checked = True
-            Case MConstants.eCITS_TOLERANCE_MODE.Ohms
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Ohms
                 RadioButton_Tolerance_Ohms.Checked = True
         End Select
 
@@ -208,17 +208,17 @@ Public Class frmCITS_TestEditPerStructure
         ' case and leaves the stored unit unchanged.
         Select Case ComboBox_Units.SelectedIndex
             Case 0
-                _structBeingEdited.CITSTEST_Horizontal_Units = MConstants.eCITS_HORIZONTAL_UNITS.Feet
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Feet
             Case 1
-                _structBeingEdited.CITSTEST_Horizontal_Units = MConstants.eCITS_HORIZONTAL_UNITS.Inch
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Inch
             Case 2
-                _structBeingEdited.CITSTEST_Horizontal_Units = MConstants.eCITS_HORIZONTAL_UNITS.Metre
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Metre
             Case 3
-                _structBeingEdited.CITSTEST_Horizontal_Units = MConstants.eCITS_HORIZONTAL_UNITS.Millimetre
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Millimetre
             Case 4
-                _structBeingEdited.CITSTEST_Horizontal_Units = MConstants.eCITS_HORIZONTAL_UNITS.Nanosecond
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Nanosecond
             Case 5
-                _structBeingEdited.CITSTEST_Horizontal_Units = MConstants.eCITS_HORIZONTAL_UNITS.Picosecond
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Picosecond
         End Select
 
         If txtTestFrom.Text.Length = 0 Then txtTestFrom.Text = "0"
@@ -229,9 +229,9 @@ Public Class frmCITS_TestEditPerStructure
         _structBeingEdited.CITSTEST_Horizontal_TestTo = CSng(txtTestTo.Text)
 
         If RadioButton_TestMethod_Absolute.Checked Then
-            _structBeingEdited.CITSTEST_Horizontal_TestMethod = MConstants.eCITS_HORIZONTAL_TEST_METHOD.Absolute
+            _structBeingEdited.CITSTEST_Horizontal_TestMethod = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.Absolute
         ElseIf RadioButton_TestMethod_Average.Checked Then
-            _structBeingEdited.CITSTEST_Horizontal_TestMethod = MConstants.eCITS_HORIZONTAL_TEST_METHOD.Average
+            _structBeingEdited.CITSTEST_Horizontal_TestMethod = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.Average
         End If
 
         ' This is the reverse of the mapping in Load_CITS_Test_Data, so index 3 stores 5.
@@ -252,32 +252,32 @@ Public Class frmCITS_TestEditPerStructure
 
         ' The probe type is read from the structure, not from the radio buttons, which are
         ' disabled on load. Only the channel within that type can change here.
-        If _structBeingEdited.CITSTEST_ProbeTestType = MConstants.eCITS_PROBE_TEST_TYPE.Single_Ended Then
+        If _structBeingEdited.CITSTEST_ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.Single_Ended Then
             Select Case ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex
                 Case 0
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch1
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch1
                 Case 1
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch2
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch2
                 Case 2
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch3
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch3
                 Case 3
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
             End Select
-        ElseIf _structBeingEdited.CITSTEST_ProbeTestType = MConstants.eCITS_PROBE_TEST_TYPE.Differential Then
+        ElseIf _structBeingEdited.CITSTEST_ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.Differential Then
             Select Case ComboBoxProbeChannelSelect_Differential.SelectedIndex
                 Case 0
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
                 Case 1
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
             End Select
         End If
 
         ' This is set again on every OK, whatever the tolerance fields contain.
         _structBeingEdited.CITSTEST_ToleranceLocked = True
         If RadioButton_Tolerance_Percent.Checked Then
-            _structBeingEdited.CITSTEST_ToleranceMode = MConstants.eCITS_TOLERANCE_MODE.Percent
+            _structBeingEdited.CITSTEST_ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Percent
         ElseIf RadioButton_Tolerance_Ohms.Checked Then
-            _structBeingEdited.CITSTEST_ToleranceMode = MConstants.eCITS_TOLERANCE_MODE.Ohms
+            _structBeingEdited.CITSTEST_ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Ohms
         End If
 
         If txtTolerancePlus.Text.Length = 0 Then txtTolerancePlus.Text = "0"
@@ -342,13 +342,13 @@ Public Class frmCITS_TestEditPerStructure
         ComboBoxProbeChannelSelect_Differential.Visible = False
         Dim intIndex As Integer
         Select Case _structBeingEdited.CITSTEST_ProbeChannelSelection
-            Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch1
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch1
                 intIndex = 0
-            Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch2
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch2
                 intIndex = 1
-            Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch3
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch3
                 intIndex = 2
-            Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
                 intIndex = 3
         End Select
         ' A channel that is not single-ended, e.g. Ch12, leaves intIndex at 0 and selects Ch1.
@@ -359,9 +359,9 @@ Public Class frmCITS_TestEditPerStructure
         ComboBoxProbeChannelSelect_Differential.Visible = True
         Dim intIndex As Integer
         Select Case _structBeingEdited.CITSTEST_ProbeChannelSelection
-            Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
                 intIndex = 0
-            Case MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
                 intIndex = 1
         End Select
         ' A channel that is not a pair, e.g. Ch3, leaves intIndex at 0 and selects "Ch1 & Ch2".

@@ -384,7 +384,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' Index 0 maps to CIRCLE and 1 to RECTANGLE, so the combo's item order must match.
                 ' Any other index, including -1 for no selection, leaves the shape as it was.
                 Case 0 : _CEngineRef.CopperThievingPadShape = eSHAPE.CIRCLE
-                Case 1 : _CEngineRef.CopperThievingPadShape = eSHAPE.RECTANGLE
+                Case 1 : _CEngineRef.CopperThievingPadShape = eSHAPE.SQUARE
             End Select
 
             _CEngineRef.CopperThievingOn = chk_ApplyCopperThieving.Checked
@@ -467,9 +467,9 @@ Partial Public NotInheritable Class frmCouponProperties
             If RadioButton_Style_Ingun_Insert_Sequence_Indicators_OFF.Checked = True Then
                 _CEngineRef.STYLE_INGUN_Insertion_Sequence_Indicators = eINGUN_INSERTION_SEQ_INDICATORS.OFF
             ElseIf RadioButton_Style_Ingun_Insert_Sequence_Indicators_SYMBOLIC.Checked = True Then
-                _CEngineRef.STYLE_INGUN_Insertion_Sequence_Indicators = eINGUN_INSERTION_SEQ_INDICATORS.TEXT_SYMBOLS
+                _CEngineRef.STYLE_INGUN_Insertion_Sequence_Indicators = eINGUN_INSERTION_SEQ_INDICATORS.SYMBOLS
             ElseIf RadioButton_Style_Ingun_Insert_Sequence_Indicators_NUMERIC.Checked = True Then
-                _CEngineRef.STYLE_INGUN_Insertion_Sequence_Indicators = eINGUN_INSERTION_SEQ_INDICATORS.TEXT_NUMBERS
+                _CEngineRef.STYLE_INGUN_Insertion_Sequence_Indicators = eINGUN_INSERTION_SEQ_INDICATORS.NUMBERS
             End If
 
 
@@ -483,14 +483,14 @@ Partial Public NotInheritable Class frmCouponProperties
             _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Mode_Inline = chk_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Mode_InLine.Checked
             _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_DualLaunchMode = chk_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Mode_DualLaunch.Checked
 
-            ' This style offers only two choices and none maps to DISABLED. Min length maps to
-            ' TERMINATE2SIG_OUTER_ROUTE_LAYER and Max length to TERMINATE2GND_OUTER_ROUTE_LAYER,
+            ' This style offers only two choices and none maps to OFF. Min length maps to
+            ' MIN_LENGTH_STUB and Max length to MAX_LENGTH_STUB,
             ' the same pairing used for SPP and DELTA L3/L4. With neither checked, the mode is
             ' unchanged.
             If RadioButton_GGBSET2DIL_SET2SEIL_REV3_ViaStubMode_MinLength.Checked = True Then
-                _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.TERMINATE2SIG_OUTER_ROUTE_LAYER
+                _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB
             ElseIf RadioButton_GGBSET2DIL_SET2SEIL_REV3_ViaStubMode_MaxLength.Checked = True Then
-                _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.TERMINATE2GND_OUTER_ROUTE_LAYER
+                _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB
             End If
 
             '--------------------------------------------------------------------------
@@ -500,14 +500,14 @@ Partial Public NotInheritable Class frmCouponProperties
             _CEngineRef.STYLE_ATLAS_SPP_Coupon_AutoWidth = chk_Style_ATLAS_SPP_Coupon_AutoWidth.Checked
             _CEngineRef.STYLE_ATLAS_SPP_Mode_Inline = chk_Style_ATLAS_SPP_Mode_InLine.Checked
 
-            ' SPP adds an OFF button that maps to DISABLED, and its Min and Max buttons use the
+            ' SPP adds an OFF button that maps to OFF, and its Min and Max buttons use the
             ' same pairing as the other styles.
             If RadioButton_SPP_ViaStubMode_OFF.Checked = True Then
-                _CEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.DISABLED
+                _CEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.OFF
             ElseIf RadioButton_SPP_ViaStubMode_MinLength.Checked = True Then
-                _CEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.TERMINATE2SIG_OUTER_ROUTE_LAYER
+                _CEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB
             ElseIf RadioButton_SPP_ViaStubMode_MaxLength.Checked = True Then
-                _CEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.TERMINATE2GND_OUTER_ROUTE_LAYER
+                _CEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB
             End If
 
 
@@ -527,14 +527,14 @@ Partial Public NotInheritable Class frmCouponProperties
             _CEngineRef.STYLE_ATLAS_DELTA_L3__2OR3_Line = 3
         End If
 
-        ' Three-way choice. None maps to DISABLED, and Min and Max use the same pairing as SPP and
+        ' Three-way choice. None maps to OFF, and Min and Max use the same pairing as SPP and
         ' GGB. If no button is checked, the mode is unchanged.
         If RadioButton_DELTA_L3_ViaStubMode_MinLength.Checked = True Then
-            _CEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = eLOSS_VIA_STUB_MODE.TERMINATE2SIG_OUTER_ROUTE_LAYER
+            _CEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB
         ElseIf RadioButton_DELTA_L3_ViaStubMode_MaxLength.Checked = True Then
-            _CEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = eLOSS_VIA_STUB_MODE.TERMINATE2GND_OUTER_ROUTE_LAYER
+            _CEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB
         ElseIf RadioButton_DELTA_L3_ViaStubMode_None.Checked = True Then
-            _CEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = eLOSS_VIA_STUB_MODE.DISABLED
+            _CEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = eLOSS_VIA_STUB_MODE.OFF
         End If
 
 
@@ -551,13 +551,13 @@ Partial Public NotInheritable Class frmCouponProperties
             _CEngineRef.STYLE_ATLAS_DELTA_L4__2OR3_Line = 3
         End If
 
-        ' Same mapping as DELTA L3, including None to DISABLED.
+        ' Same mapping as DELTA L3, including None to OFF.
         If RadioButton_DELTA_L4_ViaStubMode_MinLength.Checked = True Then
-            _CEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.TERMINATE2SIG_OUTER_ROUTE_LAYER
+            _CEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB
         ElseIf RadioButton_DELTA_L4_ViaStubMode_MaxLength.Checked = True Then
-            _CEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.TERMINATE2GND_OUTER_ROUTE_LAYER
+            _CEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB
         ElseIf RadioButton_DELTA_L4_ViaStubMode_None.Checked = True Then
-            _CEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.DISABLED
+            _CEngineRef.STYLE_ATLAS_DELTA_L4_ViaStubMode = eLOSS_VIA_STUB_MODE.OFF
         End If
 
     End Sub

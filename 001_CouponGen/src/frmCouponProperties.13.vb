@@ -1,5 +1,5 @@
-Imports CouponGen.CouponEngine
-Imports CouponGen.CouponEngine.MConstants_MISC
+Imports CouponEngine
+Imports CouponEngine.MConstants_MISC
 
 Partial Public NotInheritable Class frmCouponProperties
     Inherits Form

@@ -41,9 +41,9 @@ Partial Public NotInheritable Class frmCouponProperties
             If (RadioButton_Style_Ingun_Insert_Sequence_Indicators_OFF.Checked) Then
                 .STYLE_INGUN_Insertion_Sequence_Indicators = MConstants_MISC.eINGUN_INSERTION_SEQ_INDICATORS.OFF
             ElseIf (RadioButton_Style_Ingun_Insert_Sequence_Indicators_SYMBOLIC.Checked) Then
-                .STYLE_INGUN_Insertion_Sequence_Indicators = MConstants_MISC.eINGUN_INSERTION_SEQ_INDICATORS.SYMBOLIC
+                .STYLE_INGUN_Insertion_Sequence_Indicators = MConstants_MISC.eINGUN_INSERTION_SEQ_INDICATORS.SYMBOLS
             ElseIf (RadioButton_Style_Ingun_Insert_Sequence_Indicators_NUMERIC.Checked) Then
-                .STYLE_INGUN_Insertion_Sequence_Indicators = MConstants_MISC.eINGUN_INSERTION_SEQ_INDICATORS.NUMERIC
+                .STYLE_INGUN_Insertion_Sequence_Indicators = MConstants_MISC.eINGUN_INSERTION_SEQ_INDICATORS.NUMBERS
             End If
         End With
 
@@ -103,9 +103,9 @@ Partial Public NotInheritable Class frmCouponProperties
 
             ' If none of the three stub radios is checked, the engine keeps its previous stub
             ' mode.
-            If (RadioButton_DELTA_L3_ViaStubMode_MinLength.Checked) Then .STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH _
-            Else If (RadioButton_DELTA_L3_ViaStubMode_MaxLength.Checked) Then .STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH _
-            Else If (RadioButton_DELTA_L3_ViaStubMode_None.Checked) Then .STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.NOT_USED
+            If (RadioButton_DELTA_L3_ViaStubMode_MinLength.Checked) Then .STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB _
+            Else If (RadioButton_DELTA_L3_ViaStubMode_MaxLength.Checked) Then .STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB _
+            Else If (RadioButton_DELTA_L3_ViaStubMode_None.Checked) Then .STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.OFF
 
         End With
 
@@ -139,9 +139,9 @@ Partial Public NotInheritable Class frmCouponProperties
             If (RadioButton_DELTA_L4_2_Line.Checked) Then .STYLE_ATLAS_DELTA_L4__2OR3_Line = 2 _
             Else If (RadioButton_DELTA_L4_3_Line.Checked) Then .STYLE_ATLAS_DELTA_L4__2OR3_Line = 3
 
-            If (RadioButton_DELTA_L4_ViaStubMode_MinLength.Checked) Then .STYLE_ATLAS_DELTA_L4_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH _
-            Else If (RadioButton_DELTA_L4_ViaStubMode_MaxLength.Checked) Then .STYLE_ATLAS_DELTA_L4_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH _
-            Else If (RadioButton_DELTA_L4_ViaStubMode_None.Checked) Then .STYLE_ATLAS_DELTA_L4_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.NOT_USED
+            If (RadioButton_DELTA_L4_ViaStubMode_MinLength.Checked) Then .STYLE_ATLAS_DELTA_L4_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB _
+            Else If (RadioButton_DELTA_L4_ViaStubMode_MaxLength.Checked) Then .STYLE_ATLAS_DELTA_L4_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB _
+            Else If (RadioButton_DELTA_L4_ViaStubMode_None.Checked) Then .STYLE_ATLAS_DELTA_L4_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.OFF
 
         End With
 
@@ -186,10 +186,10 @@ Partial Public NotInheritable Class frmCouponProperties
             .STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Mode_Inline = chk_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Mode_InLine.Checked
             .STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_DualLaunchMode = chk_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Mode_DualLaunch.Checked
 
-            ' This style sets only MIN_LENGTH or MAX_LENGTH here, and NOT_USED is never assigned.
+            ' This style sets only MIN_LENGTH_STUB or MAX_LENGTH_STUB here, and OFF is never assigned.
             ' With neither radio checked, the engine value is unchanged.
-            If (RadioButton_GGBSET2DIL_SET2SEIL_REV3_ViaStubMode_MinLength.Checked) Then .STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH _
-            Else If (RadioButton_GGBSET2DIL_SET2SEIL_REV3_ViaStubMode_MaxLength.Checked) Then .STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH
+            If (RadioButton_GGBSET2DIL_SET2SEIL_REV3_ViaStubMode_MinLength.Checked) Then .STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB _
+            Else If (RadioButton_GGBSET2DIL_SET2SEIL_REV3_ViaStubMode_MaxLength.Checked) Then .STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB
 
         End With
 
@@ -224,11 +224,11 @@ Partial Public NotInheritable Class frmCouponProperties
 
             ' With no stub radio checked, the engine keeps its previous SPP stub mode.
             If RadioButton_SPP_ViaStubMode_OFF.Checked Then
-                .STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.NOT_USED
+                .STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.OFF
             ElseIf RadioButton_SPP_ViaStubMode_MinLength.Checked Then
-                .STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH
+                .STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB
             ElseIf RadioButton_SPP_ViaStubMode_MaxLength.Checked Then
-                .STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH
+                .STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB
             End If
 
         End With

@@ -15,7 +15,7 @@ Partial Public NotInheritable Class frmCouponProperties
 	''' <summary>
 	''' This is shared by all instances. It supplies the reset and import warning texts by key.
 	''' </summary>
-	Private Shared ReadOnly _locStringResource As System.Resources.ResourceManager
+	Private Shared ReadOnly _locStringResource As New System.Resources.ResourceManager("LocalizationResource.CouponEngineStrings", System.Reflection.Assembly.Load("LocalizationResource"))
 
 #Region "Init and Load"
 #Region "NonZero Properties"
@@ -32,7 +32,7 @@ Partial Public NotInheritable Class frmCouponProperties
 		z = msg.ShowDialog()
 		If z = Windows.Forms.DialogResult.Yes Then
 
-			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.GGB_SET2DIL_REV3_ONLY)
+			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_GGB_SET2DIL_REV3_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
 			Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 			UpdateOnly()
@@ -52,7 +52,7 @@ Partial Public NotInheritable Class frmCouponProperties
 		z = msg.ShowDialog()
 		If z = Windows.Forms.DialogResult.Yes Then
 
-			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.SPP_ONLY)
+			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SPP_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
 			Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 			UpdateOnly()
@@ -72,7 +72,7 @@ Partial Public NotInheritable Class frmCouponProperties
 		z = msg.ShowDialog()
 		If z = Windows.Forms.DialogResult.Yes Then
 
-			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.DELTA_L3_ONLY)
+			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L3_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
 			Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 			UpdateOnly()
@@ -91,7 +91,7 @@ Partial Public NotInheritable Class frmCouponProperties
 		z = msg.ShowDialog()
 		If z = Windows.Forms.DialogResult.Yes Then
 
-			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.DELTA_L4_ONLY)
+			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L4_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
 			Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 			UpdateOnly()
@@ -111,7 +111,7 @@ Partial Public NotInheritable Class frmCouponProperties
 		z = msg.ShowDialog()
 		If z = Windows.Forms.DialogResult.Yes Then
 
-			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.INGUN_ONLY)
+			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_INGUN_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
 			Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 			UpdateOnly()

@@ -3,7 +3,6 @@ Imports Microsoft.VisualBasic.ControlChars
 Imports CouponGen.CCpwGlobalConstants
 Imports CouponEngine.MConstants_MISC
 Imports Microsoft.Win32
-Imports System.Deployment
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Printing
 Imports System.Drawing.Point
@@ -410,7 +409,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
 
 #Region "'Help Link Button"
-    Private Sub btnHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.Click
+    Private Sub btnHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHelp.Click, btnMoreInfo_DeltaL4_Fiberweave.Click
         ' Process.Start with a URL opens it through the shell's default handler for web links.
         Process.Start("http://www.vendor.example/help/coupongenerator/")
     End Sub

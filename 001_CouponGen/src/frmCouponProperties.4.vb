@@ -1,6 +1,6 @@
 Option Explicit On
-Imports CouponGen.CouponEngine
-Imports CouponGen.CouponEngine.CCouponEngine
+Imports CouponEngine
+Imports CouponEngine.CCouponEngine
 
 
 ''' <summary>
@@ -395,9 +395,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 (CType(sender, TextBox).Name = "txtStyle_SMA2_ImpedanceTextOffsetY")) Then
                 ' Handled = True discards the typed character, so a True result from the trap
                 ' functions rejects the key.
-                e.Handled = TrapKey_With_Minus(e.KeyChar)
+                e.Handled = TrapKey_With_Minus(AscW(e.KeyChar))
             Else
-                e.Handled = TrapKey(e.KeyChar)
+                e.Handled = TrapKey(AscW(e.KeyChar))
             End If
         End If
 

@@ -124,7 +124,7 @@ Public Class frmEditPlanePolarity
                 .Cells(0).Value = _couponEngineRef.PlaneLayerPolarityList(i).LayerNumber
                 .Cells(1).Value = _couponEngineRef.PlaneLayerPolarityList(i).Polarity.ToString
 
-                If _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.eNEG Then
+                If _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.NEGATIVE Then
                     ' set red background
                     Dim testStyle = New DataGridViewCellStyle()
                     testStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -159,12 +159,12 @@ Public Class frmEditPlanePolarity
                 If _couponEngineRef.PlaneLayerPolarityList(i).LayerNumber = CInt(dgvPlanePolarity.CurrentRow.Cells(0).Value) Then
 
                     ' switch polarity from negative to positive
-                    If _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.eNEG Then
+                    If _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.NEGATIVE Then
                         ' Values other than eNEG and ePOS are left as they are.
-                        _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.ePOS
-                    ElseIf _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.ePOS Then
+                        _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.POSITIVE
+                    ElseIf _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.POSITIVE Then
                         ' user is going from positive to negative
-                        _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.eNEG
+                        _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.NEGATIVE
                     End If
                     Exit For
                 End If
@@ -186,7 +186,7 @@ Public Class frmEditPlanePolarity
     Private Sub btn_All_Pos_Click(sender As Object, e As EventArgs) Handles btn_All_Pos.Click
 
         For i As Integer = 0 To (UBound(_couponEngineRef.PlaneLayerPolarityList) - 1) Step 1
-            _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.ePOS
+            _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.POSITIVE
         Next
 
         Load_Data_In_Grid()
@@ -196,7 +196,7 @@ Public Class frmEditPlanePolarity
     Private Sub btn_All_Neg_Click(sender As Object, e As EventArgs) Handles btn_All_Neg.Click
 
         For i As Integer = 0 To (UBound(_couponEngineRef.PlaneLayerPolarityList) - 1) Step 1
-            _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.eNEG
+            _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.NEGATIVE
         Next
 
         Load_Data_In_Grid()

@@ -65,7 +65,7 @@ Public Class frmGerberExport_A
         End If
 
         ' Default to not including coating layer image data.
-        enumCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.NOT_SPECIFIED
+        enumCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.NONE
         blnIncludeDrillFile = chkAddDrillFile.Checked
 
         ' The coating type stays NOT_SPECIFIED when the box is unchecked, whatever radio button is

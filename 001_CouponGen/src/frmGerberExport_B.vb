@@ -135,13 +135,13 @@ Public Class frmGerberExport_B
             Dim bolSuppressRedundantPads As Boolean = chkSuppressRedundantInnerLayerPads.Checked
             ' The coating stays unspecified when the include checkbox is unticked. The pad
             ' oversize is still saved to the engine in that case.
-            Dim eCoatingType As CouponEngine.MConstants_MISC.eCOATING_TYPE = CouponEngine.MConstants_MISC.eCOATING_TYPE.eCOATING_TYPE_UNSPECIFIED
+            Dim eCoatingType As CouponEngine.MConstants_MISC.eCOATING_TYPE = CouponEngine.MConstants_MISC.eCOATING_TYPE.NONE
 
             If chkIncludeSoldermaskOrCoverlay_LayerFiles.Checked = True Then
                 If RadioButton_AddSoldermaskLayerFiles.Checked = True Then
-                    eCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.eCOATING_TYPE_SOLDERMASK
+                    eCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.SOLDERMASK
                 ElseIf RadioButton_AddCoverlayLayerFiles.Checked = True Then
-                    eCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.eCOATING_TYPE_COVERLAY
+                    eCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.COVERLAY
                 End If
             End If
 

@@ -708,32 +708,32 @@ Partial Public Class frmMain
     Private Sub CheckEnglishLanguageMenuSelection()
         UncheckAllLanguageSelections()
         MenuItem_Tools_Language_English.Checked = True
-        _CEngineRef.Language = eLANGUAGE.eENGLISH
+        _CEngineRef.Language = eLANGUAGE.ENGLISH
     End Sub
     Private Sub CheckGermanLanguageMenuSelection()
         UncheckAllLanguageSelections()
         MenuItem_Tools_Language_German.Checked = True
-        _CEngineRef.Language = eLANGUAGE.eGERMAN
+        _CEngineRef.Language = eLANGUAGE.GERMAN
     End Sub
     Private Sub CheckJapaneseLanguageMenuSelection()
         UncheckAllLanguageSelections()
         MenuItem_Tools_Language_Japanese.Checked = True
-        _CEngineRef.Language = eLANGUAGE.eJAPANESE
+        _CEngineRef.Language = eLANGUAGE.JAPANESE
     End Sub
     Private Sub CheckKoreanLanguageMenuSelection()
         UncheckAllLanguageSelections()
         MenuItem_Tools_Language_Korean.Checked = True
-        _CEngineRef.Language = eLANGUAGE.eKOREAN
+        _CEngineRef.Language = eLANGUAGE.KOREAN
     End Sub
     Private Sub CheckChineseSimplifiedLanguageMenuSelection()
         UncheckAllLanguageSelections()
         MenuItem_Tools_Language_Chinese_Simplified.Checked = True
-        _CEngineRef.Language = eLANGUAGE.eCHINESESIMPLIFIED
+        _CEngineRef.Language = eLANGUAGE.CHINESE_SIMPLIFIED
     End Sub
     Private Sub CheckChineseTraditionalLanguageMenuSelection()
         UncheckAllLanguageSelections()
         MenuItem_Tools_Language_Chinese_Traditional.Checked = True
-        _CEngineRef.Language = eLANGUAGE.eCHINESETRADITIONAL
+        _CEngineRef.Language = eLANGUAGE.CHINESE_TRADITIONAL
     End Sub
 
     ''' <summary>

@@ -877,11 +877,11 @@ Partial Public Class frmMain
 
             ' The version check runs before CheckDataIsDirty_And_Save and InitialiseNewProject, so
             ' a stream that fails it leaves the current project, stackup and structures untouched.
-            If aResult <> eSPEEDSTACK_IMPORT_ERROR.SUCCESS Then
+            If aResult <> eSPEEDSTACK_IMPORT_ERROR.NO_ERROR Then
 
                 ' Any failure value other than these three shows no message but still ends the
                 ' import.
-                If aResult = eSPEEDSTACK_IMPORT_ERROR.DATA_STREAM_IS_OLD_VERSION Then
+                If aResult = eSPEEDSTACK_IMPORT_ERROR.OLDER_FORMAT Then
                     ' --------------------------------------------------------------------------
                     ' Display message to indicate the 'older version' of datastream compared to
                     ' data that could be handled by user version of Polar Si interapplication
@@ -890,7 +890,7 @@ Partial Public Class frmMain
                     Dim aOutputMsgBox As New CustomMessageBox(_locStringResource.GetString("STR_SPEEDSTACK_DATA_STREAM_OLD"), MessageBoxButtons.OK)
                     Call aOutputMsgBox.ShowDialog()
 
-                ElseIf aResult = eSPEEDSTACK_IMPORT_ERROR.DATA_STREAM_VERSION_NOTRECOGNISED Then
+                ElseIf aResult = eSPEEDSTACK_IMPORT_ERROR.UNRECOGNISED_FORMAT Then
                     ' --------------------------------------------------------------------------
                     ' Display message to indicate the 'newer version' of datastream compared to
                     ' data that could be handled by user version of Polar Si interapplication
@@ -900,7 +900,7 @@ Partial Public Class frmMain
                     Dim aOutputMsgBox As New CustomMessageBox(_locStringResource.GetString("STR_SPEEDSTACK_DATA_UNRECOGNISED_FORMAT"), MessageBoxButtons.OK)
                     Call aOutputMsgBox.ShowDialog()
 
-                ElseIf aResult = eSPEEDSTACK_IMPORT_ERROR.CLIPBOARD_DATA_NOT_TEXT Then
+                ElseIf aResult = eSPEEDSTACK_IMPORT_ERROR.NOT_TEXT_DATA Then
                     ' --------------------------------------------------------------------------
                     ' Display message to indicate that the clipboard data is not text. 
                     ' --------------------------------------------------------------------------

@@ -177,7 +177,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Unlike the other open paths, no licence or unsaved-data check is made here.
     ''' </summary>
-    Private Sub OpenFile_From_MRUList(ByVal file_name As String)
+    Private Sub OpenFile_From_MRUList(ByVal file_name As String) Handles _regMRU_List.OpenFile
 
         OpenCouponFile(file_name)
 

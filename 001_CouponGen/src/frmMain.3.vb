@@ -201,9 +201,9 @@ Partial Public Class frmMain
         ' A stored True means Combined_Bitmap and a stored False means Individual_Bitmaps. A
         ' missing value defaults to True, so new installs draw combined.
         If blnValue = True Then 'combined draw - flag as True
-            _CEngineRef.CopperThieving_Exclusion_Overlay_DrawMode = MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Combined_Bitmap
+            _CEngineRef.CopperThieving_Exclusion_Overlay_DrawMode = CouponEngine.MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Combined_Bitmap
         Else
-            _CEngineRef.CopperThieving_Exclusion_Overlay_DrawMode = MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Individual_Bitmaps
+            _CEngineRef.CopperThieving_Exclusion_Overlay_DrawMode = CouponEngine.MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Individual_Bitmaps
         End If
 
         strValue = _regApplicationSettings.GetAppSettingValue("CU_Thieving_Exclusion_Overlay_Opacity")

@@ -38,7 +38,7 @@ Partial Public Class frmMain
 
         ' Loop through all structures and determine which are reference-less
         For i As Integer = 0 To _impedanceStructures.StructuresUsedList.Count - 1
-            Dim aStrut As CStructure = _impedanceStructures.StructuresUsedList(i)
+            Dim aStrut As ControlledImpedanceStructures.CStructure = _impedanceStructures.StructuresUsedList(i)
             Dim blnThisStructureRefPlanes_Valid As Boolean = True
 
             If aStrut.ToBeGenerated = True Then

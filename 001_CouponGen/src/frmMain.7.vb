@@ -70,7 +70,7 @@ Partial Public Class frmMain
                 ' Broadside handling applies only when both signal layers are above zero. With
                 ' only SignalLayer1 set, the structure is checked as a single-layer structure.
                 Dim blnIsBroadsideCoupled As Boolean = False
-                If loc_Structure.Structure_MainType = eSTRUCTURE_MAINTYPE.BROADSIDE_COUPLED Then
+                If loc_Structure.Structure_MainType = eSTRUCTURE_MAINTYPE.BroadsideCoupled Then
                     If loc_Structure.SignalLayer1 > 0 AndAlso loc_Structure.SignalLayer2 > 0 Then
                         blnIsBroadsideCoupled = True
                     ElseIf loc_Structure.SignalLayer1 > 0 AndAlso loc_Structure.SignalLayer2 = 0 Then

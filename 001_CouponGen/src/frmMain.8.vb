@@ -59,7 +59,7 @@ Partial Public Class frmMain
     ''' refused with a fading message at the cursor.
     ''' </summary>
     Private Sub ContextMenuStrip_Stack_SwitchLayerTo_Signal_Click(sender As Object, e As EventArgs) Handles ContextMenuStrip_Stack_SwitchLayerTo_Signal.Click
-        If _CEngineRef.Current_Coupon_Style_Used = CConstants.eCOUPONSTYLE.DeltaL4_to_DeltaL3 Then
+        If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
             Display_FadeMessageBox(_locStringResource.GetString("STR_MIXED_LAYERS_ONLY_DELTAL4"), Cursor.Position.X, Cursor.Position.Y, True)
             Exit Sub
         End If
@@ -93,7 +93,7 @@ Partial Public Class frmMain
             If blnStructuresOnLayer AndAlso strMessage <> "" Then
                 messageBox = New CustomMessageBox(strMessage, MessageBoxButtons.YesNo)
                 If messageBox.ShowDialog() = DialogResult.Yes Then
-                    For Each mStructure As CStructure In arrStructures
+                    For Each mStructure As ControlledImpedanceStructures.CStructure In arrStructures
                         mStructure.ToBeGenerated = False
                     Next
                     _stackUpData.ChangeLayerType(_intCurrentSelectedStackLayer, eTargetLayerType, CConstants.eMixedLayerProcessing.NotMixedLayer)
@@ -146,7 +146,7 @@ Partial Public Class frmMain
                 messageBox = New CustomMessageBox(strMessage, MessageBoxButtons.YesNo)
 
                 If messageBox.ShowDialog() = DialogResult.Yes Then
-                    For Each mStructure As CStructure In arrStructures
+                    For Each mStructure As ControlledImpedanceStructures.CStructure In arrStructures
                         mStructure.ToBeGenerated = False
                     Next
                     _stackUpData.ChangeLayerType(_intCurrentSelectedStackLayer, eTargetLayerType, CConstants.eMixedLayerProcessing.NotMixedLayer)
@@ -205,7 +205,7 @@ Partial Public Class frmMain
             If blnStructuresOnLayer AndAlso strMessage <> "" Then
                 messageBox = New CustomMessageBox(strMessage, MessageBoxButtons.YesNo)
                 If messageBox.ShowDialog() = DialogResult.Yes Then
-                    For Each mStructure As CStructure In arrStructures
+                    For Each mStructure As ControlledImpedanceStructures.CStructure In arrStructures
                         _impedanceStructures.StructuresUsedList.Remove(mStructure)
                     Next
                     _stackUpData.ChangeLayerType(_intCurrentSelectedStackLayer, eTargetLayerType, peTargetMixedMode)
@@ -229,10 +229,10 @@ Partial Public Class frmMain
     ''' processing. In any other style the click does nothing.
     ''' </summary>
     Private Sub ContextMenuStrip_Stack_SwitchLayerTo_Mixed_Click(sender As Object, e As EventArgs) Handles ContextMenuStrip_Stack_SwitchLayerTo_Mixed.Click
-        If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.Microstrip Then
+        If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE1M Then
             SwitchSelected_LayerTo_Mixed(peTargetMixedMode:=CConstants.eMixedLayerProcessing.ProcessAsSignal)
             ZoomExtents()
-        ElseIf _CEngineRef.Current_Coupon_Style_Used = CConstants.eCOUPONSTYLE.DeltaL4_to_DeltaL3 Then
+        ElseIf _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
             SwitchSelected_LayerTo_Mixed(peTargetMixedMode:=CConstants.eMixedLayerProcessing.ProcessAsSignal)
             ZoomExtents()
         End If
@@ -576,7 +576,7 @@ Partial Public Class frmMain
 
                 Select Case dResults
                     Case DialogResult.OK, DialogResult.Yes
-                        For Each mStructure As CStructure In arrStructuresOnLayer
+                        For Each mStructure As ControlledImpedanceStructures.CStructure In arrStructuresOnLayer
                             _impedanceStructures.StructuresUsedList.Remove(mStructure)
                         Next
                     Case DialogResult.Cancel
@@ -587,7 +587,7 @@ Partial Public Class frmMain
                 End Select
 
             Else
-                For Each mStructure As CStructure In arrStructuresOnLayer
+                For Each mStructure As ControlledImpedanceStructures.CStructure In arrStructuresOnLayer
                     _impedanceStructures.StructuresUsedList.Remove(mStructure)
                 Next
             End If

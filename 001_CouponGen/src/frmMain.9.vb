@@ -565,7 +565,7 @@ Partial Public Class frmMain
         columnLayer.SortMode = DataGridViewColumnSortMode.NotSortable
         columnLayer.DefaultCellStyle = styleNormal
         columnLayer.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
-        columnLayer.Width = 0
+        columnLayer.Width = columnLayer.MinimumWidth        ' the narrowest allowed; .NET clamps 0 to it, Mono throws
         ' Hidden, yet the mouse handlers still test its value with IsNumeric to tell structure
         ' rows apart.
         columnLayer.Visible = False

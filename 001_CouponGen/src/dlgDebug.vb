@@ -1,0 +1,11 @@
+''' <summary>
+''' Shows the text a DEBUG menu item builds from the engine's collections, read-only, in txtDebug.
+''' </summary>
+Public Class dlgDebug
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+End Class
