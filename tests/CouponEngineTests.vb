@@ -111,16 +111,15 @@ Public Class CouponEngineTests
     ''' Every style lays out signal pads and a trace on its layer for each structure it supports,
     ''' with the impedance text, inside a coupon outline and without a coupon error. The
     ''' others go to the incompatible list: the surface structure for SPP, the single-ended ones for
-    ''' the Delta-L styles and the differential one for RIE.
+    ''' the Delta-L styles and the differential one for RIE. The copper thieving (on by default;
+    ''' Delta-L 4 lays none) keeps clear of the signal pads and the traces, diagonal ones included.
     ''' </summary>
     <Theory>
     <InlineData("STYLE1")> <InlineData("STYLE1M")> <InlineData("STYLE2")> <InlineData("STYLE3")>
     <InlineData("SMA2")> <InlineData("RIE")> <InlineData("INGUN")> <InlineData("GGB")> <InlineData("GGB_INLINE")>
     <InlineData("SPP")> <InlineData("DL3")> <InlineData("DL4")>
     Public Sub Generate_EachStyle_PadsTracesAndText_ForEveryStructure_WithoutErrors(ByVal strStyle As String)
-        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.INCH, strStyle = "DL4")
-        ' libgdiplus (Mono) crashes on the union of the SPP stitching-hole keep-outs.
-        If strStyle = "SPP" Then oEngine.CopperThievingOn = False
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS, strStyle = "DL4")
         Dim colErrors As CCouponError_Collection = Generate(oEngine, strStyle)
 
         Assert.Equal(0, colErrors.Count)
@@ -138,11 +137,56 @@ Public Class CouponEngineTests
         Assert.NotEmpty(oEngine.HoleList)
         If strStyle = "STYLE2" OrElse strStyle = "STYLE3" Then Assert.Contains(oEngine.GerberStringList, Function(s) s.TextType = eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
 
-        ' Copper thieving keeps clear of the signal pads on every layer.
+        ' Copper thieving keeps clear of the signal pads and of the traces on every layer.
+        If strStyle <> "DL4" Then Assert.NotEmpty(oEngine.ThievingPadList)
         Assert.DoesNotContain(oEngine.ThievingPadList, Function(t) oEngine.SignalPadList.Any(Function(p) p.PadLayer = t.PadLayer AndAlso
             Math.Abs(p.PadCenterPoint.X - t.PadCenterPoint.X) < (p.PadSize.Width + t.PadSize.Width) / 2 AndAlso
             Math.Abs(p.PadCenterPoint.Y - t.PadCenterPoint.Y) < (p.PadSize.Height + t.PadSize.Height) / 2))
+        Assert.DoesNotContain(oEngine.ThievingPadList, Function(t) oEngine.TraceList.Any(Function(r) r.Layer = t.PadLayer AndAlso
+            SegmentCrossesRectangle(r.StartPoint, r.EndPoint, New RectangleF(t.PadCenterPoint.X - (t.PadSize.Width + r.TraceWidth) / 2,
+                t.PadCenterPoint.Y - (t.PadSize.Height + r.TraceWidth) / 2, t.PadSize.Width + r.TraceWidth, t.PadSize.Height + r.TraceWidth))))
     End Sub
+
+    ''' <summary>
+    ''' The copper thieving keep-out overlay, once shown, tints a diagonal trace of a style 2 coupon
+    ''' in mils when drawn combined at 20 % opacity (frmMain's defaults for the two).
+    ''' </summary>
+    <Fact>
+    Public Sub KeepOutOverlay_CombinedDraw_TintsADiagonalTrace_InMils()
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS)
+        Generate(oEngine, "STYLE2")
+        oEngine.CopperThievingDisplay_Exclusion_Overlay = True
+        oEngine.CopperThieving_Exclusion_Overlay_DrawMode = eCu_Thieving_Exclusion_Zone_Draw_Modes.Combined_Bitmap
+        oEngine.CopperThievingExclusion_Overlay_Opacity = 0.2F
+        Dim oTrace As CCouponTrace = oEngine.TraceList.First(Function(t) t.StartPoint.X <> t.EndPoint.X AndAlso t.StartPoint.Y <> t.EndPoint.Y)
+        Using bmp As New Bitmap(100, 100), gfx As Graphics = Graphics.FromImage(bmp)
+            ' 10 mils a pixel, the middle of the trace at the centre of the bitmap.
+            gfx.Clear(Color.White)
+            gfx.TranslateTransform(50, 50)
+            gfx.ScaleTransform(0.1F, 0.1F)
+            gfx.TranslateTransform(-(oTrace.StartPoint.X + oTrace.EndPoint.X) / 2, -(oTrace.StartPoint.Y + oTrace.EndPoint.Y) / 2)
+            oEngine.DrawCopperThieving_KeepOut_Regions(oTrace.Layer, gfx, oEngine.CopperThieving_Exclusion_Overlay_DrawMode)
+            Assert.True(bmp.GetPixel(50, 50).G < 255 AndAlso bmp.GetPixel(50, 50).R = 255)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Whether the segment from a to b passes through the rectangle (Liang-Barsky clipping).
+    ''' </summary>
+    Private Shared Function SegmentCrossesRectangle(ByVal pntA As PointF, ByVal pntB As PointF, ByVal rect As RectangleF) As Boolean
+        Dim dblEnter As Double = 0, dblLeave As Double = 1
+        For Each oEdge In {(CDbl(pntA.X - pntB.X), CDbl(pntA.X - rect.Left)), (CDbl(pntB.X - pntA.X), CDbl(rect.Right - pntA.X)),
+                           (CDbl(pntA.Y - pntB.Y), CDbl(pntA.Y - rect.Top)), (CDbl(pntB.Y - pntA.Y), CDbl(rect.Bottom - pntA.Y))}
+            If oEdge.Item1 = 0 Then
+                If oEdge.Item2 < 0 Then Return False
+            ElseIf oEdge.Item1 < 0 Then
+                dblEnter = Math.Max(dblEnter, oEdge.Item2 / oEdge.Item1)
+            Else
+                dblLeave = Math.Min(dblLeave, oEdge.Item2 / oEdge.Item1)
+            End If
+        Next
+        Return dblEnter < dblLeave
+    End Function
 
     ''' <summary>
     ''' The loss styles are generated only behind the CGEN_SI claim: without it the engine lays out
@@ -238,8 +282,6 @@ Public Class CouponEngineTests
     <InlineData(eUNITS.INCH)> <InlineData(eUNITS.MILS)> <InlineData(eUNITS.MM)>
     Public Sub Exports_GerberA_GerberB_NCDrill_MatchTheGeneratedCoupon(ByVal eUnits As eUNITS)
         Dim oEngine As CCouponEngine = MakeEngine(eUnits)
-        ' libgdiplus (Mono) cannot build the keep-out regions of diagonal traces this large in mils.
-        oEngine.CopperThievingOn = False
         Generate(oEngine, "STYLE2")
         Dim sngMillimetresPerUnit As Single = 25.4F / oEngine.GetUnitsConversionFactor(eUnits)
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "CouponEngineTests_" & Guid.NewGuid().ToString("N"))

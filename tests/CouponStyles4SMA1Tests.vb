@@ -12,7 +12,7 @@ Imports Metrics.CUnits
 Public Class CouponStyles4SMA1Tests
 
     ''' <summary>
-    ''' An engine in mils with the default coupon settings but no copper thieving, a
+    ''' An engine in mils with the default coupon settings (copper thieving on), a
     ''' signal/plane/signal/signal stack and three structures: single-ended on layer 1, differential
     ''' on layer 3, broadside on 3 and 4.
     ''' </summary>
@@ -20,7 +20,6 @@ Public Class CouponStyles4SMA1Tests
         Dim oEngine As New CCouponEngine()
         oEngine.Units = eUNITS.MILS
         oEngine.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.ALL)
-        oEngine.CopperThievingOn = False
 
         Dim oStack As New CStackup
         For Each eType As CConstants.eLAYERTYPE In {CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.SIGNAL}

@@ -446,7 +446,9 @@ Partial Public Class CCouponEngine
         If IsSignalLayer(a_CurrentLayerOnView) OrElse IsMixedLayerProcessedAsSignal(a_CurrentLayerOnView) Then
 
             ' Mode 1 draws each region with its own Draw call. Mode 2 merges them first. No
-            ' other mode value draws anything.
+            ' other mode value draws anything. Under Mono, libgdiplus cannot merge the polygon
+            ' keep-outs of a full-length coupon, so mode 2 draws as mode 1 there.
+            If intMode = 2 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then intMode = 1
             If intMode = 1 Then
                 Dim arrLayers As ArrayList = Get_CopperThieving_Previous_Layers_To_Be_Applied_To_Current_Layer(a_CurrentLayerOnView)
                 Dim lstRegions As List(Of CCouponCopperThieving_Keepout) = Get_CopperThieving_Drawing_Regions_For_Layers(arrLayers)

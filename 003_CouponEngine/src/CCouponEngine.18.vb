@@ -88,7 +88,9 @@ Partial Public Class CCouponEngine
     ''' Builds one keep-out pair per feature type on the layer: ground pads, signal pads, coplanar
     ''' ground pads, index and stitching holes, ground contact pads and ground contact traces. Each
     ''' feature is grown by CopperThievingMinClearance on every side. Each type is added under its
-    ''' own eREGIONTYPE, and only when its union has a non-zero bounding box.
+    ''' own eREGIONTYPE, and only when its union has a non-zero bounding box. Holes, ground
+    ''' contacts and ground contact traces are added one region each instead: libgdiplus (Mono)
+    ''' fails on the union of their overlapping squares and of the trace polygons.
     ''' </summary>
     Private Sub Generate_CopperThievingKeepOut_Regions_Launch(ByVal pintLayerNumber As Integer)
 
@@ -113,27 +115,20 @@ Partial Public Class CCouponEngine
         Dim pSignalPadRegionClone As Region
         Dim pSignalPadMasterRegion As Region
         Dim pSignalPadMasterRegionClone As Region
-        Dim mViaHoleFound As Boolean
         Dim mHoleCenterPoint As PointF
         Dim mHoleHalfSize As Single
         Dim pHoleRectF As RectangleF
         Dim pHoleRegion As Region
         Dim pHoleRegionClone As Region
-        Dim pHoleMasterRegion As Region
-        Dim pHoleMasterRegionClone As Region
         Dim mGroundContactCenterPoint As PointF
         Dim mGroundContactSize As SizeF
         Dim pGroundContactRectF As RectangleF
         Dim pGroundContactRegion As Region
         Dim pGroundContactRegionClone As Region
-        Dim pGroundContactMasterRegion As Region
-        Dim pGroundContactMasterRegionClone As Region
         Dim pPoly() As PointF
         Dim pPath As GraphicsPath
         Dim pTraceRegion As Region
         Dim pTraceRegionClone As Region
-        Dim pTraceMasterRegion As Region
-        Dim pTraceMasterRegionClone As Region
 
         'Get all the ground planes on the current layer
         For pindex As Integer = 0 To GroundPadList.Count - 1
@@ -224,11 +219,6 @@ Partial Public Class CCouponEngine
         End If
 
         '********VIA HOLES*********
-        mViaHoleFound = False
-        pHoleMasterRegion = New Region
-        pHoleMasterRegionClone = New Region
-        pHoleMasterRegion.MakeEmpty()
-        pHoleMasterRegionClone.MakeEmpty()
         ' Coupon styles not listed here leave mHoleHalfSize at 0, so each matching hole then gets
         ' a square of side 2 × CopperThievingMinClearance. Only the hole size is scaled by
         ' GetCurrentUnitsConversionFactor; the centre and clearance are used as stored. For
@@ -257,31 +247,17 @@ Partial Public Class CCouponEngine
                 HoleList(pindex).HoleType = MConstants_MISC.eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE OrElse
                     HoleList(pindex).HoleType = MConstants_MISC.eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE Then
                 If pintLayerNumber >= HoleList(pindex).StartLayer Or pintLayerNumber <= HoleList(pindex).EndLayer Then
-                    mViaHoleFound = True
                     mHoleCenterPoint = HoleList(pindex).HoleCenterPoint
                     pHoleRectF = New RectangleF(mHoleCenterPoint.X - mHoleHalfSize - CopperThievingMinClearance, mHoleCenterPoint.Y - mHoleHalfSize - CopperThievingMinClearance, mHoleHalfSize * 2 + CopperThievingMinClearance * 2, mHoleHalfSize * 2 + CopperThievingMinClearance * 2)
                     pHoleRegion = New Region(pHoleRectF)
                     pHoleRegionClone = pHoleRegion.Clone()
                     Transform_Region_Thou_Scale(pHoleRegion)
-                    pHoleMasterRegion.Union(pHoleRegion)
-                    pHoleMasterRegionClone.Union(pHoleRegionClone)
+                    Call AddCopperThievingKeepOut_Region_MasterList(pHoleRegion, pHoleRegionClone, MConstants_MISC.eREGIONTYPE.VIAHOLE, pintLayerNumber)
                 End If
             End If
         Next
-        ' mViaHoleFound skips the bounds query when no hole matched. The bounds test still drops a
-        ' union of zero size.
-        If mViaHoleFound Then
-            mGraphicsBounds = pHoleMasterRegion.GetBounds(mGraphicsDummy)
-            If mGraphicsBounds.Width > 0 AndAlso mGraphicsBounds.Height > 0 Then
-                Call AddCopperThievingKeepOut_Region_MasterList(pHoleMasterRegion, pHoleMasterRegionClone, MConstants_MISC.eREGIONTYPE.VIAHOLE, pintLayerNumber)
-            End If
-        End If
 
         '***********GROUND CONTACTS*********
-        pGroundContactMasterRegion = New Region
-        pGroundContactMasterRegionClone = New Region
-        pGroundContactMasterRegion.MakeEmpty()
-        pGroundContactMasterRegionClone.MakeEmpty()
         If GroundContactPadList.Count > 0 Then
             For pindex As Integer = 0 To GroundContactPadList.Count - 1
                 If pintLayerNumber = GroundContactPadList(pindex).Layer Then
@@ -291,22 +267,13 @@ Partial Public Class CCouponEngine
                     pGroundContactRegion = New Region(pGroundContactRectF)
                     pGroundContactRegionClone = pGroundContactRegion.Clone()
                     Transform_Region_Thou_Scale(pGroundContactRegion)
-                    pGroundContactMasterRegion.Union(pGroundContactRegion)
-                    pGroundContactMasterRegionClone.Union(pGroundContactRegionClone)
+                    Call AddCopperThievingKeepOut_Region_MasterList(pGroundContactRegion, pGroundContactRegionClone, MConstants_MISC.eREGIONTYPE.GROUNDCONTACT, pintLayerNumber)
                 End If
             Next
-            mGraphicsBounds = pGroundContactMasterRegion.GetBounds(mGraphicsDummy)
-            If mGraphicsBounds.Width > 0 AndAlso mGraphicsBounds.Height > 0 Then
-                Call AddCopperThievingKeepOut_Region_MasterList(pGroundContactMasterRegion, pGroundContactMasterRegionClone, MConstants_MISC.eREGIONTYPE.GROUNDCONTACT, pintLayerNumber)
-            End If
         End If
 
         '*********GROUND CONTACT TRACES************
         ReDim pPoly(3)
-        pTraceMasterRegion = New Region
-        pTraceMasterRegionClone = New Region
-        pTraceMasterRegion.MakeEmpty()
-        pTraceMasterRegionClone.MakeEmpty()
         If SPP_GroundContactTraceList.Count > 0 Then
             For pindex As Integer = 0 To SPP_GroundContactTraceList.Count - 1
                 If pintLayerNumber = SPP_GroundContactTraceList(pindex).Layer Then
@@ -380,14 +347,9 @@ Partial Public Class CCouponEngine
                     pTraceRegion = New Region(pPath)
                     pTraceRegionClone = pTraceRegion.Clone()
                     Transform_Region_Thou_Scale(pTraceRegion)
-                    pTraceMasterRegion.Union(pTraceRegion)
-                    pTraceMasterRegionClone.Union(pTraceRegionClone)
+                    Call AddCopperThievingKeepOut_Region_MasterList(pTraceRegion, pTraceRegionClone, MConstants_MISC.eREGIONTYPE.SPP_GROUND_CONTACT_TRACE, pintLayerNumber)
                 End If
             Next
-            mGraphicsBounds = pTraceMasterRegion.GetBounds(mGraphicsDummy)
-            If mGraphicsBounds.Width > 0 AndAlso mGraphicsBounds.Height > 0 Then
-                Call AddCopperThievingKeepOut_Region_MasterList(pTraceMasterRegion, pTraceMasterRegionClone, MConstants_MISC.eREGIONTYPE.SPP_GROUND_CONTACT_TRACE, pintLayerNumber)
-            End If
         End If
 
     End Sub
@@ -395,21 +357,16 @@ Partial Public Class CCouponEngine
     Private Sub Generate_CopperThievingKeepOut_Regions_StructureTrace(ByVal pintlayerNumber As Integer)
 
         'Populates regions collection associated with stripline traces.
-        'A region is generated for each stripline trace segment. These regions are added in union fashion to the
-        'master region collection.  This master collection is then added to the regions list.
+        'A region is generated for each stripline trace segment and added to the regions list on its own.
+        ' Segments are not unioned into one master region: libgdiplus (Mono) turns a union of
+        ' polygon regions into a bitmap over their whole bounding box and fails on a full-length
+        ' coupon. Pads are tested against every region in the list, so the result is the same.
         Dim pPoly(3) As PointF
         Dim pPath As GraphicsPath
         Dim pRegion As Region
         Dim pRegionClone As Region
-        Dim pDestinationMasterRegion As New Region
-        Dim pDestinationMasterRegionClone As New Region
-        Dim pg As Graphics
-        Dim mGraphicsBounds As RectangleF
 
-        pDestinationMasterRegion.MakeEmpty()
-        pDestinationMasterRegionClone.MakeEmpty()
-
-        'Attach the structure track segments to master copper thieving region
+        'Attach the structure track segments to the copper thieving regions list
         'Leave a copper thieving clearance between structure track segments and main copper thieving regions
         For pindex As Integer = 0 To TraceList.Count - 1
             If pintlayerNumber = TraceList(pindex).Layer Then
@@ -480,23 +437,10 @@ Partial Public Class CCouponEngine
                     pRegion = New Region(pPath)
                     pRegionClone = pRegion.Clone()
                     Transform_Region_Thou_Scale(pRegion)
-                    pDestinationMasterRegion.Union(pRegion)
-                    pDestinationMasterRegionClone.Union(pRegionClone)
+                    Call AddCopperThievingKeepOut_Region_MasterList(pRegion, pRegionClone, MConstants_MISC.eREGIONTYPE.STRUCTURETRACE, pintlayerNumber)
                 End If
             End If
         Next
-
-        'Add to list if non empty.  Note:  This is to protect us if the method CGlobals.SLS_FlattenList removes empty paths.
-        'If this ever occurs, then when rendering the layer the g.fillpath renders a circle somewhere on the
-        'gerber layer.  Moreover when adding the keep out region to the list and rendering the keep out region as a path (from the list)
-        'the result on the layer is a circle.
-        'Remember, we convert from a (path object)-->(region object)-->(path object) using the region obect as an
-        'intermediary.
-        pg = Graphics.FromImage(New Bitmap(1, 1))
-        mGraphicsBounds = pDestinationMasterRegion.GetBounds(pg)
-        If mGraphicsBounds.Width > 0 AndAlso mGraphicsBounds.Height > 0 Then
-            Call AddCopperThievingKeepOut_Region_MasterList(pDestinationMasterRegion, pDestinationMasterRegionClone, MConstants_MISC.eREGIONTYPE.STRUCTURETRACE, pintlayerNumber)
-        End If
 
     End Sub
 

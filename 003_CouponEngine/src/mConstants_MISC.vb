@@ -298,6 +298,14 @@ Public Module MConstants_MISC
         COPLANARGROUND = 700
 
     End Enum
+    ''' <summary>
+    ''' How DrawCopperThieving_KeepOut_Regions draws the copper thieving exclusion overlay (the
+    ''' engine's CopperThieving_Exclusion_Overlay_DrawMode): each region on its own, or all merged.
+    ''' </summary>
+    Public Enum eCu_Thieving_Exclusion_Zone_Draw_Modes
+        Individual_Bitmaps = 1
+        Combined_Bitmap = 2
+    End Enum
     Public Enum eTRACETYPE              'Traces have input as these types, which indicate which algorithm to apply to modify the input points plus how to irender at the Jpeg/Gerber step
         ATLAS_PROBE_EXIT_OR_LEADIN_TRACK = 10
         STRUCTURE_TRACK = 20
