@@ -112,39 +112,45 @@ Public Class CouponEngineTests
     ''' with the impedance text, inside a coupon outline and without a coupon error. The
     ''' others go to the incompatible list: the surface structure for SPP, the single-ended ones for
     ''' the Delta-L styles and the differential one for RIE. The copper thieving (on by default;
-    ''' Delta-L 4 lays none) keeps clear of the signal pads and the traces, diagonal ones included.
+    ''' Delta-L 4 lays none) keeps CopperThievingMinClearance from the signal pads and, across the
+    ''' trace, from the traces, diagonal ones included, to within the thou the keep-outs are tested
+    ''' in; in mils and in millimetres.
     ''' </summary>
     <Theory>
     <InlineData("STYLE1")> <InlineData("STYLE1M")> <InlineData("STYLE2")> <InlineData("STYLE3")>
     <InlineData("SMA2")> <InlineData("RIE")> <InlineData("INGUN")> <InlineData("GGB")> <InlineData("GGB_INLINE")>
     <InlineData("SPP")> <InlineData("DL3")> <InlineData("DL4")>
     Public Sub Generate_EachStyle_PadsTracesAndText_ForEveryStructure_WithoutErrors(ByVal strStyle As String)
-        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS, strStyle = "DL4")
-        Dim colErrors As CCouponError_Collection = Generate(oEngine, strStyle)
+        For Each eCouponUnits As eUNITS In {eUNITS.MILS, eUNITS.MM}
+            Dim oEngine As CCouponEngine = MakeEngine(eCouponUnits, strStyle = "DL4")
+            Dim colErrors As CCouponError_Collection = Generate(oEngine, strStyle)
 
-        Assert.Equal(0, colErrors.Count)
-        Assert.NotEmpty(oEngine.CouponOutlineList)
-        Assert.Contains(oEngine.GerberStringList, Function(s) s.TextType = eTEXTTYPE.IMPEDANCE_TEXT)
-        Dim lstSkipped As List(Of Integer) = oEngine.IncompatibleStructuresList.Select(Function(u) u.StructureIndex).ToList()
-        Dim lstExpectedSkipped As Integer() = If(strStyle.StartsWith("DL"), {0, 1}, If(strStyle = "SPP", {0}, If(strStyle = "RIE", {2}, {})))
-        Assert.Equal(lstExpectedSkipped, lstSkipped.Distinct().OrderBy(Function(i) i))
+            Assert.Equal(0, colErrors.Count)
+            Assert.NotEmpty(oEngine.CouponOutlineList)
+            Assert.Contains(oEngine.GerberStringList, Function(s) s.TextType = eTEXTTYPE.IMPEDANCE_TEXT)
+            Dim lstSkipped As List(Of Integer) = oEngine.IncompatibleStructuresList.Select(Function(u) u.StructureIndex).ToList()
+            Dim lstExpectedSkipped As Integer() = If(strStyle.StartsWith("DL"), {0, 1}, If(strStyle = "SPP", {0}, If(strStyle = "RIE", {2}, {})))
+            Assert.Equal(lstExpectedSkipped, lstSkipped.Distinct().OrderBy(Function(i) i))
 
-        For Each oStruct As CStructure In oEngine.ImpStructuresRef.StructuresUsedList.Where(Function(s, i) Not lstSkipped.Contains(i))
-            Dim intLayer As Integer = oStruct.SignalLayer1
-            Assert.Contains(oEngine.TraceList, Function(t) t.StructureID = CStr(oStruct.Structure_ID) AndAlso t.Layer = intLayer)
-            Assert.Contains(oEngine.SignalPadList, Function(p) p.StructureID = oStruct.Structure_ID)
+            For Each oStruct As CStructure In oEngine.ImpStructuresRef.StructuresUsedList.Where(Function(s, i) Not lstSkipped.Contains(i))
+                Dim intLayer As Integer = oStruct.SignalLayer1
+                Assert.Contains(oEngine.TraceList, Function(t) t.StructureID = CStr(oStruct.Structure_ID) AndAlso t.Layer = intLayer)
+                Assert.Contains(oEngine.SignalPadList, Function(p) p.StructureID = oStruct.Structure_ID)
+            Next
+            Assert.NotEmpty(oEngine.HoleList)
+            If strStyle = "STYLE2" OrElse strStyle = "STYLE3" Then Assert.Contains(oEngine.GerberStringList, Function(s) s.TextType = eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+
+            ' Copper thieving keeps the clearance from the signal pads and from the traces on every
+            ' layer, less the one thou that a keep-out test in thou scale may round away.
+            Dim sngClearance As Single = oEngine.CopperThievingMinClearance - oEngine.GetUnitsConversionFactor(eCouponUnits) / 1000
+            If strStyle <> "DL4" Then Assert.NotEmpty(oEngine.ThievingPadList)
+            Assert.DoesNotContain(oEngine.ThievingPadList, Function(t) oEngine.SignalPadList.Any(Function(p) p.PadLayer = t.PadLayer AndAlso
+                Math.Abs(p.PadCenterPoint.X - t.PadCenterPoint.X) < (p.PadSize.Width + t.PadSize.Width) / 2 + sngClearance AndAlso
+                Math.Abs(p.PadCenterPoint.Y - t.PadCenterPoint.Y) < (p.PadSize.Height + t.PadSize.Height) / 2 + sngClearance))
+            Assert.DoesNotContain(oEngine.ThievingPadList, Function(t) oEngine.TraceList.Any(Function(r) r.Layer = t.PadLayer AndAlso
+                RectangleOverlapsBand(New RectangleF(t.PadCenterPoint.X - t.PadSize.Width / 2, t.PadCenterPoint.Y - t.PadSize.Height / 2, t.PadSize.Width, t.PadSize.Height),
+                    r.StartPoint, r.EndPoint, r.TraceWidth / 2 + sngClearance)))
         Next
-        Assert.NotEmpty(oEngine.HoleList)
-        If strStyle = "STYLE2" OrElse strStyle = "STYLE3" Then Assert.Contains(oEngine.GerberStringList, Function(s) s.TextType = eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
-
-        ' Copper thieving keeps clear of the signal pads and of the traces on every layer.
-        If strStyle <> "DL4" Then Assert.NotEmpty(oEngine.ThievingPadList)
-        Assert.DoesNotContain(oEngine.ThievingPadList, Function(t) oEngine.SignalPadList.Any(Function(p) p.PadLayer = t.PadLayer AndAlso
-            Math.Abs(p.PadCenterPoint.X - t.PadCenterPoint.X) < (p.PadSize.Width + t.PadSize.Width) / 2 AndAlso
-            Math.Abs(p.PadCenterPoint.Y - t.PadCenterPoint.Y) < (p.PadSize.Height + t.PadSize.Height) / 2))
-        Assert.DoesNotContain(oEngine.ThievingPadList, Function(t) oEngine.TraceList.Any(Function(r) r.Layer = t.PadLayer AndAlso
-            SegmentCrossesRectangle(r.StartPoint, r.EndPoint, New RectangleF(t.PadCenterPoint.X - (t.PadSize.Width + r.TraceWidth) / 2,
-                t.PadCenterPoint.Y - (t.PadSize.Height + r.TraceWidth) / 2, t.PadSize.Width + r.TraceWidth, t.PadSize.Height + r.TraceWidth))))
     End Sub
 
     ''' <summary>
@@ -171,21 +177,21 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
-    ''' Whether the segment from a to b passes through the rectangle (Liang-Barsky clipping).
+    ''' Whether the rectangle overlaps the band that reaches sngHalfWidth either side of the segment
+    ''' from a to b, between its ends (no separating axis among x, y, along and across the segment).
     ''' </summary>
-    Private Shared Function SegmentCrossesRectangle(ByVal pntA As PointF, ByVal pntB As PointF, ByVal rect As RectangleF) As Boolean
-        Dim dblEnter As Double = 0, dblLeave As Double = 1
-        For Each oEdge In {(CDbl(pntA.X - pntB.X), CDbl(pntA.X - rect.Left)), (CDbl(pntB.X - pntA.X), CDbl(rect.Right - pntA.X)),
-                           (CDbl(pntA.Y - pntB.Y), CDbl(pntA.Y - rect.Top)), (CDbl(pntB.Y - pntA.Y), CDbl(rect.Bottom - pntA.Y))}
-            If oEdge.Item1 = 0 Then
-                If oEdge.Item2 < 0 Then Return False
-            ElseIf oEdge.Item1 < 0 Then
-                dblEnter = Math.Max(dblEnter, oEdge.Item2 / oEdge.Item1)
-            Else
-                dblLeave = Math.Min(dblLeave, oEdge.Item2 / oEdge.Item1)
-            End If
+    Private Shared Function RectangleOverlapsBand(ByVal rect As RectangleF, ByVal pntA As PointF, ByVal pntB As PointF, ByVal sngHalfWidth As Single) As Boolean
+        Dim dblLength As Double = Math.Sqrt((pntB.X - pntA.X) ^ 2 + (pntB.Y - pntA.Y) ^ 2)
+        Dim dblUx As Double = (pntB.X - pntA.X) / dblLength, dblUy As Double = (pntB.Y - pntA.Y) / dblLength
+        Dim arrRect As PointF() = {New PointF(rect.Left, rect.Top), New PointF(rect.Right, rect.Top), New PointF(rect.Left, rect.Bottom), New PointF(rect.Right, rect.Bottom)}
+        Dim arrBand As PointF() = {pntA, pntB}.SelectMany(Function(p) {New PointF(CSng(p.X - dblUy * sngHalfWidth), CSng(p.Y + dblUx * sngHalfWidth)),
+                                                                       New PointF(CSng(p.X + dblUy * sngHalfWidth), CSng(p.Y - dblUx * sngHalfWidth))}).ToArray()
+        For Each oAxis In {(1.0, 0.0), (0.0, 1.0), (dblUx, dblUy), (-dblUy, dblUx)}
+            Dim lstRect As IEnumerable(Of Double) = arrRect.Select(Function(p) p.X * oAxis.Item1 + p.Y * oAxis.Item2)
+            Dim lstBand As IEnumerable(Of Double) = arrBand.Select(Function(p) p.X * oAxis.Item1 + p.Y * oAxis.Item2)
+            If lstRect.Max() <= lstBand.Min() OrElse lstBand.Max() <= lstRect.Min() Then Return False
         Next
-        Return dblEnter < dblLeave
+        Return True
     End Function
 
     ''' <summary>

@@ -221,16 +221,17 @@ Partial Public Class CCouponEngine
                 Dim strClassName As String = Me.GetType.Name
                 Dim strMethodName As String = System.Reflection.MethodInfo.GetCurrentMethod.Name
         End Select
-        ' Units not listed keep the factor of 1, the same as millimetres.
+        ' The pad rectangles are tested in thou scale, as Transform_Region_Thou_Scale puts the keep-out
+        ' regions. Units not listed keep the factor of 1, the same as mils.
         Dim sngScaleFactor As Single = 1
         Select Case Units
-            Case Metrics.CUnits.eUNITS.MILLIMETERS
-                sngScaleFactor = 1
-            Case Metrics.CUnits.eUNITS.METERS
-                sngScaleFactor = 1000
-            Case Metrics.CUnits.eUNITS.INCHES
-                sngScaleFactor = 39.3701
             Case Metrics.CUnits.eUNITS.MILS
+                sngScaleFactor = 1
+            Case Metrics.CUnits.eUNITS.INCHES
+                sngScaleFactor = 1000
+            Case Metrics.CUnits.eUNITS.MILLIMETERS
+                sngScaleFactor = 39.3701
+            Case Metrics.CUnits.eUNITS.MICRONS
                 sngScaleFactor = 0.0393701
         End Select
         Dim intAlt_Layer_Pattern_Start_Mode As Integer
@@ -337,13 +338,13 @@ CHECK_LAST_LAYER:
         End If
         Dim sngScaleFactor As Single = 1
         Select Case Units
-            Case Metrics.CUnits.eUNITS.MILLIMETERS
-                sngScaleFactor = 1
-            Case Metrics.CUnits.eUNITS.METERS
-                sngScaleFactor = 1000
-            Case Metrics.CUnits.eUNITS.INCHES
-                sngScaleFactor = 39.3701
             Case Metrics.CUnits.eUNITS.MILS
+                sngScaleFactor = 1
+            Case Metrics.CUnits.eUNITS.INCHES
+                sngScaleFactor = 1000
+            Case Metrics.CUnits.eUNITS.MILLIMETERS
+                sngScaleFactor = 39.3701
+            Case Metrics.CUnits.eUNITS.MICRONS
                 sngScaleFactor = 0.0393701
         End Select
 

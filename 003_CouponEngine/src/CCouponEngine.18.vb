@@ -63,7 +63,7 @@ Partial Public Class CCouponEngine
                         ' go to the master list as a pair, and moving this line below the
                         ' transform would make the two identical.
                         pRegionClone = pRegion.Clone()
-                        'Important to xform the region (used for copper thieving) from thou to current units
+                        'Important to xform the region (used for copper thieving) from current units to thou
                         'The mezzannine uics class, and graphics object which draws the layers both assume display units = current units.
                         Transform_Region_Thou_Scale(pRegion)
                         ' Union merges overlapping or touching rectangles, so strings that sit
@@ -803,25 +803,27 @@ Partial Public Class CCouponEngine
     Private Sub Transform_Region_Thou_Scale(ByRef pKeepOutRegion As Region)
 
         ' The region is scaled in place about the origin, so position changes as well as size. The
-        ' factors are Milli 1, Microns 1, Thou 0.0393701 and Inch 39.3701, the same scale
+        ' factors are Milli 39.3701, Microns 0.0393701, Thou 1 and Inch 1000, the same scale
         ' Generate_Copper_Thieving_For_Layers applies to the thieving pad rectangles tested against
-        ' these regions. For example, a 200 by 200 mil square at (100, 100) becomes 7.87 by 7.87 at
-        ' (3.94, 3.94) under Thou. A Units value with no Case leaves the region unchanged.
+        ' these regions. For example, a 2 by 2 mm square at (1, 1) becomes 78.74 by 78.74 at
+        ' (39.37, 39.37) under Milli. A Units value with no Case leaves the region unchanged.
         Dim mTransformMatrix As Drawing2D.Matrix
 
+        'All rectangles (regions) are built in the local units specified by the user (on the
+        'stackup page); pKeepoutRegion is transformed to thou scale (1 thou = .001 inch).
         Select Case Units
             Case Metrics.CUnits.eUNITS.Milli
+                mTransformMatrix = New Drawing2D.Matrix(39.3701, 0, 0, 39.3701, 0, 0)
+                pKeepOutRegion.Transform(mTransformMatrix)
+            Case Metrics.CUnits.eUNITS.Microns
+                mTransformMatrix = New Drawing2D.Matrix(0.0393701, 0, 0, 0.0393701, 0, 0)
+                pKeepOutRegion.Transform(mTransformMatrix)
+            Case Metrics.CUnits.eUNITS.Thou
                 ' The identity matrix leaves the region as built.
                 mTransformMatrix = New Drawing2D.Matrix(1, 0, 0, 1, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
-            Case Metrics.CUnits.eUNITS.Microns
-                mTransformMatrix = New Drawing2D.Matrix(1, 0, 0, 1, 0, 0)
-                pKeepOutRegion.Transform(mTransformMatrix)
-            Case Metrics.CUnits.eUNITS.Thou
-                mTransformMatrix = New Drawing2D.Matrix(0.0393701, 0, 0, 0.0393701, 0, 0)
-                pKeepOutRegion.Transform(mTransformMatrix)
             Case Metrics.CUnits.eUNITS.Inch
-                mTransformMatrix = New Drawing2D.Matrix(39.3701, 0, 0, 39.3701, 0, 0)
+                mTransformMatrix = New Drawing2D.Matrix(1000, 0, 0, 1000, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
         End Select
 
