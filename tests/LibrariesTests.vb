@@ -9,9 +9,9 @@ Public Class LibrariesTests
 
     <Fact>
     Public Sub GetUnitEnum_MapsTheUnitsComboIndexes()
-        ' frmMain's units combo box lists mil, mm, um, inch, cm.
-        Assert.Equal({CUnits.eUNITS.MILS, CUnits.eUNITS.MM, CUnits.eUNITS.MICRONS, CUnits.eUNITS.INCH, CUnits.eUNITS.CENTIMETRES, CUnits.eUNITS.UNKNOWN},
-                     {0, 1, 2, 3, 4, 5}.Select(Function(i) CUnits.GetUnitEnum(i)).ToArray())
+        ' frmMain's units combo box lists mil, mm, um, inch.
+        Assert.Equal({CUnits.eUNITS.MILS, CUnits.eUNITS.MM, CUnits.eUNITS.MICRONS, CUnits.eUNITS.INCH, CUnits.eUNITS.UNKNOWN},
+                     {0, 1, 2, 3, 4}.Select(Function(i) CUnits.GetUnitEnum(i)).ToArray())
     End Sub
 
     <Fact>

@@ -32,6 +32,11 @@ Partial Public Class frmMain
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
+        ' The right tool strip panel holds only ToolStrip_CouponViewControls, which has no items.
+        ' Mono lays an empty tool strip out in a vertical panel without end (stack overflow), so
+        ' the panel is hidden; it shows nothing either way.
+        ToolStripContainerMain.RightToolStripPanelVisible = False
+
         _myResources = Assembly.Load("LocalizationResource")
         _locStringResource = New ResourceManager("LocalizationResource.MainFormStrings", _myResources)
         _locStringResource_Import = New ResourceManager("LocalizationResource.ImportMessageStrings", _myResources)
@@ -81,8 +86,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Ticks the language saved in the config file and makes it the UI culture, so the string
-    ''' managers and form resources created after this look up that language first.
+    ''' Makes the language saved in the config file the UI culture, so the string managers and form
+    ''' resources created after this look up that language first.
     ''' </summary>
     Private Sub ApplyLanguageSetting()
         Dim strCulture As String
@@ -113,10 +118,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The items stand in the order CUnits.GetUnitEnum reads the index: mil, mm, um, inch, cm.
+    ''' The items stand in the order CUnits.GetUnitEnum reads the index: mil, mm, um, inch.
     ''' </summary>
     Private Sub InitialiseUnitsComboBox()
-        ToolStripComboBox_Units.Items.AddRange(New Object() {"mil", "mm", "µm", "inch", "cm"})
+        ToolStripComboBox_Units.Items.AddRange(New Object() {"mil", "mm", "µm", "inch"})
         _intThouComboBoxIndex = 0
         _intMillimeterComboBoxIndex = 1
         _intMicronComboBoxIndex = 2

@@ -244,7 +244,8 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Written as start tag, value, end tag even when empty, as the section readers expect.
+    ''' Written as start tag, value, end tag even when empty, as the section readers expect; so are
+    ''' the LAYERS and STRUCTURES sections, whose readers stop only at their end tag.
     ''' </summary>
     Private Shared Sub WriteCouponFileElement(ByRef a_xmlWriter As XmlTextWriter, ByVal a_strName As String, ByVal a_strValue As String)
         a_xmlWriter.WriteStartElement(a_strName)
@@ -304,7 +305,7 @@ Partial Public Class frmMain
             WriteCouponFileElement(a_xmlWriter, _strCOUPON_PROJECT_FILE_LAYER_INVERT_TEXT, XmlConvert.ToString(objLayer.InvertText))
             a_xmlWriter.WriteEndElement()
         Next
-        a_xmlWriter.WriteEndElement()
+        a_xmlWriter.WriteFullEndElement()
     End Sub
 
     Private Sub WriteCouponFile_Structures_Section(ByRef a_xmlWriter As XmlTextWriter)
@@ -354,7 +355,7 @@ Partial Public Class frmMain
             WriteCouponFileElement(a_xmlWriter, _strCOUPON_PROJECT_FILE_STRUCTURE_CITS_TEST_PROBE_CHANNEL_SELECTION, XmlConvert.ToString(CInt(s.CITSTEST_ProbeChannelSelection)))
             a_xmlWriter.WriteEndElement()
         Next
-        a_xmlWriter.WriteEndElement()
+        a_xmlWriter.WriteFullEndElement()
     End Sub
 
     Private Sub WriteCouponFile_Probe_Section(ByRef a_xmlWriter As XmlTextWriter)

@@ -26,7 +26,7 @@ Public Class CUnits
     End Enum
 
     ''' <summary>
-    ''' Maps an index of frmMain's units combo box (mil, mm, um, inch, cm) to its unit; any other
+    ''' Maps an index of frmMain's units combo box (mil, mm, um, inch) to its unit; any other
     ''' index gives UNKNOWN.
     ''' </summary>
     Public Shared Function GetUnitEnum(ByVal a_intIndex As Integer) As eUNITS
@@ -35,7 +35,6 @@ Public Class CUnits
             Case 1 : Return eUNITS.MM
             Case 2 : Return eUNITS.MICRONS
             Case 3 : Return eUNITS.INCH
-            Case 4 : Return eUNITS.CENTIMETRES
             Case Else : Return eUNITS.UNKNOWN
         End Select
     End Function
