@@ -111,6 +111,15 @@ Public Class frmCITS_TestProperties
             End Select
         End If
 
+        Select Case _CITS_Global_SettingsRef.ToleranceMode
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.eCITS_TOLERANCE_MODE_PERCENT
+                RadioButton_Tolerance_Percent.Checked = True
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.eCITS_TOLERANCE_MODE_OHM
+                RadioButton_Tolerance_Ohms.Checked = True
+        End Select
+        txtTolerancePlus.Text = _CITS_Global_SettingsRef.Tolerance_Plus.ToString
+        txtToleranceMinus.Text = _CITS_Global_SettingsRef.Tolerance_Minus.ToString
+
         txtUnbalancedWarningLimit.Text = _CITS_Global_SettingsRef.UnbalancedWarningLimit.ToString
 
     End Sub

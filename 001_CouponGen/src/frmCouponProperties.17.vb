@@ -77,6 +77,20 @@ Partial Public NotInheritable Class frmCouponProperties
     ''' </summary>
     Private Sub frmCouponProperties_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         ResizeCouponPropertiesForm()
+
+        ' The scrubber help shows over the form until its "do not show again" box is ticked.
+        If _regApplicationSettings.GetAppSettingValue("Display_Scrubber_Help_Msg_On_Property_Form_Load") <> False.ToString Then
+            Dim dlgScrubberHelp As New frmScrubberHelpMessage(_CEngineRef)
+            dlgScrubberHelp.StartPosition = FormStartPosition.CenterParent
+            dlgScrubberHelp.ShowDialog(Me)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Every tab's values go to the engine and the coupon is rebuilt with them.
+    ''' </summary>
+    Private Sub btnApplyAndUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnApplyAndUpdate.Click
+        Save_FormData_And_Update(eUPDATE_MODE.FULL)
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
@@ -101,7 +115,7 @@ Partial Public NotInheritable Class frmCouponProperties
     ''' restore items: only Yes resets the engine, then the form is reloaded and the coupon rebuilt.
     ''' </summary>
     Private Sub MenuItem_RestorePropertiesToDefaults_Tab_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
-            MenuItem_RestorePropertiesToDefaults_AllTabs.Click, MenuItem_RestorePropertiesToDefaults_GlobalOnly.Click,
+            MenuItem_RestorePropertiesToDefaults_AllTabs.Click, MenuItem_RestorePropertiesToDefaults_GlobalOnly.Click, MenuItem_RestorePropertiesToDefaults_GeneralOnly.Click,
             MenuItem_RestorePropertiesToDefaults_CopperThievingOnly.Click, MenuItem_RestorePropertiesToDefaults_Style1Only.Click,
             MenuItem_RestorePropertiesToDefaults_Style1MOnly.Click, MenuItem_RestorePropertiesToDefaults_Style2_3Only.Click,
             MenuItem_RestorePropertiesToDefaults_Style4Only.Click, MenuItem_RestorePropertiesToDefaults_SMA1Only.Click,
@@ -111,7 +125,7 @@ Partial Public NotInheritable Class frmCouponProperties
         Dim eProperties As MConstants_MISC.eCOUPON_PROPERTIES = MConstants_MISC.eCOUPON_PROPERTIES.ALL
 
         Select Case True
-            Case sender Is MenuItem_RestorePropertiesToDefaults_GlobalOnly : eProperties = MConstants_MISC.eCOUPON_PROPERTIES.GLOBAL_ONLY
+            Case sender Is MenuItem_RestorePropertiesToDefaults_GlobalOnly, sender Is MenuItem_RestorePropertiesToDefaults_GeneralOnly : eProperties = MConstants_MISC.eCOUPON_PROPERTIES.GLOBAL_ONLY
             Case sender Is MenuItem_RestorePropertiesToDefaults_CopperThievingOnly : eProperties = MConstants_MISC.eCOUPON_PROPERTIES.COPPER_THIEVING_ONLY
             Case sender Is MenuItem_RestorePropertiesToDefaults_Style1Only : eProperties = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_1_ONLY
             Case sender Is MenuItem_RestorePropertiesToDefaults_Style1MOnly : eProperties = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_1M_ONLY

@@ -606,8 +606,56 @@ Partial Public Class frmImpedanceProperties
         Add_SelectedStructure_To_CurrentLayer()
     End Sub
 
-    Private Sub btnImportStructureFromSiApp_Click(sender As Object, e As EventArgs) Handles btnImportStructureFromSiApp.Click
+    Private Sub btnImportStructureFromSiApp_Click(sender As Object, e As EventArgs) Handles btnImportStructureFromSiApp.Click, ImportStructureSi8000Si9000ToolStripMenuItem.Click
         Import_Structure_From_Si_Clipboard()
+    End Sub
+
+    ''' <summary>
+    ''' The master structures' parameters go back to their defaults in the current units; the
+    ''' selected one is shown with them.
+    ''' </summary>
+    Private Sub ResetAllStructureParametersToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResetAllStructureParametersToolStripMenuItem.Click
+        _CEngineRef.SetDefaultStructureParameters()
+        Display_SelectedStructure()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the loss fields with the selected structure's defaults for the style family, in the
+    ''' current units; Delta-L has no trace separation, so that field keeps its value.
+    ''' </summary>
+    Private Sub btnSET2DILDefaults_Click(sender As Object, e As EventArgs) Handles btnSET2DILDefaults.Click
+        If _currentSelectedStructure Is Nothing Then Exit Sub
+        Dim tplDefaults As (Single, Single, Single, Single, Single, Single) = _currentSelectedStructure.Get_SET2DIL_LossParam_Defaults(_CEngineRef.GetUnitsConversionFactor(_CEngineRef.Units))
+        txtLoss_TraceWidth_ProbeExit.Text = tplDefaults.Item1.ToString
+        txtLoss_TraceWidth_LeadIn.Text = tplDefaults.Item2.ToString
+        txtLoss_SignalPad_Size.Text = tplDefaults.Item3.ToString
+        txtLoss_AntiPad_Additional.Text = tplDefaults.Item4.ToString
+        txtLoss_ViaHole_Size.Text = tplDefaults.Item5.ToString
+        txtLoss_SET2SEIL_TraceSeparation.Text = tplDefaults.Item6.ToString
+    End Sub
+
+    Private Sub btnDELTALDefaults_Click(sender As Object, e As EventArgs) Handles btnDELTALDefaults.Click
+        If _currentSelectedStructure Is Nothing Then Exit Sub
+        Dim tplDefaults As (Single, Single, Single, Single, Single) = _currentSelectedStructure.Get_DELTA_L_LossParam_Defaults(_CEngineRef.GetUnitsConversionFactor(_CEngineRef.Units))
+        txtLoss_TraceWidth_ProbeExit.Text = tplDefaults.Item1.ToString
+        txtLoss_TraceWidth_LeadIn.Text = tplDefaults.Item2.ToString
+        txtLoss_SignalPad_Size.Text = tplDefaults.Item3.ToString
+        txtLoss_AntiPad_Additional.Text = tplDefaults.Item4.ToString
+        txtLoss_ViaHole_Size.Text = tplDefaults.Item5.ToString
+    End Sub
+
+    ''' <summary>
+    ''' The information button of each loss parameter group shows the pictures of its parameters.
+    ''' </summary>
+    Private Sub Panel_LossParamInfo_Click(sender As Object, e As EventArgs) Handles Panel1.Click, Panel2.Click, Panel3.Click, Panel4.Click
+        Dim dlg As New frmImageDialog("")
+        Select Case True
+            Case sender Is Panel1 : dlg.DisplayProbeExit_And_LeadIn_Trace()
+            Case sender Is Panel2 : dlg.DisplayViaSignalPad_And_Antipad_Size()
+            Case sender Is Panel3 : dlg.DisplayViaHole_Size_And_Layers()
+            Case sender Is Panel4 : dlg.DisplaySET2SEIL_Trace_Separation()
+        End Select
+        dlg.ShowDialog(Me)
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click

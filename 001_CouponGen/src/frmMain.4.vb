@@ -974,6 +974,8 @@ Partial Public Class frmMain
                 End Select
             Next EachItem
 
+            Display_DebugList(DisplayData)
+
         Else
             MsgBox("Ingun style only (for now) ")
             Exit Sub
@@ -997,7 +999,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub MenuItem_DEBUG_CurrentSelectedLayer_Click(sender As Object, e As EventArgs) Handles MenuItem_DEBUG_CurrentSelectedLayer.Click
-
+        MsgBox(_intCurrentSelectedStackLayer.ToString)
     End Sub
 
     Private Sub MenuItem_DEBUG_CurrentFileName_Click(sender As Object, e As EventArgs) Handles MenuItem_DEBUG_CurrentFileName.Click

@@ -56,5 +56,14 @@ Public Class frmStructureNameBrowser_InStack
 
     End Sub
 
+    ''' <summary>
+    ''' Leaves the corrected name empty, so the import drops this constraint.
+    ''' </summary>
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+
+        Me.Close()
+
+    End Sub
+
 
 End Class

@@ -25,6 +25,13 @@ Partial Class MyApplication
    End Sub
 
    ''' <summary>
+   ''' frmSplashScreen shows while the main window is built; CSplashProcessor.Status writes to it.
+   ''' </summary>
+   Protected Overrides Sub OnCreateSplashScreen()
+      Me.SplashScreen = Global.CouponGen.frmSplashScreen
+   End Sub
+
+   ''' <summary>
    ''' Runs in the open instance when the program is launched again, so the second launch's file
    ''' goes to the existing main window.
    ''' </summary>

@@ -1,0 +1,69 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' The program's start and its project files, through the main window as My.Application creates
+''' it, under the licence stand-in, which refuses every claim. The licence dialogs are shown with
+''' ShowDialog; a timer on the test thread ticks inside their modal loop, notes and closes them.
+''' </summary>
+Public Class StartupTests
+
+    Private Shared Function ClosingModalDialogs(ByVal a_action As Action) As List(Of String)
+        Dim lstDialogs As New List(Of String)
+        Using tmrCloser As New Timer With {.Interval = 200}
+            AddHandler tmrCloser.Tick, Sub()
+                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                               If frmOpen.Modal Then
+                                                   lstDialogs.Add(frmOpen.GetType().Name)
+                                                   frmOpen.Close()
+                                               End If
+                                           Next
+                                       End Sub
+            tmrCloser.Start()
+            a_action()
+        End Using
+        Return lstDialogs
+    End Function
+
+    <Fact>
+    Public Sub Startup_With_Refused_Licence_Shows_NotActivated_And_Leaves_Licensed_Styles_Disabled()
+        Dim frm As CouponGen.frmMain = Nothing
+        Dim lstDialogs As List(Of String) = ClosingModalDialogs(Sub()
+                                                                    frm = CouponGen.My.MyProject.Forms.frmMain
+                                                                    frm.Show()
+                                                                End Sub)
+        Try
+            Assert.True(frm.Visible)
+            Assert.Contains("frmNotActivated", lstDialogs)
+            Assert.False(frm.MenuItem_Tools_GenerateCoupon_StyleSPP.Enabled)
+            Assert.False(frm.MenuItem_Tools_GenerateCoupon_StyleDeltaL4_FINAL.Enabled)
+            Assert.False(frm.ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3.Enabled)
+            Assert.False(frm.MenuItem_Tools_GenerateCoupon_Style_Ingun.Enabled)
+            Assert.False(frm.ToolStripButton_Generate_Style_Ingun.Enabled)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Saved_Project_Opens_With_Its_Config_And_Becomes_The_Current_File()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "StartupTests.cxf")
+        Dim frm As CouponGen.frmMain = Nothing
+        ClosingModalDialogs(Sub()
+                                frm = New CouponGen.frmMain()
+                                frm.Show()
+                                frm.ToolStripTextBox_UserCouponText.Text = "SAVED TEXT"
+                                frm.SaveCouponFile(strFile)
+                                frm.InitialiseNewProject()
+                                frm.ToolStripTextBox_UserCouponText.Text = "OTHER TEXT"
+                                frm.OpenCouponFile(strFile)
+                            End Sub)
+        Try
+            Assert.Equal("SAVED TEXT", frm.ToolStripTextBox_UserCouponText.Text)
+            Assert.Equal(strFile, frm.CurrentOpenedFile)
+        Finally
+            frm.Dispose()
+            IO.File.Delete(strFile)
+        End Try
+    End Sub
+
+End Class
