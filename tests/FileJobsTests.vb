@@ -20,10 +20,10 @@ Public Class FileJobsTests
 
     ''' <summary>
     ''' Runs a_action while a timer on the test thread notes the modal dialogs it opens, with the
-    ''' message of a CustomMessageBox. The InStack structure browser is answered with a_strPick and
-    ''' OK; the others are closed.
+    ''' message of a CustomMessageBox. a_strAnswer is the button pressed in a message box, or the
+    ''' structure taken with OK in the InStack structure browser; other dialogs are closed.
     ''' </summary>
-    Private Shared Function AnsweringDialogs(ByVal a_action As Action, Optional ByVal a_strPick As String = "") As List(Of String)
+    Private Shared Function AnsweringDialogs(ByVal a_action As Action, Optional ByVal a_strAnswer As String = "") As List(Of String)
         Dim lstDialogs As New List(Of String)
         Using tmrAnswer As New Timer With {.Interval = 200}
             AddHandler tmrAnswer.Tick, Sub()
@@ -32,9 +32,12 @@ Public Class FileJobsTests
                                                    Dim msgBox As CouponGen.CustomMessageBox = TryCast(frmOpen, CouponGen.CustomMessageBox)
                                                    lstDialogs.Add(frmOpen.GetType().Name & If(msgBox Is Nothing, "", ": " & msgBox.lblMessage.Text))
                                                    Dim frmBrowser As CouponGen.frmStructureNameBrowser_InStack = TryCast(frmOpen, CouponGen.frmStructureNameBrowser_InStack)
+                                                   Dim btnAnswer As Button = If(msgBox Is Nothing, Nothing, {msgBox.btnButton1, msgBox.btnButton2, msgBox.btnButton3}.FirstOrDefault(Function(btn) btn.Visible AndAlso btn.Text = a_strAnswer))
                                                    If frmBrowser IsNot Nothing Then
-                                                       frmBrowser.ListBox_StructureName.SelectedItem = a_strPick
+                                                       frmBrowser.ListBox_StructureName.SelectedItem = a_strAnswer
                                                        frmBrowser.btnOK.PerformClick()
+                                                   ElseIf btnAnswer IsNot Nothing Then
+                                                       btnAnswer.PerformClick()
                                                    Else
                                                        frmOpen.Close()
                                                    End If
@@ -111,6 +114,33 @@ Public Class FileJobsTests
             Assert.Equal(1234.5F, oEngine.STYLE1_Coupon_Length)
             Assert.Equal(strFile, frm.CurrentOpenedFile)
             Assert.False(oEngine.DataHasChanged)
+        Finally
+            frm.Dispose()
+            File.Delete(strFile)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' New coupon on a changed project asks first: Cancel keeps the project, Yes saves it to its
+    ''' file before the wizard starts the new one.
+    ''' </summary>
+    <Fact>
+    Public Sub Changed_Project_Is_Kept_Or_Saved_At_The_Prompt_Before_A_New_One()
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), "FileJobsTests_prompt.cxf")
+        Dim frm As CouponGen.frmMain = NewMainWindow()
+        Try
+            Dim oEngine As CCouponEngine = Engine(frm)
+            oEngine.StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.None, False))
+            frm.SaveCouponFile(strFile)
+            oEngine.UserCouponText = "CHANGED"
+
+            Dim strPrompt As String = "CustomMessageBox: " & New ResourceManager("LocalizationResource.MainFormStrings", Assembly.Load("LocalizationResource")).GetString("STR_DATA_MODIFIED_SAVE_CURRENT_PROJECT")
+            Assert.Equal({strPrompt}, AnsweringDialogs(Sub() frm.NewCouponProject(), "Cancel"))
+            Assert.Equal("CHANGED", oEngine.UserCouponText)
+
+            Assert.Equal({strPrompt, "frmNewCouponProperties"}, AnsweringDialogs(Sub() frm.NewCouponProject(), "Yes"))
+            Assert.Contains("CHANGED", File.ReadAllText(strFile))
+            Assert.Equal("", frm.CurrentOpenedFile)
         Finally
             frm.Dispose()
             File.Delete(strFile)

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The program's start and its project files, through the main window as My.Application creates
+''' The program's start, through the main window as My.Application creates
 ''' it, under the licence stand-in, which refuses every claim. The licence dialogs are shown with
 ''' ShowDialog; a timer on the test thread ticks inside their modal loop, notes and closes them.
 ''' </summary>
@@ -41,28 +41,6 @@ Public Class StartupTests
             Assert.False(frm.ToolStripButton_Generate_Style_Ingun.Enabled)
         Finally
             frm.Dispose()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub Saved_Project_Opens_With_Its_Config_And_Becomes_The_Current_File()
-        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "StartupTests.cxf")
-        Dim frm As CouponGen.frmMain = Nothing
-        ClosingModalDialogs(Sub()
-                                frm = New CouponGen.frmMain()
-                                frm.Show()
-                                frm.ToolStripTextBox_UserCouponText.Text = "SAVED TEXT"
-                                frm.SaveCouponFile(strFile)
-                                frm.InitialiseNewProject()
-                                frm.ToolStripTextBox_UserCouponText.Text = "OTHER TEXT"
-                                frm.OpenCouponFile(strFile)
-                            End Sub)
-        Try
-            Assert.Equal("SAVED TEXT", frm.ToolStripTextBox_UserCouponText.Text)
-            Assert.Equal(strFile, frm.CurrentOpenedFile)
-        Finally
-            frm.Dispose()
-            IO.File.Delete(strFile)
         End Try
     End Sub
 

@@ -29,7 +29,7 @@ Public Class CustomMessageBox
         Dim arrButtons() As Button = {btnButton1, btnButton2, btnButton3}
         For i As Integer = 0 To arrButtons.Length - 1
             arrButtons(i).Visible = (i < arrResults.Length)
-            If arrButtons(i).Visible Then
+            If i < arrResults.Length Then
                 arrButtons(i).DialogResult = arrResults(i)
                 arrButtons(i).Text = arrResults(i).ToString
             End If

@@ -186,7 +186,7 @@ Partial Public Class frmMain
 
 
                 End If
-                .Height = 16
+                .Height = 18  '- Mono draws no text in a row of 16 with this font
             End With
             dgvStack.Rows.Add(rowL)
             ' Skipped on the last layer so the grid ends on a layer row. Spacer rows leave column
@@ -199,7 +199,7 @@ Partial Public Class frmMain
                     .Cells.Item(1).Value = _materialBitmaps.Prepreg
                     .Cells.Item(2).Value = ""
                     .Cells.Item(3).Value = ""
-                    .Height = 16
+                    .Height = 18
                 End With
 
                 dgvStack.Rows.Add(rowSpacer)
