@@ -20,8 +20,9 @@ Public Class FileJobsTests
 
     ''' <summary>
     ''' Runs a_action while a timer on the test thread notes the modal dialogs it opens, with the
-    ''' message of a CustomMessageBox. a_strAnswer is the button pressed in a message box, or the
-    ''' structure taken with OK in the InStack structure browser; other dialogs are closed.
+    ''' message of a CustomMessageBox. a_strAnswer is the button pressed in a message box, the
+    ''' structure taken with OK in the InStack structure browser, or the file name a file dialog
+    ''' (under Mono a form of its own) takes; other dialogs are closed.
     ''' </summary>
     Private Shared Function AnsweringDialogs(ByVal a_action As Action, Optional ByVal a_strAnswer As String = "") As List(Of String)
         Dim lstDialogs As New List(Of String)
@@ -33,9 +34,13 @@ Public Class FileJobsTests
                                                    lstDialogs.Add(frmOpen.GetType().Name & If(msgBox Is Nothing, "", ": " & msgBox.lblMessage.Text))
                                                    Dim frmBrowser As CouponGen.frmStructureNameBrowser_InStack = TryCast(frmOpen, CouponGen.frmStructureNameBrowser_InStack)
                                                    Dim btnAnswer As Button = If(msgBox Is Nothing, Nothing, {msgBox.btnButton1, msgBox.btnButton2, msgBox.btnButton3}.FirstOrDefault(Function(btn) btn.Visible AndAlso btn.Text = a_strAnswer))
+                                                   Dim cboFileName As ComboBox = If(frmOpen.GetType().DeclaringType Is GetType(CommonDialog), frmOpen.Controls.OfType(Of ComboBox).FirstOrDefault(Function(cbo) cbo.DropDownStyle = ComboBoxStyle.DropDown), Nothing)
                                                    If frmBrowser IsNot Nothing Then
                                                        frmBrowser.ListBox_StructureName.SelectedItem = a_strAnswer
                                                        frmBrowser.btnOK.PerformClick()
+                                                   ElseIf cboFileName IsNot Nothing Then
+                                                       cboFileName.Text = a_strAnswer
+                                                       frmOpen.AcceptButton.PerformClick()
                                                    ElseIf btnAnswer IsNot Nothing Then
                                                        btnAnswer.PerformClick()
                                                    Else
@@ -257,6 +262,41 @@ Public Class FileJobsTests
             Assert.Equal({"Surface Microstrip 1B L3 2/0 W1=4.5 S1=0 Zo=50"}, Structures(oEngine))
         Finally
             frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' File > Export > CITS as the program runs it: the board record and the records of the
+    ''' structures to generate go to the text file, and the converter beside the program (the
+    ''' stand-in here) makes the .cif of the chosen name from it.
+    ''' </summary>
+    <Fact>
+    Public Sub Cits_Export_Writes_The_Cif_File_With_The_Board_And_Generated_Structures()
+        Dim strDir As String = Path.Combine(Path.GetTempPath(), "FileJobsTests_CITS")
+        If Directory.Exists(strDir) Then Directory.Delete(strDir, True)
+        Directory.CreateDirectory(strDir)
+        ' The job starts the converter from the program's folder, which here is the test runner's.
+        Dim strConverter As String = Path.Combine(Application.StartupPath, "CreateCitsFile.exe")
+        Dim blnCopied As Boolean = Not File.Exists(strConverter)
+        If blnCopied Then File.Copy(Path.Combine(Path.GetDirectoryName(GetType(CouponGen.frmMain).Assembly.Location), "CreateCitsFile.exe"), strConverter)
+        Dim lstStructures As New List(Of CStructure) From {
+            New CStructure With {.Structure_ID = 3, .Structure_MainType = eSTRUCTURE_MAINTYPE.SingleEnded_Surf, .ToBeGenerated = True,
+                .CITSTEST_StructureDescription = "SE 50", .CITSTEST_ProbeChannelSelection = eCITS_PROBE_CHANNEL_SELECTION.PROBE_S2},
+            New CStructure With {.Structure_ID = 4, .ToBeGenerated = False, .CITSTEST_StructureDescription = "Not generated"}}
+        Try
+            Using dlg As New CouponGen.frmCITS_Export(New CCITS_GlobalSettings(), lstStructures, New CCouponEngine())
+                dlg.Show()
+                dlg.txtCustomer.Text = "ACME"
+                AnsweringDialogs(Sub() dlg.btnOk.PerformClick(), Path.Combine(strDir, "Board.cif"))
+            End Using
+
+            Dim strCif() As String = File.ReadAllLines(Path.Combine(strDir, "Board.cif"))
+            Assert.Contains("<Customer> ACME", strCif)
+            Assert.Equal({"<Description>SE 50  (3)", "<Test Type> Single Ended", "<Channel Setup> 2", "<Commit Test> "},
+                         strCif.Where(Function(s) {"<Description>", "<Test Type>", "<Channel Setup>", "<Commit Test>"}.Any(Function(t) s.StartsWith(t))))
+        Finally
+            If blnCopied Then File.Delete(strConverter)
+            Directory.Delete(strDir, True)
         End Try
     End Sub
 
