@@ -257,39 +257,16 @@ Partial Public Class CCouponEngine
     End Sub
 
     Public Function GetCurrentUnitsConversionFactor() As Single
-
-        Dim sngFactor As Single = 1.0F
-
-        ' Factors are units per inch of the current Units, the multiplier the inch-based sizes
-        ' are scaled by: 25400 microns, 1 inch, 1000 mils, 25.4 mm. UNKNOWN and any unlisted value
-        ' fall back to 1, which treats them as inches.
-        Select Case Units
-            Case Metrics.CUnits.eUNITS.MICRONS
-                sngFactor = 25400.0F
-            Case Metrics.CUnits.eUNITS.INCHES
-                sngFactor = 1.0F
-            Case Metrics.CUnits.eUNITS.MILS
-                sngFactor = 1000.0F
-            Case Metrics.CUnits.eUNITS.MM
-                sngFactor = 25.4F
-            Case Metrics.CUnits.eUNITS.UNKNOWN
-                sngFactor = 1.0F
-            Case Else
-                Dim strClassName As String = Me.GetType().Name
-                Dim strMethodName As String = Reflection.MethodBase.GetCurrentMethod().Name
-                sngFactor = 1.0F
-        End Select
-
-        Return sngFactor
-
+        Return GetUnitsConversionFactor(Units)
     End Function
 
     Public Function GetUnitsConversionFactor(ByVal peUnits As Metrics.CUnits.eUNITS) As Single
 
         Dim sngFactor As Single = 1.0F
 
-        ' Same table as GetCurrentUnitsConversionFactor but for any unit. Both tables must
-        ' change together.
+        ' Factors are units per inch, the multiplier the inch-based sizes are scaled by: 25400
+        ' microns, 1 inch, 1000 mils, 25.4 mm. UNKNOWN and any unlisted value fall back to 1, which
+        ' treats them as inches.
         Select Case peUnits
             Case Metrics.CUnits.eUNITS.MICRONS
                 sngFactor = 25400.0F

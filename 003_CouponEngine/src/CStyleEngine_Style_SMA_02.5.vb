@@ -478,26 +478,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
 #Region " Error Checking "
 
+    ''' <summary>
+    ''' Units per inch of the engine's current units, the engine's own table.
+    ''' </summary>
     Private Function GetUnitsConversionFactor() As Single
-
-        Dim sngTempConversionFactor As Single = 1.0
-
-        Select Case Me.CEngineRef.Units
-            Case CUnits.eUNITS.INCH
-                sngTempConversionFactor = 1.0
-            Case CUnits.eUNITS.MIL
-                sngTempConversionFactor = 1000.0
-            Case CUnits.eUNITS.MM
-                sngTempConversionFactor = 25.4
-            Case CUnits.eUNITS.MICRON
-                sngTempConversionFactor = 25400.0
-            Case CUnits.eUNITS.NANOMETER
-                sngTempConversionFactor = 1.0
-
-        End Select
-
-        Return sngTempConversionFactor
-
+        Return Me.CEngineRef.GetCurrentUnitsConversionFactor()
     End Function
 
     ''' <summary>

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The length units of the coupon, the stack-up and the structures. Conversion factors are kept by
-''' their users (CStructuresMain's units-per-inch multipliers, CCouponEngine's microns-per-unit table).
+''' their users (CStructuresMain's units-per-inch multipliers, CCouponEngine.GetUnitsConversionFactor).
 ''' </summary>
 Public Class CUnits
 
