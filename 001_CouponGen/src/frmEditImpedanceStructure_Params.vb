@@ -12,7 +12,6 @@ Public Class frmEditImpedanceStructure_Params
         New Resources.ResourceManager("LocalizationResource.MainFormStrings", _myResources)
     '___________________________________________________________________
 
-    Private _frmMainRef As frmMain
     Private _CEngineRef As CouponEngine.CCouponEngine
     Private _structBeingEdited As CStructure
     ''' <summary>
@@ -25,7 +24,6 @@ Public Class frmEditImpedanceStructure_Params
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        _frmMainRef = a_frmMain
         _CEngineRef = a_CouponEngine
         _structBeingEdited = a_Structure
         _intLayer = a_intLayer

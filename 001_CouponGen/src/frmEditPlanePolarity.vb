@@ -160,7 +160,7 @@ Public Class frmEditPlanePolarity
 
                     ' switch polarity from negative to positive
                     If _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.NEGATIVE Then
-                        ' Values other than eNEG and ePOS are left as they are.
+                        ' Values other than NEGATIVE and POSITIVE are left as they are.
                         _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.POSITIVE
                     ElseIf _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.POSITIVE Then
                         ' user is going from positive to negative

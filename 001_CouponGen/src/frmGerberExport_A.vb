@@ -68,7 +68,7 @@ Public Class frmGerberExport_A
         enumCoatingType = CouponEngine.MConstants_MISC.eCOATING_TYPE.NONE
         blnIncludeDrillFile = chkAddDrillFile.Checked
 
-        ' The coating type stays NOT_SPECIFIED when the box is unchecked, whatever radio button is
+        ' The coating type stays NONE when the box is unchecked, whatever radio button is
         ' selected.
         If chkIncludeSoldermaskOrCoverlay_LayerFiles.Checked = True Then
             If RadioButton_AddSoldermaskLayerFiles.Checked = True Then

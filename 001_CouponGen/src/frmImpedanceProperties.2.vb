@@ -228,7 +228,7 @@ Partial Public Class frmImpedanceProperties
     ''' </summary>
     Private Sub Load_LossViaLayers()
         If _intTotalLayers = 0 Then Exit Sub
-        If _intSigLayer <= _intBottomLayer / 2 Then
+        If _CEngineRef.LayerOnTopOrBottomHalfOfStack(_intSigLayer) = CouponEngine.MConstants_MISC.eLAYER_WHICH_HALF.TOP_HALF Then
             _intLoss_ViaHole_StartLayer = _intBottomLayer
             _intLoss_ViaHole_EndLayer = _intTopLayer
         Else
@@ -397,12 +397,6 @@ Partial Public Class frmImpedanceProperties
                 .Loss_Structure_Via_Hole_Size = CSng(txtLoss_ViaHole_Size.Text)
                 .Loss_Structure_SET2SEIL_Trace_Separation = CSng(txtLoss_SET2SEIL_TraceSeparation.Text)
             End If
-            _sngLoss_Tracewidth_ProbeExit = .Loss_Structure_Trace_Width_Probe_Exit
-            _sngLoss_Tracewidth_LeadIn = .Loss_Structure_Trace_Width_Lead_In
-            _sngLoss_SignalPad_Size = .Loss_Structure_Signal_Pad_Size
-            _sngLoss_AntiPad_Additional = .Loss_Structure_AntiPad_Additional_Size
-            _sngLoss_ViaHole_Size = .Loss_Structure_Via_Hole_Size
-            _sngLoss_SET2SEIL_TraceSeparation = .Loss_Structure_SET2SEIL_Trace_Separation
         End With
         If ComboBox_Loss_ViaHole_StartLayer.SelectedItem IsNot Nothing Then _intLoss_ViaHole_StartLayer = CInt(ComboBox_Loss_ViaHole_StartLayer.SelectedItem)
         If ComboBox_Loss_ViaHole_EndLayer.SelectedItem IsNot Nothing Then _intLoss_ViaHole_EndLayer = CInt(ComboBox_Loss_ViaHole_EndLayer.SelectedItem)
@@ -435,14 +429,14 @@ Partial Public Class frmImpedanceProperties
             .Structure_D1 = _sngD1
             .Structure_T1 = _currentSelectedStructure.Structure_T1
             .Structure_O1 = _sngO1
-            .Loss_Structure_Trace_Width_Probe_Exit = _sngLoss_Tracewidth_ProbeExit
-            .Loss_Structure_Trace_Width_Lead_In = _sngLoss_Tracewidth_LeadIn
-            .Loss_Structure_Signal_Pad_Size = _sngLoss_SignalPad_Size
-            .Loss_Structure_AntiPad_Additional_Size = _sngLoss_AntiPad_Additional
-            .Loss_Structure_Via_Hole_Size = _sngLoss_ViaHole_Size
+            .Loss_Structure_Trace_Width_Probe_Exit = _currentSelectedStructure.Loss_Structure_Trace_Width_Probe_Exit
+            .Loss_Structure_Trace_Width_Lead_In = _currentSelectedStructure.Loss_Structure_Trace_Width_Lead_In
+            .Loss_Structure_Signal_Pad_Size = _currentSelectedStructure.Loss_Structure_Signal_Pad_Size
+            .Loss_Structure_AntiPad_Additional_Size = _currentSelectedStructure.Loss_Structure_AntiPad_Additional_Size
+            .Loss_Structure_Via_Hole_Size = _currentSelectedStructure.Loss_Structure_Via_Hole_Size
             .Loss_Structure_Via_Hole_Layer_Start = _intLoss_ViaHole_StartLayer
             .Loss_Structure_Via_Hole_Layer_End = _intLoss_ViaHole_EndLayer
-            .Loss_Structure_SET2SEIL_Trace_Separation = _sngLoss_SET2SEIL_TraceSeparation
+            .Loss_Structure_SET2SEIL_Trace_Separation = _currentSelectedStructure.Loss_Structure_SET2SEIL_Trace_Separation
 
             ' Single-ended structures take the single-ended CITS probe settings, all others the
             ' differential ones.
