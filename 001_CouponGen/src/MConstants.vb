@@ -197,15 +197,5 @@ Public Module MConstants
         Public LayerNumber As Integer
     End Structure
 
-    ''' <summary>
-    ''' What the HEADER_SECTION of a coupon (.cxf) file holds.
-    ''' </summary>
-    Public Structure structCOUPONFILE_HEADER_DATA
-        Public File_Version As Version
-        Public CGen_Version As Version
-        Public File_Units As String
-        Public Style_Used As CouponEngine.MConstants_MISC.eCOUPONSTYLE
-    End Structure
-
 
 End Module

@@ -256,11 +256,17 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Adds structures to the selected stack layer; the grid and the coupon follow the structures added.
+    ''' With a_blnFromSiClipboard the dialog opens with the structure the field solver copied to the
+    ''' clipboard already selected and filled in.
     ''' </summary>
-    Private Sub Display_Impedance_Structures_Selection_Form()
+    Private Sub Display_Impedance_Structures_Selection_Form(Optional ByVal a_blnFromSiClipboard As Boolean = False)
         Dim intStructuresCount As Integer = _impedanceStructures.StructuresUsedList.Count
         Dim frmStructures As New frmImpedanceProperties(_CEngineRef, _impedanceStructures, _CITS_DefaultGlobalSettings, _intCurrentSelectedStackLayer)
         frmStructures.StartPosition = FormStartPosition.CenterParent
+        If a_blnFromSiClipboard Then
+            ' Once shown: the grid's first selection on showing would reload the fields.
+            AddHandler frmStructures.Shown, Sub(s, ev) frmStructures.Import_Structure_From_Si_Clipboard()
+        End If
         frmStructures.ShowDialog()
         If _impedanceStructures.StructuresUsedList.Count <> intStructuresCount Then
             StructuresGrid_ApplyUpdateChanges(0)

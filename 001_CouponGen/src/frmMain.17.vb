@@ -175,10 +175,6 @@ Partial Public Class frmMain
         ControlKeyUp()
     End Sub
 
-    Private Sub SplitContainerMain_Resize(sender As Object, e As EventArgs) Handles SplitContainerMain.Resize
-        _graphicsSurface.CenterCouponInView()
-    End Sub
-
 #End Region
 
 #Region "Structures grid"
@@ -197,13 +193,6 @@ Partial Public Class frmMain
         _impedanceStructures.StructuresUsedList.RemoveAll(Function(objStructure) objStructure.SignalLayer1 = _intCurrentSelectedStackLayer)
         StructuresGrid_ApplyUpdateChanges(0)
         _graphicsSurface.ZoomExtents()
-    End Sub
-
-    ''' <summary>
-    ''' The column items show the saved column settings.
-    ''' </summary>
-    Private Sub ContextMenuStrip_StructuresColumns_Header_Only_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip_StructuresColumns_Header_Only.Opening
-        LoadApplicationSetting_StructureGridColumns()
     End Sub
 
     ''' <summary>
