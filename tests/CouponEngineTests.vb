@@ -21,29 +21,20 @@ Public Class CouponEngineTests
     ''' a single-ended structure on layer 1 and on layer 3 and a differential one on layer 5.
     ''' </summary>
     Private Shared Function MakeEngine(ByVal eUnits As eUNITS, Optional ByVal blnMixedLayers As Boolean = False) As CCouponEngine
-        Directory.CreateDirectory(ApplicationSettings.MConstants._strUSER_APPDATA_ROAMING_CGEN_PATH)
-        Dim oEngine As New CCouponEngine()
-        oEngine.Units = eUnits
-        oEngine.SetDefaultCouponProperties(eCOUPON_PROPERTIES.ALL)
+        Dim oEngine As CCouponEngine = NewEngine(eUnits, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL,
+                                                 CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL)
         oEngine.LossCouponsEnabled = True
         oEngine.IngunCouponEnabled = True
-
-        Dim oStack As New CStackup
-        For intLayer As Integer = 1 To 7
-            oStack.LayersList.Add(New CLayer(intLayer, If(intLayer Mod 2 = 1, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE), CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-        Next
-        If blnMixedLayers Then oStack.ChangeAllLayersToMixed()
-        oEngine.SetStackupObjRef(oStack)
+        If blnMixedLayers Then oEngine.StackupRef.ChangeAllLayersToMixed()
 
         Dim sngPerMil As Single = oEngine.GetUnitsConversionFactor(eUnits) / 1000
-        Dim oStructures As New CStructuresMain(eUnits)
+        Dim oStructures As CStructuresMain = oEngine.ImpStructuresRef
         For Each oDef In {(eSTRUCTURE_MAINTYPE.SingleEnded_Surf, 1), (eSTRUCTURE_MAINTYPE.SingleEnded_Embedded, 3), (eSTRUCTURE_MAINTYPE.Differential_Embedded, 5)}
             oStructures.StructuresUsedList.Add(New CStructure With {
                 .Structure_ID = oStructures.StructuresUsedList.Count + 1, .Structure_Name = oDef.Item1.ToString, .Structure_MainType = oDef.Item1,
                 .SignalLayer1 = oDef.Item2, .RefPlaneLayerUpper = oDef.Item2 - 1, .RefPlaneLayerLower = oDef.Item2 + 1,
                 .Structure_W1 = 5 * sngPerMil, .Structure_S1 = 7 * sngPerMil, .TargetImpedance = 50, .ToBeGenerated = True})
         Next
-        oEngine.SetStructuresObjRef(oStructures)
         Return oEngine
     End Function
 

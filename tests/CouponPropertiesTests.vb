@@ -63,10 +63,6 @@ Public Class CouponPropertiesTests
         Next
     End Sub
 
-    Private Shared Sub CallPrivate(a_frm As frmCouponProperties, a_strMethod As String)
-        GetType(frmCouponProperties).GetMethod(a_strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(a_frm, Nothing)
-    End Sub
-
     ''' <summary>
     ''' The form first shows the engine's defaults in mils; the engine then takes its inch defaults,
     ''' and then the opposite switches, which the tab loads and saves back. Every value must come

@@ -17,18 +17,7 @@ Public Class CouponStyles4SMA1Tests
     ''' on layer 3, broadside on 3 and 4.
     ''' </summary>
     Private Shared Function MakeEngine() As CCouponEngine
-        Dim oEngine As New CCouponEngine()
-        oEngine.Units = eUNITS.MILS
-        oEngine.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.ALL)
-
-        Dim oStack As New CStackup
-        For Each eType As CConstants.eLAYERTYPE In {CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.SIGNAL}
-            oStack.LayersList.Add(New CLayer(oStack.LayersList.Count + 1, eType, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-        Next
-        oEngine.StackupRef = oStack
-        oEngine.NumberOfLayers = oStack.LayersList.Count
-
-        oEngine.ImpStructuresRef = New CStructuresMain(eUNITS.MILS)
+        Dim oEngine As CCouponEngine = NewEngine(eUNITS.MILS, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.SIGNAL)
         For Each oDef In {(eSTRUCTURE_MAINTYPE.SingleEnded_Surf, 1, 0), (eSTRUCTURE_MAINTYPE.Differential_Embedded, 3, 0), (eSTRUCTURE_MAINTYPE.BroadsideCoupled, 3, 4)}
             oEngine.ImpStructuresRef.StructuresUsedList.Add(New CStructure With {
                 .Structure_ID = oEngine.ImpStructuresRef.StructuresUsedList.Count + 1, .Structure_Name = oDef.Item1.ToString, .Structure_MainType = oDef.Item1,

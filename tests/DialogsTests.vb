@@ -12,22 +12,6 @@ Imports CouponGen
 ''' </summary>
 Public Class DialogsTests
 
-    ''' <summary>
-    ''' Runs a_action while a timer closes every modal dialog it opens (licence notice, restart
-    ''' message, save prompt).
-    ''' </summary>
-    Private Shared Sub ClosingModalDialogs(ByVal a_action As Action)
-        Using tmrCloser As New Timer With {.Interval = 200}
-            AddHandler tmrCloser.Tick, Sub()
-                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                               frmOpen.Close()
-                                           Next
-                                       End Sub
-            tmrCloser.Start()
-            a_action()
-        End Using
-    End Sub
-
     <Fact>
     Public Sub EnvironmentOptions_Close_Saves_The_Settings_The_Next_Opening_Reads()
         Using frm As New frmAppEnvironmentOptions(New CouponEngine.CCouponEngine())
@@ -53,7 +37,6 @@ Public Class DialogsTests
     ''' </summary>
     <Fact>
     Public Sub CitsDefaults_Saved_On_Close_Go_To_The_Next_New_Structure_And_Back_Into_The_Dialog()
-        IO.Directory.CreateDirectory(ApplicationSettings.MConstants._strUSER_APPDATA_ROAMING_CGEN_PATH)
         Using frm As New frmCITS_TestProperties(New CCITS_GlobalSettings())
             frm.Show()
             frm.ComboBox_Units.SelectedIndex = 3
@@ -156,41 +139,24 @@ Public Class DialogsTests
         Dim cultureBefore As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         Dim frm As frmMain = Nothing
         Try
-            ClosingModalDialogs(Sub()
-                                    frm = New frmMain()
-                                    frm.Show()
-                                    frm.MenuItem_Tools_Language_German.PerformClick()
-                                    frm.Close()
-                                    frm = New frmMain()
-                                End Sub)
+            AnsweringDialogs(Sub()
+                                 frm = New frmMain()
+                                 frm.Show()
+                                 frm.MenuItem_Tools_Language_German.PerformClick()
+                                 frm.Close()
+                                 frm = New frmMain()
+                             End Sub)
             Assert.True(frm.MenuItem_Tools_Language_German.Checked)
             Assert.Equal("de", Threading.Thread.CurrentThread.CurrentUICulture.Name)
         Finally
-            ClosingModalDialogs(Sub()
-                                    frm.Show()
-                                    frm.MenuItem_Tools_Language_English.PerformClick()
-                                    frm.Close()
-                                End Sub)
+            AnsweringDialogs(Sub()
+                                 frm.Show()
+                                 frm.MenuItem_Tools_Language_English.PerformClick()
+                                 frm.Close()
+                             End Sub)
             Threading.Thread.CurrentThread.CurrentUICulture = cultureBefore
         End Try
     End Sub
-
-    ''' <summary>
-    ''' Closes the open modal dialogs; an add-structure dialog first adds its structure. Returns that
-    ''' dialog's W1 and impedance fields.
-    ''' </summary>
-    Private Shared Function CloseModals_AddingStructure() As String
-        Dim strFields As String = ""
-        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-            If TypeOf frmOpen Is frmImpedanceProperties Then
-                Dim frmAdd As frmImpedanceProperties = CType(frmOpen, frmImpedanceProperties)
-                strFields = frmAdd.txtW1.Text & " " & frmAdd.txtZoZDiff.Text
-                frmAdd.btnAdd.PerformClick()
-            End If
-            frmOpen.Close()
-        Next
-        Return strFields
-    End Function
 
     ''' <summary>
     ''' The stack menu's "Add impedance structure from Si" opens the add-structure dialog with the
@@ -199,26 +165,13 @@ Public Class DialogsTests
     ''' </summary>
     <Fact>
     Public Sub StackMenu_AddFromSi_Adds_The_Clipboard_Structure_To_The_Selected_Layer()
-        Dim bf As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim strFields As String = ""
-        Dim frm As frmMain = Nothing
-        Using tmrAdder As New Timer With {.Interval = 200}
-            AddHandler tmrAdder.Tick, Sub() strFields &= CloseModals_AddingStructure()
-            tmrAdder.Start()
-            frm = New frmMain()
-            frm.Show()
-            Dim oStack As StackLayerData.CStackup = CType(GetType(frmMain).GetField("_stackUpData", bf).GetValue(frm), StackLayerData.CStackup)
-            For Each eType As StackLayerData.CConstants.eLAYERTYPE In {StackLayerData.CConstants.eLAYERTYPE.SIGNAL, StackLayerData.CConstants.eLAYERTYPE.PLANE, StackLayerData.CConstants.eLAYERTYPE.SIGNAL}
-                oStack.LayersList.Add(New StackLayerData.CLayer(oStack.LayersList.Count + 1, eType, StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-            Next
-            GetType(frmMain).GetField("_intCurrentSelectedStackLayer", bf).SetValue(frm, 3)
-            Clipboard.SetText("POLAR SISTRUCTURE=1|STRUCTURE NUMBER=32|CURRENT UNITS=6|W1=0.005|ZO=48")
-            frm.ContextMenuStrip_Stack_AddImpedanceStructure_FromSi.PerformClick()
-        End Using
+        Dim frm As frmMain = NewMainWindow()
         Try
-            Assert.Equal("5 48", strFields)
-            Dim oStructures As CStructuresMain = CType(GetType(frmMain).GetField("_impedanceStructures", bf).GetValue(frm), CStructuresMain)
-            Assert.Equal(3, oStructures.StructuresUsedList.Single().SignalLayer1)
+            Engine(frm).StackupRef.LayersList.AddRange(NewStack(StackLayerData.CConstants.eLAYERTYPE.SIGNAL, StackLayerData.CConstants.eLAYERTYPE.PLANE, StackLayerData.CConstants.eLAYERTYPE.SIGNAL).LayersList)
+            GetType(frmMain).GetField("_intCurrentSelectedStackLayer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, 3)
+            Clipboard.SetText("POLAR SISTRUCTURE=1|STRUCTURE NUMBER=32|CURRENT UNITS=6|W1=0.005|ZO=48")
+            Assert.Equal({"frmImpedanceProperties: 5 48"}, AnsweringDialogs(Sub() frm.ContextMenuStrip_Stack_AddImpedanceStructure_FromSi.PerformClick()))
+            Assert.Equal(3, Engine(frm).ImpStructuresRef.StructuresUsedList.Single().SignalLayer1)
         Finally
             frm.Dispose()
         End Try
@@ -231,12 +184,8 @@ Public Class DialogsTests
     <Fact>
     Public Sub LossDefaults_Buttons_Fill_The_Loss_Fields_In_Current_Units()
         ' The loss fields are enabled as after a granted loss coupon licence claim.
-        Dim oEngine As New CouponEngine.CCouponEngine() With {.Units = Metrics.CUnits.eUNITS.MILS, .LossCouponsEnabled = True}
-        Dim oStack As New StackLayerData.CStackup()
-        oStack.LayersList.Add(New StackLayerData.CLayer(1, StackLayerData.CConstants.eLAYERTYPE.SIGNAL, StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-        oEngine.StackupRef = oStack
-        oEngine.NumberOfLayers = 1
-        oEngine.ImpStructuresRef = New CStructuresMain(Metrics.CUnits.eUNITS.MILS)
+        Dim oEngine As CouponEngine.CCouponEngine = NewEngine(Metrics.CUnits.eUNITS.MILS, StackLayerData.CConstants.eLAYERTYPE.SIGNAL)
+        oEngine.LossCouponsEnabled = True
         Using frm As New frmImpedanceProperties(oEngine, oEngine.ImpStructuresRef, New CCITS_GlobalSettings(), 1)
             frm.Show()
             frm.txtLoss_TraceWidth_ProbeExit.Text = "1"

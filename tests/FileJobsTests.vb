@@ -19,60 +19,6 @@ Imports StackLayerData.CConstants
 Public Class FileJobsTests
 
     ''' <summary>
-    ''' Runs a_action while a timer on the test thread notes the modal dialogs it opens, with the
-    ''' message of a CustomMessageBox. a_strAnswer is the button pressed in a message box, the
-    ''' structure taken with OK in the InStack structure browser, or the file name a file dialog
-    ''' (under Mono a form of its own) takes; other dialogs are closed.
-    ''' </summary>
-    Private Shared Function AnsweringDialogs(ByVal a_action As Action, Optional ByVal a_strAnswer As String = "") As List(Of String)
-        Dim lstDialogs As New List(Of String)
-        Using tmrAnswer As New Timer With {.Interval = 200}
-            AddHandler tmrAnswer.Tick, Sub()
-                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                               If frmOpen.Modal Then
-                                                   Dim msgBox As CouponGen.CustomMessageBox = TryCast(frmOpen, CouponGen.CustomMessageBox)
-                                                   lstDialogs.Add(frmOpen.GetType().Name & If(msgBox Is Nothing, "", ": " & msgBox.lblMessage.Text))
-                                                   Dim frmBrowser As CouponGen.frmStructureNameBrowser_InStack = TryCast(frmOpen, CouponGen.frmStructureNameBrowser_InStack)
-                                                   Dim btnAnswer As Button = If(msgBox Is Nothing, Nothing, {msgBox.btnButton1, msgBox.btnButton2, msgBox.btnButton3}.FirstOrDefault(Function(btn) btn.Visible AndAlso btn.Text = a_strAnswer))
-                                                   Dim cboFileName As ComboBox = If(frmOpen.GetType().DeclaringType Is GetType(CommonDialog), frmOpen.Controls.OfType(Of ComboBox).FirstOrDefault(Function(cbo) cbo.DropDownStyle = ComboBoxStyle.DropDown), Nothing)
-                                                   If frmBrowser IsNot Nothing Then
-                                                       frmBrowser.ListBox_StructureName.SelectedItem = a_strAnswer
-                                                       frmBrowser.btnOK.PerformClick()
-                                                   ElseIf cboFileName IsNot Nothing Then
-                                                       cboFileName.Text = a_strAnswer
-                                                       frmOpen.AcceptButton.PerformClick()
-                                                   ElseIf btnAnswer IsNot Nothing Then
-                                                       btnAnswer.PerformClick()
-                                                   Else
-                                                       frmOpen.Close()
-                                                   End If
-                                               End If
-                                           Next
-                                       End Sub
-            tmrAnswer.Start()
-            a_action()
-        End Using
-        Return lstDialogs
-    End Function
-
-    Private Shared Function NewMainWindow() As CouponGen.frmMain
-        Dim frm As CouponGen.frmMain = Nothing
-        AnsweringDialogs(Sub()
-                             frm = New CouponGen.frmMain()
-                             frm.Show()
-                         End Sub)
-        Return frm
-    End Function
-
-    Private Shared Function Engine(ByVal a_frm As CouponGen.frmMain) As CCouponEngine
-        Return CType(GetType(CouponGen.frmMain).GetField("_CEngineRef", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(a_frm), CCouponEngine)
-    End Function
-
-    Private Shared Sub CallPrivate(ByVal a_obj As Object, ByVal a_strMethod As String, ByVal ParamArray a_args() As Object)
-        a_obj.GetType().GetMethod(a_strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(a_obj, a_args)
-    End Sub
-
-    ''' <summary>
     ''' Layer number, type and mixed processing (as numbers: the enums have several names a value);
     ''' structure name, layers, W1, S1 and target.
     ''' </summary>

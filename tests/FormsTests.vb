@@ -20,13 +20,7 @@ Public Class FormsTests
     ''' get a real one, made on first use while the dialog closer runs.
     ''' </summary>
     Public Shared Iterator Function Forms() As IEnumerable(Of Object())
-        Dim arrLayerType(4) As CStackup.structLayerType
-        For i As Integer = 0 To 3
-            arrLayerType(i).LayerNumber = i + 1
-            arrLayerType(i).LayerType = If(i Mod 3 = 0, CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane)
-        Next
-        Dim oStack As New CStackup()
-        oStack.ProduceLayerData(4, arrLayerType)
+        Dim oStack As CStackup = NewStack(CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Signal)
         Dim CEngine As New CCouponEngine()
         Dim oStructures As New CStructuresMain(CEngine.Units)
         CEngine.SetStackupObjRef(oStack)
@@ -120,22 +114,16 @@ Public Class FormsTests
     <Theory>
     <MemberData(NameOf(Forms))>
     Public Sub Form_Opens_Laid_Out_And_Closes(ByVal a_fnCreate As Func(Of Form))
-        Using tmrCloser As New Timer With {.Interval = 200}
-            AddHandler tmrCloser.Tick, Sub()
-                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
-                                               frmOpen.Close()
-                                           Next
-                                       End Sub
-            tmrCloser.Start()
-            Using frm As Form = a_fnCreate()
-                frm.Show()
-                Application.DoEvents()
-                Assert.True(frm.Visible, frm.Name)
-                AssertNoOverlaps(frm)
-                frm.Close()
-                Assert.False(frm.Visible, frm.Name)
-            End Using
-        End Using
+        AnsweringDialogs(Sub()
+                             Using frm As Form = a_fnCreate()
+                                 frm.Show()
+                                 Application.DoEvents()
+                                 Assert.True(frm.Visible, frm.Name)
+                                 AssertNoOverlaps(frm)
+                                 frm.Close()
+                                 Assert.False(frm.Visible, frm.Name)
+                             End Using
+                         End Sub)
     End Sub
 
 End Class

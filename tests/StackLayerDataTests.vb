@@ -6,18 +6,6 @@ Imports StackLayerData
 ''' </summary>
 Public Class StackLayerDataTests
 
-    ' A stack as frmNewCouponProperties builds it: layers 1..N, then one default element at the end.
-    Private Shared Function NewStack(ParamArray a_eTypes() As CConstants.eLAYERTYPE) As CStackup
-        Dim arrLayerType(a_eTypes.Length) As CStackup.structLayerType
-        For i As Integer = 0 To a_eTypes.Length - 1
-            arrLayerType(i).LayerNumber = i + 1
-            arrLayerType(i).LayerType = a_eTypes(i)
-        Next
-        Dim objStack As New CStackup()
-        objStack.ProduceLayerData(a_eTypes.Length, arrLayerType)
-        Return objStack
-    End Function
-
     <Fact>
     Public Sub Wizard_BuildsNumberedLayers_AndTypesAreLookedUpByNumber()
         Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Signal)

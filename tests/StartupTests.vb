@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' The program's start, through the main window as My.Application creates
 ''' it, under the licence stand-in, which refuses every claim. The licence dialogs are shown with
@@ -7,30 +5,13 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class StartupTests
 
-    Private Shared Function ClosingModalDialogs(ByVal a_action As Action) As List(Of String)
-        Dim lstDialogs As New List(Of String)
-        Using tmrCloser As New Timer With {.Interval = 200}
-            AddHandler tmrCloser.Tick, Sub()
-                                           For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                               If frmOpen.Modal Then
-                                                   lstDialogs.Add(frmOpen.GetType().Name)
-                                                   frmOpen.Close()
-                                               End If
-                                           Next
-                                       End Sub
-            tmrCloser.Start()
-            a_action()
-        End Using
-        Return lstDialogs
-    End Function
-
     <Fact>
     Public Sub Startup_With_Refused_Licence_Shows_NotActivated_And_Leaves_Licensed_Styles_Disabled()
         Dim frm As CouponGen.frmMain = Nothing
-        Dim lstDialogs As List(Of String) = ClosingModalDialogs(Sub()
-                                                                    frm = CouponGen.My.MyProject.Forms.frmMain
-                                                                    frm.Show()
-                                                                End Sub)
+        Dim lstDialogs As List(Of String) = AnsweringDialogs(Sub()
+                                                                 frm = CouponGen.My.MyProject.Forms.frmMain
+                                                                 frm.Show()
+                                                             End Sub)
         Try
             Assert.True(frm.Visible)
             Assert.Contains("frmNotActivated", lstDialogs)

@@ -17,19 +17,8 @@ Public Class StructureDialogsTests
     ''' Mils; stack 1 signal, 2 plane, 3 signal, 4 signal, 5 plane, 6 signal.
     ''' </summary>
     Private Shared Function MakeEngine() As CCouponEngine
-        IO.Directory.CreateDirectory(ApplicationSettings.MConstants._strUSER_APPDATA_ROAMING_CGEN_PATH)
-        Dim oEngine As New CCouponEngine()
-        oEngine.Units = eUNITS.MILS
-        oEngine.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.ALL)
-        Dim oStack As New CStackup
-        For Each eType As CConstants.eLAYERTYPE In {CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL,
-                                                   CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL}
-            oStack.LayersList.Add(New CLayer(oStack.LayersList.Count + 1, eType, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-        Next
-        oEngine.StackupRef = oStack
-        oEngine.NumberOfLayers = oStack.LayersList.Count
-        oEngine.ImpStructuresRef = New CStructuresMain(eUNITS.MILS)
-        Return oEngine
+        Return NewEngine(eUNITS.MILS, CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL,
+                         CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL)
     End Function
 
     Private Shared Function OpenStructuresDialog(ByVal oEngine As CCouponEngine, ByVal intLayer As Integer) As CouponGen.frmImpedanceProperties

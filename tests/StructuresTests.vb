@@ -12,7 +12,6 @@ Public Class StructuresTests
 
     Private Shared Sub WithUserDataFile(ByVal a_strFileName As String, ByVal a_Test As Action(Of String))
         Dim strPath As String = ApplicationSettings.MConstants._strUSER_APPDATA_ROAMING_CGEN_PATH & a_strFileName
-        Directory.CreateDirectory(Path.GetDirectoryName(strPath))
         Dim bytUserCopy As Byte() = If(File.Exists(strPath), File.ReadAllBytes(strPath), Nothing)
         Try
             File.Delete(strPath)
