@@ -178,6 +178,78 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' The stack grid's right-click menu is the stack menu, whose items the grid's MouseDown sets up.
+    ''' </summary>
+    <Fact>
+    Public Sub StackGrid_RightClick_Opens_The_Stack_Menu()
+        Dim frm As frmMain = NewMainWindow()
+        Try
+            Assert.Same(frm.ContextMenuStrip_Stack, frm.dgvStack.ContextMenuStrip)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Tools > Generate coupon > Style 1M and GGB SET2DIL rev. 3 run their style as the toolbar items
+    ''' do, up to the licence check, which the refusing stand-in stops at "not activated".
+    ''' </summary>
+    <Fact>
+    Public Sub ToolsMenu_Generate_Items_Run_Their_Style_Up_To_The_Licence_Check()
+        Dim frm As frmMain = NewMainWindow()
+        Try
+            Assert.Equal({"frmNotActivated"}, AnsweringDialogs(Sub() frm.MenuItem_Tools_GenerateCoupon_Style1M.PerformClick()))
+            ' Enabled as after a granted loss coupon licence claim
+            frm.MenuItem_Tools_GenerateCoupon_StyleGGBSET2DIL_REV3.Enabled = True
+            Assert.Contains("frmNotActivated", AnsweringDialogs(Sub() frm.MenuItem_Tools_GenerateCoupon_StyleGGBSET2DIL_REV3.PerformClick()))
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Tools > CITS structure descriptions opens the CITS test editor of each structure in turn.
+    ''' </summary>
+    <Fact>
+    Public Sub CITS_Structure_Descriptions_Edits_Each_Structure()
+        Dim frm As frmMain = NewMainWindow()
+        Try
+            For i As Integer = 0 To 1
+                Dim oStructure As CStructure = Engine(frm).ImpStructuresRef.StructuresMasterColl(i)
+                oStructure.Assign_CITs_Test_Settings_From_Global_Defaults(New CCITS_GlobalSettings(), 0)
+                Engine(frm).ImpStructuresRef.StructuresUsedList.Add(oStructure)
+            Next
+            Assert.Equal({"frmCITS_TestEditPerStructure", "frmCITS_TestEditPerStructure"},
+                         AnsweringDialogs(Sub() frm.MenuItem_Tools_ChangeCITSTestStructureDescriptioms.PerformClick()))
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The DEBUG dumps of stack layers, copper-thieving keep-outs and holes show each item's values.
+    ''' </summary>
+    <Fact>
+    Public Sub Debug_Dumps_Show_Each_Items_Values()
+        Dim frm As frmMain = NewMainWindow()
+        Try
+            Dim oEngine As CouponEngine.CCouponEngine = Engine(frm)
+            oEngine.StackupRef.LayersList.Add(New StackLayerData.CLayer(1, StackLayerData.CConstants.eLAYERTYPE.PLANE, StackLayerData.CConstants.eMixedLayerProcessing.None, True))
+            oEngine.CopperThievingKeepOut_RegionMasterList.Add(New CouponEngine.CCouponCopperThieving_Keepout(New Drawing.Region(New Drawing.RectangleF(1, 2, 3, 4)), Nothing,
+                CouponEngine.MConstants_MISC.eREGIONTYPE.VIAHOLE, 2, Metrics.CUnits.eUNITS.MILS))
+            oEngine.HoleList.Add(New CouponEngine.CCouponHole(7, New Drawing.PointF(5, 6), New Drawing.SizeF(8, 8), 1, 4, CouponEngine.MConstants_MISC.eHOLE_TYPE.NORMAL))
+            Assert.Equal({"dlgDebug: 0 : LayerNumber=1 | LayerType=PLANE | MixedLayerProcessing=NotMixedLayer | InvertText=True" & vbCrLf & "Total layers : 1"},
+                         AnsweringDialogs(Sub() frm.MenuItem_DEBUG_OutputStackLayerData.PerformClick()))
+            Assert.Equal({"dlgDebug: 1" & vbTab & "RegionType=VIAHOLE | Layer=2 | Bounds={X=1,Y=2,Width=3,Height=4} | Units=MILS" & vbCrLf},
+                         AnsweringDialogs(Sub() frm.MenuItem_DEBUG_CopperThieving_KeepOut_Data.PerformClick()))
+            Assert.Equal({"dlgDebug: Structure_ID=7 | HoleType=NORMAL | Layers=1-4 | Position={X=5, Y=6} | Shape=CIRCLE | Size={Width=8, Height=8} | Style=NEGATIVE" & vbCrLf},
+                         AnsweringDialogs(Sub() frm.MenuItem_DEBUG_OutputHolesData.PerformClick()))
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The loss default buttons of the add-structure dialog fill the loss fields in the current
     ''' units (mils); Delta-L has no trace separation and leaves that field as it was.
     ''' </summary>

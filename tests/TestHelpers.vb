@@ -41,7 +41,8 @@ Friend Module TestHelpers
 
     ''' <summary>
     ''' Runs a_action while a timer on the test thread notes the modal dialogs it opens, with the
-    ''' message of a CustomMessageBox and the W1 and impedance fields of an add-structure dialog.
+    ''' message of a CustomMessageBox, the W1 and impedance fields of an add-structure dialog and the
+    ''' text of a DEBUG dump.
     ''' a_strAnswer is the button pressed in a message box, the structure taken with OK in the
     ''' InStack structure browser, or the file name a file dialog (under Mono a form of its own)
     ''' takes; an add-structure dialog adds its structure and is closed, other dialogs are closed.
@@ -54,8 +55,10 @@ Friend Module TestHelpers
                                                If frmOpen.Modal Then
                                                    Dim msgBox As CouponGen.CustomMessageBox = TryCast(frmOpen, CouponGen.CustomMessageBox)
                                                    Dim frmAdd As CouponGen.frmImpedanceProperties = TryCast(frmOpen, CouponGen.frmImpedanceProperties)
+                                                   Dim dlgDump As CouponGen.dlgDebug = TryCast(frmOpen, CouponGen.dlgDebug)
                                                    lstDialogs.Add(frmOpen.GetType().Name & If(msgBox Is Nothing, "", ": " & msgBox.lblMessage.Text) &
-                                                                  If(frmAdd Is Nothing, "", ": " & frmAdd.txtW1.Text & " " & frmAdd.txtZoZDiff.Text))
+                                                                  If(frmAdd Is Nothing, "", ": " & frmAdd.txtW1.Text & " " & frmAdd.txtZoZDiff.Text) &
+                                                                  If(dlgDump Is Nothing, "", ": " & dlgDump.txtDebug.Text))
                                                    Dim frmBrowser As CouponGen.frmStructureNameBrowser_InStack = TryCast(frmOpen, CouponGen.frmStructureNameBrowser_InStack)
                                                    Dim btnAnswer As Button = If(msgBox Is Nothing, Nothing, {msgBox.btnButton1, msgBox.btnButton2, msgBox.btnButton3}.FirstOrDefault(Function(btn) btn.Visible AndAlso btn.Text = a_strAnswer))
                                                    Dim cboFileName As ComboBox = If(frmOpen.GetType().DeclaringType Is GetType(CommonDialog), frmOpen.Controls.OfType(Of ComboBox).FirstOrDefault(Function(cbo) cbo.DropDownStyle = ComboBoxStyle.DropDown), Nothing)

@@ -74,12 +74,15 @@ Partial Public Class frmMain
         CheckLanguageMenuSelection()
 
         Initialise_StackDataGrid()
+        ' dgvStack_MouseDown enables this menu's items for the layer right-clicked
+        dgvStack.ContextMenuStrip = ContextMenuStrip_Stack
         Initialise_StructuresDataGrid()
         InitialiseUnitsComboBox()
 
         AddHandler Me.Load, AddressOf frmMain_Load
         AddHandler Me.FormClosing, AddressOf frmMain_FormClosing
-        AddHandler Me.SizeChanged, AddressOf frmMain_SizeChanged
+        ' The split container fills the window: it resizes with the window and with the tool strips
+        AddHandler SplitContainerMain.Resize, AddressOf frmMain_SizeChanged
 
         Licence_Model_Startup()
 

@@ -71,6 +71,19 @@ Partial Public Class frmMain
         _graphicsSurface.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' The CITS test editor of each structure in turn, in the order of the structures grid.
+    ''' </summary>
+    Private Sub MenuItem_Tools_ChangeCITSTestStructureDescriptioms_Click(sender As Object, e As EventArgs) Handles MenuItem_Tools_ChangeCITSTestStructureDescriptioms.Click
+        For Each objStructure As CStructure In _impedanceStructures.StructuresUsedList
+            Dim frm As New frmCITS_TestEditPerStructure(objStructure)
+            frm.StartPosition = FormStartPosition.CenterParent
+            frm.ShowDialog()
+            ' As EditSelectedStructure_CITs_Test_Data: changed however the editor was closed.
+            _CEngineRef.DataHasChanged = True
+        Next
+    End Sub
+
     Private Sub ToolStripButton_ValidateStructures_Click(sender As Object, e As EventArgs) Handles ToolStripButton_ValidateStructures.Click, ValidateStructuresToolStripMenuItem.Click
         ValidateStructuresAndLayers(True)
     End Sub
@@ -102,8 +115,29 @@ Partial Public Class frmMain
         Display_DebugList(_CEngineRef.CoplanarGroundPadList)
     End Sub
 
+    ''' <summary>
+    ''' CCouponHole has no ToString, so each hole's line is built here as the pads' ToString builds theirs.
+    ''' </summary>
     Private Sub MenuItem_DEBUG_OutputHolesData_Click(sender As Object, e As EventArgs) Handles MenuItem_DEBUG_OutputHolesData.Click
-        Display_DebugList(_CEngineRef.HoleList)
+        Display_DebugList(_CEngineRef.HoleList.Select(Function(objHole) "Structure_ID=" & objHole.StructureID & " | HoleType=" & objHole.HoleType.ToString &
+                                                          " | Layers=" & objHole.StartLayer & "-" & objHole.EndLayer & " | Position=" & objHole.HoleCenterPoint.ToString &
+                                                          " | Shape=" & objHole.HoleShape.ToString & " | Size=" & objHole.HoleSize.ToString & " | Style=" & objHole.Style.ToString).ToList())
+    End Sub
+
+    ''' <summary>
+    ''' The three scratch items dump the engine lists that have a ToString but no item of their own:
+    ''' anti-pads, ground contact pads and SPP ground contact traces.
+    ''' </summary>
+    Private Sub TempToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TempToolStripMenuItem.Click
+        Display_DebugList(_CEngineRef.AntiPadList)
+    End Sub
+
+    Private Sub Temp2ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Temp2ToolStripMenuItem.Click
+        Display_DebugList(_CEngineRef.GroundContactPadList)
+    End Sub
+
+    Private Sub Temp3ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Temp3ToolStripMenuItem.Click
+        Display_DebugList(_CEngineRef.SPP_GroundContactTraceList)
     End Sub
 
     ''' <summary>
@@ -168,11 +202,26 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' A Ctrl key released while the grid had no focus never reaches dgvStack_KeyUp, so leaving the
+    ''' A Ctrl key released while a grid had no focus never reaches dgvStack_KeyUp, so leaving a
     ''' grid ends the Ctrl multi-select.
     ''' </summary>
-    Private Sub dgvStack_LostFocus(sender As Object, e As EventArgs) Handles dgvStack.LostFocus
+    Private Sub dgvStack_LostFocus(sender As Object, e As EventArgs) Handles dgvStack.LostFocus, dgvStructures.LostFocus
         ControlKeyUp()
+    End Sub
+
+    ''' <summary>
+    ''' A dragged splitter keeps the focus, so the Ctrl of a Ctrl-click on a grid row arrives here.
+    ''' </summary>
+    Private Sub SplitContainer_KeyDown(sender As Object, e As KeyEventArgs) Handles SplitContainerMain.KeyDown, SplitContainerLeftPanel.KeyDown
+        If e.KeyCode = Keys.ControlKey Then ControlKeyDown()
+    End Sub
+
+    ''' <summary>
+    ''' A Ctrl pressed and released while another control had the focus is over once a grid is
+    ''' entered without it.
+    ''' </summary>
+    Private Sub dgvStack_GotFocus(sender As Object, e As EventArgs) Handles dgvStack.GotFocus, dgvStructures.GotFocus
+        If (Control.ModifierKeys And Keys.Control) = Keys.None Then ControlKeyUp()
     End Sub
 
 #End Region
@@ -193,6 +242,20 @@ Partial Public Class frmMain
         _impedanceStructures.StructuresUsedList.RemoveAll(Function(objStructure) objStructure.SignalLayer1 = _intCurrentSelectedStackLayer)
         StructuresGrid_ApplyUpdateChanges(0)
         _graphicsSurface.ZoomExtents()
+    End Sub
+
+    ''' <summary>
+    ''' The column items show the saved column settings.
+    ''' </summary>
+    Private Sub ContextMenuStrip_StructuresColumns_Header_Only_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip_StructuresColumns_Header_Only.Opening
+        LoadApplicationSetting_StructureGridColumns()
+    End Sub
+
+    ''' <summary>
+    ''' While the validation flag flashes, the structures box opens the validation report as the flag does.
+    ''' </summary>
+    Private Sub gboxStructures_Click(sender As Object, e As EventArgs) Handles gboxStructures.Click
+        If flashTimer.Enabled Then _flashingStructuresLabel_Click(sender, e)
     End Sub
 
     ''' <summary>

@@ -646,7 +646,7 @@ Partial Public Class frmMain
         ' False is passed for this first validation pass that follows generation.
         ValidateStructuresAndLayers(False) 'Do first Pass at Validation
     End Sub
-    Private Sub ToolStripButton_Generate_Style_01M_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_01M.Click
+    Private Sub ToolStripButton_Generate_Style_01M_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_01M.Click, MenuItem_Tools_GenerateCoupon_Style1M.Click
 
         AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_01M) 'Coupon2M
         Me.Cursor = Cursors.WaitCursor

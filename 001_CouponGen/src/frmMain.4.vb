@@ -100,7 +100,7 @@ Partial Public Class frmMain
         ValidateStructuresAndLayers(False)
     End Sub
 
-    Private Sub ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3_Click(sender As Object, e As EventArgs) Handles ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3.Click
+    Private Sub ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3_Click(sender As Object, e As EventArgs) Handles ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3.Click, MenuItem_Tools_GenerateCoupon_StyleGGBSET2DIL_REV3.Click
 
         AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_REV3)
 

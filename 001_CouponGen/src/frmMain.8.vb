@@ -55,7 +55,7 @@ Partial Public Class frmMain
 #Region "Context menu item events"
 
     ''' <summary>
-    ''' Switches the selected layer to Signal. In the DeltaL4_to_DeltaL3 style the request is
+    ''' Switches the selected layer to Signal. In the Delta-L 4 style the request is
     ''' refused with a fading message at the cursor.
     ''' </summary>
     Private Sub ContextMenuStrip_Stack_SwitchLayerTo_Signal_Click(sender As Object, e As EventArgs) Handles ContextMenuStrip_Stack_SwitchLayerTo_Signal.Click
@@ -225,7 +225,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Only the Microstrip and DeltaL4_to_DeltaL3 styles respond to this item, and both use signal
+    ''' Only styles 1M and Delta-L 4 respond to this item, and both use signal
     ''' processing. In any other style the click does nothing.
     ''' </summary>
     Private Sub ContextMenuStrip_Stack_SwitchLayerTo_Mixed_Click(sender As Object, e As EventArgs) Handles ContextMenuStrip_Stack_SwitchLayerTo_Mixed.Click

@@ -47,6 +47,18 @@ Public NotInheritable Class CCouponCopperThieving_Keepout
         _eUnits = a_eUnits
     End Sub
 
+    Public Overrides Function ToString() As String
+        Dim strSeperatorToken As String = " | "
+        Dim rctBounds As RectangleF
+        Using bmp As New Bitmap(1, 1), gfx As Graphics = Graphics.FromImage(bmp)
+            rctBounds = _region.GetBounds(gfx)
+        End Using
+        Return "RegionType=" & _eRegionType.ToString & strSeperatorToken &
+            "Layer=" & _intLayerNumber & strSeperatorToken &
+            "Bounds=" & rctBounds.ToString & strSeperatorToken &
+            "Units=" & _eUnits.ToString
+    End Function
+
     ''' <summary>
     ''' Fills the drawing region in red; a_sngOpacity runs from 0 (clear) to 1 (solid).
     ''' </summary>

@@ -1214,7 +1214,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
     ''' <summary>
     ''' Surface structures launch from the opposite surface. For inner layers the split is at
     ''' half the last layer number, using floating division: with 9 as the last layer, layer 4
-    ''' is at or below 4.5 and layer 5 is above it. NO_STUB sends layers at or below the half to
+    ''' is at or below 4.5 and layer 5 is above it. MIN_LENGTH_STUB sends layers at or below the half to
     ''' the last layer and the rest to the first layer; MAX_LENGTH_STUB does the reverse. If no
     ''' branch matches, 0 is returned.
     ''' </summary>

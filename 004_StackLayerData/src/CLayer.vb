@@ -19,4 +19,12 @@ Public Class CLayer
         InvertText = a_blnInvertText
     End Sub
 
+    Public Overrides Function ToString() As String
+        Dim strSeperatorToken As String = " | "
+        Return "LayerNumber=" & LayerNumber & strSeperatorToken &
+            "LayerType=" & LayerType.ToString & strSeperatorToken &
+            "MixedLayerProcessing=" & MixedLayerProcessing.ToString & strSeperatorToken &
+            "InvertText=" & InvertText.ToString
+    End Function
+
 End Class
