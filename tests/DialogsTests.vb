@@ -191,6 +191,20 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' The user coupon text box stands in the tool strip, wide enough to type into.
+    ''' </summary>
+    <Fact>
+    Public Sub UserCouponText_Box_Shows_In_The_Tool_Strip()
+        Dim frm As frmMain = NewMainWindow()
+        Try
+            Assert.False(frm.ToolStripTextBox_UserCouponText.IsOnOverflow)
+            Assert.Equal(160, frm.ToolStripTextBox_UserCouponText.TextBox.Width)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Tools > Generate coupon > Style 1M and GGB SET2DIL rev. 3 run their style as the toolbar items
     ''' do, up to the licence check, which the refusing stand-in stops at "not activated".
     ''' </summary>
