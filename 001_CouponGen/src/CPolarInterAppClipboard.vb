@@ -252,8 +252,8 @@ Public Class CPolarInterAppClipboard
     End Function
     ''' <summary>
     ''' Splits one "NAME=value" piece at its first "=", so "W1=5.2" gives Field "W1" and Value 5.2.
-    ''' A non-empty piece without "=" makes IndexOf return -1, and Substring then throws. An empty
-    ''' piece returns Field "" and Value 0, which matches no field name.
+    ''' A piece without "=", like an empty piece, returns Field "" and Value 0, which matches no
+    ''' field name.
     ''' </summary>
     Private Function ExtractFieldAndValue(ByVal strInput As String) As _struFieldValueData
         Dim fieldValueData As _struFieldValueData
@@ -262,7 +262,7 @@ Public Class CPolarInterAppClipboard
         fieldValueData.Value = 0
 
 
-        If strInput.Length > 0 Then
+        If strInput.Length > 0 AndAlso strInput.IndexOf("=") >= 0 Then
             Dim location As Integer = strInput.IndexOf("=")
             Dim strField As String = strInput.Substring(0, location)
 
