@@ -72,14 +72,14 @@ Public Class CPolarSpeedstackXML_Importer
             Dim strRecentDir As String = _frmMainRef.Read_RecentlyUsed_Open_Save_Directory_Setting
 
             ' An empty stored setting and a directory that no longer exists both fall back to the
-            ' executable's path.
+            ' executable's folder.
             If strRecentDir = "" Then
-                OFD.InitialDirectory = Application.ExecutablePath.ToString
+                OFD.InitialDirectory = Application.StartupPath
             Else
                 If (System.IO.Directory.Exists(strRecentDir)) Then
                     OFD.InitialDirectory = strRecentDir
                 Else
-                    OFD.InitialDirectory = Application.ExecutablePath.ToString
+                    OFD.InitialDirectory = Application.StartupPath
                 End If
             End If
             OFD.FileName = ""
@@ -109,6 +109,7 @@ Public Class CPolarSpeedstackXML_Importer
 
         Catch oFileEx As Exception
 
+            _frmMainRef.Cursor = Cursors.Default
             System.Console.WriteLine(oFileEx.Message)
             Dim _msgBox As New CustomMessageBox(_locStringResource.GetString("STR_IMPORT_FAILED"), MessageBoxButtons.OK)
             _msgBox.ShowDialog()
@@ -151,6 +152,7 @@ Public Class CPolarSpeedstackXML_Importer
         xmlreader.WhitespaceHandling = WhitespaceHandling.None
         ' With no resolver, external DTDs or entities referenced by the file are not fetched.
         xmlreader.XmlResolver = Nothing
+        Try
 
         While (xmlreader.Read())
             ' Do some work here on the data.
@@ -179,7 +181,9 @@ Public Class CPolarSpeedstackXML_Importer
 
         End While
 
-        xmlreader.Close()
+        Finally
+            xmlreader.Close()
+        End Try
 
         If bolIsHatchLayerPresent = True Then
             MsgBox(_locStringResource.GetString("STR_IMPORT_HATCH_PLANES_WARNING"))
@@ -216,6 +220,7 @@ Public Class CPolarSpeedstackXML_Importer
         Dim xmlreader As New XmlTextReader(pstrSpeedstackXMLFilePath)
         xmlreader.WhitespaceHandling = WhitespaceHandling.None
         xmlreader.XmlResolver = Nothing
+        Try
 
 
         While (xmlreader.Read())
@@ -267,7 +272,9 @@ Public Class CPolarSpeedstackXML_Importer
 
         End While
 
-        xmlreader.Close()
+        Finally
+            xmlreader.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Reads the HatchProfile section to its end tag so the outer loop resumes after it.
@@ -559,7 +566,7 @@ Public Class CPolarSpeedstackXML_Importer
 
         ' For example, a name ending "With Lower Ground" becomes one ending "With Lower GND".
         If InStr(pstrSS_StructName, "With Lower Ground") > 0 Then
-            strResult = pstrSS_StructName.Replace("With Lower Ground", "With Lower GND")
+            strResult = strResult.Replace("With Lower Ground", "With Lower GND")
 
         End If
 
