@@ -54,6 +54,7 @@ Public Class CReg_MRUList
                 _strFileNamesColl.Add(strFileName, strFileName)
             End If
         Next
+        objMainCGenSubKey.Close()
     End Sub
 
     Private Sub SaveMruList()
@@ -64,6 +65,7 @@ Public Class CReg_MRUList
         For i As Integer = 1 To intColCount
             objMainCGenSubKey.SetValue("FileName" & i, _strFileNamesColl.Item(i).ToString)
         Next
+        objMainCGenSubKey.Close()
     End Sub
 
     Private Sub MruItem_Click(ByVal sender As Object, ByVal e As EventArgs)
