@@ -168,7 +168,7 @@ Public Module MConstants
 
     Public Enum eREGEN_MODE
         LITE = 0
-        FULL = 0
+        FULL = 1
     End Enum
 
     ''' <summary>
