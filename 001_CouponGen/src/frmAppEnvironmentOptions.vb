@@ -70,6 +70,7 @@ Public Class frmAppEnvironmentOptions
         _CEngineRef = pCE
         PopulateColorsListBox()
         LoadColorSettings_to_Temporary_Storage()
+        LoadColorSetting_For_Item(ListBox_Color_Items.SelectedItem.ToString)
     End Sub
 
     ''' <summary>
@@ -110,8 +111,8 @@ Public Class frmAppEnvironmentOptions
         ListBox_Color_Items.Items.Add(_strColorItem_RulerPoint1)
         ListBox_Color_Items.Items.Add(_strColorItem_RulerPoint2)
         ListBox_Color_Items.Items.Add(_strColorItem_PositionCoordinateText)
-        ' Setting SelectedIndex does not raise ListBox.Click, so Panel_Color keeps its designer
-        ' colour until an item is clicked. The custom-colour and default buttons read
+        ' Setting SelectedIndex raises SelectedIndexChanged, and the constructor refreshes
+        ' Panel_Color once the colours are loaded. The custom-colour and default buttons read
         ' SelectedItem, which is set from here on.
         ListBox_Color_Items.SelectedIndex = 0
     End Sub
@@ -589,10 +590,10 @@ Public Class frmAppEnvironmentOptions
     End Sub
 
     ''' <summary>
-    ''' Only a mouse click refreshes the swatch. Selection changed from the keyboard does not raise
-    ''' Click, so the panel can show a different item's colour than the one selected.
+    ''' Any change of selection, by mouse or keyboard, refreshes the swatch, so the panel shows the
+    ''' colour of the selected item.
     ''' </summary>
-    Private Sub ListBox_Color_Items_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox_Color_Items.Click
+    Private Sub ListBox_Color_Items_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox_Color_Items.SelectedIndexChanged
         LoadColorSetting_For_Item(ListBox_Color_Items.SelectedItem.ToString)
     End Sub
 
@@ -608,18 +609,20 @@ Public Class frmAppEnvironmentOptions
     End Sub
 
     ''' <summary>
-    ''' The ShowDialog result is not checked. On Cancel the dialog's Color keeps the swatch colour
-    ''' it was preloaded with, and that colour is still assigned to the selected item.
+    ''' The dialog is preloaded with the swatch colour. On Cancel nothing is assigned to the
+    ''' selected item.
     ''' </summary>
     Private Sub btnCustomColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCustomColor.Click
         Dim strItemName As String = ListBox_Color_Items.SelectedItem.ToString()
 
-        Dim dlgColorPicker As New ColorDialog
-        dlgColorPicker.FullOpen = True
-        dlgColorPicker.Color = Panel_Color.BackColor
-        dlgColorPicker.ShowDialog()
+        Dim clrColor As Color
+        Using dlgColorPicker As New ColorDialog
+            dlgColorPicker.FullOpen = True
+            dlgColorPicker.Color = Panel_Color.BackColor
+            If dlgColorPicker.ShowDialog() <> DialogResult.OK Then Return
 
-        Dim clrColor As Color = dlgColorPicker.Color
+            clrColor = dlgColorPicker.Color
+        End Using
 
         ' Items are matched by their localized display text, not by list index. If two resource
         ' strings were identical, the first matching Case would always win. Every item must have a
@@ -659,8 +662,7 @@ Public Class frmAppEnvironmentOptions
                 _clrColorItem_CouponOutline = clrColor
         End Select
 
-        ' The swatch is set after the field so both show the same colour. This also happens when
-        ' the dialog was cancelled.
+        ' The swatch is set after the field so both show the same colour.
         Panel_Color.BackColor = clrColor
     End Sub
 
@@ -727,8 +729,7 @@ Public Class frmAppEnvironmentOptions
 
     ''' <summary>
     ''' Resets every colour field to its default. Opacities, check boxes and the entry count keep
-    ''' their values. Setting SelectedIndex does not raise Click, so the swatch is not refreshed
-    ''' here.
+    ''' their values. Setting SelectedIndex refreshes the swatch only when the index changes.
     ''' </summary>
     Private Sub btnAllDefaults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllDefaults.Click
         _clrColorItem_CouponViewBackground = _clrDEFAULT_COLOR_COUPON_VIEW_BACKGROUND
