@@ -43,7 +43,7 @@ Public Class frmCITS_Export
         _StructuresRef = impstructsColl
         _CEngineRef = pCE
 
-        If (_CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE_2) Or (_CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE_3) Then
+        If (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_2) Or (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_3) Then
             _blnIsStyle2and3 = True
             Me.GroupBox.Enabled = True
         Else
@@ -95,14 +95,12 @@ Public Class frmCITS_Export
                 If _CEngineRef.Current_Coupon_Style_Used = 101 Then
                     WriteStructureCITS_Test_LaunchPadPriorityMode_For_Ingun(strweOb)
                 Else
-                    ' When _blnIsStyle2and3 is False, the file holds only the board data written
-                    ' above.
-                    If _blnIsStyle2and3 Then
-                        If RadioButton_ID_Order.Checked Then
-                            WriteStructureCITS_Test_LayerPriorityMode(strweOb)
-                        Else
-                            WriteStructureCITS_Test_LayerPriority_WithStructureTypeGrouping_Mode(strweOb)
-                        End If
+                    ' Styles other than 2 and 3 have no structure-type grouping, so they are
+                    ' written in structure ID order.
+                    If RadioButton_ID_Order.Checked Or Not _blnIsStyle2and3 Then
+                        WriteStructureCITS_Test_LayerPriorityMode(strweOb)
+                    Else
+                        WriteStructureCITS_Test_LayerPriority_WithStructureTypeGrouping_Mode(strweOb)
                     End If
                 End If
 
@@ -122,6 +120,7 @@ Public Class frmCITS_Export
                 ' the message is shown and the dialog stays open for another try.
                 Me.Close()
             Catch ex As Exception
+                strweOb.Dispose()
                 MsgBox(ex.Message, MsgBoxStyle.Information, "CITs Test")
             End Try
 
