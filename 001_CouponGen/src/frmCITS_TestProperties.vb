@@ -22,10 +22,13 @@ Public Class frmCITS_TestProperties
 
     ''' <summary>
     ''' This runs on every close path, including the title-bar close button, so typed values reach
-    ''' the settings object and the file even when OK was never pressed.
+    ''' the settings object and the file even when OK was never pressed, as far as they can be parsed.
     ''' </summary>
     Private Sub frmCITS_TestProperties_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        SaveCITS_NumericValues()
+        Try
+            SaveCITS_NumericValues()
+        Catch ex As InvalidCastException
+        End Try
         _CITS_Global_SettingsRef.SaveCITS_DefaultSettings_File()
     End Sub
 
@@ -197,8 +200,11 @@ Public Class frmCITS_TestProperties
             Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_4
                 idx = 3
         End Select
-        ' ProbeTestType changes only in the combo SelectedIndexChanged handlers. Those run only
+        ' ProbeTestType is also set here, because the combo SelectedIndexChanged handlers run only
         ' when the index actually changes.
+        If RadioButton_ProbeChannelSelect_SE.Checked Then
+            _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_SINGLE_ENDED
+        End If
         ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = idx
     End Sub
 
@@ -212,6 +218,9 @@ Public Class frmCITS_TestProperties
             Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_34
                 idx = 1
         End Select
+        If RadioButtonProbeChannelSelect_Diff.Checked Then
+            _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_DIFFERENTIAL
+        End If
         ComboBoxProbeChannelSelect_Differential.SelectedIndex = idx
     End Sub
 
@@ -399,7 +408,7 @@ Public Class frmCITS_TestProperties
 
     ''' <summary>
     ''' Returns True when a field is invalid, not when all are valid. An empty field fails IsNumeric
-    ''' and blocks OK. The tolerance fields are not checked here.
+    ''' and blocks OK. The tolerance fields are checked here too.
     ''' </summary>
     Private Function ValidateNumericFields() As Boolean
         Dim blnReturnValue As Boolean = False
@@ -410,6 +419,12 @@ Public Class frmCITS_TestProperties
             blnReturnValue = True
         End If
         If Not IsNumeric(txtUnbalancedWarningLimit.Text) Then
+            blnReturnValue = True
+        End If
+        If Not IsNumeric(txtTolerancePlus.Text) Then
+            blnReturnValue = True
+        End If
+        If Not IsNumeric(txtToleranceMinus.Text) Then
             blnReturnValue = True
         End If
         Return blnReturnValue
