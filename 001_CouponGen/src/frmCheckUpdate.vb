@@ -35,11 +35,15 @@ Public Class frmCheckUpdate
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' Runs after success and after an uncaught exception alike, so the marquee always stops.
         ProgressBar_Update.MarqueeAnimationSpeed = 0
+        If e.Error IsNot Nothing Then
+            lblMessage1.Text = "Unable to check for updates."
+        End If
     End Sub
 
     Private Sub CheckUpdate()
+        Dim xmlConfig As System.Xml.XmlTextReader = Nothing
         Try
-            Dim xmlConfig As New System.Xml.XmlTextReader("http://www.vendor.example/Speedstack_Coupon_Generator/versions.xml")
+            xmlConfig = New System.Xml.XmlTextReader("http://www.vendor.example/Speedstack_Coupon_Generator/versions.xml")
             xmlConfig.WhitespaceHandling = Xml.WhitespaceHandling.None
             xmlConfig.DtdProcessing = Xml.DtdProcessing.Ignore
             xmlConfig.XmlResolver = Nothing
@@ -84,6 +88,8 @@ Public Class frmCheckUpdate
             Else
                 BackgroundWorker1.ReportProgress(0, "Cannot establish a remote connection.")
             End If
+        Finally
+            If xmlConfig IsNot Nothing Then xmlConfig.Close()
         End Try
     End Sub
 
