@@ -129,7 +129,7 @@ Partial Public NotInheritable Class frmCouponProperties
         Dim TextboxNeedsToBeReset As Boolean = False
 
         ' Determine if we need to adjust the property in the Coupon Engine
-        Dim intValueOnForm As Integer = _CurrentTextBox_Scrubbed.Text
+        Dim intValueOnForm As Single = _CurrentTextBox_Scrubbed.Text
         If psngNewValue < psngMinimumValue AndAlso intValueOnForm > psngMinimumValue Then
             _CurrentTextBox_Scrubbed.Text = psngMinimumValue.ToString
             TextboxNeedsToBeReset = True
@@ -210,6 +210,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -289,6 +292,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -364,6 +370,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -439,6 +448,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -513,6 +525,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -588,6 +603,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -671,6 +689,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -750,6 +771,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -825,6 +849,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
@@ -901,6 +928,9 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
+                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
+                TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
