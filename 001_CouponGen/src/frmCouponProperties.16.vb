@@ -78,6 +78,7 @@ Partial Public NotInheritable Class frmCouponProperties
                     ' ShowDialog blocks until the dialog closes, so the FULL update below uses
                     ' whatever style the dialog left on the engine.
                     frmTabSwitched.ShowDialog()
+                    frmTabSwitched.Dispose()
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
@@ -139,12 +140,12 @@ Partial Public NotInheritable Class frmCouponProperties
                 End If
 
             Case "TabPage_CouponStyle_ATLAS_DELTA_L4"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE OrElse _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE Then
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE AndAlso _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE Then
                     _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE
                 ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE Then
                     _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE
                 ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE
                 End If
                 ' Unlike the other style tabs, this one always rebuilds and re-zooms, even when
                 ' the tab is reselected.
