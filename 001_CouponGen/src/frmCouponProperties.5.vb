@@ -652,7 +652,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
 
             Case "txtStyle_SMA2_ImpedanceTextSize"
-                CurrentValue = _CEngineRef.STYLE_SMA1_ImpedanceTextSize
+                CurrentValue = _CEngineRef.STYLE_SMA2_ImpedanceTextSize
                 MinValue = 0.02
                 MaxValue = 0.15
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
@@ -732,7 +732,7 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_RIE_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE_RIE_FirstStructureOffset.X
                 MinValue = 0.8
-                MaxValue = 0.3
+                MaxValue = 5
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
