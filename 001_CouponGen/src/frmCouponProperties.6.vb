@@ -245,9 +245,10 @@ Partial Public NotInheritable Class frmCouponProperties
 
         End Select
 
-        ' CSng parses with the current culture and throws InvalidCastException on empty or
-        ' non-numeric text. Unlike the Get_ methods, there is no fallback to a stored value.
-        Return CSng(_CurrentTextBox_Scrubbed.Text)
+        ' Empty or non-numeric text starts from zero. Otherwise the text is read by
+        ' ToSingle_Fixed_Decimal, like the Get_ methods, so a comma or period decimal both work.
+        If _CurrentTextBox_Scrubbed.Text.Length = 0 OrElse Not IsNumeric(_CurrentTextBox_Scrubbed.Text) Then Return 0
+        Return ToSingle_Fixed_Decimal(_CurrentTextBox_Scrubbed.Text)
 
     End Function
 
@@ -258,7 +259,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
         _CurrentTextBox_Scrubbed = pTextBox
 
-        Return CInt(_CurrentTextBox_Scrubbed.Text)
+        Return CInt(Val(_CurrentTextBox_Scrubbed.Text))
 
     End Function
 
