@@ -528,7 +528,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 Case "lblStyle_RIE_FirstStructureOffsetX"
                     _sngPropertyStartValue = SetScrubbed_TextBox_And_Get_Starting_Value_Floating(txtStyle_RIE_FirstStructureOffsetX)
                     _sngProperty_MIN_INCH = 8 / 10              '0.8"
-                    _sngProperty_MAX_INCH = 3 / 10                 'max 0.3"
+                    _sngProperty_MAX_INCH = 5                      'max 5"
 
                 Case "lblStyle_RIE_FirstStructureOffsetY"
                     _sngPropertyStartValue = SetScrubbed_TextBox_And_Get_Starting_Value_Floating(txtStyle_RIE_FirstStructureOffsetY)
