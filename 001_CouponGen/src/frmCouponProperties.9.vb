@@ -206,7 +206,7 @@ Partial Public NotInheritable Class frmCouponProperties
                             "txtStyle_ATLAS_GGB_SET2DIL_REV2_TestTraceLength", "txtStyle_ATLAS_GGB_SET2DIL_REV3_TestTraceLength", _
                             "txtStyle_ATLAS_SPP_SE_TestTraceLength", "txtStyle_ATLAS_SPP_SE_Ref_TraceLength", _
                              "txtStyle_ATLAS_SPP_DIFF_TestTraceLength", "txtStyle_ATLAS_SPP_DIFF_Ref_TraceLength", _
-                            "txtStyle_Ingun_TestTraceLength", _
+                            "txtStyle_ATLAS_POLAR_S21_TestTraceLength", "txtStyle_Ingun_TestTraceLength", _
                             "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Short", "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Med", "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Long", _
                             "txtStyle_ATLAS_DELTA_L4_TestTraceLength_Short", "txtStyle_ATLAS_DELTA_L4_TestTraceLength_Med", "txtStyle_ATLAS_DELTA_L4_TestTraceLength_Long"
 
@@ -357,7 +357,7 @@ Partial Public NotInheritable Class frmCouponProperties
                             "txtStyle_SMA2_CouponLength", "txtStyle_RIE_CouponLength", _
                             "txtStyle4_CouponLength", "txtStyle_ATLAS_POLAR_SET2DIL_Coupon_Length", _
                             "txtStyle_ATLAS_GGB_SET2DIL_REV2_Coupon_Length", "txtStyle_ATLAS_GGB_SET2DIL_REV3_Coupon_Length", _
-                            "txtStyle_Ingun_CouponLength", _
+                            "txtStyle_ATLAS_POLAR_S21_Coupon_Length", "txtStyle_Ingun_CouponLength", _
                              "txtStyle_ATLAS_SPP_Coupon_Length", "txtStyle_ATLAS_DELTA_L3_Coupon_Length", "txtStyle_ATLAS_DELTA_L4_Coupon_Length"
 
                                 'Note: Metric vs English
@@ -368,7 +368,7 @@ Partial Public NotInheritable Class frmCouponProperties
                             Case "txtStyle1_TraceLength", "txtStyle1M_TraceLength", _
                             "txtStyle_SMA2_TraceLength", "txtStyle_ATLAS_POLAR_SET2DIL_TestTraceLength", _
                               "txtStyle_ATLAS_GGB_SET2DIL_REV2_TestTraceLength", "txtStyle_ATLAS_GGB_SET2DIL_REV3_TestTraceLength", _
-                              "txtStyle_ATLAS_POLAR_S21_TestTraceLength", _
+                              "txtStyle_ATLAS_POLAR_S21_TestTraceLength", "txtStyle_Ingun_TestTraceLength", _
                             "txtStyle_ATLAS_SPP_SE_TestTraceLength", "txtStyle_ATLAS_SPP_SE_Ref_TraceLength", _
                              "txtStyle_ATLAS_SPP_DIFF_TestTraceLength", "txtStyle_ATLAS_SPP_DIFF_Ref_TraceLength", _
                               "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Short", "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Med", "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Long", _
