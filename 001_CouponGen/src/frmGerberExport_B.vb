@@ -93,8 +93,8 @@ Public Class frmGerberExport_B
         End If
     End Sub
     ''' <summary>
-    ''' Returns True when all required fields are filled. Otherwise it shows the empty-fields
-    ''' message and returns False.
+    ''' Returns True when all required fields are filled and the pad oversize is empty or numeric.
+    ''' Otherwise it shows the empty-fields message or selects the oversize box, and returns False.
     ''' </summary>
     Private Function CheckFilenames() As Boolean
         Dim bolErrorStatus As Boolean = True
@@ -116,6 +116,10 @@ Public Class frmGerberExport_B
             (CheckBox_GerberExport_B_UseFileExtension.Checked And (txtGerberExport_B_FileExtension.TextLength = 0)) Then
 
             MsgBox(_locStringResource.GetString("STR_EMPTYFIELDS"))
+            bolErrorStatus = False
+        ElseIf txtSoldermask_Coverlay_Pad_Oversize.Text.Length > 0 AndAlso Not IsNumeric(txtSoldermask_Coverlay_Pad_Oversize.Text) Then
+            txtSoldermask_Coverlay_Pad_Oversize.Focus()
+            txtSoldermask_Coverlay_Pad_Oversize.SelectAll()
             bolErrorStatus = False
         End If
 
@@ -174,6 +178,7 @@ Public Class frmGerberExport_B
                 Process.Start(startInfo)
 
             End If
+            export_Success.Dispose()
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
