@@ -349,10 +349,11 @@ Partial Public Class frmMain
         If File.Exists(a_strPath_FileName) = False Then
             Dim gobjMsg As New CustomMessageBox(_locStringResource.GetString("STR_FILE_DOES_NOT_EXIST"), MessageBoxButtons.OK)
             gobjMsg.ShowDialog()
+            Exit Sub
         End If
 
-        ' Any exception from here on ends the import without a message. Layers and structures read
-        ' before the failure stay loaded.
+        ' Any exception from here on ends the import with a message, and the layers and structures
+        ' read before the failure are cleared.
         Try
             'set units to MILS only at the moment
             Dim previous_units As Metrics.CUnits.eUNITS = _CEngineRef.Units
@@ -372,6 +373,12 @@ Partial Public Class frmMain
             RefreshStructuresGrid(0)
 
         Catch ex As Exception
+            _stackUpData.InitialiseAll()
+            _impedanceStructures.InitialiseAll(_CEngineRef.Units)
+            LoadStackInDataGrid()
+            RefreshStructuresGrid(-1)
+            Dim gobjErrMsg As New CustomMessageBox(_locStringResource_Import.GetString("STR_IMPORT_FAILED"), MessageBoxButtons.OK)
+            gobjErrMsg.ShowDialog()
         End Try
     End Sub
     Private Sub ReadInStack_CopperLayers(ByVal a_strPath_FileName As String)
@@ -385,19 +392,23 @@ Partial Public Class frmMain
         ' layers give a length of 4, with only indices 0 to 2 filled.
         _InStack_Layers_Lookup = New MConstants.struct_InStack_LayerName(0) {}
         xmlreader = New Xml.XmlTextReader(a_strPath_FileName)
-        ' With no resolver, external DTDs and entities named in the file are not fetched.
-        xmlreader.XmlResolver = Nothing
+        Try
+            ' With no resolver, external DTDs and entities named in the file are not fetched.
+            xmlreader.XmlResolver = Nothing
 
-        ' Whitespace nodes are skipped, so every Read lands on an element or other markup whose
-        ' Name can be tested.
-        xmlreader.WhitespaceHandling = Xml.WhitespaceHandling.None
-        While xmlreader.Read()
-            If xmlreader.NodeType <> Xml.XmlNodeType.EndElement Then
-                If xmlreader.Name = "COPPER_LAYERS" Then
-                    ReadCopperLayerData(xmlreader)
+            ' Whitespace nodes are skipped, so every Read lands on an element or other markup whose
+            ' Name can be tested.
+            xmlreader.WhitespaceHandling = Xml.WhitespaceHandling.None
+            While xmlreader.Read()
+                If xmlreader.NodeType <> Xml.XmlNodeType.EndElement Then
+                    If xmlreader.Name = "COPPER_LAYERS" Then
+                        ReadCopperLayerData(xmlreader)
+                    End If
                 End If
-            End If
-        End While
+            End While
+        Finally
+            xmlreader.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Reads COPPER_LAYER elements until the closing COPPER_LAYERS tag, then returns to the outer
@@ -469,17 +480,21 @@ Partial Public Class frmMain
 
         Dim xmlreader As Xml.XmlTextReader
         xmlreader = New Xml.XmlTextReader(a_strPath_FileName)
-        xmlreader.XmlResolver = Nothing
+        Try
+            xmlreader.XmlResolver = Nothing
 
-        xmlreader.WhitespaceHandling = Xml.WhitespaceHandling.None
+            xmlreader.WhitespaceHandling = Xml.WhitespaceHandling.None
 
-        While xmlreader.Read()
-            If xmlreader.NodeType <> Xml.XmlNodeType.EndElement Then
-                If xmlreader.Name = "IMPEDANCE_CONSTRAINTS" Then
-                    Read_ImpedanceParamData(xmlreader)
+            While xmlreader.Read()
+                If xmlreader.NodeType <> Xml.XmlNodeType.EndElement Then
+                    If xmlreader.Name = "IMPEDANCE_CONSTRAINTS" Then
+                        Read_ImpedanceParamData(xmlreader)
+                    End If
                 End If
-            End If
-        End While
+            End While
+        Finally
+            xmlreader.Close()
+        End Try
 
     End Sub
     ''' <summary>
