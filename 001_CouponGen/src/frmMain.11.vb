@@ -828,6 +828,7 @@ Partial Public Class frmMain
             ' ShowDialog is modal, so the structures grid is reset only after the user closes the
             ' dialog.
             Call frmUngeneratedStructuresInstance.ShowDialog()
+            frmUngeneratedStructuresInstance.Dispose()
 
             ' reset structures grid to original state: 
             StructuresGrid_ApplyUpdateChanges(0)
@@ -1023,6 +1024,7 @@ Partial Public Class frmMain
 
             ' pop-up the dialog modally. 
             Call frmGerberExportDialog.ShowDialog()
+            frmGerberExportDialog.Dispose()
         End If
     End Sub
 
@@ -1037,6 +1039,7 @@ Partial Public Class frmMain
 
             ' pop-up the dialog modally. 
             Call frmGerberExportDialog.ShowDialog()
+            frmGerberExportDialog.Dispose()
         End If
 
     End Sub
@@ -1053,6 +1056,7 @@ Partial Public Class frmMain
 
             ' pop-up the dialog modally. 
             Call frmNCDrillExportDialog.ShowDialog()
+            frmNCDrillExportDialog.Dispose()
 
         End If
 
