@@ -150,14 +150,14 @@ Partial Public Class frmMain
             _CEngineRef.STYLE_SMA2_Coupon_Width = _CEngineRef.Coupon_Width_Legacy
             _CEngineRef.STYLE_RIE_Coupon_Width = _CEngineRef.Coupon_Width_Legacy
 
-            ' Every style is switched to auto width for pre-2.0 files, whatever width was copied
-            ' above.
-            _CEngineRef.STYLE1_Coupon_AutoWidth = True
-            _CEngineRef.STYLE2_3_Coupon_AutoWidth = True
-            _CEngineRef.STYLE4_Coupon_AutoWidth = True
-            _CEngineRef.STYLE_SMA1_Coupon_AutoWidth = True
-            _CEngineRef.STYLE_SMA2_Coupon_AutoWidth = True
-            _CEngineRef.STYLE_RIE_Coupon_AutoWidth = True
+            ' Every style takes the file's single legacy auto-width setting for pre-2.0 files, so
+            ' the width copied above is kept unless auto width was on or the width is zero.
+            _CEngineRef.STYLE1_Coupon_AutoWidth = CBool(_CEngineRef.Coupon_AutoWidthLegacy)
+            _CEngineRef.STYLE2_3_Coupon_AutoWidth = CBool(_CEngineRef.Coupon_AutoWidthLegacy)
+            _CEngineRef.STYLE4_Coupon_AutoWidth = CBool(_CEngineRef.Coupon_AutoWidthLegacy)
+            _CEngineRef.STYLE_SMA1_Coupon_AutoWidth = CBool(_CEngineRef.Coupon_AutoWidthLegacy)
+            _CEngineRef.STYLE_SMA2_Coupon_AutoWidth = CBool(_CEngineRef.Coupon_AutoWidthLegacy)
+            _CEngineRef.STYLE_RIE_Coupon_AutoWidth = CBool(_CEngineRef.Coupon_AutoWidthLegacy)
 
             '' if the old width is zero then set the corresponding AutoWidth to True
             '' - may not following internal logic, but represents users intent
