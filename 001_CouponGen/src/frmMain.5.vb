@@ -185,10 +185,14 @@ Partial Public Class frmMain
     ''' <returns>Returns true if everything is ok and false otherwise</returns>
     Private Function CheckAndReportForValidReferencePlanesForAllStructures_Style_1M(blnForceOpen As Boolean) As Boolean
 
-        ' This returns before the report dialog is initialised, so the report text, its title and
-        ' the flash timer are left as they were.
+        ' With nothing to check, the report dialog is initialised, shows the passing title and the
+        ' flash timer is stopped before returning.
         If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _
             _impedanceStructures.ToBeGeneratedCount = 0 Then
+            Initialise_validation_structures_report_dialog_form()
+            _frmValidateStructuresReportDialog.lblTitle.Text = "✔" & ChrW(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
+            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
+            StopFlashTimer()
             Return True
         End If
 
@@ -222,15 +226,13 @@ Partial Public Class frmMain
                 refPlaneLayerLower = ("", Color.Black)
 
                 Dim intNumberOfRefPlanes As Integer = 0
-                ' An upper plane of 0 with a lower plane above 0 matches no branch, so it is
-                ' counted as 0 planes and reported as groundless.
                 If selectedStructure.RefPlaneLayerUpper > 0 AndAlso _
                     selectedStructure.RefPlaneLayerLower > 0 Then
 
                     intNumberOfRefPlanes = 2
 
-                ElseIf selectedStructure.RefPlaneLayerUpper > 0 AndAlso
-                        selectedStructure.RefPlaneLayerLower = 0 Then
+                ElseIf selectedStructure.RefPlaneLayerUpper > 0 OrElse
+                        selectedStructure.RefPlaneLayerLower > 0 Then
 
                     intNumberOfRefPlanes = 1
 
@@ -338,16 +340,17 @@ Partial Public Class frmMain
 
                 ElseIf intNumberOfRefPlanes = 1 Then
 
+                    Dim intSingleRefPlane As Integer = If(selectedStructure.RefPlaneLayerUpper > 0, selectedStructure.RefPlaneLayerUpper, selectedStructure.RefPlaneLayerLower)
                     refPlaneLayerUpper.Item1 = String.Format("{0} : {1} : ",
-                                            _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), selectedStructure.RefPlaneLayerUpper.ToString)
+                                            _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), intSingleRefPlane.ToString)
 
                     ' The influence list was built from the list position intIndex, not from
                     ' Structure_ID. A plane must be a plane or mixed layer and also lie in that
                     ' list. If it passes the first test but is not in the list, it is reported in
                     ' the out-of-scope colour, and it still fails the structure.
-                    If _CEngineRef.IsPlaneLayer(selectedStructure.RefPlaneLayerUpper) OrElse
-                        _CEngineRef.IsMixedlayer(selectedStructure.RefPlaneLayerUpper) Then
-                        If lstInfluenceLayers.Contains(selectedStructure.RefPlaneLayerUpper) Then
+                    If _CEngineRef.IsPlaneLayer(intSingleRefPlane) OrElse
+                        _CEngineRef.IsMixedlayer(intSingleRefPlane) Then
+                        If lstInfluenceLayers.Contains(intSingleRefPlane) Then
                             refPlaneLayerUpper.Item1 += $"{_locStringResource.GetString("STR_STRUCTURE_VALID_OK")}"
                             refPlaneLayerUpper.Item2 = Color.Green
                         Else
