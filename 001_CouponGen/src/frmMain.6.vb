@@ -20,9 +20,13 @@ Partial Public Class frmMain
     ''' The per-structure result does not depend on the incompatible-structures list.
     ''' </summary>
     Private Function CheckAndReportForValidReferencePlanesForAllStructures_Style_DeltaL4_Final(Optional blnForceOpen As Boolean = False) As Boolean
-        ' With nothing to generate there is nothing to check, so it returns True before the dialog
-        ' is set up and without touching the flash timer.
+        ' With nothing to generate there is nothing to check: the report dialog is initialised,
+        ' shows the passing title and the flash timer is stopped before returning True.
         If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _impedanceStructures.ToBeGeneratedCount() = 0 Then
+            Initialise_validation_structures_report_dialog_form()
+            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E).ToString & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
+            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
+            StopFlashTimer()
             Return True
         End If
         Dim blnOkToContinue As Boolean = True
@@ -49,11 +53,11 @@ Partial Public Class frmMain
                 Report_SignalLayer_Line.Item2 = Color.Black
                 Report_RefPlaneLLine = ("", Color.Black)
 
-                ' Upper and lower both set gives 2. Upper only gives 1. Neither set gives 0.
+                ' Upper and lower both set gives 2. Only one of them set gives 1. Neither set gives 0.
                 Dim RefPlaneCount As Integer = 0
                 If aStrut.RefPlaneLayerUpper > 0 AndAlso aStrut.RefPlaneLayerLower > 0 Then
                     RefPlaneCount = 2
-                ElseIf aStrut.RefPlaneLayerUpper > 0 AndAlso aStrut.RefPlaneLayerLower = 0 Then
+                ElseIf aStrut.RefPlaneLayerUpper > 0 OrElse aStrut.RefPlaneLayerLower > 0 Then
                     RefPlaneCount = 1
                 ElseIf aStrut.RefPlaneLayerUpper = 0 AndAlso aStrut.RefPlaneLayerLower = 0 Then
                     RefPlaneCount = 0
@@ -85,9 +89,10 @@ Partial Public Class frmMain
                     Report_RefPlaneULine.Item2 = Color.Green
                 ElseIf RefPlaneCount = 1 Then
                     ' A single reference plane passes if it is a plane layer or a mixed layer.
-                    Report_RefPlaneULine.Item1 = $"{_locStringResource.GetString("STR_STRUCTURE_REF_PLANE")} : {aStrut.RefPlaneLayerUpper.ToString} : "
+                    Dim SingleRefPlane = If(aStrut.RefPlaneLayerUpper > 0, aStrut.RefPlaneLayerUpper, aStrut.RefPlaneLayerLower)
+                    Report_RefPlaneULine.Item1 = $"{_locStringResource.GetString("STR_STRUCTURE_REF_PLANE")} : {SingleRefPlane.ToString} : "
 
-                    If _CEngineRef.IsPlaneLayer(aStrut.RefPlaneLayerUpper) = False AndAlso _CEngineRef.IsMixedlayer(aStrut.RefPlaneLayerUpper) = False Then
+                    If _CEngineRef.IsPlaneLayer(SingleRefPlane) = False AndAlso _CEngineRef.IsMixedlayer(SingleRefPlane) = False Then
                         Report_RefPlaneULine.Item1 &= $"{_locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_STYLE_DELTAL4_ONLY")}"
                         Report_RefPlaneULine.Item2 = Color.Red
                         blnThisStructureRefPlanes_Valid = False
