@@ -637,7 +637,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub dgvStack_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs) Handles dgvStack.CellPainting
         If dgvStack.SelectedRows.Count <> 0 Then
-            e.Graphics.FillRectangle(New SolidBrush(SystemColors.Window), e.CellBounds)
+            e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
             Dim rec As New Rectangle(e.CellBounds.Left, e.CellBounds.Top + 1, e.CellBounds.Width, e.CellBounds.Height - 1)
             If e.RowIndex >= 0 Then
                 ' Cell 0 holds the layer number, or an empty string for prepreg rows. A Nothing
@@ -650,7 +650,7 @@ Partial Public Class frmMain
                         Select Case eCurrentLayerType
                             Case CConstants.eLAYERTYPE.Signal
 
-                                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Window), e.CellBounds)
+                                e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                                 If e.RowIndex = dgvStack.SelectedRows(0).Index Then
                                     e.Graphics.DrawImage(_materialBitmaps.CopperSignal_Highlight, rec)
                                 Else
@@ -658,7 +658,7 @@ Partial Public Class frmMain
                                 End If
 
                             Case CConstants.eLAYERTYPE.Plane
-                                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Window), e.CellBounds)
+                                e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                                 If e.RowIndex = dgvStack.SelectedRows(0).Index Then
                                     e.Graphics.DrawImage(_materialBitmaps.CopperPlane_Highlight, rec)
                                 Else
@@ -666,7 +666,7 @@ Partial Public Class frmMain
                                 End If
 
                             Case CConstants.eLAYERTYPE.Mixed
-                                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Window), e.CellBounds)
+                                e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                                 If e.RowIndex = dgvStack.SelectedRows(0).Index Then
                                     e.Graphics.DrawImage(_materialBitmaps.CopperMixed_Highlight, rec)
                                 Else
@@ -681,7 +681,7 @@ Partial Public Class frmMain
                     End If
                 Else
                     If e.ColumnIndex = 1 Then
-                        e.Graphics.FillRectangle(New SolidBrush(SystemColors.Window), e.CellBounds)
+                        e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                         e.Graphics.DrawImage(_materialBitmaps.Prepreg, rec)
                     End If
                     ' For prepreg rows every column is marked handled, so their other cells show
