@@ -58,6 +58,11 @@ Partial Public Class frmMain
         ' A grid still bound to a data source cannot have its rows cleared, so the binding is
         ' dropped before Columns.Clear and Rows.Clear.
         dgvStack.DataSource = Nothing
+        For Each oldRow As DataGridViewRow In dgvStack.Rows
+            If oldRow.Cells.Count > 1 AndAlso TypeOf oldRow.Cells(1).Value Is Bitmap AndAlso oldRow.Cells(1).Value IsNot _materialBitmaps.Prepreg Then
+                DirectCast(oldRow.Cells(1).Value, Bitmap).Dispose()
+            End If
+        Next
         dgvStack.Columns.Clear()
         dgvStack.Rows.Clear()
 
@@ -359,9 +364,10 @@ Partial Public Class frmMain
                 If dgvStructures.RowCount = 0 Then
                 Else
                     intRow = 0
+                    hti = dgvStructures.HitTest(e.X, e.Y)
 
-                    ' The numeric test is made on row 0, not on the clicked row.
-                    If IsNumeric(dgvStructures.Rows(intRow).Cells(0).Value) = True Then
+                    ' The numeric test is made on the clicked row.
+                    If hti.Type = DataGridViewHitTestType.Cell AndAlso IsNumeric(dgvStructures.Rows(hti.RowIndex).Cells(0).Value) = True Then
 
                         hti = dgvStructures.HitTest(e.X, e.Y)
                         If hti.Type = DataGridViewHitTestType.Cell Then
