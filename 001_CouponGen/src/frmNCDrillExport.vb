@@ -25,8 +25,9 @@ Public Class frmNCDrillExport
     Private Sub btnBrowseDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseDirectory.Click
         Dim folderDlg As New FolderBrowserDialog
         folderDlg.ShowNewFolderButton = True
-        folderDlg.ShowDialog()
-        txtDirectoryPath.Text = folderDlg.SelectedPath.ToString()
+        If folderDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            txtDirectoryPath.Text = folderDlg.SelectedPath.ToString()
+        End If
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
@@ -49,6 +50,7 @@ Public Class frmNCDrillExport
                 si.Arguments = strPathNoFile
                 System.Diagnostics.Process.Start(si)
             End If
+            frmSuccess.Dispose()
 
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
