@@ -12,6 +12,7 @@ Public Class frmNewCouponProperties
     Private _intLayerCount As Integer
     Private _arrLayerType() As CStackup.structLayerType
     Private _blnSymmetry As Boolean = False
+    Private _blnShowingLayer As Boolean = False
     ''' <summary>
     ''' These are the form heights without and with the mixed processing group, 102 pixels apart.
     ''' </summary>
@@ -135,6 +136,7 @@ Public Class frmNewCouponProperties
             frmMixedLayer.ShowInTaskbar = True
             frmMixedLayer.StartPosition = FormStartPosition.CenterParent
             frmMixedLayer.ShowDialog()
+            frmMixedLayer.Dispose()
 
         End If
 
@@ -185,17 +187,22 @@ Public Class frmNewCouponProperties
         Dim struc As CStackup.structLayerType = _arrLayerType(i)
         ' A layer type outside these three cases leaves the radio buttons and the picture
         ' unchanged.
-        Select Case struc.LayerType
-            Case CConstants.eLAYERTYPE.Signal
-                RadioButton_Signal.Checked = True
-                picLayerType.Image = _materialBitmaps.CopperSignal
-            Case CConstants.eLAYERTYPE.Plane
-                RadioButton_Plane.Checked = True
-                picLayerType.Image = _materialBitmaps.CopperPlane
-            Case CConstants.eLAYERTYPE.Mixed
-                RadioButton_Mixed.Checked = True
-                picLayerType.Image = _materialBitmaps.CopperMixed
-        End Select
+        _blnShowingLayer = True
+        Try
+            Select Case struc.LayerType
+                Case CConstants.eLAYERTYPE.Signal
+                    RadioButton_Signal.Checked = True
+                    picLayerType.Image = _materialBitmaps.CopperSignal
+                Case CConstants.eLAYERTYPE.Plane
+                    RadioButton_Plane.Checked = True
+                    picLayerType.Image = _materialBitmaps.CopperPlane
+                Case CConstants.eLAYERTYPE.Mixed
+                    RadioButton_Mixed.Checked = True
+                    picLayerType.Image = _materialBitmaps.CopperMixed
+            End Select
+        Finally
+            _blnShowingLayer = False
+        End Try
 
         _frmMainRef.HighlightLayerInStackGrid(struc.LayerNumber)
 
@@ -217,7 +224,7 @@ Public Class frmNewCouponProperties
             _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.None
 
             ' The check box is read directly here, not _blnSymmetry.
-            If chkSymmetry.Checked Then
+            If chkSymmetry.Checked AndAlso Not _blnShowingLayer Then
                 _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.Signal
                 _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.None
             End If
@@ -248,7 +255,7 @@ Public Class frmNewCouponProperties
             _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.Plane
             _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.None
 
-            If chkSymmetry.Checked Then
+            If chkSymmetry.Checked AndAlso Not _blnShowingLayer Then
                 _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.Plane
                 _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.None
             End If
@@ -274,7 +281,7 @@ Public Class frmNewCouponProperties
         ' unchecked.
         ExpandForm_ShowMixedMode()
 
-        If RadioButton_Mixed.Checked Then
+        If RadioButton_Mixed.Checked AndAlso Not _blnShowingLayer Then
             SetMixedLayer()
         End If
 
