@@ -42,7 +42,9 @@ Public Class frmSplashScreen
         Dim g As Graphics = e.Graphics
 
         g.DrawImage(imgSplash, New Rectangle(0, 0, Me.Width, Me.Height))
-        g.DrawString("2024", New Font("Arial", 24, FontStyle.Bold), New SolidBrush(Color.FromArgb(128, 33, 47, 100)), 630, 152)
+        Using yearFont As New Font("Arial", 24, FontStyle.Bold), yearBrush As New SolidBrush(Color.FromArgb(128, 33, 47, 100))
+            g.DrawString("2024", yearFont, yearBrush, 630, 152)
+        End Using
     End Sub
 
 
