@@ -15,6 +15,8 @@ Public Class frmStructurePatternInfo
 
     Private Sub frmStructurePatternInfo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
+        Me.KeyPreview = True
+
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
