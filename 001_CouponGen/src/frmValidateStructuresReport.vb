@@ -53,6 +53,7 @@ Public Class frmValidateStructuresReport
             .StartPosition = FormStartPosition.CenterParent
             .ShowInTaskbar = True
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -62,6 +63,7 @@ Public Class frmValidateStructuresReport
         With New frmReferenceLayersMessage
             .StartPosition = FormStartPosition.CenterParent
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
