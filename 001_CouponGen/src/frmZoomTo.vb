@@ -32,12 +32,13 @@ Public Class frmZoomTo
 #Region "CommitZoomValue_And_Close ******************************************************"
     ''' <summary>
     ''' An empty box closes without changing the zoom. Any other text must parse as a number, or
-    ''' CSng throws before the dialog closes.
+    ''' the dialog stays open without changing the zoom.
     ''' </summary>
     Private Sub CommitZoomValue_And_Close()
 
         If txtPercent.Text.Length > 0 Then
-            Dim znum As Single = CSng(txtPercent.Text)
+            Dim znum As Single
+            If Not Single.TryParse(txtPercent.Text, znum) Then Return
             ' The box holds a percentage and ZoomTo takes a factor, so 150 becomes 1.5.
             _gfxSurfaceRef.ZoomTo(znum / 100)
         End If
@@ -94,7 +95,7 @@ Public Class frmZoomTo
 
     Private Sub dlgZoomTo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        ' Shows the zoom as a percentage in the current culture, which is also what CSng parses on
+        ' Shows the zoom as a percentage in the current culture, which is also what TryParse reads on
         ' commit. A factor of 0.75 shows as 75.
         txtPercent.Text = (_gfxSurfaceRef.CurrentZoomValue * 100).ToString
         txtPercent.ScrollToCaret()
