@@ -228,15 +228,16 @@ Partial Public Class CStructuresMain
                                  ByVal sngLoss_SignalPad_Size As Single, ByVal sngLoss_AntiPad_Additional As Single, ByVal sngLoss_ViaHole_Size As Single)
 
 
-        Dim intIndex As Integer
-        ' Matches on Structure_Number and stops at the first hit. intIndex starts at 0 and keeps
-        ' that value when no entry has this number.
+        Dim intIndex As Integer = -1
+        ' Matches on Structure_Number and stops at the first hit. intIndex starts at -1 and keeps
+        ' that value when no entry has this number, in which case nothing is updated.
         For idx As Integer = 0 To StructuresMasterColl.Count - 1 Step 1
             If intNumber = StructuresMasterColl(idx).Structure_Number Then
                 intIndex = idx
                 Exit For
             End If
         Next
+        If intIndex < 0 Then Exit Sub
         StructuresMasterColl(intIndex).Structure_Name = strName
         StructuresMasterColl(intIndex).Structure_Number = intNumber
         StructuresMasterColl(intIndex).Structure_W1 = ConvertValueUnits(sngW1, fileUnits, Current_Units)
@@ -346,68 +347,68 @@ Partial Public Class CStructuresMain
                 tWriter.WriteStartElement("PARAM_W1")
                 ' Lengths are stored in inches whatever the caller's units are. The reader
                 ' converts them back using the UNITS tag.
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_W1, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_W1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_W2")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_W2, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_W2, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_S1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_S1, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_S1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_G1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_G1, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_G1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_G2")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_G2, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_G2, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_D1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_D1, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_D1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
 
                 tWriter.WriteStartElement("PARAM_T1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_T1, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_T1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_O1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_O1, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_O1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("TARGET_IMP")
-                tWriter.WriteValue(tmpStructure.TargetImpedance.ToString)
+                tWriter.WriteValue(tmpStructure.TargetImpedance.ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("TARGET_TOL")
-                tWriter.WriteValue(tmpStructure.TargetTolerance.ToString)
+                tWriter.WriteValue(tmpStructure.TargetTolerance.ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_TRACE_WIDTH_PROBE_EXIT")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Trace_Width_Probe_Exit, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Trace_Width_Probe_Exit, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_TRACE_WIDTH_LEAD_IN")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Trace_Width_Lead_In, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Trace_Width_Lead_In, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_SET2SEIL_TRACE_SEPARATION")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_SET2SEIL_Trace_Separation, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_SET2SEIL_Trace_Separation, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_SIGNAL_PAD_SIZE")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Signal_Pad_Size, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Signal_Pad_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_ANTIPAD_ADDITIONAL_SIZE")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_AntiPad_Additional_Size, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_AntiPad_Additional_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_VIA_HOLE_SIZE")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Via_Hole_Size, a_CurrentUnits, eUNITS.INCH).ToString)
+                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Via_Hole_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 ' The reader has no case for these two tags, so they are ignored on load.
