@@ -476,7 +476,13 @@ Partial Public Class CCouponEngine
                 ' even as 128. Values outside 0 to 1 give an alpha that Color.FromArgb rejects
                 ' with an exception.
                 intAlpha = CInt(255.0F * CopperThievingExclusion_Overlay_Opacity)
-                a_gfx.FillRegion(New SolidBrush(Color.FromArgb(intAlpha, 255, 0, 0)), rgnCombined)
+                Try
+                    Using objBrush As New SolidBrush(Color.FromArgb(intAlpha, 255, 0, 0))
+                        a_gfx.FillRegion(objBrush, rgnCombined)
+                    End Using
+                Finally
+                    rgnCombined.Dispose()
+                End Try
             End If
 
         End If
