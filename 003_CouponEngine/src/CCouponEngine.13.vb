@@ -296,7 +296,8 @@ Partial Public Class CCouponEngine
 		If (File.Exists(a_strFileName) = False) Then
 			' When the file is absent, default settings are first written to defaultconfig.ccg in
 			' the roaming app-data folder.
-			SaveConfigProperties(ApplicationSettings.MConstants._strUSER_APPDATA_ROAMING_CGEN_PATH + "defaultconfig.ccg")
+			a_strFileName = ApplicationSettings.MConstants._strUSER_APPDATA_ROAMING_CGEN_PATH + "defaultconfig.ccg"
+			SaveConfigProperties(a_strFileName)
 		End If
 
 		Dim xmlreader As New XmlTextReader(a_strFileName)
