@@ -87,8 +87,16 @@ Partial Public Class CCouponEngine
             ' Closing releases the file handle even after a partial write, so the file can be
             ' written again without restarting.
             If xmlWriter Is Nothing = False Then
-                xmlWriter.Flush()
-                xmlWriter.Close()
+                ' The message above already reports the failure, so errors while flushing or
+                ' closing are not passed on.
+                Try
+                    xmlWriter.Flush()
+                Catch
+                End Try
+                Try
+                    xmlWriter.Close()
+                Catch
+                End Try
             End If
         End Try
     End Sub
