@@ -100,7 +100,7 @@ Partial Public Class CCouponEngine
         a_xmlwriter.WriteValue(GerberExport_A_IdentUpper_Suffix)
         a_xmlwriter.WriteFullEndElement()
 
-        a_xmlwriter.WriteStartElement("GERBER_FILE_IDENT_TOP_SUFFIX")
+        a_xmlwriter.WriteStartElement("GERBER_FILE_IDENT_BOTTOM_SUFFIX")
         a_xmlwriter.WriteValue(GerberExport_A_IdentLower_Suffix)
         a_xmlwriter.WriteFullEndElement()
 
@@ -503,29 +503,28 @@ CHECK_LAST_LAYER:
         Dim sngUserText_RightLimit As Single = -1000000
         Dim sngUserText_BottomLimit As Single = 1000000
 
-        ' Each USER_TEXT string overwrites the four limits rather than widening them, so only the
-        ' last USER_TEXT string in GerberStringList sets the rectangle. Strings on any layer are
-        ' considered.
+        ' Each USER_TEXT string in GerberStringList gets its own keep-out rectangle, so every
+        ' USER_TEXT string is covered. Strings on any layer are considered.
         For Each gerberstring As CCouponGerberString In GerberStringList
             If gerberstring.TextType = MConstants_MISC.eTEXTTYPE.USER_TEXT Then
                 sngUserText_LeftLimit = gerberstring.String_LeftExtent - (UserCouponTextStrokeSize / 2)
                 sngUserText_BottomLimit = gerberstring.String_BottomExtent - (UserCouponTextStrokeSize / 2)
                 sngUserText_RightLimit = gerberstring.String_RightExtent + (UserCouponTextStrokeSize / 2)
                 sngUserText_TopLimit = gerberstring.String_TopExtent + (UserCouponTextStrokeSize / 2)
+                ' Y grows upward: Y is the bottom edge and the height runs up to the top. Half the
+                ' stroke widens each side, then the clearance is subtracted on the left and bottom
+                ' and added on the right. The top gets no clearance here. Example: stroke 8,
+                ' clearance 10, extents bottom 50 and top 70 give Y = 36 and height |36 - 74| = 38.
+                Dim rectfUserText As New RectangleF(sngUserText_LeftLimit - CopperThievingMinClearance, sngUserText_BottomLimit - CopperThievingMinClearance, sngUserText_RightLimit + CopperThievingMinClearance - (sngUserText_LeftLimit - CopperThievingMinClearance), Math.Abs(sngUserText_BottomLimit - CopperThievingMinClearance - sngUserText_TopLimit))
+                Dim regControlledImpedanceText As New Region(rectfUserText)
+                ' The clone must be taken before Transform_Region_Thou_Scale changes
+                ' regControlledImpedanceText in place. The _InThouScale copy therefore keeps the
+                ' untransformed coordinates, and the other region carries the transformed ones.
+                Dim regControlledImpedanceText_InThouScale As Region = regControlledImpedanceText.Clone
+                Transform_Region_Thou_Scale(regControlledImpedanceText)
+                AddCopperThievingKeepOut_Region_MasterList(regControlledImpedanceText, regControlledImpedanceText_InThouScale, MConstants_MISC.eREGIONTYPE.USERTEXTAREA, pintLayerNumber)
             End If
         Next
-        ' Y grows upward: Y is the bottom edge and the height runs up to the top. Half the stroke
-        ' widens each side, then the clearance is subtracted on the left and bottom and added on
-        ' the right. The top gets no clearance here. Example: stroke 8, clearance 10, extents
-        ' bottom 50 and top 70 give Y = 36 and height |36 - 74| = 38.
-        Dim rectfUserText As New RectangleF(sngUserText_LeftLimit - CopperThievingMinClearance, sngUserText_BottomLimit - CopperThievingMinClearance, sngUserText_RightLimit + CopperThievingMinClearance - (sngUserText_LeftLimit - CopperThievingMinClearance), Math.Abs(sngUserText_BottomLimit - CopperThievingMinClearance - sngUserText_TopLimit))
-        Dim regControlledImpedanceText As New Region(rectfUserText)
-        ' The clone must be taken before Transform_Region_Thou_Scale changes
-        ' regControlledImpedanceText in place. The _InThouScale copy therefore keeps the
-        ' untransformed coordinates, and the other region carries the transformed ones.
-        Dim regControlledImpedanceText_InThouScale As Region = regControlledImpedanceText.Clone
-        Transform_Region_Thou_Scale(regControlledImpedanceText)
-        AddCopperThievingKeepOut_Region_MasterList(regControlledImpedanceText, regControlledImpedanceText_InThouScale, MConstants_MISC.eREGIONTYPE.USERTEXTAREA, pintLayerNumber)
     End Sub
 
     Private Sub Generate_CopperThievingKeepOut_Regions_RIE_Text(ByVal pintLayerNumber As Integer)
