@@ -143,6 +143,7 @@ End Sub
     ''' </summary>
     Public Sub Draw(ByRef pgfx As Graphics, ByRef padColor As Color)
 
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
     Select Case Me.PadShape
         Case eSHAPE.ROUND
@@ -163,6 +164,7 @@ End Sub
 ''' Draws exactly as Draw does. Any transparency comes only from the alpha of padColor.
 ''' </summary>
 Public Sub DrawTransparencyMode(ByRef pgfx As Graphics, ByRef padColor As Color)
+    If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
     _clrBrush = New SolidBrush(padColor)
     Select Case Me.PadShape
         Case eSHAPE.ROUND
