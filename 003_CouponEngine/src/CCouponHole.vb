@@ -144,5 +144,7 @@ Public NotInheritable Class CCouponHole
         a_gfx.SmoothingMode = SmoothingMode.AntiAlias
         a_gfx.FillEllipse(clrBrush, HoleCenterPoint.X - _sngRadius, HoleCenterPoint.Y - _sngRadius, _
          HoleSize.Width, HoleSize.Height)
+        clrBrush.Dispose()
+        clrOutline.Dispose()
     End Sub
 End Class
