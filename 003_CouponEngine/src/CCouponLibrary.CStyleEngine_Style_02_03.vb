@@ -138,8 +138,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     'find the index of a ground pad that the signal pad can connect to
                     intConjunctGroundPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(intSignalPadIndex).SignalID, objStruct.SignalLayer1)
 
-                    ' This branch keys the structure by Structure_ID, while every other branch
-                    ' below uses the 1-based position i + 1.
+                    ' This branch, like every other branch below, keys the structure by its
+                    ' Structure_ID, which the CITS export looks the grouped list up by.
                     iProcessedStructureIndex = objStruct.Structure_ID
                     Me.Add_Structure_SingleEnded(iProcessedStructureIndex, intSignalPadIndex, intConjunctGroundPadIndex, objStruct)
                     se_structs.Add(iProcessedStructureIndex)
@@ -163,7 +163,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     Dim iPad1GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
                     Dim iPad2GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
 
-                    iProcessedStructureIndex = i + 1
+                    iProcessedStructureIndex = objStruct.Structure_ID
                     ' Above or below is decided from the pair's first pad alone. Each pad's
                     ' ground attachment is looked up separately above.
                     If IsSignalAboveOrBelowGND(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
                     'find the index of a ground pad that the signal pad can connect to
                     intConjunctGroundPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(intSignalPadIndex).SignalID, objStruct.SignalLayer1)
-                    iProcessedStructureIndex = i + 1
+                    iProcessedStructureIndex = objStruct.Structure_ID
                     Me.Add_Structure_SingleEnded_Coplanar_Waveguide(iProcessedStructureIndex, intSignalPadIndex, intConjunctGroundPadIndex, objStruct)
                     se_structs.Add(iProcessedStructureIndex)
 
@@ -219,7 +219,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     Dim iPad1GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
                     Dim iPad2GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
 
-                    iProcessedStructureIndex = i + 1
+                    iProcessedStructureIndex = objStruct.Structure_ID
                     If IsSignalAboveOrBelowGND(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         'signal pads are above the GND pads
                         Add_Structure_Diff_Coplanar_Waveguide_Above(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex,
@@ -250,7 +250,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     Dim iPad1GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
                     Dim iPad2GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
 
-                    iProcessedStructureIndex = i + 1
+                    iProcessedStructureIndex = objStruct.Structure_ID
                     If IsSignalAboveOrBelowGND(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         'signal pads are above the GND pads
                         Add_Structure_Broadside_Above(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex,
