@@ -90,6 +90,7 @@ Public NotInheritable Class CCouponOutline
         ' Square caps extend the stroke half the width past each end point. For example, a
         ' width of 10 from (0,0) to (100,0) covers x from -5 to 105. A new pen is built on
         ' every call, so width changes made after construction take effect.
+        If _clrThicknessPen_Square IsNot Nothing Then _clrThicknessPen_Square.Dispose()
         _clrThicknessPen_Square = New Pen(traceColor, OutlineWidth) With _
          {
           .StartCap = LineCap.Square,
