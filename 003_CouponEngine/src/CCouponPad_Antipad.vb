@@ -164,6 +164,7 @@ Public NotInheritable Class CCouponPad_Antipad
     ''' hard. A shape outside the three cases draws nothing.
     ''' </summary>
     Public Sub Draw(ByRef a_gfx As Graphics, ByRef padColor As Color)
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
 
         Select Case PadShape
@@ -195,6 +196,7 @@ Public NotInheritable Class CCouponPad_Antipad
     ''' padColor.
     ''' </summary>
     Public Sub DrawTransparencyMode(ByRef a_gfx As Graphics, ByRef padColor As Color)
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
 
         Select Case PadShape
