@@ -126,6 +126,7 @@ Public NotInheritable Class CCouponPad_CoplanarGround
         path.AddEllipse(New RectangleF(a_pntPadPosition.X - PadRadius, a_pntPadPosition.Y - PadRadius, _
          a_pntPadSize.Width, a_pntPadSize.Height))
         _region = New Region(path)
+        path.Dispose()
     End Sub
 
     ''' <summary>
@@ -154,6 +155,7 @@ Public NotInheritable Class CCouponPad_CoplanarGround
     ''' cached at construction. AntiAlias stays set on the caller's Graphics.
     ''' </summary>
     Public Sub Draw(ByRef a_gfx As Graphics, ByRef padColor As Color)
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
         a_gfx.SmoothingMode = SmoothingMode.AntiAlias
         a_gfx.FillEllipse(_clrBrush, PadCenterPoint.X - PadRadius, PadCenterPoint.Y - PadRadius, _
@@ -164,6 +166,7 @@ Public NotInheritable Class CCouponPad_CoplanarGround
     ''' The fill is the same as in Draw. Transparency comes only from the alpha of padColor.
     ''' </summary>
     Public Sub DrawTransparencyMode(ByRef a_gfx As Graphics, ByRef padColor As Color)
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
         a_gfx.SmoothingMode = SmoothingMode.AntiAlias
         a_gfx.FillEllipse(_clrBrush, PadCenterPoint.X - PadRadius, PadCenterPoint.Y - PadRadius, _
