@@ -169,6 +169,7 @@ Public NotInheritable Class CCouponPad_Ground
 
 
     Public Sub Draw(ByRef a_gfx As Graphics, ByRef padColor As Color)
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
         ' None is set first so the rectangular shapes fill without antialiasing. ROUND
         ' switches to AntiAlias. Whichever mode was set last stays on the caller's Graphics.
@@ -190,6 +191,7 @@ Public NotInheritable Class CCouponPad_Ground
     End Sub
 
     Public Sub DrawTransparencyMode(ByRef a_gfx As Graphics, ByRef padColor As Color)
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(padColor)
         ' The fill is the same as in Draw, including the smoothing order. Transparency comes
         ' only from the alpha of padColor.
