@@ -145,8 +145,7 @@ Public NotInheritable Class CCouponPad_Signal
     End Property
 
     ''' <summary>
-    ''' Creates no brush and no hit-test region. Only the parameterized constructor sets up
-    ''' those two.
+    ''' Creates no hit-test region. Only the parameterized constructor sets up that region.
     ''' </summary>
     Public Sub New()
         'on new instantiation, place default values into all the object's attribute private global variables
@@ -164,6 +163,8 @@ Public NotInheritable Class CCouponPad_Signal
         ' With the default size of 0 by 0, both halves are 0.
         _sngHalfPadWidth = PadSize.Width / 2
         _sngHalfPadHeight = PadSize.Height / 2
+
+        _clrBrush = New SolidBrush(Color.White)
 
         _traceRoutingDirection = eTRACE_ROUTING_DIRECTION.NONE
     End Sub
@@ -201,9 +202,10 @@ Public NotInheritable Class CCouponPad_Signal
             Case eSHAPE.ROUND
                 ' Round pads hit-test on the ellipse inscribed in the same box, so the corners
                 ' of the box do not count as hits.
-                Dim pPath As New GraphicsPath()
-                pPath.AddEllipse(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_pntPadSize.Width, a_pntPadSize.Height))
-                _region = New Region(pPath)
+                Using pPath As New GraphicsPath()
+                    pPath.AddEllipse(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_pntPadSize.Width, a_pntPadSize.Height))
+                    _region = New Region(pPath)
+                End Using
             Case eSHAPE.RECTANGLE
                 _region = New Region(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_pntPadSize.Width, a_pntPadSize.Height))
         End Select
