@@ -16,8 +16,8 @@ Public NotInheritable Class CCouponPad_Thieving
     Private Shadows _ePadShape As MConstants_MISC.eSHAPE
     Private Shadows _ePadType As MConstants_MISC.ePADTYPE
     ''' <summary>
-    ''' These halves are computed only in the constructors. The PadSize setter does not refresh
-    ''' them, so Draw offsets by the size given at construction.
+    ''' These halves are computed in the constructors and refreshed by the PadSize setter, so Draw
+    ''' offsets by the current size.
     ''' </summary>
     Private Shadows _sngHalfPadWidth As Single
     Private Shadows _sngHalfPadHeight As Single
@@ -59,6 +59,8 @@ Public NotInheritable Class CCouponPad_Thieving
         End Get
         Set(ByVal value As SizeF)
             _szePadSize = value
+            _sngHalfPadWidth = value.Width / 2
+            _sngHalfPadHeight = value.Height / 2
         End Set
     End Property
     Public Shadows Property Style() As MConstants_MISC.ePAD_AND_TRACE_RENDERING_STYLE
@@ -118,6 +120,7 @@ Public NotInheritable Class CCouponPad_Thieving
     ''' </summary>
     Public Sub Draw(ByRef a_gfx As Graphics, ByRef PadColor As Color)
         'Store the color in a brush
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(PadColor)
         'Draw the Pad
         If PadShape = MConstants_MISC.eSHAPE.ROUND Then
@@ -138,6 +141,7 @@ Public NotInheritable Class CCouponPad_Thieving
     Public Sub DrawTransparencyMode(ByRef a_gfx As Graphics, ByRef PadColor As Color)
 
         'Store the color in a brush
+        If _clrBrush IsNot Nothing Then _clrBrush.Dispose()
         _clrBrush = New SolidBrush(PadColor)
         'Draw the Pad
         If PadShape = MConstants_MISC.eSHAPE.ROUND Then
