@@ -108,6 +108,7 @@ Public NotInheritable Class CCouponPlane
 
         'display the plane fill
         a_gfx.FillRectangle(fillBrush, CenterPoint.X - CSng(PlaneLength / 2.0), CenterPoint.Y - CSng(PlaneWidth / 2.0), PlaneLength, PlaneWidth)
+        fillBrush.Dispose()
     End Sub
     Public Sub Draw_TransparentMode(ByRef a_gfx As Graphics, ByRef traceColor As Color)
         ' The alpha of 128 replaces the alpha of traceColor, so the plane always draws about half
@@ -116,5 +117,6 @@ Public NotInheritable Class CCouponPlane
 
         'display the plane fill
         a_gfx.FillRectangle(fillBrush, CenterPoint.X - CSng(PlaneLength / 2.0), CenterPoint.Y - CSng(PlaneWidth / 2.0), PlaneLength, PlaneWidth)
+        fillBrush.Dispose()
     End Sub
 End Class 'cplane
