@@ -212,8 +212,8 @@ Public Class CExportEngine_NCDrill
 
         ' With four fixed decimals, removing the point gives an implied-decimal integer: 12.5
         ' becomes 12.5000, then 125000.
-        Dim m_strX As String = Replace(posX.ToString("N", m_myNumberFormat), ".", "")
-        Dim m_strY As String = Replace(posY.ToString("N", m_myNumberFormat), ".", "")
+        Dim m_strX As String = Replace(posX.ToString("F", m_myNumberFormat), ".", "")
+        Dim m_strY As String = Replace(posY.ToString("F", m_myNumberFormat), ".", "")
 
         ret_sbHoleTCode.Append(_holesTCodeArray(a_holesTCodeIndex).TCode & Chr(13) & Chr(10))
         ret_sbHoleTCode.Append("X" & m_strX & "Y" & m_strY)
