@@ -470,7 +470,7 @@ End Property
                 lineSeg.StartPoint = New PointF(sngStartPointX, sngStartPointY)
                 lineSeg.EndPoint = New PointF(sngEndPointX, sngEndPointY)
                 Dim sngNewStartPntX As Single
-                If i = 0 Then
+                If i > 0 Then
                     sngNewStartPntX = lineSeg.StartPoint.X + intCurrentCharacterPosition
                 Else
                     sngNewStartPntX = lineSeg.StartPoint.X
