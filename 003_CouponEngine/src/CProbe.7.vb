@@ -102,8 +102,6 @@ Partial Public NotInheritable Class CProbe
         _ProbeFootPrintArray_ATLAS_DELTA_L3(16).Type = ePADTYPE.NONE
         _ProbeFootPrintArray_ATLAS_DELTA_L3(16).Shape = eSHAPE.ROUND
 
-        ReDim Preserve _ProbeFootPrintArray_ATLAS_DELTA_L3(UBound(_ProbeFootPrintArray_ATLAS_DELTA_L3) + 1)
-
     End Sub
 
 #End Region
