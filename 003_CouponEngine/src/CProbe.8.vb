@@ -246,9 +246,5 @@ Partial Public NotInheritable Class CProbe
       _ProbeFootPrintArray_ATLAS_DELTA_L4(40).Type = ePADTYPE.NONE
       _ProbeFootPrintArray_ATLAS_DELTA_L4(40).Shape = eSHAPE.ROUND
 
-      ' This grows the array once more without filling the new slot. UBound ends at 41, and index
-      ' 41 keeps the default values of its fields.
-      ReDim Preserve _ProbeFootPrintArray_ATLAS_DELTA_L4(UBound(_ProbeFootPrintArray_ATLAS_DELTA_L4) + 1)
-
    End Sub
 End Class
