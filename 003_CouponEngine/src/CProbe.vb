@@ -67,6 +67,10 @@ Partial Public NotInheritable Class CProbe
         _ProbeFootPrintArray_ATLAS_GGB_SET2DIL = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
         _ProbeFootPrintArray_ATLAS_GGB_SET2DIL_REVERSE = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
         _ProbeFootPrintArray_ATLAS_SPP = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
+        _ProbeFootPrintArray_ATLAS_DELTA_L3 = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
+        _ProbeFootPrintArray_ATLAS_DELTA_L3_REVERSE = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
+        _ProbeFootPrintArray_ATLAS_DELTA_L4 = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
+        _ProbeFootPrintArray_ATLAS_DELTA_L4_REVERSE = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
         _ProbeFootPrintArray_ATLAS_POLAR_S21 = New MConstants_MISC.structPROBE_FOOTPRINT_DATA(0) {}
 
         ' This runs last so the selections set above are replaced with names the generators
