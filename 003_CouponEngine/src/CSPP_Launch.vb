@@ -154,7 +154,7 @@ Public Class CSPP_Launch
             ' Example: with a center of (0,0) in inches, (0,0.0585) rotated by -22.5 degrees gives
             ' about (0.0224,0.0540).
             pPntCoord = New PointF(_pntLaunchCenter.X, CSng(_pntLaunchCenter.Y + (0.0585F * sngFromInchesToCurrentUnits))) 'D sets @ 12 o'clock, relative to reference vector v.  
-            pPntCoord_RotatedSet = RotatePointAboutZeroOriginBy_ArbitraryAngle(pPntCoord, sngStitchLocationAngle)
+            pPntCoord_RotatedSet = RotatePointAboutAbitraryOrigin_ArbitraryAngle(pPntCoord, _pntLaunchCenter, sngStitchLocationAngle)
             pPntCoord = pPntCoord_RotatedSet
             _pntStitchingHoleArrayList.Add(pPntCoord)
             sngStitchLocationAngle -= 45
@@ -164,6 +164,8 @@ Public Class CSPP_Launch
         ' these steps would rotate the offset as well.
         pPntCoord_RotatedSet = RotatePointAboutZeroOrigin(_pntGroundContactBodyStart)
         _pntGroundContactBodyStart = pPntCoord_RotatedSet
+        pPntCoord_RotatedSet = RotatePointAboutZeroOrigin(_pntLaunchCenter)
+        _pntLaunchCenter = pPntCoord_RotatedSet
 
         pPntCoord_RotatedSet = RotatePointAboutZeroOrigin(_pntGroundContactBodyEnd)
         _pntGroundContactBodyEnd = pPntCoord_RotatedSet
