@@ -284,7 +284,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' whatever sign the footprint X has.
         pntViaPad2 = New PointF(pntPad4.X + System.Math.Abs(pntPadOffsetP.X), ppntSignalPadPosition.Y + pntPadOffsetP.Y)
         pntViaPad3 = New PointF(pntPad4Stub.X, pntPad4Stub.Y)
-        pntViaPad4 = New PointF(pntPad4Stub.X + System.Math.Abs(pntPadOffsetN.X), ppntSignalPadPosition.Y + System.Math.Abs(pntPadOffsetN.Y))
+        pntViaPad4 = New PointF(pntPad4Stub.X + System.Math.Abs(pntPadOffsetN.X), ppntSignalPadPosition.Y + pntPadOffsetN.Y)
 
         '!-------------------------------------------------------------------------------------------------------------
         '! SIGNAL VIAS (2 CORNERS)
