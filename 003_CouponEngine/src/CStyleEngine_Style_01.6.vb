@@ -251,7 +251,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' pad, whatever the sign of the offset in the footprint.
         ptTopEndGroundPadPosition = New PointF(ptPad1Trace_Pt6.X + Abs(ptPad3_DiffWizard.X), ppntSignalPadPosition.Y + ptPad3_DiffWizard.Y)
         ptBottomEndSignalPadPosition = New PointF(ptPad3Trace_Pt6.X, ptPad3Trace_Pt6.Y)
-        ptBottomEndGroundPadPosition = New PointF(ptPad3Trace_Pt6.X + Abs(ptPad4_DiffWizard.X), ppntSignalPadPosition.Y + Abs(ptPad4_DiffWizard.Y))
+        ptBottomEndGroundPadPosition = New PointF(ptPad3Trace_Pt6.X + Abs(ptPad4_DiffWizard.X), ppntSignalPadPosition.Y + ptPad4_DiffWizard.Y)
 
         If pLayer.LayerType = CConstants.eLAYERTYPE.LAYER_PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             CEngineRef.Add_AntiPad(ptTopEndSignalPadPosition, eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
