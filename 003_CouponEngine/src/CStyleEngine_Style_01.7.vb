@@ -198,11 +198,11 @@ SKIP_COPLANAR_TRACE_GENERATION:
     '' Generate the left positive and negative pads
     Dim pntdleft_diffsigpad1_pos As New Drawing.PointF(pntd1psig_trace_end_pos_3.X, pntd1psig_trace_end_pos_3.Y)
     ' Math.Abs on the X offset always puts the far ground pad at +X from its signal pad, whatever
-    ' the footprint's sign. pad2 keeps the signed footprint(2) Y, while pad4 uses the absolute
+    ' the footprint's sign. pad2 keeps the signed footprint(2) Y, and pad4 keeps the signed
     ' footprint(3) Y.
     Dim pntdleft_diffsigpad2_pos As New Drawing.PointF(pntd1psig_trace_end_pos_3.X + Math.Abs(pntdiff_sigpad1_pos.X), ppntSignalPadPosition.Y + pntdiff_sigpad1_pos.Y)
     Dim pntdleft_diffsigpad3_pos As New Drawing.PointF(pntd1nsig_trace_end_pos_3.X, pntd1nsig_trace_end_pos_3.Y)
-    Dim pntdleft_diffsigpad4_pos As New Drawing.PointF(pntd1nsig_trace_end_pos_3.X + Math.Abs(pntdiff_sigpad2_pos.X), ppntSignalPadPosition.Y + Math.Abs(pntdiff_sigpad2_pos.Y))
+    Dim pntdleft_diffsigpad4_pos As New Drawing.PointF(pntd1nsig_trace_end_pos_3.X + Math.Abs(pntdiff_sigpad2_pos.X), ppntSignalPadPosition.Y + pntdiff_sigpad2_pos.Y)
 
     ' Far-end anti-pads, again only on plane layers.
     If pLayer.LayerType <> CConstants.eLAYERTYPE.PLANE AndAlso Not CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then GoTo SKIP_SIGNAL_COPPAD_GENERATION
