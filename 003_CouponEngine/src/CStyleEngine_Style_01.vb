@@ -325,7 +325,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             CEngineRef.STYLE1_StructuresRight_Extent = _sngStructuresRightExtent
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
