@@ -252,17 +252,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         '           Define the signal pad 1 + signal pad 2 trace anchor points
 
         ' Define the trace Y limits around the signal pad center line
-        sngTopTraceY1 = sngSignalPadCenterLine - sngTraceWidth / 2
+        sngTopTraceY1 = sngSignalPadCenterLine - If(sngApertureSize < 0, -1, 1) * sngTraceWidth / 2
         ' Y1 and Y2 are trace centerlines set (W1 + S1)/2 either side of the pad center line,
         ' so the edge-to-edge gap between the pair is exactly S1. For W1 = 0.005 and S1 =
         ' 0.007 the centerlines sit 0.012 apart and the gap is 0.007.
-        sngTopTraceY2 = sngSignalPadCenterLine + sngTraceWidth / 2
+        sngTopTraceY2 = sngSignalPadCenterLine + If(sngApertureSize < 0, -1, 1) * sngTraceWidth / 2
 
         ' Reused as both the X run and the Y drop of each fan-in jog, so the jogs run at 45
-        ' degrees. It equals aperture/2 minus (W1 + S1)/2. With an aperture of 0.1 and W1 + S1
+        ' degrees. It equals the aperture's magnitude/2 minus (W1 + S1)/2. With an aperture of 0.1 and W1 + S1
         ' of 0.012 it is 0.044, so trace 1 runs from the pad at (X, Y) to (X + 0.044, Y +
         ' 0.044).
-        sngTopTraceLength = sngTopTraceY1 - ppntSignalPadPosition.Y
+        sngTopTraceLength = If(sngApertureSize < 0, ppntSignalPadPosition.Y - sngTopTraceY1, sngTopTraceY1 - ppntSignalPadPosition.Y)
         ' reuse the same value
 
         sngTopTraceX = ppntSignalPadPosition.X + sngTopTraceLength
