@@ -294,9 +294,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' whatever the sign of the footprint X. Y keeps the sign of item 2.
         ptSignalHole2 = New PointF(ptTrace3End.X + Math.Abs(previous_ptsngSignal3Location.X), ppntSignalPadPosition.Y + previous_ptsngSignal3Location.Y)
         ptSignalHole3 = New PointF(ptTrace6End.X, ptTrace6End.Y)
-        ' Both offsets are absolute here, so this ground pad lies right of the end signal pad at a
-        ' Y no smaller than the pad Y, for any footprint sign.
-        ptSignalHole4 = New PointF(ptTrace6End.X + Math.Abs(ptsngSignal4Location.X), ppntSignalPadPosition.Y + Math.Abs(ptsngSignal4Location.Y))
+        ' The X offset is absolute here, so this ground pad lies right of the end signal pad for
+        ' any footprint sign. Y keeps the sign of item 3.
+        ptSignalHole4 = New PointF(ptTrace6End.X + Math.Abs(ptsngSignal4Location.X), ppntSignalPadPosition.Y + ptsngSignal4Location.Y)
 
         'ADD ROUND ANTI-PAD on signal end pads
         If eLayerType = StackLayerData.CConstants.eLAYERTYPE.REFPLANE_LAYER OrElse
