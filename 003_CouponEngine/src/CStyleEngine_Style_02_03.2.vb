@@ -173,7 +173,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   ' Top=10 and Bottom=30 in millimetres, y=10 maps to 1181.1 and y=30 to 393.7, which is the band
   ' from 10*39.3701 to 30*39.3701. That is why the probe point below only needs multiplying by
   ' sngFactor.
-  objAreaBoundariesRegion.Transform(New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor))
+  Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)
+   objAreaBoundariesRegion.Transform(objMatrix)
+  End Using
 
   ' "123L" is measured only for its height. That height places the first label one text height in
   ' from the left edge and one below the top.
@@ -241,6 +243,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
   Next C
 
+  objAreaBoundariesRegion.Dispose()
+
  End Sub
 
  ''' <summary>
@@ -266,7 +270,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
    Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
-  objAreaBoundariesRegion.Transform(New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor))
+  Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)
+   objAreaBoundariesRegion.Transform(objMatrix)
+  End Using
 
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
@@ -351,6 +357,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   arrStringCoordinates_Bottom.Clear()
   arrStringTextMaxLength_Bottom.Clear()
   arrStructureID_Bottom.Clear()
+  objAreaBoundariesRegion.Dispose()
 
  End Sub
 
@@ -377,7 +384,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
    Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
-  objAreaBoundariesRegion.Transform(New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor))
+  Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)
+   objAreaBoundariesRegion.Transform(objMatrix)
+  End Using
 
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
@@ -436,6 +445,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
   Next C
 
+  objAreaBoundariesRegion.Dispose()
+
  End Sub
 
  ''' <summary>
@@ -461,7 +472,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
    Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
-  objAreaBoundariesRegion.Transform(New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor))
+  Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)
+   objAreaBoundariesRegion.Transform(objMatrix)
+  End Using
 
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
@@ -537,6 +550,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   arrStringCoordinates_Bottom.Clear()
   arrStringTextMaxLength_Bottom.Clear()
   arrStructureID_Bottom.Clear()
+  objAreaBoundariesRegion.Dispose()
 
  End Sub
 
