@@ -41,7 +41,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim sqrdistanceFOMO1 As Single = _CEngineRef.GetSquareDistanceFromO1(LaunchPad1CenterPoint, LaunchPad2CenterPoint, sngO1)
             Dim sqrdistance As Single = sngO1
 
-            Dim sngVerticalTraceSpacing As Single = GetTraceYSpacing(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, intSignalLayer1, sngW1, 0, 0, 0, sngO1, a_structure.Structure_MainType)
+            Dim sngVerticalTraceSpacing As Single = GetTraceYSpacing(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, intSignalLayer1, sngW1, 0, sngO1, 0, 0, a_structure.Structure_MainType)
             Dim objAngleTraceDBDist = _CEngineRef.GetAngledTraceDragBackDistance(_CEngineRef.STYLE2_3_AngledTraceDistance)
 
             ' Below the ground the row grows toward smaller Y, so the spacing is negated here and
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim sqrdistanceFOMO1 As Single = _CEngineRef.GetSquareDistanceFromO1(LaunchPad1CenterPoint, LaunchPad2CenterPoint, sngO1)
             Dim sqrdistance As Single = sngO1
 
-            Dim sngVerticalTraceSpacing As Single = GetTraceYSpacing(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, intSignalLayer1, sngW1, 0, 0, 0, sngO1, a_structure.Structure_MainType)
+            Dim sngVerticalTraceSpacing As Single = GetTraceYSpacing(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, intSignalLayer1, sngW1, 0, sngO1, 0, 0, a_structure.Structure_MainType)
             Dim objAngleTraceDBDist = _CEngineRef.GetAngledTraceDragBackDistance(_CEngineRef.STYLE2_3_AngledTraceDistance)
 
             'Launch Pad (diff)
@@ -218,7 +218,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
 
             ''Update Maximum Vertcial Space Used 
-            UpdateVerticalSpaceUsed_DIFF(BLR2_P3.Y, sngW1, LaunchPad1CenterPoint.Y, MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.BELOWGND)
+            UpdateVerticalSpaceUsed_DIFF(BLR2_P3.Y, sngW1, LaunchPad1CenterPoint.Y, MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND)
 
             Assign_LabelID_To_SignalPad_Pair(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, _CEngineRef.SignalPadList(a_intStartSignalPad2Index).SignalID, _CEngineRef.SignalPadList(a_intEndSignalPad1Index).SignalID, _CEngineRef.SignalPadList(a_intEndSignalPad2Index).SignalID, a_intIDLabelID)
             Assign_Structure_To_Signal_SignalPad_Pair(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, _CEngineRef.SignalPadList(a_intStartSignalPad2Index).SignalID, _CEngineRef.SignalPadList(a_intEndSignalPad1Index).SignalID, _CEngineRef.SignalPadList(a_intEndSignalPad2Index).SignalID, intStructureID, intSignalLayer1, intSignalLayer2)
@@ -468,7 +468,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                             ' each side.
                             sngEdgeYSpacing += (sngW1 + sngD1 * 2 + sngG1 * 2)
 
-                        ElseIf (ControlledImpedanceStructures.CStructuresMain.IsTypeOnlySingleEndedCoplanarStrips(eStructureType).Item1) Then   ''' diff coplanar strip
+                        ElseIf (ControlledImpedanceStructures.CStructuresMain.IsTypeAnyCoplanarStrips(eStructureType)) Then   ''' diff coplanar strip
                             sngEdgeYSpacing += (sngW1 * 2 + sngS1 + sngD1 * 2 + sngG1 * 2)
                             'Decrement adjust incrementing SignalID by 2 (example. 2, 4, 6 etc)
                             k -= 2
