@@ -204,6 +204,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         Add_Structure_Diff_Coplanar_Waveguide_Below(TempID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, GndPad1Index, GndPad2Index, structure_data)
                     End If
                     GroupedLayerOnPlaneStructuresList.Add(TempID)
+                Else
+                    _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(M, structure_data.Structure_ID, structure_data.Structure_Name, structure_data.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.NoSpaceOrPadAvailable))
+                    Continue For
                 End If
             ElseIf IsTypeOnlyBroadside(structure_data.Structure_MainType) = True Then
                 ' Started 10/15/2019: Added code here to allow for proper start up of either broad side structure. The FindFirstAvailableSignalPad_Y IGNORES
@@ -445,6 +448,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim intPowerPlaneHeight = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
             Dim intPowerPlaneStart = New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, 0)
             Dim intPowerPlaneEnd = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, 0)
+            ' This is the plane length AddPlane takes (end X), so the plane is centred with one cutback at each end.
             Dim intPowerPlaneCenterX = intPowerPlaneStart.X + (intPowerPlaneEnd.X - intPowerPlaneStart.X)
 
             CEngineRef.AddPlane(intPowerPlaneStart, intPowerPlaneEnd, intPowerPlaneHeight, intPowerPlaneCenterX, CEngineRef.StackupRef.LayersList(i).LayerNumber)
