@@ -126,6 +126,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
         _sngMostRecentStructureTop_Extent = 0
         _sngMostRecentStructureRight_Extent = 0
+        _sngCouponRight_Extent = 0
 
         ' Generate Probe
         CEngineRef.Probe.Generate_ATLAS_DELTA_L_ProbeFootprint()
@@ -1721,11 +1722,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     End Function
 
     ''' <summary>
-    ''' Adds the first-structure Y offset to the largest right extent.
+    ''' Adds the first-structure Y offset to the top extent, as Generate_CouponSize does for auto width.
     ''' </summary>
     Public Function Get_AutoWidth_Size() As Single
 
-        Return _sngCouponRight_Extent + CEngineRef.STYLE_ATLAS_DELTA_L_FirstStructureOffset.Y
+        Return _sngMostRecentStructureTop_Extent + CEngineRef.STYLE_ATLAS_DELTA_L_FirstStructureOffset.Y
 
     End Function
 
