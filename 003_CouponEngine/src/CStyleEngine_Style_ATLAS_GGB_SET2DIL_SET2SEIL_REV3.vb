@@ -200,6 +200,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             Dim sngPlaneHeight As Single = _cEngineRef.CouponSize.Height - 2 * _cEngineRef.PowerPlane_Edge_Cutback
             Dim pntStart As New PointF(0 + _cEngineRef.PowerPlane_Edge_Cutback, _cEngineRef.CouponSize.Height / 2)
             Dim pntEnd As New PointF(_cEngineRef.CouponSize.Width - 2 * _cEngineRef.PowerPlane_Edge_Cutback, _cEngineRef.CouponSize.Height / 2)
+            ' This is the plane length AddPlane takes (end X), so the plane is centred with one cutback at each end.
             Dim sngPlaneCentre_X As Single = pntStart.X + (pntEnd.X - pntStart.X)
             _cEngineRef.AddPlane(pntStart, pntEnd, sngPlaneHeight, sngPlaneCentre_X, _cEngineRef.StackupRef.LayersList(i).LayerNumber)
         Next
@@ -432,7 +433,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                 If _cEngineRef.StackupRef.GetLayerType_ByNumber(lngReferencePadLayer) = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse _cEngineRef.IsMixedLayerProcessedAsPlane(lngReferencePadLayer) Then
                     'add a rectangular antipad
                     _cEngineRef.Add_AntiPad(pntSig1_Ref, eSHAPE.RECTANGLE, Nothing, New SizeF(SignalPadSize.Width * 2, SignalPadSize.Height * 3), lngReferencePadLayer)
-                    _cEngineRef.Add_AntiPad(pntSig2_Ref, eSHAPE.RECTANGLE, 1, New SizeF(SignalPadSize.Width * 2, SignalPadSize.Height * 3), lngReferencePadLayer)
+                    _cEngineRef.Add_AntiPad(pntSig2_Ref, eSHAPE.RECTANGLE, Nothing, New SizeF(SignalPadSize.Width * 2, SignalPadSize.Height * 3), lngReferencePadLayer)
                 End If
             End If
 
