@@ -526,9 +526,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         Dim pntStitchingHole_3_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(8).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(8).Position.Y * sngConvert))
 
 
-        Dim pntDeskewIC_Hole_Test As New Point(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.Y * sngConvert))
-        Dim pntBSTV_High_Hole_Test As New Point(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.Y * sngConvert))
-        Dim pntBSTV_Low_Hole_Test As New Point(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.Y * sngConvert))
+        Dim pntDeskewIC_Hole_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.Y * sngConvert))
+        Dim pntBSTV_High_Hole_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.Y * sngConvert))
+        Dim pntBSTV_Low_Hole_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.Y * sngConvert))
 
 
         Dim sngW1 As Single = _cEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
@@ -567,9 +567,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         Dim pntStitchingHole_3_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(8).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(8).Position.Y * sngConvert))
 
 
-        Dim pntDeskewIC_Hole_Test As New Point(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.Y * sngConvert))
-        Dim pntBSTV_High_Hole_Test As New Point(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.Y * sngConvert))
-        Dim pntBSTV_Low_Hole_Test As New Point(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.Y * sngConvert))
+        Dim pntDeskewIC_Hole_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(9).Position.Y * sngConvert))
+        Dim pntBSTV_High_Hole_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(10).Position.Y * sngConvert))
+        Dim pntBSTV_Low_Hole_Test As New PointF(ppntFirstIndexHole.X + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.X * sngConvert), ppntFirstIndexHole.Y + (_CEngineRef.Probe.ProbeFootPrintArray_ATLAS_GGB_SET2DIL(11).Position.Y * sngConvert))
 
 
         Dim sngW1 As Single = _cEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
