@@ -771,7 +771,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
     ''' Adds everything one launch needs on every integer layer number from first to last. Holes
     ''' are added only on the first-layer pass and span the first to last entry of LayersList.
     ''' </summary>
-    Private Sub Generate_SPP_LaunchElements(ByRef pRefLaunch_LowerLeft As CSPP_Launch, ByVal intStructureID As Integer, ByVal intStructureLayer As Integer, ByVal intStructureLaunchLayer As Integer, ByVal pintSignalID As Integer)
+    Private Sub Generate_SPP_LaunchElements(ByRef pRefLaunch_LowerLeft As CSPP_Launch, ByVal intStructureID As Integer, ByVal intStructureLayer As Integer, ByVal intStructureLaunchLayer As Integer, ByRef pintSignalID As Integer)
         Dim sngCurrentUnitsConversionFactor As Single = _cEngineRef.GetCurrentUnitsConversionFactor()
         Dim DrillHole_StartEnd_Layer As MConstants_MISC.structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
 
@@ -1244,7 +1244,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
                 intLaunchLayer = intLastLayer
             End If
 
-        ElseIf _cEngineRef.STYLE_ATLAS_DELTA_L3_ViaStubMode = MConstants_MISC.eLOSS_VIA_STUB_MODE.OFF Then
+        ElseIf _cEngineRef.STYLE_ATLAS_SPP_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.OFF Then
             intLaunchLayer = intFirstLayer
 
         End If
