@@ -202,7 +202,7 @@ Label_CANNOT_BE_GENERATED_4:
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -582,7 +582,7 @@ Label_CANNOT_BE_GENERATED_4:
         ' The band lies on the middle row between the converged traces. It starts width / 2.5
         ' along X from the end of the bend and runs to the end of PadID_1's straight run. With
         ' the 29-wide example it starts 11.6 along.
-        Dim ppntStartPoint As PointF = New PointF(ppntSigTraceStart1_Angled.X + (sngSigTraceMaskBetweenTraces / 2.5), sngUpperY)
+        Dim ppntStartPoint As PointF = New PointF(ppntSigTraceStart1_Angled.X + If(eTraceDirection = eTestTraceDirection.RightToLeft, -1.0F, 1.0F) * (sngSigTraceMaskBetweenTraces / 2.5), sngUpperY)
         Dim ppntEndPoint As PointF = New PointF(ppntSigTraceEnd1_Angled.X, sngUpperY)
         CEngineRef.AddAntiTrace(ppntStartPoint, ppntEndPoint, sngSigTraceMaskBetweenTraces, intSigLayer, MConstants_MISC.eTRACE_PEN_SHAPE.ROUND, False)
 
@@ -2179,7 +2179,7 @@ Label_CANNOT_BE_GENERATED_4:
 
                 Dim padSignal As CCouponPad_Signal
                 '*** SIGNAL
-                If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFONLYBELOW OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFABOVEBELOW OrElse CEngineRef.IsMixedLayerProcessedAsPlane(oLayer.LayerNumber) = True Then
+                If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFONLYBELOW OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFABOVEBELOW OrElse CEngineRef.IsMixedLayerProcessedAsSignal(oLayer.LayerNumber) = True Then
                     '** These Layer Types you CAN generate the Ground Pads for
                     CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intPadID, CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
                 End If
@@ -2229,7 +2229,7 @@ Label_CANNOT_BE_GENERATED_4:
                 ' 480 wide.
                 Dim sngPlaneWidth As Single = CEngineRef.CouponSize.Height - (CEngineRef.PowerPlane_Edge_Cutback * 2) '** gap between a power plane edge and the coupon's edge, both sides
                 Dim ppnt_1 As New PointF(0.0 + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
-                Dim ppnt_2 As New PointF((CEngineRef.CouponSize.Width - (CEngineRef.PowerPlane_Edge_Cutback * 2)), CEngineRef.CouponSize.Height / 2)
+                Dim ppnt_2 As New PointF((CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback), CEngineRef.CouponSize.Height / 2)
                 Dim sngLen As Single = ppnt_2.X - ppnt_1.X
                 CEngineRef.AddPlane(ppnt_1, ppnt_2, sngPlaneWidth, sngLen, oLayer.LayerNumber)
             End If
