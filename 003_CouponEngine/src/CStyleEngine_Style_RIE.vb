@@ -133,7 +133,7 @@ Public NotInheritable Class CStyleEngine_Style_RIE
         tmpGroundPadIDCounter = 1 '(Starting Gerber ID for Ground pins)
 
         ' The loop walks list positions, not generated structures. intStructureIndex is the
-        ' position in StructuresUsedList, and that position is also what decides whether the
+        ' position in StructuresUsedList, while the signal pad ID counter decides whether the
         ' spacing gap is added.
         For intStructureIndex As Integer = 0 To CEngineRef.ImpStructuresRef.StructuresUsedList.Count - 1 Step 1
             With CEngineRef.ImpStructuresRef.StructuresUsedList(intStructureIndex)
@@ -290,9 +290,9 @@ Public NotInheritable Class CStyleEngine_Style_RIE
         'IT COULD BE EITHER INCHES OR MILS OR MM. => CONVERT EVERYTHING TO MILS
         sngStructureConversionFactor = _cEngineRef.GetCurrentUnitsConversionFactor()
 
-        ' No spacing is added before the list's first entry. Index 0 is the list position, so if
-        ' that entry was skipped, the first drawn structure gets the gap.
-        If (pintStructureIndex > 0) Then
+        ' No spacing is added before the first drawn structure. Signal pad IDs start at 1, so a
+        ' higher ID means an earlier structure was already drawn.
+        If (pintSignalID > 1) Then
             ppntFirstSignalPin.Y = ppntFirstSignalPin.Y + CEngineRef.STYLE_RIE_SpaceBetweenStructures
         End If
 
@@ -462,9 +462,14 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                 'GENERATE THE IMPEDANCE TEXT
                 If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = tmpCurrentLayerNumber Then
                     ' The label uses the structure's signal layer number. The text itself is
-                    ' placed on the first stackup layer, not on that layer.
+                    ' placed on the first or last stackup layer, not on that layer.
                     tmpImpedanceString = GenerateImpedanceString(pintStructureIndex, tmpCurrentLayerNumber)
-                    GenerateImpedanceGerberTextLines(tmpSignalPoint1, tmpSignalPoint2, tmpImpedanceString, tmpStructureID)
+                    If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
+                        GenerateImpedanceGerberTextLines(tmpSignalPoint1, tmpSignalPoint2, tmpImpedanceString, tmpStructureID)
+                    End If
+                    If CEngineRef.AllText_On_LowerSurfaceLayer_On Then
+                        GenerateImpedanceGerberTextLines_Reversed(tmpSignalPoint1, tmpSignalPoint2, tmpImpedanceString, tmpStructureID)
+                    End If
                 End If
                 '-------------------------------------------------------------------------------
             End With
@@ -490,7 +495,7 @@ Public NotInheritable Class CStyleEngine_Style_RIE
     ''' <summary>
     ''' Draws one structure with straight test and reference traces, optionally angled. Pads,
     ''' antipads and holes follow the same per-layer rules as the zigzag version. Impedance text is
-    ''' added once per stackup layer for each enabled surface.
+    ''' added once per structure for each enabled surface.
     ''' </summary>
     Private Sub Generate_RIE_SingleEndedStructure_Saw_Pattern_Off(ByVal pintSignalID As Integer, ByVal pintGroundID As Integer, ByRef pintStructureIndex As Integer, ByRef ppntFirstSignalPin As PointF)
         '---------------------------------------------------------------------------------------------------------------------
@@ -526,9 +531,9 @@ Public NotInheritable Class CStyleEngine_Style_RIE
         'IT COULD BE EITHER INCHES OR MILS OR MM. => CONVERT EVERYTHING TO MILS
         sngStructureConversionFactor = _cEngineRef.GetCurrentUnitsConversionFactor()
 
-        ' As in the zigzag version, the gap depends on the list index, not on how many structures
-        ' have already been drawn.
-        If (pintStructureIndex > 0) Then
+        ' As in the zigzag version, the gap depends on whether a structure has already been
+        ' drawn, not on the list index.
+        If (pintSignalID > 1) Then
             ppntFirstSignalPin.Y = ppntFirstSignalPin.Y + CEngineRef.STYLE_RIE_SpaceBetweenStructures
         End If
 
@@ -617,10 +622,10 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                             ' Get_AngledRefTraceEndPoint returns the X and Y legs of the angled
                             ' trace, and they are applied relative to the pins below.
                             tmpReferenceTraceEndPoint = Get_AngledRefTraceEndPoint(CEngineRef.STYLE_RIE_ReferenceTraceLength)
-                            ' Here the Y leg is subtracted from signal pin 2's Y, so the angled
+                            ' Here the Y leg is subtracted from signal pin 1's Y, so the angled
                             ' reference trace rises toward Y = 0. The zigzag version instead adds
                             ' it.
-                            tmpReferenceTraceEndPointThruHole = New PointF(tmpSignalPoint1.X - tmpReferenceTraceEndPoint.X, tmpSignalPoint2.Y - tmpReferenceTraceEndPoint.Y)
+                            tmpReferenceTraceEndPointThruHole = New PointF(tmpSignalPoint1.X - tmpReferenceTraceEndPoint.X, tmpSignalPoint1.Y - tmpReferenceTraceEndPoint.Y)
 
                             'IF AN ANGLED CUTBACK CAUSES THE REF TRACE TO GO OUTSIDE THE BOUNDARY SET FLAG
                             If (tmpReferenceTraceEndPointThruHole).Y <= 0 Then
@@ -661,17 +666,17 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                 Dim tmpImpedanceString As String 'HOLDS THE LAYER AND IMPEDANCE LABEL
 
                 'GENERATE THE IMPEDANCE TEXT
-                If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
-                    ' This runs on every layer pass, so one impedance string per stackup layer is
-                    ' added. Each one is labeled with that layer's number and placed at the same
-                    ' point on the first layer.
+                If CEngineRef.AllText_On_UpperSurfaceLayer_On AndAlso CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = tmpCurrentLayerNumber Then
+                    ' This runs only on the structure's signal layer pass, so one impedance string
+                    ' is added. It is labeled with that layer's number and placed on the first
+                    ' layer.
                     tmpImpedanceString = GenerateImpedanceString(pintStructureIndex, tmpCurrentLayerNumber)
                     GenerateImpedanceGerberTextLines(tmpSignalPoint1, tmpSignalPoint2, tmpImpedanceString, tmpStructureID)
                 End If
 
-                If CEngineRef.AllText_On_LowerSurfaceLayer_On Then
-                    ' The mirrored copy goes to the last layer, with the same per-layer repetition
-                    ' as the upper copy.
+                If CEngineRef.AllText_On_LowerSurfaceLayer_On AndAlso CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = tmpCurrentLayerNumber Then
+                    ' The mirrored copy goes to the last layer, on the same single pass as the
+                    ' upper copy.
                     tmpImpedanceString = GenerateImpedanceString(pintStructureIndex, tmpCurrentLayerNumber)
                     GenerateImpedanceGerberTextLines_Reversed(tmpSignalPoint1, tmpSignalPoint2, tmpImpedanceString, tmpStructureID)
                 End If
@@ -1044,8 +1049,7 @@ Public NotInheritable Class CStyleEngine_Style_RIE
         Dim tmpFirstMeasurementProbePoint As PointF
 
         ' The probe points are rebuilt from the first structure offset and footprint entries 0 and
-        ' 1. This matches where the first drawn structure's pins land only when the first list
-        ' entry is the one drawn.
+        ' 1. This matches where the first drawn structure's pins land.
         tmpFirstReferenceProbePoint = New PointF(CEngineRef.STYLE_RIE_FirstStructureOffset.X + CEngineRef.Probe.ProbeFootPrintArray_RIE(0).Position.X * _cEngineRef.GetCurrentUnitsConversionFactor, CEngineRef.STYLE_RIE_FirstStructureOffset.Y + CEngineRef.Probe.ProbeFootPrintArray_RIE(0).Position.Y * _cEngineRef.GetCurrentUnitsConversionFactor)
         tmpFirstMeasurementProbePoint = New PointF(CEngineRef.STYLE_RIE_FirstStructureOffset.X + CEngineRef.Probe.ProbeFootPrintArray_RIE(1).Position.X * _cEngineRef.GetCurrentUnitsConversionFactor, CEngineRef.STYLE_RIE_FirstStructureOffset.Y + CEngineRef.Probe.ProbeFootPrintArray_RIE(1).Position.Y * _cEngineRef.GetCurrentUnitsConversionFactor)
 
@@ -1207,7 +1211,7 @@ Public NotInheritable Class CStyleEngine_Style_RIE
     End Sub
 
     ''' <summary>
-    ''' The mirrored labels for the last stackup layer. The strings are reversed and the REFERENCE
+    ''' The mirrored labels for the last stackup layer. The strings are reversed and the
     ''' glyphs flipped, so the text reads correctly from the back. The positions match the upper
     ''' labels.
     ''' </summary>
@@ -1326,8 +1330,8 @@ Public NotInheritable Class CStyleEngine_Style_RIE
 
                 'MIRROR EACH CHARACTER
                 tmpFontLine.StartPoint = New Point(-tmpFontLine.StartPoint.X + 24, tmpFontLine.StartPoint.Y)
-                ' The flip maps X to 24 - X, rounded to an integer by Point, before scaling. Only
-                ' these REFERENCE glyphs are flipped here.
+                ' The flip maps X to 24 - X, rounded to an integer by Point, before scaling. The
+                ' MEASUREMENT glyphs are flipped the same way.
                 tmpFontLine.EndPoint = New Point(-tmpFontLine.EndPoint.X + 24, tmpFontLine.EndPoint.Y)
 
                 sngLine_X1 = tmpFontLine.StartPoint.X * sngFontScale
@@ -1402,6 +1406,10 @@ Public NotInheritable Class CStyleEngine_Style_RIE
             sngCharWidth = (CEngineRef.UserCouponTextSize + CEngineRef.UserCouponTextAdditionalCharacterSpacing) * i
 
             For Each tmpFontLine In arShapeLines_Temp
+
+                'MIRROR EACH CHARACTER
+                tmpFontLine.StartPoint = New Point(-tmpFontLine.StartPoint.X + 24, tmpFontLine.StartPoint.Y)
+                tmpFontLine.EndPoint = New Point(-tmpFontLine.EndPoint.X + 24, tmpFontLine.EndPoint.Y)
 
                 sngLine_X1 = tmpFontLine.StartPoint.X * sngFontScale
                 sngLine_Y1 = tmpFontLine.StartPoint.Y * sngFontScale
