@@ -273,7 +273,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             CEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 11, pnt_PadstackB1_2,
                                                            MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE_SMA2_Ground_Pad_Size, CEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNum_Passed))
 
-            a_intGroundID = a_intGroundID + 11
+            a_intGroundID = a_intGroundID + 12
 
         ElseIf blnIsFirstStructure = False AndAlso CEngineRef.STYLE_SMA2_Intermediate_Signal_Pads = True Then
 
@@ -299,7 +299,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             CEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 7, pnt_PadstackB1_2,
                                                            MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE_SMA2_Ground_Pad_Size, CEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNum_Passed))
 
-            a_intGroundID = a_intGroundID + 7
+            a_intGroundID = a_intGroundID + 8
 
         End If
 
@@ -508,7 +508,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             a_pntFirstSignalPin.Y = pnt_A1.Y + sngY_Differential
         End If
 
-        If pnt_PadstackA_1.Y > _sngLastStructureYExtent Then
+        If pnt_PadstackA1_1.Y > _sngLastStructureYExtent Then
             _sngLastStructureYExtent = pnt_PadstackA1_1.Y
         End If
 
