@@ -336,7 +336,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             a_pntFirstSignalPin.Y = pntSignal3.Y + sngStep
         End If
         ' The stored extent is the lower row's entry-1 ground Y.
-        If pntGnd1_1.Y > _sngLastStructureYExtent Then
+        If pntGnd3_1.Y > _sngLastStructureYExtent Then
             _sngLastStructureYExtent = pntGnd3_1.Y
         End If
     End Sub
