@@ -128,8 +128,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             If CStructuresMain.IsTypeAnyCoplanarStrips(structuretype) = True Then
 
               ' This runs once per layer, so a coplanar strip structure is added to the
-              ' incompatible list once for every layer in the stackup.
-              _cEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(intStructure, Curr_Structure.Structure_ID, Curr_Structure.Structure_Name, Curr_Structure.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.StructureUnsupportedForStyle))
+              ' incompatible list only while processing the first layer.
+              If intLayerCounter = 0 Then
+                _cEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(intStructure, Curr_Structure.Structure_ID, Curr_Structure.Structure_Name, Curr_Structure.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.StructureUnsupportedForStyle))
+              End If
 
             Else
 
@@ -247,6 +249,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
 
     For intStructure As Integer = 0 To _cEngineRef.ImpStructuresRef.StructuresUsedList.Count - 1
+
+      If _cEngineRef.ImpStructuresRef.StructuresUsedList(intStructure).ToBeGenerated = False Then Continue For
 
       Dim structuretype As MConstants.eSTRUCTURE_MAINTYPE = _cEngineRef.ImpStructuresRef.StructuresUsedList(intStructure).Structure_MainType
 
@@ -416,7 +420,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
       _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 2, pntGnd5, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
       _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 3, pntGnd6, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
 
-      a_intGroundID += 5
+      a_intGroundID += 4
     End If
 
     ' Holes span from the start layer to the end layer, so they are added only while processing
