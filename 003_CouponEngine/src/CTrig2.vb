@@ -142,6 +142,7 @@ Public NotInheritable Class CTrig2
         _triangle.Angle_B = 180.0F - (_triangle.Angle_A + _triangle.Angle_C90)                'Angle with perpendicular in degrees.
 
         _triangle.Side_C_Hypotenuse = _triangle.Side_B / Math.Cos(ToRadian(_triangle.Angle_A))
+        _triangle.Area = (_triangle.Side_A * _triangle.Side_B) / 2.0F
 
     End Sub
 
@@ -158,6 +159,7 @@ Public NotInheritable Class CTrig2
         _triangle.Angle_B = 180.0F - (_triangle.Angle_A + _triangle.Angle_C90)                'Angle with perpendicular in degrees.
 
         _triangle.Side_A = _triangle.Side_C_Hypotenuse * Math.Sin(ToRadian(_triangle.Angle_A))
+        _triangle.Area = (_triangle.Side_A * _triangle.Side_B) / 2.0F
 
     End Sub
 
@@ -173,6 +175,7 @@ Public NotInheritable Class CTrig2
         _triangle.Angle_B = 180.0F - (_triangle.Angle_A + _triangle.Angle_C90)                'Angle with perpendicular in degrees.
 
         _triangle.Side_B = _triangle.Side_A / Math.Tan(ToRadian(_triangle.Angle_A))
+        _triangle.Area = (_triangle.Side_A * _triangle.Side_B) / 2.0F
 
     End Sub
 
