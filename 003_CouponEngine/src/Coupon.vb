@@ -4,6 +4,7 @@ Option Strict On
 Imports System.Drawing.Drawing2D
 
 Public NotInheritable Class CCouponTrace
+    Implements IDisposable
     Private _intStructureID As String
     Private _intLayer As Integer
     Private _eStyle As ePAD_AND_TRACE_RENDERING_STYLE
@@ -219,6 +220,13 @@ Public NotInheritable Class CCouponTrace
 
         ' Draw the line
         a_gfx.DrawLine(_clrThicknessPen, StartPoint.X, StartPoint.Y, EndPoint.X, EndPoint.Y)
+    End Sub
+
+    ''' <summary>
+    ''' Releases the thickness pen. The trace must not be drawn after this call.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _clrThicknessPen.Dispose()
     End Sub
 
     ' Function for determining if the line is diagonal
