@@ -15,8 +15,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
     Private _sngMostRecentStructureTop_Extent As Single = 0.0 'Only used in determining coupon size
     Private _sngMostRecentStructureRight_Extent As Single
     ''' <summary>
-    ''' This field is not cleared at the start of Generate, so on one instance it keeps the largest
-    ''' right extent from every earlier run.
+    ''' This field is cleared at the start of Generate, so it keeps the largest right extent of the
+    ''' current run only.
     ''' </summary>
     Private _sngCouponRight_Extent As Single 'this will not change unless the rightmost extent of a structure is larger than previous right most extents 
     Private _pntTestTrace1End_ForDualLaunch As PointF
@@ -87,10 +87,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
 
         'First clear the most recent structure top extent to zero
         _sngMostRecentStructureTop_Extent = 0.0
-        ' Only the top and most recent right extents are reset here. _sngCouponRight_Extent
-        ' carries over, so CouponTooShort can stay True after the structures are made shorter on
-        ' the same instance.
+        ' The top, most recent right and coupon right extents are all reset here, so
+        ' CouponTooShort reflects only the structures of this run.
         _sngMostRecentStructureRight_Extent = 0.0
+        _sngCouponRight_Extent = 0.0
 
         'Generate the ATLAS_DELTA_L3 Probe Footprint for this coupon
         CEngineRef.Probe.Generate_ATLAS_DELTA_L3_ProbeFootprint()
@@ -618,10 +618,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
 
                 'Now generate the lead in and test traces on the structure layer
                 If pintStructureLayer = intCurrentLayerNumber Then
-                    ' The test includes the last layer number, so a structure on the bottom layer
-                    ' takes this branch with lead-in vias. The ElseIf below is reached only for
-                    ' the first layer.
-                    If intCurrentLayerNumber > intFirstLayerNumber AndAlso intCurrentLayerNumber <= intLastLayerNumber Then
+                    ' Inner-layer structures, and a bottom-layer structure launched from another
+                    ' layer (via stub mode OFF), take this branch with lead-in vias. The ElseIf
+                    ' below handles a surface structure launched from its own layer.
+                    If intCurrentLayerNumber > intFirstLayerNumber AndAlso intCurrentLayerNumber <= intLastLayerNumber AndAlso intLaunchLayerNum <> intCurrentLayerNumber Then
                         'Inner structure layer: add the lead in vias from the launch layer to the structure layer
                         Dim hLStartAndEndHoleLayers As New MConstants_MISC.structHOLELAYER_DATA With {
                             .StartLayer = CType(sngLoss_LeadIn_ViaHoleLayers_Start, Integer),
@@ -1589,7 +1589,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 Dim intCurrentLayerNumber As Integer = intPlaneLayer
 
                 If pintStructureLayer = intCurrentLayerNumber Then
-                    If intCurrentLayerNumber > intFirstLayerNumber AndAlso intCurrentLayerNumber <= intLastLayerNumber Then
+                    If intCurrentLayerNumber > intFirstLayerNumber AndAlso intCurrentLayerNumber <= intLastLayerNumber AndAlso intLaunchLayerNum <> intCurrentLayerNumber Then
                         Dim hLStartAndEndHoleLayers As New MConstants_MISC.structHOLELAYER_DATA With {
                             .StartLayer = CType(sngLoss_LeadIn_ViaHoleLayers_Start, Integer),
                             .EndLayer = CType(sngLoss_LeadIn_ViaHoleLayers_End, Integer)
@@ -1667,7 +1667,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
 
         'THIS COMPARES THE RIGHT SIDE OF PAD 1 with the Right hand Extent of the coupon
         If _sngMostRecentStructureRight_Extent >= _sngCouponRight_Extent Then
-            ' The coupon extent only grows, both within a run and across runs on this instance.
+            ' The coupon extent only grows within a run.
             _sngCouponRight_Extent = _sngMostRecentStructureRight_Extent
         End If
 
@@ -1841,7 +1841,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         Dim sngBottomMostStructure_Y_Value As Single = _sngMostRecentStructureTop_Extent + CEngineRef.STYLE_ATLAS_DELTA_L3_FirstStructureOffset.Y
         If CEngineRef.STYLE_ATLAS_DELTA_L3_Coupon_AutoWidth = False Then
             CEngineRef.CouponSize = New SizeF(CEngineRef.STYLE_ATLAS_DELTA_L3_Coupon_Length, CEngineRef.STYLE_ATLAS_DELTA_L3_Coupon_Width)
-            ' Too short means the rightmost reverse launch edge, kept across runs, passes the
+            ' Too short means the rightmost reverse launch edge of this run passes the
             ' coupon length. Equality still counts as fitting.
             If _sngCouponRight_Extent > CEngineRef.STYLE_ATLAS_DELTA_L3_Coupon_Length Then
                 _blnCouponTooShort = True
@@ -1881,7 +1881,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
     Public Function Get_AutoWidth_Size() As Single
 
         ' This reads the extents from the last Generate; nothing is recomputed here.
-        Return _sngCouponRight_Extent + CEngineRef.STYLE_ATLAS_DELTA_L3_FirstStructureOffset.Y
+        Return _sngMostRecentStructureTop_Extent + CEngineRef.STYLE_ATLAS_DELTA_L3_FirstStructureOffset.Y
 
     End Function
 
