@@ -388,6 +388,8 @@ Public Sub Draw(ByVal pDrawSurface As Graphics)
                               GuideLine2._pntEnd.X, _
                               GuideLine2._pntEnd.Y)
 
+        penParamDimensionLine.Dispose()
+
     End If
 
     If ArrowLinesUsed = True Then
@@ -413,10 +415,12 @@ Public Sub Draw(ByVal pDrawSurface As Graphics)
             PenArrowLineToUse = penDefaultLine
         End If
 
-        ' The same pen draws every entry, and caps are only ever assigned to it, never
-        ' cleared. An entry whose style sets no cap therefore keeps the caps set for earlier
-        ' entries, so the order of the array affects the result.
+        ' The same pen draws every entry, so its caps are reset to flat before each entry
+        ' sets its own, and an entry whose style sets no cap is drawn without caps.
         For intLoopCnt = 0 To UBound(ArrowLine)
+
+            PenArrowLineToUse.StartCap = Drawing2D.LineCap.Flat
+            PenArrowLineToUse.EndCap = Drawing2D.LineCap.Flat
 
             ' No style changes the dash pattern, so every arrow line is drawn solid, DASHLINE
             ' included.
@@ -450,12 +454,17 @@ Public Sub Draw(ByVal pDrawSurface As Graphics)
 
         Next intLoopCnt
 
+        captmParamCap.Dispose()
+        penDefaultLine.Dispose()
+        penSelected.Dispose()
+
 
     End If
 
     If ParameterIsHighlighted = True Then
 
         ' Same red as the pen used for highlighted arrow lines.
+        sbrFontColor.Dispose()
         sbrFontColor = New SolidBrush(Color.FromArgb(255, 0, 0))
 
         Dim strfFormat As StringFormat = New StringFormat()
@@ -472,6 +481,8 @@ Public Sub Draw(ByVal pDrawSurface As Graphics)
                                 LabelPosition.Y, _
                                 strfFormat)
 
+        strfFormat.Dispose()
+
     Else
 
         Dim StringFormat As StringFormat = New StringFormat()
@@ -487,7 +498,11 @@ Public Sub Draw(ByVal pDrawSurface As Graphics)
                                 LabelPosition.Y, _
                                 StringFormat)
 
+        StringFormat.Dispose()
+
     End If ' Not drawing param as highlighted.
+
+    sbrFontColor.Dispose()
 
 
 End Sub ' End of the Draw subroutine.
