@@ -208,11 +208,14 @@ Public Sub Draw(ByVal pDrawSurface As Graphics)
 
         ' The fill comes first, so the outline drawn next sits on top of its edge.
         pDrawSurface.FillPolygon(brshLinearGradientBrush, Vertices)
+        brshLinearGradientBrush.Dispose()
 
     End If
 
     ' Draw pen outline.
-    pDrawSurface.DrawPolygon(New Pen(FirstColor), Vertices)
+    Using penOutline As New Pen(FirstColor)
+        pDrawSurface.DrawPolygon(penOutline, Vertices)
+    End Using
 
 End Sub 'End of Draw.
 
