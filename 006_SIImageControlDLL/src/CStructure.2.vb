@@ -794,10 +794,9 @@ Partial Public Class CStructure
         Dim pntCoatingBondPadOffset As PointF
 
         If StructureIsInverted Then
-            ' CInt rounds the inverted start to whole units, with ties going to even, before it is
-            ' widened back to PointF. The non-inverted start keeps its fractions.
-            pntCoatingBondPadOffset = New Point(CInt(_substrate(UBound(_substrate) - 1).TopLeft.X), _
-                                                CInt(_substrate(UBound(_substrate) - 1).TopLeft.Y + _substrate(UBound(_substrate) - 1).SubstrateHeight))
+            ' The inverted start keeps its fractions, as the non-inverted start does.
+            pntCoatingBondPadOffset = New PointF(_substrate(UBound(_substrate) - 1).TopLeft.X, _
+                                                 _substrate(UBound(_substrate) - 1).TopLeft.Y + _substrate(UBound(_substrate) - 1).SubstrateHeight)
         Else
             pntCoatingBondPadOffset = _substrate(LBound(_substrate)).TopLeft
             sngCoatingHeight = -sngCoatingHeight
