@@ -71,7 +71,7 @@ Partial Public Class CStructure
         vCL1(11).Y = gsg1.Vertices(3).Y + h
         _coating1 = New CCoating(vCL1, h, WireFrame, False)
         'Now - Coating2 is a copy of coating1 but at a height equal to the thickness of the first coating
-        Dim tlc2 As PointF = New PointF(_substrate(LBound(_substrate)).TopLeft.X, _substrate(LBound(_substrate)).TopLeft.Y + h)
+        Dim tlc2 As PointF = New PointF(tl.X, tl.Y + h)
         Dim vCL2(11) As PointF
         vCL2(0) = tlc2
         vCL2(1).X = tlc2.X + w
@@ -85,13 +85,13 @@ Partial Public Class CStructure
         vCL2(3).Y = vCL1(3).Y + h
         vCL2(4).X = vCL1(4).X - g3OLeft
         vCL2(4).Y = vCL1(4).Y + h
-        vCL2(5).X = vCL1(5).X + g3OLeft
+        vCL2(5).X = vCL1(5).X + tOLeft
         vCL2(5).Y = vCL1(5).Y + h
-        vCL2(6).X = vCL1(6).X + g3ORight
+        vCL2(6).X = vCL1(6).X + tORight
         vCL2(6).Y = vCL1(6).Y + h
-        vCL2(7).X = vCL1(7).X - g3ORight
+        vCL2(7).X = vCL1(7).X - tORight
         vCL2(7).Y = vCL1(7).Y + h
-        vCL2(8).X = vCL1(8).X - g3OLeft
+        vCL2(8).X = vCL1(8).X - tOLeft
         vCL2(8).Y = vCL1(8).Y + h
         vCL2(9).X = vCL1(9).X + g3OLeft
         vCL2(9).Y = vCL1(9).Y + h
@@ -264,9 +264,9 @@ Partial Public Class CStructure
         ' point on the left.
         Dim vCL1(19) As PointF
         vCL1(0) = substrateStart
-        vCL1(1).X = substrateStart.X + w + (w * 0.05)
+        vCL1(1).X = substrateStart.X + w + (w * ohx)
         vCL1(1).Y = substrateStart.Y
-        vCL1(2).X = substrateStart.X + w + (w * 0.05)
+        vCL1(2).X = substrateStart.X + w + (w * ohx)
         vCL1(2).Y = substrateStart.Y + h
         vCL1(3).X = gsg2.Vertices(1).X + g3OLeft
         vCL1(3).Y = gsg2.Vertices(1).Y + h
