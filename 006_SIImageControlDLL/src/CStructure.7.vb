@@ -498,7 +498,9 @@ Partial Public Class CStructure
 
         'Set the background  dimension of structure
         Dim rectFill As New Rectangle(0, 0, _szeDrawSurface.Width, _szeDrawSurface.Height)
-        grfGraphics.FillRectangle(New SolidBrush(Color.DarkSlateGray), rectFill)
+        Using brsFill As New SolidBrush(Color.DarkSlateGray)
+            grfGraphics.FillRectangle(brsFill, rectFill)
+        End Using
 
         'Build background rectangle for logo
         Dim rectLogo As New Rectangle(0, 0, _szeDrawSurface.Width, _
@@ -514,9 +516,12 @@ Partial Public Class CStructure
 
         'Fill the background of logo rectangle
         grfGraphics.FillRectangle(lgrBackgroundFill, rectLogo)
+        lgrBackgroundFill.Dispose()
 
         'Draw rectangle around logo
-        grfGraphics.DrawRectangle(New Pen(Color.Black), rectLogo)
+        Using penLogo As New Pen(Color.Black)
+            grfGraphics.DrawRectangle(penLogo, rectLogo)
+        End Using
 
         'place text of structure name in body of logo
         '------------------------------------------------------------------
@@ -535,6 +540,9 @@ Partial Public Class CStructure
         pntText.Y = CInt(rectLogo.Height - szParameterName.Height)
         grfGraphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         grfGraphics.DrawString(StructureName, logoFont, logoBrush, pntText.X, pntText.Y, strslf)
+        strslf.Dispose()
+        logoBrush.Dispose()
+        logoFont.Dispose()
         '------------------------------------------------------------------
 
         'Draw each substrate at user selected zoom percent
@@ -603,6 +611,8 @@ Partial Public Class CStructure
         strslfURL = New StringFormat
         strslfURL.FormatFlags = StringFormatFlags.DirectionRightToLeft
         grfGraphics.DrawString(_strPolarURL, _fntURLFont, blushPolarURL, pntURLText.X, pntURLText.Y, strslfURL)
+        strslfURL.Dispose()
+        blushPolarURL.Dispose()
 
     End Sub
     Private Sub ScaleParameterFontLineSize()
