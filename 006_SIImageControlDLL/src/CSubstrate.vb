@@ -181,10 +181,13 @@ Public Class CSubstrate
                 (rectLocation, Me.FirstColor, Me.SecondColor, _
                  Drawing.Drawing2D.LinearGradientMode.Vertical)
             pDrawSurface.FillRectangle(bounds, rectLocation)
+            bounds.Dispose()
+            redPen.Dispose()
             redPen = New Pen(Me.SecondColor)
         End If
         ' The outline is drawn after the fill so it lies over the fill's edge.
         pDrawSurface.DrawRectangle(redPen, rectLocation)
+        redPen.Dispose()
     End Sub
 
 #End Region
