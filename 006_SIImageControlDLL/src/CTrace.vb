@@ -116,9 +116,9 @@ Public Class CTrace
     Public Sub Draw(ByVal pDrawSurface As Graphics)
 
         ' Default bounds for the gradient
-        Dim intFirstColor As Integer = 1024
-        ' The minimum starts at 1024 and the maximum at 0. So the gradient always starts at or
-        ' above y=1024 and ends at or below y=0. For vertex Y values 200, 230, 230 and 200, it
+        Dim intFirstColor As Integer = Integer.MaxValue
+        ' The minimum starts at Integer.MaxValue and the maximum at 0. So the gradient starts at
+        ' the topmost vertex and ends at or below y=0. For vertex Y values 200, 230, 230 and 200, it
         ' runs from 200 to 230.
         Dim intSecondColor As Integer = 0
         Dim penTrace As New Pen(Color.White)
@@ -148,13 +148,16 @@ Public Class CTrace
                                                             Me.FirstColor, Me.SecondColor)
             ' The filled shape comes from Vertices alone. The vertex order decides the outline.
             pDrawSurface.FillPolygon(bounds, Me.Vertices)
+            bounds.Dispose()
             ' In filled mode the trace is outlined in its top color. The substrate, by contrast,
             ' uses its bottom color.
+            penTrace.Dispose()
             penTrace = New Pen(Me.FirstColor)
         End If
         ' DrawPolygon joins the last vertex back to the first, so the vertex list does not need to
         ' repeat its start point.
         pDrawSurface.DrawPolygon(penTrace, Me.Vertices)
+        penTrace.Dispose()
     End Sub
 #End Region
 End Class
