@@ -2325,7 +2325,9 @@ Partial Public Class SI_ImageControl
                 _CurrentDrawnStructure = Nothing
 
                 'Clear Drawing Area
-                Me.CreateGraphics().Clear(Drawing.Color.DarkSlateGray)
+                Using g As Graphics = Me.CreateGraphics()
+                    g.Clear(Drawing.Color.DarkSlateGray)
+                End Using
 
         End Select
 
