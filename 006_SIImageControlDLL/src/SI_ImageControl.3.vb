@@ -2388,7 +2388,9 @@ Partial Public Class SI_ImageControl
                 ' This clear paints straight onto the window at once, through a temporary
                 ' Graphics. The Invalidate below still queues a normal repaint, so whatever that
                 ' repaint draws with no structure is what finally stays on screen.
-                Me.CreateGraphics().Clear(Color.DarkSlateGray)
+                Using g As Graphics = Me.CreateGraphics()
+                    g.Clear(Color.DarkSlateGray)
+                End Using
         End Select
 
         ' This runs on every path, known code or not, so each call ends with a repaint request.
