@@ -169,7 +169,7 @@ Partial Public Class SI_ImageControl
         ' The resource name must match the embedded file's manifest name exactly, space
         ' included. If it does not, the stream is Nothing, the StreamReader constructor
         ' throws, and the control cannot be created.
-        Dim file As New System.IO.StreamReader(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("SI_ImageControl_DLL.Structure Numbers.txt"))
+        Using file As New System.IO.StreamReader(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("SI_ImageControl_DLL.Structure Numbers.txt"))
         Dim stringArray() As String
         Dim structureNameNumber As StructureNameNumber
 
@@ -193,6 +193,7 @@ Partial Public Class SI_ImageControl
                 _structuresMasterArrayList.Add(structureNameNumber)
             End If
         Loop
+        End Using
 
     End Sub
 
