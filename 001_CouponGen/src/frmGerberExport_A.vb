@@ -109,6 +109,7 @@ Public Class frmGerberExport_A
             startInfo.Arguments = """" & strPath & """"
             Process.Start(startInfo)
         End If
+        frmExportStatus.Dispose()
 
         Me.DialogResult = DialogResult.OK
         Me.Close()
@@ -175,8 +176,8 @@ Public Class frmGerberExport_A
         If txtSoldermask_Coverlay_Pad_Oversize.Text.Length = 0 Then
             _couponEngineRef.Soldermask_Pad_Oversize = 0.0F
         Else
-            ' CSng parses with the current culture and throws on text that is not a number. That
-            ' ends the click before the export and leaves the wait cursor set.
+            ' CSng parses with the current culture. FilenameIsOk has already refused text that
+            ' is not a number.
             _couponEngineRef.Soldermask_Pad_Oversize = CSng(txtSoldermask_Coverlay_Pad_Oversize.Text)
         End If
 
@@ -203,6 +204,10 @@ Public Class frmGerberExport_A
         ' this check.
         If txtBaseFilename.Text.Length = 0 Then
             MsgBox(_locStringResource.GetString("STR_PLEASE_ENTER_FILENAME"))
+            FilenameIsOk = False
+        ElseIf txtSoldermask_Coverlay_Pad_Oversize.Text.Length > 0 AndAlso Not IsNumeric(txtSoldermask_Coverlay_Pad_Oversize.Text) Then
+            txtSoldermask_Coverlay_Pad_Oversize.Focus()
+            txtSoldermask_Coverlay_Pad_Oversize.SelectAll()
             FilenameIsOk = False
         End If
 
