@@ -247,6 +247,31 @@ Public Class FileJobsTests
     End Sub
 
     ''' <summary>
+    ''' A structure record that can't be written (here one with no CITS description) ends the CITS
+    ''' export with a message, and the text file is released.
+    ''' </summary>
+    <Fact>
+    Public Sub Cits_Export_That_Fails_Releases_The_Text_File()
+        Dim strDir As String = Path.Combine(Path.GetTempPath(), "FileJobsTests_CITS_Fail")
+        If Directory.Exists(strDir) Then Directory.Delete(strDir, True)
+        Directory.CreateDirectory(strDir)
+        Dim strConverter As String = Path.Combine(Application.StartupPath, "CreateCitsFile.exe")
+        Dim blnCopied As Boolean = Not File.Exists(strConverter)
+        If blnCopied Then File.Copy(Path.Combine(Path.GetDirectoryName(GetType(CouponGen.frmMain).Assembly.Location), "CreateCitsFile.exe"), strConverter)
+        Try
+            Using dlg As New CouponGen.frmCITS_Export(New CCITS_GlobalSettings(), New List(Of CStructure) From {New CStructure With {.Structure_ID = 3, .ToBeGenerated = True}}, New CCouponEngine())
+                dlg.Show()
+                Assert.Contains("MessageBoxForm", AnsweringDialogs(Sub() dlg.btnOk.PerformClick(), Path.Combine(strDir, "Board.cif")))
+            End Using
+            Using fs As New FileStream(Path.Combine(strDir, "Board.txt.cif"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            End Using
+        Finally
+            If blnCopied Then File.Delete(strConverter)
+            Directory.Delete(strDir, True)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A missing coupon or InStack file is refused with the file-does-not-exist message. A second
     ''' launch hands its first argument over only when it is a .cxf file, and then only behind the
     ''' licence check, which the stand-in refuses.
