@@ -68,6 +68,28 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
+    ''' A lone separator in a tolerance box is refused by OK, and closing the dialog then keeps the
+    ''' stored tolerance.
+    ''' </summary>
+    <Fact>
+    Public Sub CitsDefaults_Lone_Separator_Is_Refused_And_Closing_Keeps_The_Stored_Tolerance()
+        Using frm As New frmCITS_TestProperties(New CCITS_GlobalSettings())
+            frm.Show()
+            frm.txtTolerancePlus.Text = "4"
+            frm.btnOK.PerformClick()
+        End Using
+        Using frm As New frmCITS_TestProperties(New CCITS_GlobalSettings())
+            frm.Show()
+            frm.txtTolerancePlus.Text = "."
+            Assert.Equal({"MessageBoxForm"}, AnsweringDialogs(Sub() frm.btnOK.PerformClick()))
+            frm.Close()
+        End Using
+        Dim oSaved As New CCITS_GlobalSettings()
+        oSaved.ReadCITS_Settings_File()
+        Assert.Equal(4.0F, oSaved.Tolerance_Plus)
+    End Sub
+
+    ''' <summary>
     ''' Serves versions.xml with a_strVersion as the update server's CURRENT_VERSION to one request,
     ''' through the proxy setting that reaches the vendor's address, and returns the dialog's answer.
     ''' </summary>
