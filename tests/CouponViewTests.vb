@@ -38,6 +38,27 @@ Public Class CouponViewTests
         Assert.Equal(0.01F, gfxSurface.CurrentZoomValue, 4)
     End Sub
 
+    ''' <summary>
+    ''' View > Zoom to: a lone separator keeps the dialog open and the zoom as it was; a percentage
+    ''' closes it and zooms.
+    ''' </summary>
+    <Fact>
+    Public Sub ZoomTo_Dialog_Refuses_A_Lone_Separator_And_Takes_A_Percentage()
+        Dim CEngine As CCouponEngine = Nothing
+        Dim gfxSurface As CMainGraphicsSurface = NewSurface(CEngine)
+        Using frm As New frmZoomTo(gfxSurface)
+            frm.Show()
+            frm.txtPercent.Text = "."
+            frm.OK_Button.PerformClick()
+            Assert.True(frm.Visible)
+            Assert.Equal(1.0F, gfxSurface.CurrentZoomValue, 4)
+            frm.txtPercent.Text = "150"
+            frm.OK_Button.PerformClick()
+            Assert.False(frm.Visible)
+        End Using
+        Assert.Equal(1.5F, gfxSurface.CurrentZoomValue, 4)
+    End Sub
+
     <Fact>
     Public Sub ZoomExtents_Fits_The_Coupon_As_Rotated()
         Dim CEngine As CCouponEngine = Nothing
