@@ -320,6 +320,32 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' The Gerber A and B dialogs refuse a pad oversize that is not a number: OK leaves them open
+    ''' and the engine's oversize as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub Gerber_Export_Dialogs_Refuse_A_Pad_Oversize_That_Is_Not_A_Number()
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS)
+        oEngine.Soldermask_Pad_Oversize = 2
+        Using frm As New CouponGen.frmGerberExport_A()
+            frm.SetCouponEngineReference(oEngine)
+            frm.Show()
+            frm.txtBaseFilename.Text = "cpn"
+            frm.txtSoldermask_Coverlay_Pad_Oversize.Text = "."
+            Assert.Empty(AnsweringDialogs(Sub() frm.OK_Button.PerformClick()))
+            Assert.True(frm.Visible)
+        End Using
+        Using frm As New CouponGen.frmGerberExport_B()
+            frm.SetCouponEngineReference(oEngine)
+            frm.Show()
+            frm.txtSoldermask_Coverlay_Pad_Oversize.Text = "."
+            Assert.Empty(AnsweringDialogs(Sub() frm.OK_Button.PerformClick()))
+            Assert.True(frm.Visible)
+        End Using
+        Assert.Equal(2.0F, oEngine.Soldermask_Pad_Oversize)
+    End Sub
+
+    ''' <summary>
     ''' The coupon properties file keeps the settings and their units: after the engine has been
     ''' switched from mils to millimetres (every length converted), reading the file back restores
     ''' mils and the saved values.
