@@ -104,6 +104,9 @@ Public Class StructureDialogsTests
     Public Sub ImportFromSi_SelectsTheStructure_AndTakesItsValuesInCurrentUnits()
         Dim oEngine As CCouponEngine = MakeEngine()
         Using frm = OpenStructuresDialog(oEngine, 1)
+            ' Other text on the clipboard is no Si structure.
+            Clipboard.SetText("some other text")
+            Assert.Equal({"MessageBoxForm"}, AnsweringDialogs(Sub() frm.btnImportStructureFromSiApp.PerformClick()))
             ' Inches on the clipboard (units code 6), mils in the dialog; the structure is not on
             ' the filtered list of the top layer.
             Clipboard.SetText("POLAR SISTRUCTURE=1|STRUCTURE NUMBER=32|CURRENT UNITS=6|W1=0.005|ZO=48")
