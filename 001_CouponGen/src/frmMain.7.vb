@@ -14,12 +14,17 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Checks every structure marked ToBeGenerated against the current coupon style, writes a
     ''' colour-coded report into the validation dialog and returns True only when every checked
-    ''' structure passes. With no structures, or none marked for generation, it returns True without
-    ''' touching the dialog or the flash timer.
+    ''' structure passes. With no structures, or none marked for generation, it returns True after
+    ''' giving the dialog the passing title and stopping the flash timer.
     ''' </summary>
     Private Function CheckAndReportForValidReferencePlanesForAllStructures_All_Other_Styles(ByVal blnForceOpen As Boolean) As Boolean
-        If _impedanceStructures.StructuresUsedList.Count = 0 Then Return True
-        If _impedanceStructures.ToBeGeneratedCount() = 0 Then Return True
+        If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _impedanceStructures.ToBeGeneratedCount() = 0 Then
+            Initialise_validation_structures_report_dialog_form()
+            _frmValidateStructuresReportDialog.lblTitle.Text = "✔︎ " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
+            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
+            StopFlashTimer()
+            Return True
+        End If
 
         Dim blnReportAllOK As Boolean = True
 
@@ -54,12 +59,12 @@ Partial Public Class frmMain
                 tup4 = ("", Color.Black)
                 tup5 = ("", Color.Black)
 
-                ' 2 means both reference planes are set and 1 means only the upper one is set. 0
+                ' 2 means both reference planes are set and 1 means only one of them is set. 0
                 ' means groundless and is reported as valid with no plane checks.
                 Dim intPlaneConfigurationID As Integer = 0
                 If loc_Structure.RefPlaneLayerUpper > 0 AndAlso loc_Structure.RefPlaneLayerLower > 0 Then
                     intPlaneConfigurationID = 2
-                ElseIf loc_Structure.RefPlaneLayerUpper > 0 AndAlso loc_Structure.RefPlaneLayerLower = 0 Then
+                ElseIf loc_Structure.RefPlaneLayerUpper > 0 OrElse loc_Structure.RefPlaneLayerLower > 0 Then
                     intPlaneConfigurationID = 1
                 ElseIf loc_Structure.RefPlaneLayerUpper = 0 AndAlso loc_Structure.RefPlaneLayerLower = 0 Then
                     intPlaneConfigurationID = 0
@@ -163,15 +168,16 @@ Partial Public Class frmMain
 
                 ElseIf intPlaneConfigurationID = 1 Then
                     'One single plane ref layer above or below signal layer
-                    tup4.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), loc_Structure.RefPlaneLayerUpper.ToString)
+                    Dim intSingleRefPlane As Integer = If(loc_Structure.RefPlaneLayerUpper > 0, loc_Structure.RefPlaneLayerUpper, loc_Structure.RefPlaneLayerLower)
+                    tup4.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), intSingleRefPlane.ToString)
 
-                    If _CEngineRef.IsPlaneLayer(loc_Structure.RefPlaneLayerUpper) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsPlane(loc_Structure.RefPlaneLayerUpper) = False Then
+                    If _CEngineRef.IsPlaneLayer(intSingleRefPlane) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsPlane(intSingleRefPlane) = False Then
                         tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
                         tup4.Item2 = Color.Red
                         blnIsValidForStyle = False
                     Else
 
-                        If listSearchLayers.Contains(loc_Structure.RefPlaneLayerUpper) Then
+                        If listSearchLayers.Contains(intSingleRefPlane) Then
                             tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
                             tup4.Item2 = Color.Green
                         Else
