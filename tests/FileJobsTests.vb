@@ -126,6 +126,8 @@ Public Class FileJobsTests
             Assert.Equal({"1 1 0", "2 2 0", "3 3 1"}, Layers(oEngine))
             Assert.Equal({"Surface Microstrip 1B L1 0/0 W1=5.25 S1=0 Zo=50.5", "Edge Coupled Surface Microstrip 1B L3 0/0 W1=0 S1=8 Zo=100"}, Structures(oEngine))
             Assert.Equal(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B, CType(oEngine.ImpStructuresRef.StructuresUsedList(1).Structure_Number, eSTRUCTURE))
+            ' The import leaves the file closed, free to be written again.
+            File.Open(strFile, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
         Finally
             frm.Dispose()
             File.Delete(strFile)
