@@ -72,6 +72,30 @@ Public Class FileJobsTests
     End Sub
 
     ''' <summary>
+    ''' A coupon file from before version 2.0 holds one width and one auto-width setting for all
+    ''' styles; every style opens with both.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub Pre_2_0_Coupon_File_Gives_Every_Style_Its_Width_And_Auto_Width(ByVal a_blnAutoWidth As Boolean)
+        Dim frm As CouponGen.frmMain = NewMainWindow()
+        Try
+            Dim oEngine As CCouponEngine = Engine(frm)
+            Dim xmlReader As New Xml.XmlTextReader(New StringReader("<COUPON_PROPERTIES><COUPON_SIZE_USER_DEFINIED_WIDTH>500</COUPON_SIZE_USER_DEFINIED_WIDTH>" &
+                $"<COUPON_SIZE_USER_AUTO_WIDTH>{a_blnAutoWidth.ToString().ToLower()}</COUPON_SIZE_USER_AUTO_WIDTH></COUPON_PROPERTIES>"))
+            CallPrivate(frm, "ReadCouponFile_Config_Section", xmlReader, New Version(1, 9), eCOUPONSTYLE.STYLE1)
+
+            Assert.Equal(500.0F, oEngine.STYLE1_Coupon_Width)
+            Assert.Equal(500.0F, oEngine.STYLE_RIE_Coupon_Width)
+            Assert.Equal(a_blnAutoWidth, oEngine.STYLE1_Coupon_AutoWidth)
+            Assert.Equal(a_blnAutoWidth, oEngine.STYLE_RIE_Coupon_AutoWidth)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' New coupon on a changed project asks first: Cancel keeps the project, Yes saves it to its
     ''' file before the wizard starts the new one.
     ''' </summary>
