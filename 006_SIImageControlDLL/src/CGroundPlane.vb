@@ -36,8 +36,10 @@ Public Class CGroundPlane
         If Me.WireFrame = False Then clrHatch = Me.FirstColor
 
         pDrawSurface.SmoothingMode = Drawing.Drawing2D.SmoothingMode.AntiAlias
-        pDrawSurface.FillRectangle(New HatchBrush(HatchStyle.DiagonalCross, clrHatch, Color.Transparent), rectLocation)
-        pDrawSurface.DrawRectangle(New Pen(clrHatch), rectLocation)
+        Using brsHatch As New HatchBrush(HatchStyle.DiagonalCross, clrHatch, Color.Transparent), penHatch As New Pen(clrHatch)
+            pDrawSurface.FillRectangle(brsHatch, rectLocation)
+            pDrawSurface.DrawRectangle(penHatch, rectLocation)
+        End Using
     End Sub
 
 #End Region
