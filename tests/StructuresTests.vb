@@ -34,6 +34,7 @@ Public Class StructuresTests
                 For Each oStruct As CStructure In lstMaster
                     Assert.Same(oStruct, oMain.GetStructureByNumber_FromMasterColl(oStruct.Structure_Number))
                     Assert.Equal(oStruct.Structure_Number, oMain.GetStructureNumberByName(oStruct.Structure_Name))
+                    Assert.Same(oStruct, oMain.GetStructureByName(oStruct.Structure_Name))
                     Assert.Equal(oStruct.Structure_MainType, oMain.GetStructureGroupByNumber(oStruct.Structure_Number))
                     Assert.NotEqual(eSTRUCTURE_MAINTYPE.None, oStruct.Structure_MainType)
                     Assert.NotEqual(eSTRUCTURE_DISPLAY_TYPE.All, oStruct.Structure_DisplayType)
