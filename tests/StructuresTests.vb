@@ -91,6 +91,25 @@ Public Class StructuresTests
     End Sub
 
     <Fact>
+    Public Sub StructureParamFile_SavedUnderACommaDecimalCulture_ReadsBackTheSame()
+        Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
+                Sub(strPath)
+                    Dim oSaved As New CStructuresMain(eUNITS.THOU)
+                    oSaved.GetStructureByNumber_FromMasterColl(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B).Structure_W1 = 5.5F
+                    oSaved.SaveStructureParamFile(strPath, eUNITS.THOU)
+
+                    Dim oRead As New CStructuresMain(eUNITS.THOU)
+                    Assert.Equal(5.5, oRead.GetStructureByNumber_FromMasterColl(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B).Structure_W1, 0.001)
+                End Sub)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ConvertUnits_ScalesTheLengthsOfItsOwnCollectionOnly()
         WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
             Sub(strPath)
