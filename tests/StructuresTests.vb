@@ -110,6 +110,23 @@ Public Class StructuresTests
     End Sub
 
     <Fact>
+    Public Sub StructureParamFile_WithAStructureNumberNotInTheCatalogue_LeavesTheCatalogueAlone()
+        WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
+            Sub(strPath)
+                Dim oFirst As CStructure = New CStructuresMain(eUNITS.THOU).StructuresMasterColl(0)
+                ' A structure this version doesn't know, e.g. one saved by a later version
+                File.WriteAllText(strPath, File.ReadAllText(strPath).Replace("</STRUCTURE_PARAM_FILE>",
+                    "<STRUCTURE><STRUCTURE_NAME>Later Structure</STRUCTURE_NAME><STRUCTURE_NUMBER>9999</STRUCTURE_NUMBER>" &
+                    "<PARAM_W1>0.1</PARAM_W1></STRUCTURE></STRUCTURE_PARAM_FILE>"))
+
+                Dim oRead As New CStructuresMain(eUNITS.THOU)
+                Assert.Equal(oFirst.Structure_Name, oRead.StructuresMasterColl(0).Structure_Name)
+                Assert.Equal(oFirst.Structure_Number, oRead.StructuresMasterColl(0).Structure_Number)
+                Assert.Equal(oFirst.Structure_W1, oRead.StructuresMasterColl(0).Structure_W1, 0.001)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ConvertUnits_ScalesTheLengthsOfItsOwnCollectionOnly()
         WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
             Sub(strPath)
