@@ -93,11 +93,10 @@ Public NotInheritable Class CTrig2
         _triangle.Side_B = psngSideB
 
         ' Atan(a/b) in radians, converted to degrees. Example: a = 5 and b = 8.66 give A about 30.
-        ' Area is not set by this method or the two below, so it keeps the value stored by an
-        ' earlier call.
         _triangle.Angle_A = ToDegree(CSng(Math.Atan(_triangle.Side_A / _triangle.Side_B)))
         _triangle.Angle_B = 180 - (_triangle.Angle_A + _triangle.Angle_C90)
         _triangle.Side_C_Hypotenuse = CSng(_triangle.Side_B / Math.Cos(ToRadian(_triangle.Angle_A)))
+        _triangle.Area = (_triangle.Side_A * _triangle.Side_B) / 2
     End Sub
 
     Public Sub Calc_Triangle_With_b_And_c_Sides(ByVal psngSideB As Single, ByVal psngSideC As Single)
@@ -109,6 +108,7 @@ Public NotInheritable Class CTrig2
         _triangle.Angle_A = ToDegree(CSng(Math.Acos(_triangle.Side_B / _triangle.Side_C_Hypotenuse)))
         _triangle.Angle_B = 180 - (_triangle.Angle_A + _triangle.Angle_C90)
         _triangle.Side_A = CSng(_triangle.Side_C_Hypotenuse * Math.Sin(ToRadian(_triangle.Angle_A)))
+        _triangle.Area = (_triangle.Side_A * _triangle.Side_B) / 2
     End Sub
 
     Public Sub Calc_Triangle_With_a_And_c_Sides(ByVal psngSideA As Single, ByVal psngSideC As Single)
@@ -119,6 +119,7 @@ Public NotInheritable Class CTrig2
         _triangle.Angle_A = ToDegree(CSng(Math.Asin(_triangle.Side_A / _triangle.Side_C_Hypotenuse)))
         _triangle.Angle_B = 180 - (_triangle.Angle_A + _triangle.Angle_C90)
         _triangle.Side_B = CSng(_triangle.Side_A / Math.Tan(ToRadian(_triangle.Angle_A)))
+        _triangle.Area = (_triangle.Side_A * _triangle.Side_B) / 2
     End Sub
 
     Private Function ToRadian(ByVal a_sngAngle As Single) As Single
