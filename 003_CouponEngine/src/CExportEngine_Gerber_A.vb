@@ -1102,6 +1102,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
         Dim nfi As NumberFormatInfo = CType(CultureInfo.InstalledUICulture.NumberFormat.Clone, NumberFormatInfo)
         nfi.NumberDecimalSeparator = "."
         nfi.NumberDecimalDigits = 4
+        nfi.NumberGroupSeparator = ""
         Return nfi
     End Function
 

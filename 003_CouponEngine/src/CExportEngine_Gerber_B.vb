@@ -1611,6 +1611,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         ' Four decimal digits matches the four decimal places declared in %FSLAX44Y44*%. Changing
         ' one without the other shifts every coordinate in every file by a power of ten.
         nfStringFormatInfo.NumberDecimalDigits = 4
+        nfStringFormatInfo.NumberGroupSeparator = ""
 
         GetNumberFormat = nfStringFormatInfo
 
