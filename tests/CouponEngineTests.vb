@@ -186,6 +186,21 @@ Public Class CouponEngineTests
     End Function
 
     ''' <summary>
+    ''' Style 2 keys each structure it lays out by its Structure_ID, which the CITS export looks the
+    ''' grouped list up by and the pad labels show, also where the IDs are not the list positions.
+    ''' </summary>
+    <Fact>
+    Public Sub Style2_GroupedListAndPadLabels_UseTheStructureIDs()
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS)
+        For Each oStruct As CStructure In oEngine.ImpStructuresRef.StructuresUsedList
+            oStruct.Structure_ID += 10
+        Next
+        Generate(oEngine, "STYLE2")
+        Assert.Equal({11, 12, 13}, oEngine.Style2_3_GroupedStructureTypesList.OrderBy(Function(i) i))
+        Assert.All(oEngine.SignalPadList.Where(Function(p) p.LabelingID > 0 AndAlso p.StructureID > 0), Sub(p) Assert.Equal(p.StructureID, p.LabelingID))
+    End Sub
+
+    ''' <summary>
     ''' The loss styles are generated only behind the CGEN_SI claim: without it the engine lays out
     ''' nothing for them.
     ''' </summary>
