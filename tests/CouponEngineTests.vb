@@ -201,6 +201,16 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' A string is measured to the widest stroke of its last glyph at the glyph's pitch, also where
+    ''' that stroke's widest point is its start (the foot of an L), so text centred by it stays centred.
+    ''' </summary>
+    <Fact>
+    Public Sub GerberStringSize_ReachesTheLastGlyph_AtItsPitch()
+        Dim oFont As New CGerberCharFont()
+        Assert.Equal(25.0F + 10.0F + oFont.Get_Gerber_String_Size("L", 25, 10).Width, oFont.Get_Gerber_String_Size("IL", 25, 10).Width, 3)
+    End Sub
+
+    ''' <summary>
     ''' The loss styles are generated only behind the CGEN_SI claim: without it the engine lays out
     ''' nothing for them.
     ''' </summary>
