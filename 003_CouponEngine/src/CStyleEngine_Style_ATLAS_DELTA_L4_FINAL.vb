@@ -2025,10 +2025,11 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
     End Function
 
     ''' <summary>
-    ''' Returns the right extent plus the first-structure Y offset.
+    ''' Returns the top extent plus the first-structure Y offset, the width Generate_CouponSize sets
+    ''' in auto width mode.
     ''' </summary>
     Public Function Get_AutoWidth_Size() As Single
-        Return _sngCouponRight_Extent + _cEngineRef.STYLE_ATLAS_DELTA_L4_FirstStructureOffset.Y
+        Return _sngLastAddedStructureTop_Extent + _cEngineRef.STYLE_ATLAS_DELTA_L4_FirstStructureOffset.Y
     End Function
 
 #Region "GET_MAX_LAYER_AS_STARTWITHINNER_IF_NECESSARY"
