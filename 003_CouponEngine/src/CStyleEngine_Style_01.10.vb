@@ -206,7 +206,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         'PIN 2 dyff side
         CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 3, New PointF(pntTrace4.X, pntTrace4.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intFileID_Layer_Number)
         'PIN 2 dyff side GROUND PAD
-        objGroundPad_Pin2 = New CCouponPad_Ground(pintGroundID + 3, New PointF(pntTrace4.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + System.Math.Abs(pntPin2Offset.Y)), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intFileID_Layer_Number)
+        objGroundPad_Pin2 = New CCouponPad_Ground(pintGroundID + 3, New PointF(pntTrace4.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + pntPin2Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intFileID_Layer_Number)
         CEngineRef.AddPad_Ground(objGroundPad_Pin2)
 
         'ADD VIAS
@@ -219,7 +219,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             'Pin 2 dyff
             CEngineRef.AddHole(New PointF(pntTrace4.X, pntTrace4.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             'Pin 2 dyff ground
-            CEngineRef.AddHole(New PointF(pntTrace4.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + Math.Abs(pntPin2Offset.Y)), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntTrace4.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + pntPin2Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
         End If
 
         ' Both signal layers of the pair go into the impedance string, whichever layer is being
