@@ -247,7 +247,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' further right.
         Dim pntTrace8_Line1_Start As New PointF(pntTrace6_Line1_End.X, pntTrace6_Line1_End.Y),
             pntTrace8_Line1_End As New PointF(pntTrace6_Line1_End.X + Abs(pntSignalPad2_RelativePosition.X),
-                                                ppntSignalPadPosition.Y + Abs(pntSignalPad2_RelativePosition.Y))
+                                                ppntSignalPadPosition.Y + pntSignalPad2_RelativePosition.Y)
 
         '*** If this is a reference plane then put an anti-pad.
         If (eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
