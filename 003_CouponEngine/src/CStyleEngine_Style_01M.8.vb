@@ -249,9 +249,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'add the signal pad at the end of the second trace
         CEngineRef.AddPad_Signal(iStructureID, pintSignalID + 3, New PointF(pntBottomLeftSignalTrace_P_EndPoint.X, pntBottomLeftSignalTrace_P_EndPoint.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
-        ' Unlike the P side, the y offset here is made absolute. This pad therefore always sits at
-        ' a larger y than the first start pad, whatever the sign of entry 3's Y.
-        Dim cpadGND_N_End As New CCouponPad_Ground(pintGroundID + 3, New PointF(pntBottomLeftSignalTrace_P_EndPoint.X + Abs(pntBottomRightSignalGND_N_PadOffset.X), ppntSignalPadPosition.Y + Abs(pntBottomRightSignalGND_N_PadOffset.Y)), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
+        ' As on the P side, the y offset keeps the sign of entry 3's Y, matching the start pad.
+        Dim cpadGND_N_End As New CCouponPad_Ground(pintGroundID + 3, New PointF(pntBottomLeftSignalTrace_P_EndPoint.X + Abs(pntBottomRightSignalGND_N_PadOffset.X), ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(cpadGND_N_End)
 
         'add the holes at the end of the traces
@@ -266,7 +265,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X, pntBottomLeftSignalTrace_P_EndPoint.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
             ' Must repeat the position of cpadGND_N_End so the hole lands in its pad.
-            CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X + Abs(pntBottomRightSignalGND_N_PadOffset.X), ppntSignalPadPosition.Y + Abs(pntBottomRightSignalGND_N_PadOffset.Y)), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X + Abs(pntBottomRightSignalGND_N_PadOffset.X), ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
         End If
 
