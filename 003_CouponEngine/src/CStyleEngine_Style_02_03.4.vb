@@ -206,7 +206,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
 
             'Update trace vertical spacing in the y_direction (note most of the times it is equal to A, but we play and drag with B)
-            UpdateVerticalSpaceUsed_DIFF(l_pntDiffMoveHorizontalStartPoint.Y, l_sngW1, l_pntStartSigPad1_Center.Y, MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.BELOWGND)
+            UpdateVerticalSpaceUsed_DIFF(l_pntDiffMoveHorizontalStartPoint.Y, l_sngW1, l_pntStartSigPad1_Center.Y, MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND)
 
             'Assign the label
             Assign_LabelID_To_SignalPad_Pair(CEngineRef.SignalPadList(a_intStartSigPad1Index).SignalID, CEngineRef.SignalPadList(a_intStartSigPad2Index).SignalID, CEngineRef.SignalPadList(a_intEndSigPad1Index).SignalID, CEngineRef.SignalPadList(a_intEndSigPad2Index).SignalID, a_intIDLabelID)
@@ -655,7 +655,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
 
             'Update trace vertical spacing in the y_direction (note most of the times it is equal to A, but we play and drag with B)
-            UpdateVerticalSpaceUsed_DIFF(l_pntDiffMoveHorizontalStartPoint.Y, l_sngW1, l_pntStartSigPad1_Center.Y, MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.BELOWGND)
+            UpdateVerticalSpaceUsed_DIFF(l_pntDiffMoveHorizontalStartPoint.Y, l_sngW1, l_pntStartSigPad1_Center.Y, MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND)
 
             'Assign the label
             Assign_LabelID_To_SignalPad_Pair(CEngineRef.SignalPadList(a_intStartSigPad1Index).SignalID, CEngineRef.SignalPadList(a_intStartSigPad2Index).SignalID, CEngineRef.SignalPadList(a_intEndSigPad1Index).SignalID, CEngineRef.SignalPadList(a_intEndSigPad2Index).SignalID, a_intIDLabelID)
