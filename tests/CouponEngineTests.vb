@@ -264,6 +264,31 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' Style 1 with a three-pin differential probe: a differential coplanar-strips pair on a signal
+    ''' layer gets its six trace segments and two ground strips there, and the anti-pads round its
+    ''' signal pads go on the plane layers only.
+    ''' </summary>
+    <Fact>
+    Public Sub CoplanarStrips_Style1_ThreePinProbe_PairAndStripsOnTheSignalLayer_AntiPadsOnPlanes()
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.INCH)
+        oEngine.CopperThievingOn = False
+        oEngine.Probe.CurrentSelected_DifferentialProbe = "ACC272 (IPD-100 /0.1"" 3PIN)"
+        Dim oStruct As CStructure = oEngine.ImpStructuresRef.StructuresUsedList(0)
+        oEngine.ImpStructuresRef.StructuresUsedList.Clear()
+        oEngine.ImpStructuresRef.StructuresUsedList.Add(oStruct)
+        With oStruct
+            .Structure_MainType = eSTRUCTURE_MAINTYPE.DifferentialCoplanarStrips_Surf
+            .Structure_D1 = 0.004F : .Structure_G1 = 0.04F
+        End With
+        Generate(oEngine, "STYLE1")
+
+        Assert.Equal(6, oEngine.TraceList.Where(Function(t) t.Layer = 1 AndAlso t.TraceType = eTRACETYPE.STRUCTURE_TRACK).Count())
+        Assert.Equal(2, oEngine.TraceList.Where(Function(t) t.Layer = 1 AndAlso t.TraceType = eTRACETYPE.COPLANAR_STRIP_WG_SQUARED).Count())
+        Assert.NotEmpty(oEngine.AntiPadList)
+        Assert.All(oEngine.AntiPadList, Sub(a) Assert.True(oEngine.IsPlaneLayer(a.PadLayer)))
+    End Sub
+
+    ''' <summary>
     ''' The operations of an RS-274X file as "aperture@x,y,Dnn", with the aperture as defined in
     ''' its %ADD% line (such as "C,1.5240") and coordinates in the 4.4 millimetre format.
     ''' </summary>
