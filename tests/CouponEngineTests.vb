@@ -289,6 +289,22 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' Plane layers get one plane from one edge cutback past the left edge to one edge cutback short
+    ''' of the right edge.
+    ''' </summary>
+    <Theory>
+    <InlineData("STYLE2")> <InlineData("GGB")> <InlineData("INGUN")>
+    Public Sub Planes_CutBackByTheEdgeCutbackAtBothEnds(ByVal strStyle As String)
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS)
+        Generate(oEngine, strStyle)
+        Assert.Equal({2, 4, 6}, oEngine.PlaneList.Select(Function(p) p.Layer).OrderBy(Function(i) i))
+        For Each oPlane As CCouponPlane In oEngine.PlaneList
+            Assert.Equal(oEngine.PowerPlane_Edge_Cutback, oPlane.CenterPoint.X - oPlane.PlaneLength / 2, 2)
+            Assert.Equal(oEngine.CouponSize.Width - oEngine.PowerPlane_Edge_Cutback, oPlane.CenterPoint.X + oPlane.PlaneLength / 2, 2)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The operations of an RS-274X file as "aperture@x,y,Dnn", with the aperture as defined in
     ''' its %ADD% line (such as "C,1.5240") and coordinates in the 4.4 millimetre format.
     ''' </summary>
