@@ -305,6 +305,26 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' GGB SET2DIL in-line: the same coupon in inches and in mils puts every drill hole, the lead-in
+    ''' and ground-return vias of the inner-layer structures included, at the same place.
+    ''' </summary>
+    <Fact>
+    Public Sub GgbInline_HolePositions_SameInInchesAndInMils()
+        Dim lstHoles As New List(Of List(Of PointF))
+        For Each eCouponUnits As eUNITS In {eUNITS.INCH, eUNITS.MILS}
+            Dim oEngine As CCouponEngine = MakeEngine(eCouponUnits)
+            Generate(oEngine, "GGB_INLINE")
+            Dim sngMilsPerUnit As Single = 1000 / oEngine.GetUnitsConversionFactor(eCouponUnits)
+            lstHoles.Add(oEngine.HoleList.Select(Function(h) New PointF(h.HoleCenterPoint.X * sngMilsPerUnit, h.HoleCenterPoint.Y * sngMilsPerUnit)).ToList())
+        Next
+        Assert.Equal(lstHoles(1).Count, lstHoles(0).Count)
+        For i As Integer = 0 To lstHoles(0).Count - 1
+            Assert.Equal(lstHoles(1)(i).X, lstHoles(0)(i).X, 1)
+            Assert.Equal(lstHoles(1)(i).Y, lstHoles(0)(i).Y, 1)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The operations of an RS-274X file as "aperture@x,y,Dnn", with the aperture as defined in
     ''' its %ADD% line (such as "C,1.5240") and coordinates in the 4.4 millimetre format.
     ''' </summary>
