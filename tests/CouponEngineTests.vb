@@ -325,6 +325,31 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' Delta-L 3, a differential structure on the bottom layer: launched from the top layer (via
+    ''' stub mode off) it is joined to its launch pads by lead-in vias; launched from its own layer
+    ''' it needs none.
+    ''' </summary>
+    <Theory>
+    <InlineData(eLOSS_VIA_STUB_MODE.OFF)> <InlineData(eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB)> <InlineData(eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB)>
+    Public Sub DeltaL3_BottomLayerStructure_LeadInViasOnlyWhenLaunchedFromTheTop(ByVal eMode As eLOSS_VIA_STUB_MODE)
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.INCH)
+        With oEngine.ImpStructuresRef.StructuresUsedList(2)
+            .Structure_MainType = eSTRUCTURE_MAINTYPE.Differential_Surf
+            .SignalLayer1 = 7 : .RefPlaneLayerUpper = 6 : .RefPlaneLayerLower = 0
+        End With
+        oEngine.STYLE_ATLAS_DELTA_L3_ViaStubMode = eMode
+        Generate(oEngine, "DL3")
+
+        Assert.Contains(oEngine.TraceList, Function(t) t.Layer = 7 AndAlso t.TraceType = eTRACETYPE.STRUCTURE_TRACK)
+        Dim lstLeadInVias As List(Of CCouponHole) = oEngine.HoleList.Where(Function(h) h.HoleType = eHOLE_TYPE.NORMAL).ToList()
+        If eMode = eLOSS_VIA_STUB_MODE.OFF Then
+            Assert.NotEmpty(lstLeadInVias)
+        Else
+            Assert.Empty(lstLeadInVias)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The operations of an RS-274X file as "aperture@x,y,Dnn", with the aperture as defined in
     ''' its %ADD% line (such as "C,1.5240") and coordinates in the 4.4 millimetre format.
     ''' </summary>
