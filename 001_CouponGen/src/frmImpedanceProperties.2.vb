@@ -650,6 +650,7 @@ Partial Public Class frmImpedanceProperties
             Case sender Is Panel4 : dlg.DisplaySET2SEIL_Trace_Separation()
         End Select
         dlg.ShowDialog(Me)
+        dlg.Dispose()
     End Sub
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
