@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports CouponEngine
 Imports CouponGen
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' The coupon properties window (frmCouponProperties) over a coupon engine: each tab's
@@ -103,6 +104,50 @@ Public Class CouponPropertiesTests
 
                 AssertSameValues(lstExpected, ConfigValues(CEngine))
             Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Drags a value label a_intPixels to the right as the mouse does it: the hand cursor on entering,
+    ''' the press, then one move with the left button held.
+    ''' </summary>
+    Private Shared Sub DragLabel(ByVal a_frm As frmCouponProperties, ByVal a_lbl As Label, ByVal a_intPixels As Integer)
+        CallPrivate(a_frm, "LabelScrub_MouseEnter", a_lbl, EventArgs.Empty)
+        CallPrivate(a_frm, "LabelScrub_MouseDown", a_lbl, New MouseEventArgs(MouseButtons.Left, 1, 10, 0, 0))
+        If a_intPixels <> 0 Then CallPrivate(a_frm, "lblValueChange_MouseMove_Event", a_lbl, New MouseEventArgs(MouseButtons.Left, 1, 10 + a_intPixels, 0, 0))
+    End Sub
+
+    ''' <summary>
+    ''' The RIE first structure X offset (default 1100 mils) moves one coarse step of 10 mils per pixel.
+    ''' </summary>
+    <Fact>
+    Public Sub Dragging_The_RIE_First_Structure_X_Offset_Moves_It_From_Its_Default()
+        Dim CEngine As New CCouponEngine()
+        CEngine.Units = Metrics.CUnits.eUNITS.MILS
+        CEngine.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.ALL)
+        Using frm As frmCouponProperties = NewPropertiesForm(CEngine)
+            frm.Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
+            Assert.Equal("1100", frm.txtStyle_RIE_FirstStructureOffsetX.Text)
+
+            Assert.Empty(AnsweringDialogs(Sub() DragLabel(frm, frm.lblStyle_RIE_FirstStructureOffsetX, 1)))
+            Assert.Equal("1110", frm.txtStyle_RIE_FirstStructureOffsetX.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Pressing the label of a box the user has cleared starts a drag instead of throwing.
+    ''' </summary>
+    <Fact>
+    Public Sub Pressing_The_Label_Of_A_Cleared_Box_Starts_A_Drag()
+        Dim CEngine As New CCouponEngine()
+        CEngine.Units = Metrics.CUnits.eUNITS.MILS
+        CEngine.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.ALL)
+        Using frm As frmCouponProperties = NewPropertiesForm(CEngine)
+            frm.Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
+            frm.txtCouponOutlineThickness.Text = ""
+
+            DragLabel(frm, frm.lblCouponOutlineThickness, 0)
+            Assert.Equal("", frm.txtCouponOutlineThickness.Text)
         End Using
     End Sub
 
