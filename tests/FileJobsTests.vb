@@ -123,6 +123,39 @@ Public Class FileJobsTests
     End Sub
 
     ''' <summary>
+    ''' In the new coupon wizard, choosing a layer in the layer list only shows its type: with symmetry
+    ''' on, the mirrored layer keeps its type and a mixed layer keeps its processing.
+    ''' </summary>
+    <Fact>
+    Public Sub New_Coupon_Wizard_Keeps_The_Layer_Types_When_A_Layer_Is_Only_Chosen()
+        Dim frm As CouponGen.frmMain = Nothing
+        AnsweringDialogs(Sub() frm = New CouponGen.frmMain())
+        Dim oStack As New CStackup()
+        Dim frmWizard As New CouponGen.frmNewCouponProperties(frm, Engine(frm), oStack)
+        Try
+            frmWizard.Show()
+            frmWizard.chkSymmetry.Checked = False
+            frmWizard.cboLayerCount.SelectedItem = "4"
+            frmWizard.RadioButton_Plane.Checked = True
+            frmWizard.cboLayerType_Number.SelectedIndex = 1
+            frmWizard.RadioButton_Mixed.Checked = True
+            frmWizard.RadioButton_ProcessMixedAsPlane.Checked = True
+            frmWizard.cboLayerType_Number.SelectedIndex = 2
+            frmWizard.RadioButton_Mixed.Checked = True
+            frmWizard.RadioButton_ProcessMixedAsSignal.Checked = True
+            frmWizard.chkSymmetry.Checked = True
+
+            frmWizard.cboLayerType_Number.SelectedIndex = 3
+            frmWizard.cboLayerType_Number.SelectedIndex = 1
+
+            Assert.Equal({"1 2 0", "2 3 2", "3 3 1", "4 1 0"}, oStack.LayersList.Select(Function(l) $"{l.LayerNumber} {CInt(l.LayerType)} {CInt(l.MixedLayerProcessing)}"))
+        Finally
+            frmWizard.Dispose()
+            frm.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' As the File > Import > InStack menu item runs it: copper layers by their DESIGN_LAYER_INDEX
     ''' and type, each constraint as a structure on the layer its TRACE_LAYER names; a model name
     ''' that matches no structure is asked for in the structure browser.
