@@ -411,7 +411,7 @@ Partial Public Class CStructuresMain
     ''' </summary>
     Public Sub ResetAllStructureParameters(ByVal a_eUnits As Metrics.CUnits.eUNITS)
         SetMasterCollectionStructureParameterDefaults()
-        ConvertUnits_MasterCollectionStructures(Metrics.CUnits.eUNITS.eUNITS_INCHES, a_eUnits)
+        ConvertUnits_MasterCollectionStructures(Metrics.CUnits.eUNITS.INCH, a_eUnits)
     End Sub
 
 End Class

@@ -94,11 +94,11 @@ Partial Public Class CStructuresMain
                             ' An unrecognised UNITS string leaves FileUnits unchanged.
                             Select Case strTempValue
                                 Case "MICRON"
-                                    FileUnits = eUNITS.MICRON
+                                    FileUnits = eUNITS.MICRONS
                                 Case "THOU"
-                                    FileUnits = eUNITS.THOU
+                                    FileUnits = eUNITS.MILS
                                 Case "MILLIMETER"
-                                    FileUnits = eUNITS.MILLIMETER
+                                    FileUnits = eUNITS.MM
                                 Case "INCH"
                                     FileUnits = eUNITS.INCH
                                 Case "PIXEL"
@@ -275,11 +275,11 @@ Partial Public Class CStructuresMain
         Select Case UnitFrom
             Case eUNITS.INCH
                 sngTemp = 1
-            Case eUNITS.MICRON
+            Case eUNITS.MICRONS
                 sngTemp = _sngMULTIPLIER_MICRON
-            Case eUNITS.MILLIMETER
+            Case eUNITS.MM
                 sngTemp = _sngMULTIPLIER_MILLIMETER
-            Case eUNITS.THOU
+            Case eUNITS.MILS
                 sngTemp = _sngMULTIPLIER_THOU_MILS
             Case eUNITS.PIXEL
                 sngTemp = 1
@@ -289,11 +289,11 @@ Partial Public Class CStructuresMain
         Select Case UnitTo
             Case eUNITS.INCH
                 sngTemp = 1
-            Case eUNITS.MICRON
+            Case eUNITS.MICRONS
                 sngTemp = _sngMULTIPLIER_MICRON
-            Case eUNITS.MILLIMETER
+            Case eUNITS.MM
                 sngTemp = _sngMULTIPLIER_MILLIMETER
-            Case eUNITS.THOU
+            Case eUNITS.MILS
                 sngTemp = _sngMULTIPLIER_THOU_MILS
             Case eUNITS.PIXEL
                 sngTemp = 1

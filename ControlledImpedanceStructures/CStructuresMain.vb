@@ -243,19 +243,19 @@ Partial Public Class CStructuresMain
         ' Every eUNITS value passed in must match a Case here. An unmatched value leaves the
         ' multiplier at 0, and the Single division then gives infinity or NaN instead of throwing.
         Select Case UnitsFrom
-            Case Metrics.CUnits.eUNITS.eUNITS_INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngFromMultiplier = _sngMULTIPLIER_INCH
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MICRONS
+            Case Metrics.CUnits.eUNITS.MICRONS
                 sngFromMultiplier = _sngMULTIPLIER_MICRON
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MILLIMETERS
+            Case Metrics.CUnits.eUNITS.MM
                 sngFromMultiplier = _sngMULTIPLIER_MILLIMETER
 
-            Case Metrics.CUnits.eUNITS.eUNITS_THOUSANDTHS_OF_INCH
+            Case Metrics.CUnits.eUNITS.MILS
                 sngFromMultiplier = _sngMULTIPLIER_THOU_MILS
 
-            Case Metrics.CUnits.eUNITS.eUNITS_PIXELS
+            Case Metrics.CUnits.eUNITS.PIXEL
                 sngFromMultiplier = _sngMULTIPLIER_PIXEL
 
         End Select
@@ -283,19 +283,19 @@ Partial Public Class CStructuresMain
         Next
 
         Select Case UnitsTo
-            Case Metrics.CUnits.eUNITS.eUNITS_INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngToMultiplier = _sngMULTIPLIER_INCH
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MICRONS
+            Case Metrics.CUnits.eUNITS.MICRONS
                 sngToMultiplier = _sngMULTIPLIER_MICRON
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MILLIMETERS
+            Case Metrics.CUnits.eUNITS.MM
                 sngToMultiplier = _sngMULTIPLIER_MILLIMETER
 
-            Case Metrics.CUnits.eUNITS.eUNITS_THOUSANDTHS_OF_INCH
+            Case Metrics.CUnits.eUNITS.MILS
                 sngToMultiplier = _sngMULTIPLIER_THOU_MILS
 
-            Case Metrics.CUnits.eUNITS.eUNITS_PIXELS
+            Case Metrics.CUnits.eUNITS.PIXEL
                 sngToMultiplier = _sngMULTIPLIER_PIXEL
 
         End Select
@@ -331,19 +331,19 @@ Partial Public Class CStructuresMain
         Dim sngToMultiplier As Single
 
         Select Case UnitsFrom
-            Case Metrics.CUnits.eUNITS.eUNITS_INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngFromMultiplier = _sngMULTIPLIER_INCH
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MICRONS
+            Case Metrics.CUnits.eUNITS.MICRONS
                 sngFromMultiplier = _sngMULTIPLIER_MICRON
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MILLIMETERS
+            Case Metrics.CUnits.eUNITS.MM
                 sngFromMultiplier = _sngMULTIPLIER_MILLIMETER
 
-            Case Metrics.CUnits.eUNITS.eUNITS_THOUSANDTHS_OF_INCH
+            Case Metrics.CUnits.eUNITS.MILS
                 sngFromMultiplier = _sngMULTIPLIER_THOU_MILS
 
-            Case Metrics.CUnits.eUNITS.eUNITS_PIXELS
+            Case Metrics.CUnits.eUNITS.PIXEL
                 sngFromMultiplier = _sngMULTIPLIER_PIXEL
 
         End Select
@@ -369,19 +369,19 @@ Partial Public Class CStructuresMain
         Next
 
         Select Case UnitsTo
-            Case Metrics.CUnits.eUNITS.eUNITS_INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngToMultiplier = _sngMULTIPLIER_INCH
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MICRONS
+            Case Metrics.CUnits.eUNITS.MICRONS
                 sngToMultiplier = _sngMULTIPLIER_MICRON
 
-            Case Metrics.CUnits.eUNITS.eUNITS_MILLIMETERS
+            Case Metrics.CUnits.eUNITS.MM
                 sngToMultiplier = _sngMULTIPLIER_MILLIMETER
 
-            Case Metrics.CUnits.eUNITS.eUNITS_THOUSANDTHS_OF_INCH
+            Case Metrics.CUnits.eUNITS.MILS
                 sngToMultiplier = _sngMULTIPLIER_THOU_MILS
 
-            Case Metrics.CUnits.eUNITS.eUNITS_PIXELS
+            Case Metrics.CUnits.eUNITS.PIXEL
                 sngToMultiplier = _sngMULTIPLIER_PIXEL
 
         End Select
@@ -424,7 +424,7 @@ Partial Public Class CStructuresMain
         ' Defaults are set in inches, so this conversion must come after
         ' SetMasterCollectionStructureParameterDefaults and before anything reads the master list
         ' in Current_Units.
-        ConvertUnits_MasterCollectionStructures(Metrics.CUnits.eUNITS.eUNITS_INCHES, Current_Units)
+        ConvertUnits_MasterCollectionStructures(Metrics.CUnits.eUNITS.INCH, Current_Units)
 
         ' Runs after the conversion, so the master list is already in Current_Units when the file
         ' is read with the same units.

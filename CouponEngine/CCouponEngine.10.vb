@@ -61,7 +61,7 @@ Partial Public Class CCouponEngine
         ' returns False.
         For Each objLayer As StackLayerData.CLayer In StackupRef.LayersList
             If objLayer.LayerNumber = intLayerNumber Then
-                If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso objLayer.MixedLayerProcessing = StackLayerData.CConstants.eMixedLayerProcessing.PLANE Then
+                If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso objLayer.MixedLayerProcessing = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsPlane Then
                     Return True
                 Else
                     Exit For
@@ -93,7 +93,7 @@ Partial Public Class CCouponEngine
 
         For Each objLayer As StackLayerData.CLayer In StackupRef.LayersList
             If objLayer.LayerNumber = intLayerNumber Then
-                If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso objLayer.MixedLayerProcessing = StackLayerData.CConstants.eMixedLayerProcessing.SIGNAL Then
+                If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso objLayer.MixedLayerProcessing = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal Then
                     Return True
                 Else
                     Exit For
@@ -270,7 +270,7 @@ Partial Public Class CCouponEngine
         Select Case peUnits
             Case Metrics.CUnits.eUNITS.MICRONS
                 sngFactor = 25400.0F
-            Case Metrics.CUnits.eUNITS.INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngFactor = 1.0F
             Case Metrics.CUnits.eUNITS.MILS
                 sngFactor = 1000.0F

@@ -25,9 +25,9 @@ Partial Public Class CCouponEngine
 		Dim blnMixedLayerFound_Normal As Boolean = False
 		For intLayerIndex = 0 To StackupRef.LayersList.Count - 1
 			If (StackupRef.LayersList(intLayerIndex).LayerType = eLAYERTYPE.SIGNAL) Then
-				If (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.BreakOut) Then
+				If (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.ProcessAsPlane) Then
 					blnMixedLayerFound_BreakOut = True
-				ElseIf (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.Normal) Then
+				ElseIf (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.ProcessAsSignal) Then
 					blnMixedLayerFound_Normal = True
 				End If
 			End If
@@ -63,9 +63,9 @@ Partial Public Class CCouponEngine
 		For intLayerIndex = 0 To StackupRef.LayersList.Count - 1
 			If (StackupRef.LayersList(intLayerIndex).LayerType = eLAYERTYPE.SIGNAL) Then
 				blnSignalLayerFound = True
-				If (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.BreakOut) Then
+				If (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.ProcessAsPlane) Then
 					blnMixedLayerFound_BreakOut = True
-				ElseIf (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.Normal) Then
+				ElseIf (StackupRef.LayersList(intLayerIndex).MixedLayerProcessing = eMixedLayerProcessing.ProcessAsSignal) Then
 					blnMixedLayerFound_Normal = True
 				End If
 			End If
@@ -264,10 +264,10 @@ Partial Public Class CCouponEngine
 									objUnitsTemp = eUNITS.MILS
 								Case eUNITS.INCH.ToString()
 									objUnitsTemp = eUNITS.INCH
-								Case eUNITS.METRIC.ToString()
-									objUnitsTemp = eUNITS.METRIC
-								Case eUNITS.MICRON.ToString()
-									objUnitsTemp = eUNITS.MICRON
+								Case eUNITS.MM.ToString()
+									objUnitsTemp = eUNITS.MM
+								Case eUNITS.MICRONS.ToString()
+									objUnitsTemp = eUNITS.MICRONS
 							End Select
 
 							' Closing the reader here makes the next Read return False, so only

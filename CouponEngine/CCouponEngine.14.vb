@@ -62,14 +62,14 @@ Partial Public Class CCouponEngine
                             ' receives both the old and the new unit.
                             Dim eOldUnits As Metrics.CUnits.eUNITS = _units
                             Select Case strUNITS
-                                Case Metrics.CUnits.eUNITS.millimeters.ToString
-                                    _units = Metrics.CUnits.eUNITS.millimeters
-                                Case Metrics.CUnits.eUNITS.mils.ToString
-                                    _units = Metrics.CUnits.eUNITS.mils
-                                Case Metrics.CUnits.eUNITS.microns.ToString
-                                    _units = Metrics.CUnits.eUNITS.microns
-                                Case Metrics.CUnits.eUNITS.inches.ToString
-                                    _units = Metrics.CUnits.eUNITS.inches
+                                Case Metrics.CUnits.eUNITS.MM.ToString
+                                    _units = Metrics.CUnits.eUNITS.MM
+                                Case Metrics.CUnits.eUNITS.MILS.ToString
+                                    _units = Metrics.CUnits.eUNITS.MILS
+                                Case Metrics.CUnits.eUNITS.MICRONS.ToString
+                                    _units = Metrics.CUnits.eUNITS.MICRONS
+                                Case Metrics.CUnits.eUNITS.INCH.ToString
+                                    _units = Metrics.CUnits.eUNITS.INCH
                             End Select
                             ' This is called even when the unit is unchanged or unrecognised; old
                             ' and new are then equal. It runs only once, at this point in the

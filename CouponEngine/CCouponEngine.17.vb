@@ -227,9 +227,9 @@ Partial Public Class CCouponEngine
         Select Case Units
             Case Metrics.CUnits.eUNITS.MILS
                 sngScaleFactor = 1
-            Case Metrics.CUnits.eUNITS.INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngScaleFactor = 1000
-            Case Metrics.CUnits.eUNITS.MILLIMETERS
+            Case Metrics.CUnits.eUNITS.MM
                 sngScaleFactor = 39.3701
             Case Metrics.CUnits.eUNITS.MICRONS
                 sngScaleFactor = 0.0393701
@@ -247,7 +247,7 @@ Partial Public Class CCouponEngine
             For Each layer As StackLayerData.CLayer In StackupRef.LayersList
                 ' BOUNDARY layers are always padded. Any other layer is padded only when it is a
                 ' mixed layer processed as a signal layer.
-                If Not layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.BOUNDARY Then
+                If Not layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                     If Not IsMixedLayerProcessedAsSignal(layer.LayerNumber) Then
                         Continue For
                     End If
@@ -274,7 +274,7 @@ Partial Public Class CCouponEngine
             Dim firstlayer As StackLayerData.CLayer = StackupRef.LayersList(0)
             Dim lastlayer As StackLayerData.CLayer = StackupRef.LayersList(StackupRef.LayersList.Count - 1)
 
-            If Not firstlayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.BOUNDARY Then
+            If Not firstlayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                 If Not IsMixedLayerProcessedAsSignal(firstlayer.LayerNumber) Then
                     ' An ineligible first layer is skipped without flipping the start mode, but
                     ' the last layer is still checked.
@@ -299,7 +299,7 @@ Partial Public Class CCouponEngine
             End If
 ' The last layer uses the same BOUNDARY or mixed-as-signal rule as the first layer.
 CHECK_LAST_LAYER:
-            If Not lastlayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.BOUNDARY Then
+            If Not lastlayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                 If Not IsMixedLayerProcessedAsSignal(lastlayer.LayerNumber) Then
                     Exit Sub
                 End If
@@ -340,9 +340,9 @@ CHECK_LAST_LAYER:
         Select Case Units
             Case Metrics.CUnits.eUNITS.MILS
                 sngScaleFactor = 1
-            Case Metrics.CUnits.eUNITS.INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 sngScaleFactor = 1000
-            Case Metrics.CUnits.eUNITS.MILLIMETERS
+            Case Metrics.CUnits.eUNITS.MM
                 sngScaleFactor = 39.3701
             Case Metrics.CUnits.eUNITS.MICRONS
                 sngScaleFactor = 0.0393701
@@ -364,7 +364,7 @@ CHECK_LAST_LAYER:
             ' type checks below.
             If IsInnerLayer(layer.LayerNumber) = True And CopperThievingApply_On_All_Layers = False Then Continue For
             ' BOUNDARY layers are always padded once they pass the check above.
-            If layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.BOUNDARY Then
+            If layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                 If CopperThieving_Alternating_Pattern = False Then
                     'Generate the Pads Grid
                     'Add style1m copper thieving pads in a NON staggared grid pattern.

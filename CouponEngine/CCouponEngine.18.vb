@@ -488,7 +488,7 @@ Partial Public Class CCouponEngine
                 Dim mLayerType As CConstants.eLAYERTYPE = StackupRef.LayersList(ctr).LayerType
                 ' The dielectric record is the boundary. With pblnIncludeRefs it is reported
                 ' itself before the walk stops.
-                If mLayerType = CConstants.eLAYERTYPE.DIELECTRIC_LAYER Then
+                If mLayerType = CConstants.eLAYERTYPE.PLANE Then
                     If pblnIncludeRefs Then
                         'Used to asscoiate a component with a probe.
                         mLayerInfluenceList.Add(mLayerUnderTest)
@@ -531,7 +531,7 @@ Partial Public Class CCouponEngine
 
                 ' Records that match none of the tests above are passed over without ending the
                 ' walk.
-                If mLayerType = CConstants.eLAYERTYPE.SIGNAL_LAYER OrElse
+                If mLayerType = CConstants.eLAYERTYPE.SIGNAL OrElse
                 IsMixedLayerProcessedAsSignal(mLayerUnderTest) Then
                     mLayerInfluenceList.Add(mLayerUnderTest)
                     If ctr = 0 Then Exit For 'belt and suspenders ... Probably never happens
@@ -546,7 +546,7 @@ Partial Public Class CCouponEngine
                 'Get the assocaited layer with this Stackup record
                 Dim mLayerUnderTest As Integer = StackupRef.LayersList(ctr).LayerNumber
                 Dim mLayerType As CConstants.eLAYERTYPE = StackupRef.LayersList(ctr).LayerType
-                If mLayerType = CConstants.eLAYERTYPE.DIELECTRIC_LAYER OrElse
+                If mLayerType = CConstants.eLAYERTYPE.PLANE OrElse
                 IsMixedLayerProcessedAsPlane(mLayerUnderTest) Then
                     If pblnIncludeRefs Then
                         'Used to asscoiate a component with a probe.
@@ -584,7 +584,7 @@ Partial Public Class CCouponEngine
                     End If
                 End If
 
-                If mLayerType = CConstants.eLAYERTYPE.SIGNAL_LAYER OrElse
+                If mLayerType = CConstants.eLAYERTYPE.SIGNAL OrElse
                 IsMixedLayerProcessedAsSignal(mLayerUnderTest) Then
                     mLayerInfluenceList.Add(mLayerUnderTest)
                     If ctr = StackupRef.LayersList.Count - 1 Then Exit For
@@ -635,16 +635,16 @@ Partial Public Class CCouponEngine
                 'Get the assocaited layer with this Stackup record
                 mLayerUnderTest = StackupRef.LayersList(ctr).LayerNumber
                 Select Case StackupRef.LayersList(ctr).LayerType
-                    Case CConstants.eLAYERTYPE.DIELECTRIC_LAYER
+                    Case CConstants.eLAYERTYPE.PLANE
                         If pblnIncludeRefs Then
                             'Used to asscoiate a component with a probe.
                             mLayerList.Add(mLayerUnderTest)
                         End If
                         Exit For
-                    Case CConstants.eLAYERTYPE.SIGNAL_LAYER
+                    Case CConstants.eLAYERTYPE.SIGNAL
                         mLayerList.Add(mLayerUnderTest)
                         If ctr = 0 Then Exit For 'Belt and suspenders ... Probably never happens
-                    Case CConstants.eLAYERTYPE.PLANE_LAYER_MIXED
+                    Case CConstants.eLAYERTYPE.MIXED
 
                         If LayerIsStructureRefPlane(mLayerUnderTest, pintStrcutureIndex) Then
                             If pblnIncludeRefs Then
@@ -668,16 +668,16 @@ Partial Public Class CCouponEngine
                 'Get the assocaited layer with this Stackup record
                 mLayerUnderTest = StackupRef.LayersList(ctr).LayerNumber
                 Select Case StackupRef.LayersList(ctr).LayerType
-                    Case CConstants.eLAYERTYPE.DIELECTRIC_LAYER
+                    Case CConstants.eLAYERTYPE.PLANE
                         If pblnIncludeRefs Then
                             'Used to asscoiate a component with a probe.
                             mLayerList.Add(mLayerUnderTest)
                         End If
                         Exit For
-                    Case CConstants.eLAYERTYPE.SIGNAL_LAYER
+                    Case CConstants.eLAYERTYPE.SIGNAL
                         mLayerList.Add(mLayerUnderTest)
                         If ctr = StackupRef.LayersList.Count - 1 Then Exit For
-                    Case CConstants.eLAYERTYPE.PLANE_LAYER_MIXED
+                    Case CConstants.eLAYERTYPE.MIXED
                         If LayerIsStructureRefPlane(mLayerUnderTest, pintStrcutureIndex) Then
                             If pblnIncludeRefs Then
                                 'Used to asscoiate a component with a probe.
@@ -731,12 +731,12 @@ Partial Public Class CCouponEngine
                 'Get the assocaited layer with this Stackup record
                 mLayerUnderTest = StackupRef.LayersList(ctr).LayerNumber
                 Select Case StackupRef.LayersList(ctr).LayerType
-                    Case CConstants.eLAYERTYPE.DIELECTRIC_LAYER
+                    Case CConstants.eLAYERTYPE.PLANE
                         Exit For
-                    Case CConstants.eLAYERTYPE.SIGNAL_LAYER
+                    Case CConstants.eLAYERTYPE.SIGNAL
                         mLayerList.Add(mLayerUnderTest)
                         If ctr = 0 Then Exit For 'Belt and suspenders ... Probably never happens
-                    Case CConstants.eLAYERTYPE.PLANE_LAYER_MIXED
+                    Case CConstants.eLAYERTYPE.MIXED
                         ' A mixed plane in the bottom record ends the walk unadded, even when it
                         ' is not a reference plane of this structure.
                         If ctr = 0 OrElse LayerIsStructureRefPlane(mLayerUnderTest, pintStrcutureIndex) Then
@@ -754,12 +754,12 @@ Partial Public Class CCouponEngine
                 'Get the assocaited layer with this Stackup record
                 mLayerUnderTest = StackupRef.LayersList(ctr).LayerNumber
                 Select Case StackupRef.LayersList(ctr).LayerType
-                    Case CConstants.eLAYERTYPE.DIELECTRIC_LAYER
+                    Case CConstants.eLAYERTYPE.PLANE
                         Exit For
-                    Case CConstants.eLAYERTYPE.SIGNAL_LAYER
+                    Case CConstants.eLAYERTYPE.SIGNAL
                         mLayerList.Add(mLayerUnderTest)
                         If ctr = StackupRef.LayersList.Count - 1 Then Exit For
-                    Case CConstants.eLAYERTYPE.PLANE_LAYER_MIXED
+                    Case CConstants.eLAYERTYPE.MIXED
                         If ctr = StackupRef.LayersList.Count - 1 OrElse LayerIsStructureRefPlane(mLayerUnderTest, pintStrcutureIndex) Then
                             Exit For
                         Else
@@ -812,17 +812,17 @@ Partial Public Class CCouponEngine
         'All rectangles (regions) are built in the local units specified by the user (on the
         'stackup page); pKeepoutRegion is transformed to thou scale (1 thou = .001 inch).
         Select Case Units
-            Case Metrics.CUnits.eUNITS.Milli
+            Case Metrics.CUnits.eUNITS.MM
                 mTransformMatrix = New Drawing2D.Matrix(39.3701, 0, 0, 39.3701, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
-            Case Metrics.CUnits.eUNITS.Microns
+            Case Metrics.CUnits.eUNITS.MICRONS
                 mTransformMatrix = New Drawing2D.Matrix(0.0393701, 0, 0, 0.0393701, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
-            Case Metrics.CUnits.eUNITS.Thou
+            Case Metrics.CUnits.eUNITS.MILS
                 ' The identity matrix leaves the region as built.
                 mTransformMatrix = New Drawing2D.Matrix(1, 0, 0, 1, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
-            Case Metrics.CUnits.eUNITS.Inch
+            Case Metrics.CUnits.eUNITS.INCH
                 mTransformMatrix = New Drawing2D.Matrix(1000, 0, 0, 1000, 0, 0)
                 pKeepOutRegion.Transform(mTransformMatrix)
         End Select

@@ -22,14 +22,14 @@ Partial Public Class CCouponEngine
         ' becomes 1.524 in MM, 1524 in UM and 60 in MILS. If Units matches none of these cases,
         ' the factor stays at its default of 0, so every scaled length below is set to zero.
         Select Case Units
-            Case CUnits.eUNITS.INCHES : f_DefaultSizeConst = 1.0F
+            Case CUnits.eUNITS.INCH : f_DefaultSizeConst = 1.0F
             ' 25.4 × 1000 gives 25400 micrometres per inch.
-            Case CUnits.eUNITS.UM : f_DefaultSizeConst = 25.4F * 1000.0F
+            Case CUnits.eUNITS.MICRONS : f_DefaultSizeConst = 25.4F * 1000.0F
             Case CUnits.eUNITS.MM : f_DefaultSizeConst = 25.4F
             Case CUnits.eUNITS.MILS : f_DefaultSizeConst = 1000.0F
             ' PIXELS uses the same factor as INCHES, so pixel defaults are the same numbers as the
             ' inch defaults.
-            Case CUnits.eUNITS.PIXELS : f_DefaultSizeConst = 1.0F
+            Case CUnits.eUNITS.PIXEL : f_DefaultSizeConst = 1.0F
         End Select
 
         ' Each block runs when the argument is 0 or exactly equals that block's member. A nonzero
@@ -622,11 +622,11 @@ Partial Public Class CCouponEngine
         ' matching, or the two methods will scale lengths differently. An unmatched unit leaves
         ' the factor at 0.
         Select Case Units
-            Case CUnits.eUNITS.INCHES : f_DefaultSizeConst = 1.0F
-            Case CUnits.eUNITS.UM : f_DefaultSizeConst = 25.4F * 1000.0F
+            Case CUnits.eUNITS.INCH : f_DefaultSizeConst = 1.0F
+            Case CUnits.eUNITS.MICRONS : f_DefaultSizeConst = 25.4F * 1000.0F
             Case CUnits.eUNITS.MM : f_DefaultSizeConst = 25.4F
             Case CUnits.eUNITS.MILS : f_DefaultSizeConst = 1000.0F
-            Case CUnits.eUNITS.PIXELS : f_DefaultSizeConst = 1.0F
+            Case CUnits.eUNITS.PIXEL : f_DefaultSizeConst = 1.0F
         End Select
 
         ' The A group builds names from suffixes. The B group below uses fixed file names.

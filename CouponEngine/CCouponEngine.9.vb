@@ -22,7 +22,7 @@ Partial Public Class CCouponEngine
         ' default placed with this function would not line up with properties converted by that
         ' sub.
         Select Case Units
-            Case CUnits.eUNITS.NONE
+            Case CUnits.eUNITS.UNKNOWN
                 sngFactor = 1
             Case CUnits.eUNITS.MICRONS
                 sngFactor = 25400
@@ -30,7 +30,7 @@ Partial Public Class CCouponEngine
                 sngFactor = 25.4
             Case CUnits.eUNITS.MILS
                 sngFactor = 1000
-            Case CUnits.eUNITS.INCHES
+            Case CUnits.eUNITS.INCH
                 sngFactor = 1
         End Select
 

@@ -531,13 +531,13 @@ Public NotInheritable Class CExportEngine_Gerber_A
     ''' </summary>
     Private Function GetUnits_Multiplier() As Single
         Dim sngMultiplicationFactor As Single
-        If _CEngineRef.Units = Metrics.CUnits.eUNITS.INCHES Then
+        If _CEngineRef.Units = Metrics.CUnits.eUNITS.INCH Then
             sngMultiplicationFactor = 25.4F 'convert to mm (Gerber is reading Metric file)
         ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MICRONS Then
             sngMultiplicationFactor = 0.001F
         ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MILS Then
             sngMultiplicationFactor = 0.0254F
-        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MILLIMETERS Then
+        ElseIf _CEngineRef.Units = Metrics.CUnits.eUNITS.MM Then
             sngMultiplicationFactor = 1.0F
         End If
         Return sngMultiplicationFactor

@@ -990,16 +990,16 @@ Public NotInheritable Class CExportEngine_Gerber_B
         Dim sngMultiplicationFactor As Single
 
         ' A stored value of 0.5 becomes 0.5 × 25.4 = 12.7 in the files when the units are inches.
-        If _CEngineRef.Units = CUnits.eUNITS.INCHES Then
+        If _CEngineRef.Units = CUnits.eUNITS.INCH Then
             sngMultiplicationFactor = 25.4F
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.microns Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MICRONS Then
             ' A stored value of 250 becomes 250 × 0.001 = 0.25 in the files when the units are
             ' microns.
             sngMultiplicationFactor = 0.001F
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.mils Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MILS Then
             '1 mil equals 0.0254 mm 
             sngMultiplicationFactor = 0.0254F
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.MILLIMETERS Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MM Then
             sngMultiplicationFactor = 1.0F
 
         End If

@@ -228,16 +228,16 @@ Public Class CExportEngine_NCDrill
 
         ' If Units matches none of these cases, the multiplier stays 0 and every size and position
         ' is written as zero.
-        If _CEngineRef.Units = CUnits.eUNITS.eINCHES Then
+        If _CEngineRef.Units = CUnits.eUNITS.INCH Then
             ret_sngUnitsMultiplier = 25.4F
 
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.eMICRONS Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MICRONS Then
             ret_sngUnitsMultiplier = 0.001F
 
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.eMILS Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MILS Then
             ret_sngUnitsMultiplier = 0.0254F
 
-        ElseIf _CEngineRef.Units = CUnits.eUNITS.eMILLIMETERS Then
+        ElseIf _CEngineRef.Units = CUnits.eUNITS.MM Then
             ret_sngUnitsMultiplier = 1.0F
 
         End If

@@ -92,7 +92,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' Only plane layers get anti pads, cleared larger than the signal pad by
         ' STYLE1_Anti_Pad_Addition_Size. They must share the signal pad IDs so each clearance
         ' matches its pad.
-        If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.POWER_GROUND OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
+        If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             'CREATE ANTI PADS - LAYER NEGATIVE
             'PIN 1
             CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intFileID_Layer_Number)
@@ -190,7 +190,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         'ADD ANTIPAD TO THE OTHER END OF THE PROBE PADS - ANTIPAD - TRACE EXTENDS PAST COUPON BOUNDARY - ADD ANTIPAD ON OTHER SIDE FOR FULL ANTIPAD
         'SET NEGATIVE TO LAYER IF LAYER IS OF TYPE GROUND/POWER ELSE SET POSTIVE        
-        If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.POWER_GROUND OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
+        If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             'PIN2 side
             CEngineRef.Add_AntiPad(New PointF(pntTrace4a.X, pntTrace4a.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intFileID_Layer_Number)
             'PIN2 dyff side

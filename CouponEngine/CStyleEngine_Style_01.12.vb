@@ -32,7 +32,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 strFormat = "##0.##"
             Case eUNITS.MM
                 strFormat = "##0.###"
-            Case eUNITS.UM
+            Case eUNITS.MICRONS
                 strFormat = "##0.##"
         End Select
 

@@ -131,7 +131,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayer1 Then
             ' The measured trace exists only on the structure's own signal layer. Here
             ' intStructureID equals Structure_ID, so passing the raw ID matches the label.
-            If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.TRACE OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
+            If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
                 Me.CEngineRef.AddTrace(Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID, pntSignalPad_Position, _
                                       pntSignalPad_End_Position, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
@@ -211,7 +211,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' Trace or plane layer - check for exclusion layer
         '-------------------------------------------------
         If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayer1 Then
-            If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.TRACE OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
+            If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
                 ' Both strips use the waveguide width and the squared strip trace type, one on
                 ' each side of the trace.
                 Me.CEngineRef.AddTrace(intStructureID, pntCop_GroundStart_1_Position, pntCop_GroundEnd_1_Position, sngWeaveguideWidth, intSignalLayer1, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)

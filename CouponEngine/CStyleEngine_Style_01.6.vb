@@ -167,7 +167,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         'FIRST step is to create pair of pads (top(+) and bottom(-))
         'Pads must be outside reference plane, square and contain net coming from the probe footprint
         '
-        If pLayer.LayerType = CConstants.eLAYERTYPE.LAYER_PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
+        If pLayer.LayerType = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             ' Anti-pads are cut only on plane layers, or mixed layers treated as planes, with a
             ' diameter of the signal pad plus the anti-pad addition. Near pads use IDs
             ' pintSignalID and +2 and far pads +1 and +3, so four consecutive signal IDs, and
@@ -225,7 +225,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ptPad3Trace_Pt6 = New PointF(ptPad3Trace_Pt5.X + sngTraceOffset, ppntSignalPadPosition.Y + sng3CP_EE_Bottom)
 
         'The traces are generated on the signal layer, or on a mixed layer that is processed as a signal layer
-        If pLayer.LayerType = CConstants.eLAYERTYPE.LAYER_SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
+        If pLayer.LayerType = CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
             ' The six trace segments exist only on the structure's own signal layer, and only when
             ' that layer is a signal layer or a mixed layer treated as one. All of them share the
             ' structure ID and width W1.
@@ -253,7 +253,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ptBottomEndSignalPadPosition = New PointF(ptPad3Trace_Pt6.X, ptPad3Trace_Pt6.Y)
         ptBottomEndGroundPadPosition = New PointF(ptPad3Trace_Pt6.X + Abs(ptPad4_DiffWizard.X), ppntSignalPadPosition.Y + ptPad4_DiffWizard.Y)
 
-        If pLayer.LayerType = CConstants.eLAYERTYPE.LAYER_PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
+        If pLayer.LayerType = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             CEngineRef.Add_AntiPad(ptTopEndSignalPadPosition, eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
             CEngineRef.Add_AntiPad(ptBottomEndSignalPadPosition, eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
         End If
@@ -337,7 +337,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' Strips and coplanar holes are produced only while processing the structure's own signal
         ' layer. The pad holes, by contrast, are tied to the first layer of the stackup.
         If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
-            If pLayer.LayerType = CConstants.eLAYERTYPE.LAYER_SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
+            If pLayer.LayerType = CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
 
                 CEngineRef.AddTrace(intNetNumber, ptCoplanarGroundHolePosition1, ptCoplanarGroundHolePosition2, sngCoplanarGoundWidth, intLayerNumber, eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
                 CEngineRef.AddTrace(intNetNumber, ptCoplanarGroundHolePosition3, ptCoplanarGroundHolePosition4, sngCoplanarGoundWidth, intLayerNumber, eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)

@@ -136,7 +136,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 sngGroundHoleOffset_X = ptProbePoint_3.X - CEngineRef.STYLE1_Ground_Pad_Size / 2
                 '**************************************************************************************************
 
-                If pLayer.LayerType = eLAYERTYPE.plane OrElse _
+                If pLayer.LayerType = eLAYERTYPE.PLANE OrElse _
                     CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
 
                     ' Anti-pad diameter is the signal pad size plus the addition, e.g. 60 + 20
@@ -228,7 +228,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 ptXR_C_Plus_Next = New PointF(ptXR_C_Plus.X, ptXR_C_Plus.Y)
                 ptXR_WG_Plus = New PointF(ptXR_C_Plus_Next.X + sngTraceXOffset, ppntSignalPadPosition.Y + sngGminusS)
 
-                If pLayer.LayerType = eLAYERTYPE.signal OrElse _
+                If pLayer.LayerType = eLAYERTYPE.SIGNAL OrElse _
                    CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
 
                     ' Signal traces are drawn only on the structure's own signal layer, each
@@ -293,7 +293,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 Dim ptGndPad_BottomRightPos_2 As PointF
                 ptGndPad_BottomRightPos_2 = New PointF(ptXR_WG_Plus.X, ptXR_WG_Plus.Y)
 
-                If pLayer.LayerType = eLAYERTYPE.plane OrElse _
+                If pLayer.LayerType = eLAYERTYPE.PLANE OrElse _
                     CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
 
                     ' The far-end anti-pads reuse IDs +1 and +3, matching the signal pads
@@ -427,7 +427,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 ' structure.
                 If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNum Then
 
-                    If pLayer.LayerType = eLAYERTYPE.signal OrElse _
+                    If pLayer.LayerType = eLAYERTYPE.SIGNAL OrElse _
                        CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
 
                         ' The coplanar strips run parallel to the traces on the outer sides

@@ -293,13 +293,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                 Select Case _CEngineRef.Units
 
-                    Case eUNITS.ENGLISH
+                    Case eUNITS.MILS
 
-                    Case eUNITS.ENGLISH_1DIV2500
+                    Case eUNITS.MILS
 
-                    Case eUNITS.METRIC
+                    Case eUNITS.MM
 
-                    Case eUNITS.METRIC_1DIV2500
+                    Case eUNITS.MM
 
                 End Select
 
@@ -335,7 +335,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             Dim intLayerNumber As Integer = lay.LayerNumber
 
             ' Only ground layers, and mixed layers treated as planes, get a solid plane.
-            If ((lay.LayerType <> StackLayerData.CConstants.eLAYERTYPE.GROUND) AndAlso
+            If ((lay.LayerType <> StackLayerData.CConstants.eLAYERTYPE.PLANE) AndAlso
                 (CEngineRef.IsMixedLayerProcessedAsPlane(lay.LayerNumber) = False)) Then
                 Continue For
             End If
@@ -491,7 +491,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '================================================================================================================
         'ADD SIGNAL ANTI TRACES / ANTI PADS (REFERENCE PLANES)
         '================================================================================================================
-        If (pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.GROUND) OrElse (CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) = True) Then
+        If (pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE) OrElse (CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) = True) Then
 
             'Black circles for Transmission structures
             CEngineRef.Add_AntiPad(phole_loc,

@@ -148,13 +148,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 		' Each unit gets its own maximum number of decimals; for instance, 0.127 mm prints as
 		' "0.13". Any other unit leaves strFormat empty.
 		Select Case CEngineRef.Units
-			Case Metrics.CUnits.eUNITS.MILLS
+			Case Metrics.CUnits.eUNITS.MILS
 				strFormat = "###0.#####"
-			Case Metrics.CUnits.eUNITS.INCHES
+			Case Metrics.CUnits.eUNITS.INCH
 				strFormat = "##0.##"
 			Case Metrics.CUnits.eUNITS.MICRONS
 				strFormat = "##0.###"
-			Case Metrics.CUnits.eUNITS.MILLIMETERS
+			Case Metrics.CUnits.eUNITS.MM
 				strFormat = "##0.##"
 		End Select
 

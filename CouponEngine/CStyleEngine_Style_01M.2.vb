@@ -88,7 +88,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Antipad addition must be done here because it adds an additional layer and messes up the layer count.
         'Only add the anti-pad for the reference plane layers.
-        If intLayerType = StackLayerData.CConstants.eLAYERTYPE.REFERENCE_PLANE OrElse (intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIX_SIGNAL AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
+        If intLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
             'Add the anti-pad for both hole locations.
             CEngineRef.Add_AntiPad(pntFirst_Trace_Start_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID, _
                                    (CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
@@ -116,7 +116,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Make sure that a trace that is a structure connection is not added as it is added as a contiguous trace of the structure not a single ended connection.
         If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
-            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIX_SIGNAL Then
+            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 ' This trace always uses the unmodified Structure_ID, even on a layer where
                 ' intStructureID was made negative.
                 CEngineRef.AddTrace(CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID, pntFirst_Trace_Start_Position, pntSecond_Trace_Start_Position, sngStructure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
@@ -190,7 +190,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Make sure that a trace that is a structure connection is not added as it is added as a contiguous trace of the structure not a single ended connection.
         If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
-            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIX_SIGNAL Then
+            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 'Draw the left coplanar structure pads and the right strip.
                 CEngineRef.AddTrace(intStructureID, pntCoplanarPad01_Position, pntCoplanarPad02_Position, sngStructure_G1, intLayerNumber, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
 
@@ -370,7 +370,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Antipad addition must be done here because it adds an additional layer and messes up the layer count.
         'Only add the anti-pad for the reference plane layers.
-        If intLayerType = StackLayerData.CConstants.eLAYERTYPE.REFERENCE_PLANE OrElse (intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIX_SIGNAL AndAlso (CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) OrElse CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex))) Then
+        If intLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso (CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) OrElse CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex))) Then
             'Add the anti-pad for both hole locations.
             CEngineRef.Add_AntiPad(pntFirst_Trace_Start_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID, _
                                    (CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
@@ -401,7 +401,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'Make sure an anti-trace is not added when the layer is not a signal layer connected to the structuered being drawn.  This is usually
         'a reference plane of a signal layer.
         If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
-            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIX_SIGNAL Then
+            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 'Trace and antitrace are added here because it is the first point of contact between single ended and structure.
                 CEngineRef.AddTrace(CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID, pntFirst_Trace_Start_Position, pntSecond_Trace_Start_Position, sngStructure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
                 ' The clearance width is W1 + 2 * D1, so D1 is kept clear on each side of the

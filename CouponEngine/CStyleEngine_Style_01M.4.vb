@@ -162,7 +162,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' IMPORTANT: Acording to the COUPON_DRAWING_STANDARD.doc document Rev 1.3
         ' Specification only draw plane anti pads of plane is referenced/adjacent
         ' to plane layer
-        If LayerType = CConstants.eLAYERTYPE.CORE_PLANE OrElse (LayerType = CConstants.eLAYERTYPE.CORE_SIGPLANE AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
+        If LayerType = CConstants.eLAYERTYPE.PLANE OrElse (LayerType = CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
 
             ' Add Anti - Pads
             CEngineRef.Add_AntiPad(pnt_2_PadCenter, _
@@ -313,7 +313,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                 ' Only these two layer types get traces, even when the layer is a structure
                 ' signal layer. Traces always carry the unmodified Structure_ID, not the -1000
                 ' form used for pads, and all six segments use width W1.
-                Case CConstants.eLAYERTYPE.SMT_TOP, CConstants.eLAYERTYPE.CORE_SIGPLANE
+                Case CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.MIXED
                     ' Only draw traces for the signal Layers
 
                     Dim intTraceStructureID As Integer = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
@@ -389,7 +389,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         ' Same antipad rule as the first pin set: plane layers always get them, and mixed
         ' signal/plane layers get them only when they are this structure's reference plane.
-        If LayerType = CConstants.eLAYERTYPE.CORE_PLANE OrElse (LayerType = CConstants.eLAYERTYPE.CORE_SIGPLANE AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
+        If LayerType = CConstants.eLAYERTYPE.PLANE OrElse (LayerType = CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
 
             ' Antipads for the signal pads
             CEngineRef.Add_AntiPad(ptnPin2_Pad2_Center, _

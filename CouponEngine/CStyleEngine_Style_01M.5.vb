@@ -139,10 +139,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         sngDrillHole_Size = ptSignal2BottomPosition.X - (Me.CEngineRef.STYLE1M_Ground_Pad_Size / 2)
 
         'ADD ROUND ANTI-PAD on signal start pads
-        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.REFPLANE_LAYER OrElse
-                        (eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL_LAYER AndAlso
+        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
+                        (eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL AndAlso
                          Me.CEngineRef.LayerIsStructureRefPlane(intLayerNumber_Local, pintStructureIndex) OrElse
-                         eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL_LAYER AndAlso
+                         eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL AndAlso
                          Me.CEngineRef.LayerIsStructureSignalLayer(intLayerNumber_Local, pintStructureIndex)) Then
             ' AndAlso binds tighter than OrElse, so clearance is cut on any reference plane layer
             ' and on signal layers that are this structure's signal layer or reference plane;
@@ -256,11 +256,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ptTrace6End = New PointF(ptTrace6Start.X + sngLayer1_Y, ppntSignalPadPosition.Y + sngUS_TraceLength)
 
         ' Traces are drawn only on this structure's signal layer, and only if that layer is typed
-        ' GND_REF_LAYER or SIGNAL_LAYER; each segment gets a round-pen anti-trace of
+        ' PLANE or SIGNAL; each segment gets a round-pen anti-trace of
         ' sngStructureWidth along the same path.
         If Me.CEngineRef.LayerIsStructureSignalLayer(intLayerNumber_Local, pintStructureIndex) Then
-            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.GND_REF_LAYER OrElse
-                                    eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL_LAYER Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
+                                    eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                 Dim intStructureID_Local As Integer = Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
 
                 'UPPER TRACE
@@ -299,10 +299,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ptSignalHole4 = New PointF(ptTrace6End.X + Math.Abs(ptsngSignal4Location.X), ppntSignalPadPosition.Y + ptsngSignal4Location.Y)
 
         'ADD ROUND ANTI-PAD on signal end pads
-        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.REFPLANE_LAYER OrElse
-                        (eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL_LAYER AndAlso
+        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
+                        (eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL AndAlso
                          Me.CEngineRef.LayerIsStructureRefPlane(intLayerNumber_Local, pintStructureIndex) OrElse
-                         eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL_LAYER AndAlso
+                         eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL AndAlso
                          Me.CEngineRef.LayerIsStructureSignalLayer(intLayerNumber_Local, pintStructureIndex)) Then
             ' Same clearance rule as the start pads, applied to the end signal pads with IDs base
             ' + 1 and base + 3.

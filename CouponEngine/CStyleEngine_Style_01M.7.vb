@@ -72,7 +72,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         sngImpedanceTraceTextAngle = pntSignalPadPosition_Pin3.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
 
         'Put reference layer
-        If eThisLayerType = eLAYERTYPE.REFERENCE OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex)) Then 'A reference plane
+        If eThisLayerType = eLAYERTYPE.PLANE OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex)) Then 'A reference plane
             ' Four consecutive signal IDs are used per structure: +0 and +2 at the near end, +1
             ' and +3 at the far end. Ground uses pintGroundID and +1. Callers must leave these
             ' free.
@@ -166,7 +166,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim pntSP4_HOLE As New PointF(pntP8.X, pntP8.Y)
 
         'Put reference layer
-        If eThisLayerType = eLAYERTYPE.REFERENCE OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex)) Then 'A reference plane
+        If eThisLayerType = eLAYERTYPE.PLANE OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex)) Then 'A reference plane
             CEngineRef.Add_AntiPad(pntSP2_Next, eSHAPE.ROUND, 1 + pintSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + (CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
             CEngineRef.Add_AntiPad(pntSP4_HOLE, eSHAPE.ROUND, 3 + pintSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + (CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
         End If

@@ -87,7 +87,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                  Abs(0 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2)
 
         'on a reference plane layer, add antipads around the first pair of signal pads
-        If layerType = eLAYERTYPE.MICROSTRIP OrElse layerType = eLAYERTYPE.SHIELDED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) Then
+        If layerType = eLAYERTYPE.PLANE OrElse layerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) Then
 
             'add an antipad at the first signal pad
             CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), 1, pintSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
@@ -197,11 +197,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'add the traces on the signal layers
         If intLayerNumber = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 Then
             'only add the traces to the appropriate layer
-            If layerType = eLAYERTYPE.TRACK OrElse layerType = eLAYERTYPE.SHIELDED Then
+            If layerType = eLAYERTYPE.SIGNAL OrElse layerType = eLAYERTYPE.MIXED Then
 
                 ' On SignalLayer1 the trace starts at the second signal pad. The three segments
                 ' share endpoints, so they join without gaps. Traces are drawn only when the layer
-                ' is TRACK or SHIELDED, so a MICROSTRIP signal layer gets pads but no traces.
+                ' is SIGNAL or MIXED, so a PLANE layer gets pads but no traces.
                 CEngineRef.AddTrace(iStructureID, pntBottomLeftSignalTrace_P_StartPoint, pntBottomLeftSignalTrace_N_StartPoint, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
                 CEngineRef.AddTrace(iStructureID, pntBottomLeftSignalTrace_N_MidStartPoint, pntBottomLeftSignalTrace_P_MidEndPoint, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
@@ -212,7 +212,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             'check if the signal is on the second signal layer
         ElseIf intLayerNumber = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer2 Then
             'only add the traces to the appropriate layer
-            If layerType = eLAYERTYPE.TRACK OrElse layerType = eLAYERTYPE.SHIELDED Then
+            If layerType = eLAYERTYPE.SIGNAL OrElse layerType = eLAYERTYPE.MIXED Then
 
 
                 ' On SignalLayer2 the trace starts at the first signal pad. The two traces
@@ -228,7 +228,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         End If
 
         'on a reference plane layer, add antipads around the signal pads at the end of the traces
-        If layerType = eLAYERTYPE.MICROSTRIP OrElse layerType = eLAYERTYPE.SHIELDED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) Then
+        If layerType = eLAYERTYPE.PLANE OrElse layerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) Then
 
             'add an antipad at the end of the first trace
             CEngineRef.Add_AntiPad(New PointF(pntTopLeftSignalTrace_P_EndPoint.X, pntTopLeftSignalTrace_P_EndPoint.Y), 1, pintSignalID + 1, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)

@@ -275,7 +275,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sngWidthReduction As Single = (coupon_boundary.sngCouponHeight - (CEngineRef.PowerPlane_Edge_Cutback * 2))
 
         For Each oLayer As StackLayerData.CLayer In CEngineRef.StackupRef.LayersList
-            If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.METAL_POWER_PLANE_LAYER Then
+            If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                 Dim PointA As New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, coupon_boundary.pntCouponBoundaryOrigin.Y + coupon_boundary.sngCouponHeight / 2)
                 ' The left end is one cutback in from X 0, and the right end is two cutbacks in
                 ' from the coupon width. A width of 1000 with a cutback of 20 spans 20 to 960.
@@ -354,7 +354,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         sng_Ground_Pad_Start = pntStartPoint_Right.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
 
         'Add the pins and holes.
-        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.METAL_POWER_PLANE_LAYER OrElse (eLayerType = StackLayerData.CConstants.eLAYERTYPE.METAL_MIXED_LAYER AndAlso Me.CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
+        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso Me.CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
             Me.CEngineRef.Add_AntiPad(pntStartPoint_Left, eSHAPE.ROUND, pintSignalID, Me.CEngineRef.STYLE1M_Signal_Pad_Size + Me.CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerIndex)
             Me.CEngineRef.Add_AntiPad(pntEndPoint_Left, eSHAPE.ROUND, pintSignalID + 1, Me.CEngineRef.STYLE1M_Signal_Pad_Size + Me.CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerIndex)
         End If
@@ -382,7 +382,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' signal or mixed layer. Pads still go on every layer.
         If Me.CEngineRef.LayerIsStructureSignalLayer(intLayerIndex, pintStructureIndex) = True Then
             'Add traces if there are any.
-            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.METAL_SIGNAL_LAYER OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.METAL_MIXED_LAYER Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 Me.CEngineRef.AddTrace(intStructureName, pntStartPoint_Left, pntEndPoint_Left, sngStructureWidth, intLayerIndex, eTRACETYPE.STRUCTURE_TRACK)
             End If
         End If

@@ -164,8 +164,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   ' example, 4.567 in mils prints as "4.57".
   Select Case CEngineRef.Units
    Case CUnits.eUNITS.MILS : sngFactor = 1.0F : strTextFormat = "###0.##"
-   Case CUnits.eUNITS.INCHES : sngFactor = 1000.0F : strTextFormat = "###0.#####"
-   Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
+   Case CUnits.eUNITS.INCH : sngFactor = 1000.0F : strTextFormat = "###0.#####"
+   Case CUnits.eUNITS.MM : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
   ' The matrix maps y to sngFactor*(Top+Bottom-y). This mirrors the area about its own horizontal
@@ -266,8 +266,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   Dim strTextFormat As String = ""
   Select Case CEngineRef.Units
    Case CUnits.eUNITS.MILS : sngFactor = 1.0F : strTextFormat = "###0.##"
-   Case CUnits.eUNITS.INCHES : sngFactor = 1000.0F : strTextFormat = "###0.#####"
-   Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
+   Case CUnits.eUNITS.INCH : sngFactor = 1000.0F : strTextFormat = "###0.#####"
+   Case CUnits.eUNITS.MM : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
   Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)
@@ -380,8 +380,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   Dim strTextFormat As String = ""
   Select Case CEngineRef.Units
    Case CUnits.eUNITS.MILS : sngFactor = 1.0F : strTextFormat = "###0.##"
-   Case CUnits.eUNITS.INCHES : sngFactor = 1000.0F : strTextFormat = "###0.#####"
-   Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
+   Case CUnits.eUNITS.INCH : sngFactor = 1000.0F : strTextFormat = "###0.#####"
+   Case CUnits.eUNITS.MM : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
   Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)
@@ -468,8 +468,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   Dim strTextFormat As String = ""
   Select Case CEngineRef.Units
    Case CUnits.eUNITS.MILS : sngFactor = 1.0F : strTextFormat = "###0.##"
-   Case CUnits.eUNITS.INCHES : sngFactor = 1000.0F : strTextFormat = "###0.#####"
-   Case CUnits.eUNITS.MILLIMETERS : sngFactor = 39.3701F : strTextFormat = "###0.###"
+   Case CUnits.eUNITS.INCH : sngFactor = 1000.0F : strTextFormat = "###0.#####"
+   Case CUnits.eUNITS.MM : sngFactor = 39.3701F : strTextFormat = "###0.###"
    Case CUnits.eUNITS.MICRONS : sngFactor = 0.0393701F : strTextFormat = "###0.##"
   End Select
   Using objMatrix As New Matrix(sngFactor, 0.0F, 0.0F, -sngFactor, 0.0F, sngYDistance * sngFactor)

@@ -393,7 +393,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 AntiPadPinID += 1
 
                 ' Top Layer Anti-Pad and Pad.
-                If CurrentLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.ePLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CurrentLayer.LayerNumber) = True Then
+                If CurrentLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CurrentLayer.LayerNumber) = True Then
                     ' Added 5/25/2020, top layer anti-pads now valid on for on planes designs.
                     CEngineRef.Add_AntiPad(New PointF(CurrentPosition.X, CurrentPosition.Y), eSHAPE.ROUND, AntiPadPinID, CEngineRef.STYLE2_3_Signal_Pad_Size + CEngineRef.STYLE2_3_Anti_Pad_Addition_Size, CurrentLayer.LayerNumber)
                 End If
@@ -409,7 +409,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 AntiPadPinID += 1
 
                 ' Bottom Layer Anti-Pad and Pad.
-                If CurrentLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.ePLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CurrentLayer.LayerNumber) = True Then
+                If CurrentLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CurrentLayer.LayerNumber) = True Then
                     ' Added 5/25/2020, anti-pads now valid on for on planes designs.
                     CEngineRef.Add_AntiPad(New PointF(CurrentPosition.X, CurrentPosition.Y - VertPitch * 2), eSHAPE.ROUND, AntiPadPinID, CEngineRef.STYLE2_3_Signal_Pad_Size + CEngineRef.STYLE2_3_Anti_Pad_Addition_Size, CurrentLayer.LayerNumber)
                 End If
@@ -441,7 +441,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
         ' 12/22/2020 Rev 427: replaced inline If statement
         For i = 0 To CEngineRef.StackupRef.LayersList.Count - 1
             ' Only plane layers and mixed layers processed as planes get a plane.
-            If CEngineRef.StackupRef.LayersList(i).LayerType <> StackLayerData.CConstants.eLAYERTYPE.ePLANE AndAlso CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(i).LayerNumber) = False Then
+            If CEngineRef.StackupRef.LayersList(i).LayerType <> StackLayerData.CConstants.eLAYERTYPE.PLANE AndAlso CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(i).LayerNumber) = False Then
                 Continue For
             End If
 

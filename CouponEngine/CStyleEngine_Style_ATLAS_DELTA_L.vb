@@ -487,10 +487,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
             Case eUNITS.MILS
                 ystrFormatString = "##0.####"
                 sngLengthFinal = psngTraceLength
-            Case eUNITS.CMS
+            Case eUNITS.CENTIMETRES
                 ystrFormatString = "##0.#"
                 sngLengthFinal = psngTraceLength / 25400
-            Case eUNITS.INCHES
+            Case eUNITS.INCH
                 ystrFormatString = "##0.##"
                 sngLengthFinal = psngTraceLength / 25.4
             Case eUNITS.MM

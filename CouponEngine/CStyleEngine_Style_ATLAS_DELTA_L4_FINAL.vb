@@ -171,7 +171,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
         For intLayerCnt As Integer = 0 To CEngineRef.StackupRef.LayersList.Count - 1
             With CEngineRef.StackupRef.LayersList(intLayerCnt)
                 'ONLY Add Planes in ground layers of stackup...
-                If (Not .LayerType = eLAYERTYPE.GROUND) AndAlso Not _cEngineRef.IsMixedlayer(.LayerNumber) Then
+                If (Not .LayerType = eLAYERTYPE.PLANE) AndAlso Not _cEngineRef.IsMixedlayer(.LayerNumber) Then
                     'Not a plane layer...skip layer
                     Continue For
                 End If
@@ -2077,13 +2077,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
         Dim strLengthFormatString As String = ""
         Dim sngConvertedLength As Single = 0.0
         ' Each unit sets the number format used for W1, S1 and O1 and the divisor applied to the
-        ' length. INCH uses no divisor, THOU 25400, MM 25.4 and CENTIMETRES 1000. Any other unit
+        ' length. INCH uses no divisor, MILS 25400, MM 25.4 and CENTIMETRES 1000. Any other unit
         ' leaves an empty format and a length of 0.
         Select Case CEngineRef.Units
             Case CUnits.eUNITS.INCH
                 strLengthFormatString = "##0.####"
                 sngConvertedLength = psngTraceLength
-            Case CUnits.eUNITS.THOU
+            Case CUnits.eUNITS.MILS
                 strLengthFormatString = "##0.#"
                 sngConvertedLength = psngTraceLength / 25400.0!
             Case CUnits.eUNITS.MM

@@ -1461,10 +1461,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             Case CUnits.eUNITS.MILS
                 sngFormat = "##0.####"
 
-            Case CUnits.eUNITS.INCHES
+            Case CUnits.eUNITS.INCH
                 sngFormat = "##0.#"
 
-            Case CUnits.eUNITS.MILLIMETRES
+            Case CUnits.eUNITS.MM
                 sngFormat = "##0.##"
 
             Case CUnits.eUNITS.CENTIMETRES

@@ -300,7 +300,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         For i = 0 To _cEngineRef.StackupRef.LayersList.Count - 1
 
             'planes
-            If (_cEngineRef.StackupRef.LayersList(i).LayerType <> CConstants.eLAYERTYPE.ePLANE) AndAlso (_cEngineRef.IsMixedLayerProcessedAsPlane(_cEngineRef.StackupRef.LayersList(i).LayerNumber) = False) Then
+            If (_cEngineRef.StackupRef.LayersList(i).LayerType <> CConstants.eLAYERTYPE.PLANE) AndAlso (_cEngineRef.IsMixedLayerProcessedAsPlane(_cEngineRef.StackupRef.LayersList(i).LayerNumber) = False) Then
                 ' ignore
             Else
                 ' The plane is cut back from both the top and bottom edges. Example: height
@@ -651,7 +651,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                 _CEngineRef.AddPad_Signal_Rect(-1, pntSig1_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth, pin1_pin2_pad_size, intStructureLayer)
                 _CEngineRef.AddPad_Signal_Rect(-1, pntSig2_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth, pin1_pin2_pad_size, intStructureLayer)
 
-                If CEngineRef.StackupRef.GetLayerType_ByNumber(intStructureLayer) = CConstants.eLAYERTYPE.ePLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(intStructureLayer) Then
+                If CEngineRef.StackupRef.GetLayerType_ByNumber(intStructureLayer) = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(intStructureLayer) Then
                     ' Antipads around a launch pad on a plane are twice the pad width and
                     ' three times its height. Example: 0.012 × 0.008 gives 0.024 × 0.024.
                     _CEngineRef.Add_AntiPad(pntSig1_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), intStructureLayer)
@@ -759,7 +759,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         Dim sngIndexHole_HoleSize As Single = 0.05F * _cEngineRef.GetCurrentUnitsConversionFactor
 
 
-        If _cEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = CConstants.eLAYERTYPE.eSIGNAL OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
+        If _cEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = CConstants.eLAYERTYPE.SIGNAL OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
             For i = fls To lls
 
                 Dim lyrNum As Integer = i
@@ -802,7 +802,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                     pintSignalID = pintSignalID + 1
                     _CEngineRef.AddPad_Signal_Rect(pintStructureID, pntSig2_Test, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, pin1_pin2_pad_size, pintCurrentLayerNumber)
 
-                    If CEngineRef.StackupRef.GetLayerType_ByNumber(pintCurrentLayerNumber) = CConstants.eLAYERTYPE.ePLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pintCurrentLayerNumber) Then
+                    If CEngineRef.StackupRef.GetLayerType_ByNumber(pintCurrentLayerNumber) = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pintCurrentLayerNumber) Then
                         _CEngineRef.Add_AntiPad(pntSig1_Test, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), pintCurrentLayerNumber)
                         _CEngineRef.Add_AntiPad(pntSig2_Test, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID + 1, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), pintCurrentLayerNumber)
                     End If
@@ -1030,7 +1030,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         Dim sngIndexHole_HoleSize As Single = 0.05F * _cEngineRef.GetCurrentUnitsConversionFactor
 
 
-        If _cEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = CConstants.eLAYERTYPE.eSIGNAL OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
+        If _cEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = CConstants.eLAYERTYPE.SIGNAL OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
             For i = fls To lls
 
                 Dim lyrNum As Integer = i
@@ -1065,7 +1065,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                     pintSignalID = pintSignalID + 1
                     _CEngineRef.AddPad_Signal_Rect(pintStructureID, pntSig2_Test, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, pin1_pin2_pad_size, pintCurrentLayerNumber)
 
-                    If CEngineRef.StackupRef.GetLayerType_ByNumber(pintCurrentLayerNumber) = CConstants.eLAYERTYPE.ePLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pintCurrentLayerNumber) Then
+                    If CEngineRef.StackupRef.GetLayerType_ByNumber(pintCurrentLayerNumber) = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pintCurrentLayerNumber) Then
                         _CEngineRef.Add_AntiPad(pntSig1_Test, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), pintCurrentLayerNumber)
                         _CEngineRef.Add_AntiPad(pntSig2_Test, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID + 1, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), pintCurrentLayerNumber)
                     End If
@@ -1493,13 +1493,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
         ' Units outside these four leave an empty format string.
         Select Case CEngineRef.Units
-            Case CUnits.eUNITS.eMILS
+            Case CUnits.eUNITS.MILS
                 strFormatUnits = "##0.####"
-            Case CUnits.eUNITS.eMETRIC_MM
+            Case CUnits.eUNITS.MM
                 strFormatUnits = "##0.#"
-            Case CUnits.eUNITS.eMETRIC_UM
+            Case CUnits.eUNITS.MICRONS
                 strFormatUnits = "##0.##"
-            Case CUnits.eUNITS.eMETRIC_CM
+            Case CUnits.eUNITS.CENTIMETRES
                 strFormatUnits = "##0.#"
         End Select
 

@@ -549,7 +549,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         Select Case CEngineRef.Units
             Case Is = CUnits.eUNITS.INCH
                 strTraceLengthFormatFormat = "##0.####"
-            Case Is = CUnits.eUNITS.UM
+            Case Is = CUnits.eUNITS.MICRONS
                 strTraceLengthFormatFormat = "##0.#"
             Case Is = CUnits.eUNITS.MM
                 strTraceLengthFormatFormat = "##0.##"
@@ -569,7 +569,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         Dim strTraceLength As String
         If CEngineRef.Units = CUnits.eUNITS.MM Then
             strTraceLength = "mm"
-        ElseIf CEngineRef.Units = CUnits.eUNITS.UM Then
+        ElseIf CEngineRef.Units = CUnits.eUNITS.MICRONS Then
             strTraceLength = "µm"
         ElseIf CEngineRef.Units = CUnits.eUNITS.INCH Then
             ' INCH uses a single double-quote character as the unit mark. Any unit not listed

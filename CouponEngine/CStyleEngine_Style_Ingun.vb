@@ -2133,7 +2133,7 @@ Label_CANNOT_BE_GENERATED_4:
 
 
                 '*** SIGNAL
-                If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFONLYBELOW OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFABOVEBELOW OrElse CEngineRef.IsMixedLayerProcessedAsSignal(oLayer.LayerNumber) = True Then
+                If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(oLayer.LayerNumber) = True Then
                     '** These Layer Types you CAN generate the Ground Pads for
                     CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intPadID, CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
 
@@ -2179,7 +2179,7 @@ Label_CANNOT_BE_GENERATED_4:
 
                 Dim padSignal As CCouponPad_Signal
                 '*** SIGNAL
-                If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFONLYBELOW OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_REFABOVEBELOW OrElse CEngineRef.IsMixedLayerProcessedAsSignal(oLayer.LayerNumber) = True Then
+                If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(oLayer.LayerNumber) = True Then
                     '** These Layer Types you CAN generate the Ground Pads for
                     CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intPadID, CEngineRef.STYLE_INGUN_Signal_Pad_Size + CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size, oLayer.LayerNumber)
                 End If
@@ -2221,9 +2221,9 @@ Label_CANNOT_BE_GENERATED_4:
         '' ''''''''''''''''''''''''''''''''''''''''
         Dim oLayer As StackLayerData.CLayer
         For Each oLayer In CEngineRef.StackupRef.LayersList
-            If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.REFERENCEONLY OrElse _
-            oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_PLANE_BELOWONLY OrElse _
-         oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.STRIPLINE_PLANE_ABOVEBELOW OrElse _
+            If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse _
+            oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse _
+         oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse _
             CEngineRef.IsMixedLayerProcessedAsPlane(oLayer.LayerNumber) = True Then
                 ' The plane is centred at half height. With height 500 and cutback 10, it is
                 ' 480 wide.

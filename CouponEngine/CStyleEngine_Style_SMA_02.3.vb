@@ -164,7 +164,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
         '7/25/07 - For certain conditions, crushing the Anti-pad layers when running StarNet with mixed layers turned ON.
         'Therefore, see if mixed layers is possible here.
-        If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = CConstants.eLAYERTYPE.LAYER_PLANE OrElse
+        If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = CConstants.eLAYERTYPE.PLANE OrElse
             CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
 
             ' Anti-pads are cut only on plane layers or on mixed layers processed as planes. Their
@@ -380,7 +380,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         ' Traces are drawn only on the structure's own signal layer, and only when that layer is a
         ' signal layer or a mixed layer processed as signal.
         If CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = intLayerNum_Passed Then
-            If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = CConstants.eLAYERTYPE.LAYER_SIGNAL OrElse
+            If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = CConstants.eLAYERTYPE.SIGNAL OrElse
                 CEngineRef.IsMixedLayerProcessedAsSignal(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
                 ' The real ID is used here. Inside this branch it equals intStructureID_Negative,
                 ' because the layer matches SignalLayer1.

@@ -207,9 +207,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
       'Impedance text cannot be generated outside Coupon Boundaries
       Select Case _cEngineRef.Units
-        Case Metrics.CUnits.eUNITS.NOT_SET
+        Case Metrics.CUnits.eUNITS.UNKNOWN
         Case Metrics.CUnits.eUNITS.MILS
-        Case Metrics.CUnits.eUNITS.INCHES
+        Case Metrics.CUnits.eUNITS.INCH
         Case Metrics.CUnits.eUNITS.MM
       End Select
 

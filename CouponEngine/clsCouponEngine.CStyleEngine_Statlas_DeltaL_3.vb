@@ -803,16 +803,16 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             ' W1, S1 and O1 are printed in the current units with this format, while the length is
             ' converted back to inches. If Units matches no case, the format is empty and the
             ' length prints as 0.
-            Case Metrics.CUnits.eUNITS.UNITS_INCHES
+            Case Metrics.CUnits.eUNITS.INCH
                 strFormat = "##0.####"
                 sngUnitsFactor = psngTraceLength
-            Case Metrics.CUnits.eUNITS.UNITS_MICRONS
+            Case Metrics.CUnits.eUNITS.MICRONS
                 strFormat = "##0.#"
                 sngUnitsFactor = psngTraceLength / 25400
-            Case Metrics.CUnits.eUNITS.UNITS_MM
+            Case Metrics.CUnits.eUNITS.MM
                 strFormat = "##0.##"
                 sngUnitsFactor = CType((psngTraceLength / 25.4), Single)
-            Case Metrics.CUnits.eUNITS.UNITS_MILS
+            Case Metrics.CUnits.eUNITS.MILS
                 strFormat = "##0.#"
                 sngUnitsFactor = psngTraceLength / 1000
         End Select

@@ -150,7 +150,7 @@ Public Class CPolarInterAppClipboard
                             Case 3 : Si_ImpedanceData.Unit = CUnits.eUNITS.MICRONS
                             Case 4 : Si_ImpedanceData.Unit = CUnits.eUNITS.MILS
                             Case 5 : Si_ImpedanceData.Unit = CUnits.eUNITS.MM
-                            Case 6 : Si_ImpedanceData.Unit = CUnits.eUNITS.INCHES
+                            Case 6 : Si_ImpedanceData.Unit = CUnits.eUNITS.INCH
                             Case Else : Si_ImpedanceData.Unit = CUnits.eUNITS.MILS
                         End Select
 
@@ -395,11 +395,11 @@ Public Class CPolarInterAppClipboard
 
                 If ClipboardLogSplit(1) = "SOLDERMASK" Then            'Creates a stackup layer
                 ElseIf ClipboardLogSplit(1) = "SIGNAL" Then
-                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.Keep_Single_Layer, False))
+                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
                 ElseIf ClipboardLogSplit(1) = "PLANE" Then
-                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.REFERENCE_PLANE, CConstants.eMixedLayerProcessing.Keep_Single_Layer, False))
+                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
                 ElseIf ClipboardLogSplit(1) = "MIXED" Then
-                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED_SIGNAL_PLANE, CConstants.eMixedLayerProcessing.Calculate_all_Mixed_Layers_Process_As_Single, False))
+                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
                 End If
             ElseIf InStr(ClipboardCRLFSplit(i), "STRUCTURE") > 0 Then
                 Dim clipboardSplit() As String = Split(ClipboardCRLFSplit(i), "|")
@@ -482,9 +482,9 @@ Public Class CPolarInterAppClipboard
                         _CEngineRef.ConvertPropertyUnits(previousUnits, CUnits.eUNITS.MM)
                         _structures.ConvertUnits_MasterCollectionStructures(previousUnits, CUnits.eUNITS.MM)
 
-                    Case "INCHES" : _CEngineRef.Units = CUnits.eUNITS.INCHES
-                        _CEngineRef.ConvertPropertyUnits(previousUnits, CUnits.eUNITS.INCHES)
-                        _structures.ConvertUnits_MasterCollectionStructures(previousUnits, CUnits.eUNITS.INCHES)
+                    Case "INCHES" : _CEngineRef.Units = CUnits.eUNITS.INCH
+                        _CEngineRef.ConvertPropertyUnits(previousUnits, CUnits.eUNITS.INCH)
+                        _structures.ConvertUnits_MasterCollectionStructures(previousUnits, CUnits.eUNITS.INCH)
 
                 End Select
             End If
@@ -495,11 +495,11 @@ Public Class CPolarInterAppClipboard
                 Select Case ClipboardLogSplit(1).ToUpper
                     Case "SOLDERMASK"            'Creates a stackup layer
 
-                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.Keep_Single_Layer, False))
+                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.REFERENCE_PLANE, CConstants.eMixedLayerProcessing.Keep_Single_Layer, False))
+                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED_SIGNAL_PLANE, CConstants.eMixedLayerProcessing.Calculate_all_Mixed_Layers_Process_As_Single, False))
+                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
                 End Select
             ElseIf InStr(ClipboardCRLFSplit(i), "STRUCTURE") > 0 Then
 
@@ -613,11 +613,11 @@ Public Class CPolarInterAppClipboard
                     ' Layer lines are "LAYER|type|number". The type is compared
                     ' case-insensitively, and the number must convert with CInt or the import
                     ' fails. SOLDERMASK, COVERLAY and unknown types add no layer.
-                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.Keep_Single_Layer, False))
+                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.REFERENCE_PLANE, CConstants.eMixedLayerProcessing.Keep_Single_Layer, False))
+                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED_SIGNAL_PLANE, CConstants.eMixedLayerProcessing.Calculate_all_Mixed_Layers_Process_As_Single, False))
+                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
 
                     Case "HATCH"
                         'hatched planes are skipped, the user is warned after the import
@@ -792,7 +792,7 @@ Public Class CPolarInterAppClipboard
         Dim res As Single = 1
 
         Select Case _CEngineRef.Units
-            Case CUnits.eUNITS.INCHES
+            Case CUnits.eUNITS.INCH
                 res = 1
 
             Case CUnits.eUNITS.MICRONS

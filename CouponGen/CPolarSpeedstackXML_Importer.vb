@@ -737,13 +737,13 @@ Public Class CPolarSpeedstackXML_Importer
         'Convert LayerType Number to CGen Layer Type Constant
         Select Case lngLayerType
             Case Is = 0
-                strLayerType = CConstants.eLAYERTYPE.eCondLayer
+                strLayerType = CConstants.eLAYERTYPE.SIGNAL
             Case Is = 1
-                strLayerType = CConstants.eLAYERTYPE.eGNDPlane
+                strLayerType = CConstants.eLAYERTYPE.PLANE
             Case Is = 2
-                strLayerType = CConstants.eLAYERTYPE.ePwrPlane
+                strLayerType = CConstants.eLAYERTYPE.PLANE
             Case Is = 3
-                strLayerType = CConstants.eLAYERTYPE.eSignal
+                strLayerType = CConstants.eLAYERTYPE.SIGNAL
             ' An unrecognised layer type code adds no layer and shows no message.
             Case Else
                 Exit Sub
@@ -751,10 +751,10 @@ Public Class CPolarSpeedstackXML_Importer
 
         ' Only power planes get the power-plane mixed-layer flag. All other copper layers are
         ' added with eNone.
-        If strLayerType = CConstants.eLAYERTYPE.ePwrPlane Then
-            _stackUpRef.LayersList.Add(New CLayer(lngLayerNumber, strLayerType, CConstants.eMixedLayerProcessing.eIs_Power_Plane, False))
+        If strLayerType = CConstants.eLAYERTYPE.PLANE Then
+            _stackUpRef.LayersList.Add(New CLayer(lngLayerNumber, strLayerType, CConstants.eMixedLayerProcessing.ProcessAsPlane, False))
         Else
-            _stackUpRef.LayersList.Add(New CLayer(lngLayerNumber, strLayerType, CConstants.eMixedLayerProcessing.eNone, False))
+            _stackUpRef.LayersList.Add(New CLayer(lngLayerNumber, strLayerType, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
         End If
 

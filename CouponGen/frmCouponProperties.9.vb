@@ -45,7 +45,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 Select Case _CEngineRef.Units
                     ' With mils, a 5-pixel drag adds or subtracts 50 in coarse mode and 5 in fine
                     ' mode, before the length multiplier below.
-                    Case Metrics.CUnits.eUNITS.mils
+                    Case Metrics.CUnits.eUNITS.MILS
                         ' In every unit system the fine step is exactly one tenth of the coarse
                         ' step.
                         If _blnFineIncrement = False Then
@@ -56,7 +56,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
                     ' With MMS, 3 pixels give 3 * 254 = 762 in coarse mode and 3 * 25.4 = 76.2 in
                     ' fine mode.
-                    Case Metrics.CUnits.eUNITS.MMS
+                    Case Metrics.CUnits.eUNITS.MM
                         If _blnFineIncrement = False Then
                             sngValueScale = 254     '0.01mm = 0.001"
                         Else
@@ -75,7 +75,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
                     ' Nanometers have the smallest steps of all units: 0.01 per pixel coarse and
                     ' 0.001 fine.
-                    Case Metrics.CUnits.eUNITS.NANOMETERS
+                    Case Metrics.CUnits.eUNITS.NANOMETER
                         If _blnFineIncrement = False Then
                             sngValueScale = 0.01F
                         Else

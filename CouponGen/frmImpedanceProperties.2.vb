@@ -243,11 +243,11 @@ Partial Public Class frmImpedanceProperties
         ToolStripStatusLabel_LayerVal.Text = _intSigLayer.ToString
         ToolStripStatusLabel_StructsOnCurrentLayerVal.Text = _structuresRef.GetStructuresOnLayer(_intSigLayer).Count.ToString
         Select Case _CEngineRef.Units
-            Case CUnits.eUNITS.THOU
+            Case CUnits.eUNITS.MILS
                 ToolStripStatusLabel_UnitsVal.Text = _locStringResource.GetString("STR_UNIT_THOU")
-            Case CUnits.eUNITS.MILLIMETER
+            Case CUnits.eUNITS.MM
                 ToolStripStatusLabel_UnitsVal.Text = _locStringResource.GetString("STR_UNIT_MILLIMETER")
-            Case CUnits.eUNITS.MICRON
+            Case CUnits.eUNITS.MICRONS
                 ToolStripStatusLabel_UnitsVal.Text = _locStringResource.GetString("STR_UNIT_MICRON")
             Case CUnits.eUNITS.INCH
                 ToolStripStatusLabel_UnitsVal.Text = _locStringResource.GetString("STR_UNIT_INCH")

@@ -357,9 +357,9 @@ Partial Public Class frmMain
         Try
             'set units to MILS only at the moment
             Dim previous_units As Metrics.CUnits.eUNITS = _CEngineRef.Units
-            _CEngineRef.Units = Metrics.CUnits.eUNITS.eMILS
-            _CEngineRef.ConvertPropertyUnits(previous_units, Metrics.CUnits.eUNITS.eMILS)
-            _impedanceStructures.ConvertUnits_MasterCollectionStructures(previous_units, Metrics.CUnits.eUNITS.eMILS)
+            _CEngineRef.Units = Metrics.CUnits.eUNITS.MILS
+            _CEngineRef.ConvertPropertyUnits(previous_units, Metrics.CUnits.eUNITS.MILS)
+            _impedanceStructures.ConvertUnits_MasterCollectionStructures(previous_units, Metrics.CUnits.eUNITS.MILS)
             _graphicsSurface.SetPageUnitFromCurrentUnit()
 
             ' The copper layers must be read before the impedance data, because each constraint's
@@ -436,14 +436,14 @@ Partial Public Class frmMain
                     ' a split mixed layer.
                     Select Case UCase(strCopperType)
                         Case "SIGNAL"
-                            eLayerType = eLAYERTYPE.eSIGNAL
-                            eMixedProcessing = eMixedLayerProcessing.eNOTAPPLICABLE
+                            eLayerType = eLAYERTYPE.SIGNAL
+                            eMixedProcessing = eMixedLayerProcessing.NotMixedLayer
                         Case "POWER / GROUND"
-                            eLayerType = eLAYERTYPE.ePOWERGROUND
-                            eMixedProcessing = eMixedLayerProcessing.eNOTAPPLICABLE
+                            eLayerType = eLAYERTYPE.PLANE
+                            eMixedProcessing = eMixedLayerProcessing.NotMixedLayer
                         Case Else
-                            eLayerType = eLAYERTYPE.eMIXED
-                            eMixedProcessing = eMixedLayerProcessing.eSPLITMIXED
+                            eLayerType = eLAYERTYPE.MIXED
+                            eMixedProcessing = eMixedLayerProcessing.ProcessAsSignal
                     End Select
 
                     'load up a look up table for LateBound or InStack names to code layer numbers

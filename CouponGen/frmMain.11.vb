@@ -998,7 +998,7 @@ Partial Public Class frmMain
 
             If _CEngineRef.StackupRef.LayersList(iLayerIndex).LayerNumber = a_intLayerNumber Then
 
-                If _CEngineRef.StackupRef.LayersList(iLayerIndex).LayerType = eLAYERTYPE.Mixed Then
+                If _CEngineRef.StackupRef.LayersList(iLayerIndex).LayerType = eLAYERTYPE.MIXED Then
                     aResult = True
                     Exit For
                 End If

@@ -12,27 +12,27 @@ Partial Public Class frmMain
         _intSelectedUnitIndex = ToolStripComboBox_Units.SelectedIndex
         Select Case _intSelectedUnitIndex
             Case 0
-                _CEngineRef.Units = CUnits.eUNITS.unitEnglish_mil
+                _CEngineRef.Units = CUnits.eUNITS.MILS
                 _CEngineRef.ConvertPropertyUnits(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_MasterCollectionStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_UserSelectedStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
             Case 1
-                _CEngineRef.Units = CUnits.eUNITS.unitMetric_mm
+                _CEngineRef.Units = CUnits.eUNITS.MM
                 _CEngineRef.ConvertPropertyUnits(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_MasterCollectionStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_UserSelectedStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
             Case 2
-                _CEngineRef.Units = CUnits.eUNITS.unitMetric_um
+                _CEngineRef.Units = CUnits.eUNITS.MICRONS
                 _CEngineRef.ConvertPropertyUnits(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_MasterCollectionStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_UserSelectedStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
             Case 3
-                _CEngineRef.Units = CUnits.eUNITS.unitEnglish_inch
+                _CEngineRef.Units = CUnits.eUNITS.INCH
                 _CEngineRef.ConvertPropertyUnits(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_MasterCollectionStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_UserSelectedStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
             Case 4
-                _CEngineRef.Units = CUnits.eUNITS.unitMetric_cm
+                _CEngineRef.Units = CUnits.eUNITS.CENTIMETRES
                 _CEngineRef.ConvertPropertyUnits(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_MasterCollectionStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
                 _impedanceStructures.ConvertUnits_UserSelectedStructures(CUnits.GetUnitEnum(_intPREVIOUSSelectedUnitIndex), CUnits.GetUnitEnum(_intSelectedUnitIndex))
@@ -392,11 +392,11 @@ Partial Public Class frmMain
                         ' at LAYER, so that layer is never added.
                         Select Case xmlReader.ReadContentAsString().ToUpper
                             Case "SIGNAL"
-                                ft = StackLayerData.CConstants.eLAYERTYPE.layerSignal
+                                ft = StackLayerData.CConstants.eLAYERTYPE.SIGNAL
                             Case "PLANE"
-                                ft = StackLayerData.CConstants.eLAYERTYPE.layerPlane
+                                ft = StackLayerData.CConstants.eLAYERTYPE.PLANE
                             Case "MIXED"
-                                ft = StackLayerData.CConstants.eLAYERTYPE.layerMixed
+                                ft = StackLayerData.CConstants.eLAYERTYPE.MIXED
                         End Select
 
 
@@ -407,7 +407,7 @@ Partial Public Class frmMain
                         ' set below.
                         Select Case xmlReader.ReadContentAsString().ToUpper
                             Case "NONE"
-                                mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessingNone
+                                mdlp = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer
                             Case "SIGNAL_PROC"
                                 mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal
                             Case "PLANE_PROC"
@@ -440,11 +440,11 @@ Partial Public Class frmMain
                             ''** add the layer. Layers will be added by the layer number used.
                             ''** The number added will either be the signal OR the Ground depending on type
                             ''  NONE, SIGNAL_PROC, PLANE_PROC
-                            If ft = StackLayerData.CConstants.eLAYERTYPE.layerMixed Then
+                            If ft = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                                 ' A mixed layer saved with no processing mode is loaded as signal,
                                 ' and the flag records that the file held such data so the user
                                 ' can be reminded.
-                                If mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessingNone Then
+                                If mdlp = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer Then
                                     '' assign to signal
                                     _blnOldMixedLayerDataInFile = True
                                     mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal
@@ -460,7 +460,7 @@ Partial Public Class frmMain
                             FoundInvertTextSetting = False
 
                             '' reset PLANE PROC
-                            mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessingNone
+                            mdlp = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer
 
                         End If
                     End If

@@ -292,8 +292,8 @@ Partial Public Class frmMain
         a_xmlWriter.WriteStartElement(_strCOUPON_PROJECT_FILE_LAYERS_SECTION)
         For Each objLayer As CLayer In _stackUpData.LayersList
             Dim strType As String = "SIGNAL"
-            If objLayer.LayerType = eLAYERTYPE.layerPlane Then strType = "PLANE"
-            If objLayer.LayerType = eLAYERTYPE.layerMixed Then strType = "MIXED"
+            If objLayer.LayerType = eLAYERTYPE.PLANE Then strType = "PLANE"
+            If objLayer.LayerType = eLAYERTYPE.MIXED Then strType = "MIXED"
             Dim strMixedMode As String = "NONE"
             If objLayer.MixedLayerProcessing = eMixedLayerProcessing.ProcessAsSignal Then strMixedMode = "SIGNAL_PROC"
             If objLayer.MixedLayerProcessing = eMixedLayerProcessing.ProcessAsPlane Then strMixedMode = "PLANE_PROC"

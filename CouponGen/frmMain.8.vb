@@ -68,7 +68,7 @@ Partial Public Class frmMain
         Dim eTargetLayerType As CConstants.eLAYERTYPE
 
         eCurrentLayerType = _stackUpData.GetLayerType_ByNumber(_intCurrentSelectedStackLayer)
-        eTargetLayerType = CConstants.eLAYERTYPE.Signal
+        eTargetLayerType = CConstants.eLAYERTYPE.SIGNAL
 
         If eCurrentLayerType <> eTargetLayerType Then
 
@@ -126,7 +126,7 @@ Partial Public Class frmMain
         Dim eTargetLayerType As CConstants.eLAYERTYPE
 
         eCurrentLayerType = _stackUpData.GetLayerType_ByNumber(_intCurrentSelectedStackLayer)
-        eTargetLayerType = CConstants.eLAYERTYPE.Plane
+        eTargetLayerType = CConstants.eLAYERTYPE.PLANE
 
         If eCurrentLayerType <> eTargetLayerType Then
             Dim blnStructuresOnLayer As Boolean
@@ -180,13 +180,13 @@ Partial Public Class frmMain
         Dim eTargetLayerType As CConstants.eLAYERTYPE
 
         eCurrentLayerType = _stackUpData.GetLayerType_ByNumber(_intCurrentSelectedStackLayer)
-        eTargetLayerType = CConstants.eLAYERTYPE.Mixed
+        eTargetLayerType = CConstants.eLAYERTYPE.MIXED
 
         ' Also proceeds when the layer is already Mixed but processed the other way, so a mixed
         ' layer can flip between signal and plane processing. GetLayerSwitching_MessageString
         ' returns an empty string for Mixed to Mixed, so that flip never prompts.
         If eCurrentLayerType <> eTargetLayerType OrElse
-            (eCurrentLayerType = CConstants.eLAYERTYPE.Mixed AndAlso
+            (eCurrentLayerType = CConstants.eLAYERTYPE.MIXED AndAlso
              _stackUpData.GetLayer_MixedProcessingMode_ByNumber(_intCurrentSelectedStackLayer) <> peTargetMixedMode) _
             Then
 
@@ -257,7 +257,7 @@ Partial Public Class frmMain
         Dim intNewLayer As Integer
         Dim CustMessBox As CustomMessageBox
 
-        intNewLayer = InsertLayer_Into_Stack_Above(CConstants.eLAYERTYPE.Signal)
+        intNewLayer = InsertLayer_Into_Stack_Above(CConstants.eLAYERTYPE.SIGNAL)
         CustMessBox = New CustomMessageBox(_locStringResource.GetString("STR_ALTERING_STACK_INVALIDATE_STRUCTURES"), MessageBoxButtons.OK)
         CustMessBox.ShowDialog()
         ' Structure layer numbers are shifted only after the stack has been renumbered, using the
@@ -271,7 +271,7 @@ Partial Public Class frmMain
         Dim intNewLayer As Integer
         Dim CustMessBox As CustomMessageBox
 
-        intNewLayer = InsertLayer_Into_Stack_Above(CConstants.eLAYERTYPE.Plane)
+        intNewLayer = InsertLayer_Into_Stack_Above(CConstants.eLAYERTYPE.PLANE)
         CustMessBox = New CustomMessageBox(_locStringResource.GetString("STR_ALTERING_STACK_INVALIDATE_STRUCTURES"), MessageBoxButtons.OK)
         CustMessBox.ShowDialog()
         _impedanceStructures.ReAssign_Structure_Layer_Numbers_After_Layer_Add(intNewLayer)
@@ -303,7 +303,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub InsertMixedLayer_Above(peMixedMode As CConstants.eMixedLayerProcessing)
         Dim intNewLayer As Integer
-        intNewLayer = InsertLayer_Into_Stack_Above(peLayerType:=CConstants.eLAYERTYPE.Mixed, peMixedMode:=peMixedMode)
+        intNewLayer = InsertLayer_Into_Stack_Above(peLayerType:=CConstants.eLAYERTYPE.MIXED, peMixedMode:=peMixedMode)
 
         _impedanceStructures.ReAssign_Structure_Layer_Numbers_After_Layer_Add(intNewLayer)
         RefreshStructuresGrid(0)
@@ -316,7 +316,7 @@ Partial Public Class frmMain
     Private Sub ContextMenuStrip_Stack_InsertLayer_BelowCurrentLayer_Signal_Click(sender As Object, e As EventArgs) Handles ContextMenuStrip_Stack_InsertLayer_BelowCurrentLayer_Signal.Click
         Dim intNewLayer As Integer
 
-        intNewLayer = InsertLayer_Into_Stack_Below(CConstants.eLAYERTYPE.Signal)
+        intNewLayer = InsertLayer_Into_Stack_Below(CConstants.eLAYERTYPE.SIGNAL)
         _impedanceStructures.ReAssign_Structure_Layer_Numbers_After_Layer_Add(intNewLayer)
         RefreshStructuresGrid(0)
         ReGenerate()
@@ -325,7 +325,7 @@ Partial Public Class frmMain
     Private Sub ContextMenuStrip_Stack_InsertLayer_BelowCurrentLayer_Plane_Click(sender As Object, e As EventArgs) Handles ContextMenuStrip_Stack_InsertLayer_BelowCurrentLayer_Plane.Click
         Dim intNewLayer As Integer
 
-        intNewLayer = InsertLayer_Into_Stack_Below(CConstants.eLAYERTYPE.Plane)
+        intNewLayer = InsertLayer_Into_Stack_Below(CConstants.eLAYERTYPE.PLANE)
         _impedanceStructures.ReAssign_Structure_Layer_Numbers_After_Layer_Add(intNewLayer)
         RefreshStructuresGrid(0)
         ReGenerate()
@@ -340,7 +340,7 @@ Partial Public Class frmMain
 
     Private Sub InsertMixedLayer_Below(peMixedMode As CConstants.eMixedLayerProcessing)
         Dim intNewlayer As Integer
-        intNewlayer = InsertLayer_Into_Stack_Below(peLayerType:=CConstants.eLAYERTYPE.Mixed, peMixedMode:=peMixedMode)
+        intNewlayer = InsertLayer_Into_Stack_Below(peLayerType:=CConstants.eLAYERTYPE.MIXED, peMixedMode:=peMixedMode)
 
         _impedanceStructures.ReAssign_Structure_Layer_Numbers_After_Layer_Add(intNewlayer)
         RefreshStructuresGrid(0)
@@ -395,25 +395,25 @@ Partial Public Class frmMain
         strMessage = ""
 
         Select Case peCurrentLayerType
-            Case CConstants.eLAYERTYPE.Signal
+            Case CConstants.eLAYERTYPE.SIGNAL
                 Select Case peTargetLayerType
-                    Case CConstants.eLAYERTYPE.Plane
+                    Case CConstants.eLAYERTYPE.PLANE
                         strMessage = _locStringResource.GetString("STR_STRUCTURES_EXIST_ON_LAYER_WARNING_SIG_TO_PLANE")
-                    Case CConstants.eLAYERTYPE.Mixed
+                    Case CConstants.eLAYERTYPE.MIXED
                         strMessage = ""
                 End Select
-            Case CConstants.eLAYERTYPE.Plane
+            Case CConstants.eLAYERTYPE.PLANE
                 Select Case peTargetLayerType
-                    Case CConstants.eLAYERTYPE.Signal
+                    Case CConstants.eLAYERTYPE.SIGNAL
                         strMessage = _locStringResource.GetString("STR_STRUCTURES_EXIST_ON_LAYER_WARNING_SIG_TO_PLANE")
-                    Case CConstants.eLAYERTYPE.Mixed
+                    Case CConstants.eLAYERTYPE.MIXED
                         strMessage = ""
                 End Select
-            Case CConstants.eLAYERTYPE.Mixed
+            Case CConstants.eLAYERTYPE.MIXED
                 Select Case peTargetLayerType
-                    Case CConstants.eLAYERTYPE.Signal
+                    Case CConstants.eLAYERTYPE.SIGNAL
                         strMessage = ""
-                    Case CConstants.eLAYERTYPE.Plane
+                    Case CConstants.eLAYERTYPE.PLANE
                         strMessage = _locStringResource.GetString("STR_STRUCTURES_EXIST_ON_LAYER_WARNING_MIXED_TO_ANY")
                 End Select
         End Select
@@ -648,7 +648,7 @@ Partial Public Class frmMain
                     Dim eCurrentLayerType As CConstants.eLAYERTYPE = _CEngineRef.StackupRef.GetLayerType_ByNumber(iLayerNumber)
                     If e.ColumnIndex = 1 Then
                         Select Case eCurrentLayerType
-                            Case CConstants.eLAYERTYPE.Signal
+                            Case CConstants.eLAYERTYPE.SIGNAL
 
                                 e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                                 If e.RowIndex = dgvStack.SelectedRows(0).Index Then
@@ -657,7 +657,7 @@ Partial Public Class frmMain
                                     e.Graphics.DrawImage(_materialBitmaps.CopperSignal, rec)
                                 End If
 
-                            Case CConstants.eLAYERTYPE.Plane
+                            Case CConstants.eLAYERTYPE.PLANE
                                 e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                                 If e.RowIndex = dgvStack.SelectedRows(0).Index Then
                                     e.Graphics.DrawImage(_materialBitmaps.CopperPlane_Highlight, rec)
@@ -665,7 +665,7 @@ Partial Public Class frmMain
                                     e.Graphics.DrawImage(_materialBitmaps.CopperPlane, rec)
                                 End If
 
-                            Case CConstants.eLAYERTYPE.Mixed
+                            Case CConstants.eLAYERTYPE.MIXED
                                 e.Graphics.FillRectangle(SystemBrushes.Window, e.CellBounds)
                                 If e.RowIndex = dgvStack.SelectedRows(0).Index Then
                                     e.Graphics.DrawImage(_materialBitmaps.CopperMixed_Highlight, rec)
@@ -780,7 +780,7 @@ Partial Public Class frmMain
             eLayerType = _CEngineRef.StackupRef.GetLayerType_ByNumber(_intCurrentSelectedStackLayer)
 
             ' AndAlso binds tighter than Or, so this reads as Signal Or (Mixed AndAlso layer > 0).
-            If eLayerType = CConstants.eLAYERTYPE.Signal Or eLayerType = CConstants.eLAYERTYPE.Mixed AndAlso _intCurrentSelectedStackLayer > 0 Then
+            If eLayerType = CConstants.eLAYERTYPE.SIGNAL Or eLayerType = CConstants.eLAYERTYPE.MIXED AndAlso _intCurrentSelectedStackLayer > 0 Then
                 Display_Impedance_Structures_Selection_Form()
             End If
         End If

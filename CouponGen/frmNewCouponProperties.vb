@@ -81,8 +81,8 @@ Public Class frmNewCouponProperties
 
         For i = 0 To _intLayerCount - 1
             _arrLayerType(UBound(_arrLayerType)).LayerNumber = (i + 1)
-            _arrLayerType(UBound(_arrLayerType)).LayerType = CConstants.eLAYERTYPE.Signal
-            _arrLayerType(UBound(_arrLayerType)).MixedMode = CConstants.eMixedLayerProcessing.None
+            _arrLayerType(UBound(_arrLayerType)).LayerType = CConstants.eLAYERTYPE.SIGNAL
+            _arrLayerType(UBound(_arrLayerType)).MixedMode = CConstants.eMixedLayerProcessing.NotMixedLayer
             ReDim Preserve _arrLayerType(UBound(_arrLayerType) + 1)
         Next i
 
@@ -123,7 +123,7 @@ Public Class frmNewCouponProperties
 
         ' The trailing default element is scanned as well.
         For Each structLayer As CStackup.structLayerType In _arrLayerType
-            If structLayer.LayerType = CConstants.eLAYERTYPE.Mixed Then
+            If structLayer.LayerType = CConstants.eLAYERTYPE.MIXED Then
                 blnHasMixedLayer = True
                 Exit For
             End If
@@ -190,13 +190,13 @@ Public Class frmNewCouponProperties
         _blnShowingLayer = True
         Try
             Select Case struc.LayerType
-                Case CConstants.eLAYERTYPE.Signal
+                Case CConstants.eLAYERTYPE.SIGNAL
                     RadioButton_Signal.Checked = True
                     picLayerType.Image = _materialBitmaps.CopperSignal
-                Case CConstants.eLAYERTYPE.Plane
+                Case CConstants.eLAYERTYPE.PLANE
                     RadioButton_Plane.Checked = True
                     picLayerType.Image = _materialBitmaps.CopperPlane
-                Case CConstants.eLAYERTYPE.Mixed
+                Case CConstants.eLAYERTYPE.MIXED
                     RadioButton_Mixed.Checked = True
                     picLayerType.Image = _materialBitmaps.CopperMixed
             End Select
@@ -218,15 +218,15 @@ Public Class frmNewCouponProperties
             Dim intOppositeLayerIndex As Integer = _
                 FindOpppositeLayerInSymmetryMode_Via_LayerIndex(intSelectedIndex)
 
-            _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.Signal
+            _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.SIGNAL
             ' Choosing signal or plane always clears the mixed processing mode, on the mirrored
             ' layer too when symmetry is on.
-            _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.None
+            _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.NotMixedLayer
 
             ' The check box is read directly here, not _blnSymmetry.
             If chkSymmetry.Checked AndAlso Not _blnShowingLayer Then
-                _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.Signal
-                _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.None
+                _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.SIGNAL
+                _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.NotMixedLayer
             End If
 
             picLayerType.Image = _materialBitmaps.CopperSignal
@@ -252,12 +252,12 @@ Public Class frmNewCouponProperties
             Dim intOppositeLayerIndex As Integer = _
                 FindOpppositeLayerInSymmetryMode_Via_LayerIndex(intSelectedIndex)
 
-            _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.Plane
-            _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.None
+            _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.PLANE
+            _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.NotMixedLayer
 
             If chkSymmetry.Checked AndAlso Not _blnShowingLayer Then
-                _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.Plane
-                _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.None
+                _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.PLANE
+                _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.NotMixedLayer
             End If
 
             picLayerType.Image = _materialBitmaps.CopperPlane
@@ -319,27 +319,27 @@ Public Class frmNewCouponProperties
 
         If intSelectedIndex <> -1 Then
 
-            _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.Mixed
+            _arrLayerType(intSelectedIndex).LayerType = CConstants.eLAYERTYPE.MIXED
 
             If chkSymmetry.Checked Then
-                _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.Mixed
+                _arrLayerType(intOppositeLayerIndex).LayerType = CConstants.eLAYERTYPE.MIXED
             End If
 
             ' If neither processing button is checked, the layer becomes Mixed but keeps its
             ' previous MixedMode.
             If RadioButton_ProcessMixedAsSignal.Checked Then
-                _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.Signal
+                _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.ProcessAsSignal
 
                 If chkSymmetry.Checked Then
-                    _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.Signal
+                    _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.ProcessAsSignal
                 End If
 
             ElseIf RadioButton_ProcessMixedAsPlane.Checked Then
 
-                _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.Plane
+                _arrLayerType(intSelectedIndex).MixedMode = CConstants.eMixedLayerProcessing.ProcessAsPlane
 
                 If chkSymmetry.Checked Then
-                    _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.Plane
+                    _arrLayerType(intOppositeLayerIndex).MixedMode = CConstants.eMixedLayerProcessing.ProcessAsPlane
                 End If
 
             End If

@@ -93,7 +93,7 @@ Public Class CouponPropertiesTests
         Using frm As frmCouponProperties = NewPropertiesForm(CEngine)
             frm.Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 
-            CEngine.Units = Metrics.CUnits.eUNITS.INCHES
+            CEngine.Units = Metrics.CUnits.eUNITS.INCH
             CEngine.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.ALL)
             For Each blnSwitched As Boolean In {False, True}
                 If blnSwitched Then OtherSwitches(CEngine)

@@ -270,7 +270,7 @@ Public Class DialogsTests
         Dim frm As frmMain = NewMainWindow()
         Try
             Dim oEngine As CouponEngine.CCouponEngine = Engine(frm)
-            oEngine.StackupRef.LayersList.Add(New StackLayerData.CLayer(1, StackLayerData.CConstants.eLAYERTYPE.PLANE, StackLayerData.CConstants.eMixedLayerProcessing.None, True))
+            oEngine.StackupRef.LayersList.Add(New StackLayerData.CLayer(1, StackLayerData.CConstants.eLAYERTYPE.PLANE, StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer, True))
             oEngine.CopperThievingKeepOut_RegionMasterList.Add(New CouponEngine.CCouponCopperThieving_Keepout(New Drawing.Region(New Drawing.RectangleF(1, 2, 3, 4)), Nothing,
                 CouponEngine.MConstants_MISC.eREGIONTYPE.VIAHOLE, 2, Metrics.CUnits.eUNITS.MILS))
             oEngine.HoleList.Add(New CouponEngine.CCouponHole(7, New Drawing.PointF(5, 6), New Drawing.SizeF(8, 8), 1, 4, CouponEngine.MConstants_MISC.eHOLE_TYPE.NORMAL))

@@ -36,8 +36,8 @@ Public Class FileJobsTests
         Dim frm As CouponGen.frmMain = NewMainWindow()
         Try
             Dim oEngine As CCouponEngine = Engine(frm)
-            oEngine.StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.None, False))
-            oEngine.StackupRef.LayersList.Add(New CLayer(2, eLAYERTYPE.PLANE, eMixedLayerProcessing.None, False))
+            oEngine.StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.NotMixedLayer, False))
+            oEngine.StackupRef.LayersList.Add(New CLayer(2, eLAYERTYPE.PLANE, eMixedLayerProcessing.NotMixedLayer, False))
             oEngine.StackupRef.LayersList.Add(New CLayer(3, eLAYERTYPE.MIXED, eMixedLayerProcessing.ProcessAsPlane, True))
             oEngine.ImpStructuresRef.StructuresUsedList.Add(New CStructure With {.Structure_ID = 1, .Structure_Name = "Surface Microstrip 1B",
                 .Structure_Number = eSTRUCTURE.SurfaceMicrostrip1B, .SignalLayer1 = 1, .RefPlaneLayerLower = 2, .Structure_W1 = 5.5F,
@@ -105,7 +105,7 @@ Public Class FileJobsTests
         Dim frm As CouponGen.frmMain = NewMainWindow()
         Try
             Dim oEngine As CCouponEngine = Engine(frm)
-            oEngine.StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.None, False))
+            oEngine.StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.NotMixedLayer, False))
             frm.SaveCouponFile(strFile)
             oEngine.UserCouponText = "CHANGED"
 
@@ -345,7 +345,7 @@ Public Class FileJobsTests
                                  frm = CouponGen.My.MyProject.Forms.frmMain
                                  frm.Show()
                              End Sub)
-            Engine(frm).StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.None, False))
+            Engine(frm).StackupRef.LayersList.Add(New CLayer(1, eLAYERTYPE.SIGNAL, eMixedLayerProcessing.NotMixedLayer, False))
 
             frm.OpenCouponFile(strMissing)
             Assert.Contains(Application.OpenForms.OfType(Of CouponGen.frmFadeMsgBox), Function(f) f.Label1.Text = strNotExist)

@@ -20,7 +20,7 @@ Public Class FormsTests
     ''' get a real one, made on first use while the dialog closer runs.
     ''' </summary>
     Public Shared Iterator Function Forms() As IEnumerable(Of Object())
-        Dim oStack As CStackup = NewStack(CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Signal)
+        Dim oStack As CStackup = NewStack(CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL)
         Dim CEngine As New CCouponEngine()
         Dim oStructures As New CStructuresMain(CEngine.Units)
         CEngine.SetStackupObjRef(oStack)

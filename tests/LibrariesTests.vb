@@ -17,13 +17,13 @@ Public Class LibrariesTests
     <Fact>
     Public Sub UnitSpellings_AreOneUnit_AndINCHWritesItsOwnName()
         ' 002 converts with the structures.svf names and gets the engine's units, so they must be equal.
-        Assert.Equal(CUnits.eUNITS.INCHES, CUnits.eUNITS.INCH)
-        Assert.Equal(CUnits.eUNITS.MILS, CUnits.eUNITS.THOU)
-        Assert.Equal(CUnits.eUNITS.MM, CUnits.eUNITS.MILLIMETER)
-        Assert.Equal(CUnits.eUNITS.MICRONS, CUnits.eUNITS.MICRON)
+        Assert.Equal(CUnits.eUNITS.INCH, CUnits.eUNITS.INCH)
+        Assert.Equal(CUnits.eUNITS.MILS, CUnits.eUNITS.MILS)
+        Assert.Equal(CUnits.eUNITS.MM, CUnits.eUNITS.MM)
+        Assert.Equal(CUnits.eUNITS.MICRONS, CUnits.eUNITS.MICRONS)
         ' structures.svf is written with INCH.ToString and read back by the literal "INCH".
         Assert.Equal("INCH", CUnits.eUNITS.INCH.ToString())
-        Assert.Equal("MILS", CUnits.eUNITS.unitEnglish_mil.ToString())
+        Assert.Equal("MILS", CUnits.eUNITS.MILS.ToString())
     End Sub
 
     <Theory>

@@ -8,7 +8,7 @@ Public Class StackLayerDataTests
 
     <Fact>
     Public Sub Wizard_BuildsNumberedLayers_AndTypesAreLookedUpByNumber()
-        Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Signal)
+        Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL)
         Assert.Equal(3, objStack.LayersList.Count)
         Assert.Equal(1, objStack.FirstLayerNumber)
         Assert.Equal(3, objStack.LastLayerNumber)
@@ -22,9 +22,9 @@ Public Class StackLayerDataTests
 
     <Fact>
     Public Sub InsertAndRemove_RenumberFromTheFirstLayer()
-        Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Signal)
+        Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL)
         ' Insert above layer 2, as frmMain.InsertLayer_Into_Stack_Above does.
-        objStack.LayersList.Insert(1, New CLayer(2, CConstants.eLAYERTYPE.Mixed, CConstants.eMixedLayerProcessing.ProcessAsPlane, False))
+        objStack.LayersList.Insert(1, New CLayer(2, CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsPlane, False))
         objStack.UpdateLayerNumbers(objStack.LayersList(0).LayerNumber)
         Assert.Equal({1, 2, 3, 4}, objStack.LayersList.Select(Function(l) l.LayerNumber).ToArray())
         Assert.Equal(CConstants.eLAYERTYPE.MIXED, objStack.GetLayerType_ByNumber(2))
@@ -42,8 +42,8 @@ Public Class StackLayerDataTests
 
     <Fact>
     Public Sub ChangeLayerType_SetsTypeAndProcessing_AndAllToMixedKeepsEachLayersRole()
-        Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.Signal, CConstants.eLAYERTYPE.Plane, CConstants.eLAYERTYPE.Signal)
-        objStack.ChangeLayerType(3, CConstants.eLAYERTYPE.Mixed, CConstants.eMixedLayerProcessing.ProcessAsPlane)
+        Dim objStack As CStackup = NewStack(CConstants.eLAYERTYPE.SIGNAL, CConstants.eLAYERTYPE.PLANE, CConstants.eLAYERTYPE.SIGNAL)
+        objStack.ChangeLayerType(3, CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsPlane)
         Assert.Equal(CConstants.eLAYERTYPE.MIXED, objStack.GetLayerType_ByNumber(3))
         Assert.Equal(CConstants.eMixedLayerProcessing.ProcessAsPlane, objStack.GetLayer_MixedProcessingMode_ByNumber(3))
 

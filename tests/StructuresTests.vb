@@ -25,7 +25,7 @@ Public Class StructuresTests
     Public Sub InitialiseAll_FillsMasterCollection_EveryKindOnce_WithDefaultsInCurrentUnits()
         WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
             Sub(strPath)
-                Dim oMain As New CStructuresMain(eUNITS.THOU)
+                Dim oMain As New CStructuresMain(eUNITS.MILS)
                 Dim lstMaster As List(Of CStructure) = oMain.StructuresMasterColl
 
                 Assert.Equal([Enum].GetValues(GetType(eSTRUCTURE)).Length, lstMaster.Count)
@@ -57,7 +57,7 @@ Public Class StructuresTests
                 Assert.Equal(6.0, oMain.GetStructureByNumber_FromMasterColl(eSTRUCTURE.BroadsideStripline2S).Structure_O1, 0.001)
 
                 ' A second InitialiseAll rebuilds the catalogue instead of adding to it.
-                oMain.InitialiseAll(eUNITS.THOU)
+                oMain.InitialiseAll(eUNITS.MILS)
                 Assert.Equal([Enum].GetValues(GetType(eSTRUCTURE)).Length, lstMaster.Count)
             End Sub)
     End Sub
@@ -66,7 +66,7 @@ Public Class StructuresTests
     Public Sub StructureParamFile_SavedInMils_ReadsBackTheSameInMicrons()
         WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
             Sub(strPath)
-                Dim oSaved As New CStructuresMain(eUNITS.THOU)
+                Dim oSaved As New CStructuresMain(eUNITS.MILS)
                 With oSaved.GetStructureByNumber_FromMasterColl(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B)
                     .Structure_W1 = 5.5F
                     .Structure_S1 = 6.25F
@@ -74,9 +74,9 @@ Public Class StructuresTests
                     .TargetTolerance = 10.0F
                     .Loss_Structure_Via_Hole_Size = 12.0F
                 End With
-                oSaved.SaveStructureParamFile(strPath, eUNITS.THOU)
+                oSaved.SaveStructureParamFile(strPath, eUNITS.MILS)
 
-                Dim oRead As New CStructuresMain(eUNITS.MICRON)
+                Dim oRead As New CStructuresMain(eUNITS.MICRONS)
                 With oRead.GetStructureByNumber_FromMasterColl(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B)
                     Assert.Equal("Edge Coupled Surface Microstrip 1B", .Structure_Name)
                     Assert.Equal(5.5 * 25.4, .Structure_W1, 0.01)
@@ -97,11 +97,11 @@ Public Class StructuresTests
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
             WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
                 Sub(strPath)
-                    Dim oSaved As New CStructuresMain(eUNITS.THOU)
+                    Dim oSaved As New CStructuresMain(eUNITS.MILS)
                     oSaved.GetStructureByNumber_FromMasterColl(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B).Structure_W1 = 5.5F
-                    oSaved.SaveStructureParamFile(strPath, eUNITS.THOU)
+                    oSaved.SaveStructureParamFile(strPath, eUNITS.MILS)
 
-                    Dim oRead As New CStructuresMain(eUNITS.THOU)
+                    Dim oRead As New CStructuresMain(eUNITS.MILS)
                     Assert.Equal(5.5, oRead.GetStructureByNumber_FromMasterColl(eSTRUCTURE.EdgeCoupledSurfaceMicrostrip1B).Structure_W1, 0.001)
                 End Sub)
         Finally
@@ -113,13 +113,13 @@ Public Class StructuresTests
     Public Sub StructureParamFile_WithAStructureNumberNotInTheCatalogue_LeavesTheCatalogueAlone()
         WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
             Sub(strPath)
-                Dim oFirst As CStructure = New CStructuresMain(eUNITS.THOU).StructuresMasterColl(0)
+                Dim oFirst As CStructure = New CStructuresMain(eUNITS.MILS).StructuresMasterColl(0)
                 ' A structure this version doesn't know, e.g. one saved by a later version
                 File.WriteAllText(strPath, File.ReadAllText(strPath).Replace("</STRUCTURE_PARAM_FILE>",
                     "<STRUCTURE><STRUCTURE_NAME>Later Structure</STRUCTURE_NAME><STRUCTURE_NUMBER>9999</STRUCTURE_NUMBER>" &
                     "<PARAM_W1>0.1</PARAM_W1></STRUCTURE></STRUCTURE_PARAM_FILE>"))
 
-                Dim oRead As New CStructuresMain(eUNITS.THOU)
+                Dim oRead As New CStructuresMain(eUNITS.MILS)
                 Assert.Equal(oFirst.Structure_Name, oRead.StructuresMasterColl(0).Structure_Name)
                 Assert.Equal(oFirst.Structure_Number, oRead.StructuresMasterColl(0).Structure_Number)
                 Assert.Equal(oFirst.Structure_W1, oRead.StructuresMasterColl(0).Structure_W1, 0.001)
@@ -130,21 +130,21 @@ Public Class StructuresTests
     Public Sub ConvertUnits_ScalesTheLengthsOfItsOwnCollectionOnly()
         WithUserDataFile(_strDEFAULTSTRUCTURE_PARAM_FILENAME,
             Sub(strPath)
-                Dim oMain As New CStructuresMain(eUNITS.THOU)
+                Dim oMain As New CStructuresMain(eUNITS.MILS)
                 Dim oUsed As New CStructure With {.Structure_W1 = 5.0F, .Structure_D1 = 10.0F, .TargetImpedance = 50.0F,
                                                   .Loss_Structure_Signal_Pad_Size = 20.0F}
                 oMain.StructuresUsedList.Add(oUsed)
                 Dim oMaster As CStructure = oMain.StructuresMasterColl(0)
                 Dim sngMasterW1 As Single = oMaster.Structure_W1
 
-                oMain.ConvertUnits_UserSelectedStructures(eUNITS.THOU, eUNITS.MILLIMETER)
+                oMain.ConvertUnits_UserSelectedStructures(eUNITS.MILS, eUNITS.MM)
                 Assert.Equal(0.127, oUsed.Structure_W1, 0.00001)
                 Assert.Equal(0.254, oUsed.Structure_D1, 0.00001)
                 Assert.Equal(0.508, oUsed.Loss_Structure_Signal_Pad_Size, 0.00001)
                 Assert.Equal(50.0F, oUsed.TargetImpedance)
                 Assert.Equal(sngMasterW1, oMaster.Structure_W1)
 
-                oMain.ConvertUnits_MasterCollectionStructures(eUNITS.THOU, eUNITS.INCH)
+                oMain.ConvertUnits_MasterCollectionStructures(eUNITS.MILS, eUNITS.INCH)
                 Assert.Equal(sngMasterW1 / 1000.0, oMaster.Structure_W1, 0.000001)
                 Assert.Equal(0.127, oUsed.Structure_W1, 0.00001)
             End Sub)
