@@ -184,7 +184,7 @@ Partial Public Class CStructuresMain
 
     ''' <summary>
     ''' Pairs each structure field with its eSTRUCTURE number, in the order of the lookups in
-    ''' CStructuresMain.4.vb. The set-up methods below walk this table, so a kind listed here gets
+    ''' GetStructureGroupByNumber. The set-up methods below walk this table, so a kind listed here gets
     ''' its thumbnail, name, number, display type and place in the master list.
     ''' </summary>
     Private Function StructureNumberTable() As (oStruct As CStructure, eNumber As eSTRUCTURE)()
