@@ -1,8 +1,6 @@
 Imports System.Math
 
 Imports ControlledImpedanceStructures.MConstants
-Imports ControlledImpedanceStructures.MConversions
-Imports ControlledImpedanceStructures.CUserInterface
 
 
 Partial Public Class CStructuresMain

@@ -3,8 +3,6 @@ Option Explicit On
 Imports System
 Imports System.Math
 
-Imports ControlledImpedanceStructures.GlobalData.Instance
-Imports ControlledImpedanceStructures.GlobalData.GlobalConstants
 Imports System.Windows.Forms
 
 Partial Public Class CStructuresMain

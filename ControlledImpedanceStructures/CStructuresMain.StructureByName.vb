@@ -1,5 +1,3 @@
-Imports ControlledImpedanceStructures.CGlobals
-
 Partial Public Class CStructuresMain
 
     ''' <summary>

@@ -4,7 +4,6 @@ Imports System.Text
 Imports Metrics.CUnits
 Imports ApplicationSettings
 Imports System.Globalization.CultureInfo
-Imports ErrorCode
 
 Partial Public Class CStructuresMain
     '========================================================================================

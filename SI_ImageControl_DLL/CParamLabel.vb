@@ -2,8 +2,6 @@ Option Strict On
 
 Imports System.Drawing.Drawing2D
 
-Imports SI_CommonControls
-
 ''' <summary>
 ''' A named dimension label drawn on a cross-section image, with optional dashed guide lines and
 ''' arrowed lines. The hit region is measured once in the constructor, so it must be rebuilt

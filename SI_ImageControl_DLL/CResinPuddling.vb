@@ -2,8 +2,6 @@ Option Strict On
 
 Imports System.Drawing.Drawing2D
 
-Imports SI_CommonControls
-
 
 ''' <summary>
 ''' A resin-filled region drawn either as a filled polygon with a vertical gradient from

@@ -2,7 +2,6 @@ Option Explicit On
 Option Infer Off
 
 Imports SI_ImageControl_DLL.MConstants
-Imports SI_ImageControl_DLL.MGeneral
 
 Partial Public Class CStructure
     ''' <summary>
