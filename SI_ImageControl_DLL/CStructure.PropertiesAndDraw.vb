@@ -67,7 +67,7 @@ Partial Public Class CStructure
 
             IntStartPt = 4
         ElseIf StructureGroup = eStructureGroup.SINGLE_ENDED_COPLANAR Then
-            If CoplanarGroundStripsOrWaveguide = eCoplanarType.GROUND_STRIPS Then
+            If CoplanarGroundStripsOrWaveguide = eCoplanarType.GROUNDSTRIPS Then
                 pntLabelPosition.X = pCoating.Vertices(8).X + Math.Abs(sngYSpacer * 4)
                 pntLabelPosition.Y = intReferenceYTopCoord + sngReferenceLineDistance
                 IntStartPt = 8
@@ -78,7 +78,7 @@ Partial Public Class CStructure
                 IntStartPt = 6
             End If
         ElseIf StructureGroup = eStructureGroup.DIFFERENTIAL_COPLANAR Then
-            If CoplanarGroundStripsOrWaveguide = eCoplanarType.GROUND_STRIPS Then
+            If CoplanarGroundStripsOrWaveguide = eCoplanarType.GROUNDSTRIPS Then
                 pntLabelPosition.X = pCoating.Vertices(8).X + Math.Abs(sngYSpacer * 4)
                 pntLabelPosition.Y = intReferenceYTopCoord + sngReferenceLineDistance
                 IntStartPt = 8
@@ -205,7 +205,7 @@ Partial Public Class CStructure
                                      (pSubstrateArray(LBound(pSubstrateArray)).SubstrateWidth / 2) + _
                                      ParamLabelSize.Width
                 pntLabelPosition.Y = intReferenceYTopCoord + sngReferenceLineDistance
-            ElseIf _eCoplanarGroundStripsOrWaveguide = eCoplanarType.GROUND_STRIPS Then
+            ElseIf _eCoplanarGroundStripsOrWaveguide = eCoplanarType.GROUNDSTRIPS Then
                 pntLabelPosition.X = pSubstrateArray(LBound(pSubstrateArray)).TopLeft.X + _
                                      (pSubstrateArray(LBound(pSubstrateArray)).SubstrateWidth / 2) + _
                                      ParamLabelSize.Width
@@ -213,7 +213,7 @@ Partial Public Class CStructure
             End If
         End If
         If _eStructureGroup = eStructureGroup.SINGLE_ENDED_COPLANAR Then
-            If _eCoplanarGroundStripsOrWaveguide = eCoplanarType.GROUND_STRIPS Then
+            If _eCoplanarGroundStripsOrWaveguide = eCoplanarType.GROUNDSTRIPS Then
                 pntLabelPosition.X = pSubstrateArray(LBound(pSubstrateArray)).TopLeft.X + _
                                      (pSubstrateArray(LBound(pSubstrateArray)).SubstrateWidth / 3) + _
                                      (ParamLabelSize.Width / 2)

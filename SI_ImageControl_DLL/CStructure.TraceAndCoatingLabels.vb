@@ -357,7 +357,7 @@ Partial Public Class CStructure
         grfLabelSize = pgrfGraphics.MeasureString(pstrLabel, _fntLabelFont)
         'special case of coating C for coplanar without GND plane
         If ((_eStructureGroup = eStructureGroup.SINGLE_ENDED_COPLANAR) Or (_eStructureGroup = eStructureGroup.DIFFERENTIAL_COPLANAR)) _
-            AndAlso (_eCoplanarGroundStripsOrWaveguide = eCoplanarType.withGroundStRIP) Then
+            AndAlso (_eCoplanarGroundStripsOrWaveguide = eCoplanarType.GROUNDSTRIPS) Then
             ' Coplanar structures with ground strips push the label 4 thicknesses in from the left
             ' substrate edge, while all others use 2. With a thickness of 8, that is 32 px or 16
             ' px.

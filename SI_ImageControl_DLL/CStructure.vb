@@ -536,7 +536,7 @@ Partial Public Class CStructure
         End If
 
         ' Create G1/G2 Ground Strip, if Coplanar and not Coplanar Waveguide
-        If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS) Then
+        If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS) Then
             ' The drawing point is the surface centre converted to integer Point coordinates, so
             ' an odd width such as 501 gives 250.5, which rounds to the even 250. Any coplanar
             ' type other than these two creates no strips and leaves _groundStripWaveguide(0)
@@ -568,7 +568,7 @@ Partial Public Class CStructure
             If StructureGroup = MConstants.eStructureGroup.SINGLE_ENDED_COPLANAR Then
 
                 ' Choose Ground Strips
-                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS) Then
+                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS) Then
                     ' Only the two coplanar groups get a trace in this constructor. The coating
                     ' builder is then chosen from the pair of coplanar group and strip type, and
                     ' any other pair gets no coating.
@@ -587,7 +587,7 @@ Partial Public Class CStructure
             ElseIf StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR Then
 
                 ' Choose Ground Strips
-                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS) Then
+                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS) Then
                     Create_Single_Coating_DifferentialCoplanarStrips()
 
                 End If
@@ -606,7 +606,7 @@ Partial Public Class CStructure
             If StructureGroup = MConstants.eStructureGroup.SINGLE_ENDED_COPLANAR Then
 
                 ' Choose Ground Strips
-                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS) Then
+                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS) Then
                     Create_Dual_Coating_SingleEndedCoplanarStrips()
 
                 End If
@@ -621,7 +621,7 @@ Partial Public Class CStructure
             ElseIf StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR Then
 
                 ' Choose Ground Strips
-                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS) Then
+                If (CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS) Then
                     Create_Dual_Coating_DifferentialCoplanarStrips()
 
                 End If
@@ -726,7 +726,7 @@ Partial Public Class CStructure
             StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR Then
 
             ' G1 and G2 exist only for ground strips, while waveguide structures still get D1.
-            If CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS Then
+            If CoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS Then
                 pstr_Parameter = "G1"
                 CreateLabel_TraceG1(pstr_Parameter, _groundStripWaveguide(UBound(_groundStripWaveguide, 1)), _substrate, pgrfGraphics)
 
@@ -773,9 +773,9 @@ Partial Public Class CStructure
             ' true inside this branch. Single-ended microstrip and single-ended coplanar waveguide
             ' get no C3.
             If StructureGroup = MConstants.eStructureGroup.SINGLE_ENDED_COPLANAR AndAlso _
-                       _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS OrElse _
+                       _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS OrElse _
                        (StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR AndAlso _
-                            _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS OrElse _
+                            _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS OrElse _
                                 (StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR AndAlso _
                                     _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.WAVEGUIDE OrElse _
                                         StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL AndAlso _
@@ -818,9 +818,9 @@ Partial Public Class CStructure
             ' The same four alternatives as the single-coated C3 test, without the structure-type
             ' check. C3 and CS3 are always added together.
             If StructureGroup = MConstants.eStructureGroup.SINGLE_ENDED_COPLANAR AndAlso _
-                       _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS OrElse _
+                       _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS OrElse _
                        (StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR AndAlso _
-                            _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUND_STRIPS OrElse _
+                            _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.GROUNDSTRIPS OrElse _
                                 (StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL_COPLANAR AndAlso _
                                     _eCoplanarGroundStripsOrWaveguide = MConstants.eCoplanarType.WAVEGUIDE OrElse _
                                         StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL) _

@@ -12,8 +12,6 @@ Public Module MConstants
     Public Enum eCoplanarType As Integer
         GROUNDSTRIPS = 0
         WAVEGUIDE = 1
-        GROUND_STRIPS = 0
-        withGroundStRIP = 0
     End Enum
 
     ''' <summary>
