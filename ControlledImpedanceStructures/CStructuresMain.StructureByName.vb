@@ -80,9 +80,9 @@ Partial Public Class CStructuresMain
             ' This entry and the next are keyed by the digit text CStr makes from the integer and
             ' by the display name, so either "534" or "Diff Offset Coplanar Strips 1B2A" selects
             ' _DiffOffsetCoplanarStrips1B2A.
-            Case CStr(534), "Diff Offset Coplanar Strips 1B2A"
+            Case CStr(eSTRUCTURE.DiffOffsetCoplanarStrips1B2A), "Diff Offset Coplanar Strips 1B2A"
                 b = _DiffOffsetCoplanarStrips1B2A
-            Case CStr(535), "Diff Offset Coplanar Strips 2B2A"
+            Case CStr(eSTRUCTURE.DiffOffsetCoplanarStrips2B2A), "Diff Offset Coplanar Strips 2B2A"
                 b = _DiffOffsetCoplanarStrips2B2A
             Case "Diff Offset Coplanar Waveguide 1B1A"
                 b = _DiffOffsetCoplanarWaveguide1B1A
@@ -90,9 +90,9 @@ Partial Public Class CStructuresMain
                 b = _DiffOffsetCoplanarWaveguide2B1A
             ' As above, this pair is reached by the strings "334" and "335" and by the "Diff
             ' Offset Coplanar Waveguide ... 2A" display names.
-            Case CStr(334), "Diff Offset Coplanar Waveguide 1B2A"
+            Case CStr(eSTRUCTURE.DiffOffsetCoplanarWaveguide1B2A), "Diff Offset Coplanar Waveguide 1B2A"
                 b = _DiffOffsetCoplanarWaveguide1B2A
-            Case CStr(335), "Diff Offset Coplanar Waveguide 2B2A"
+            Case CStr(eSTRUCTURE.DiffOffsetCoplanarWaveguide2B2A), "Diff Offset Coplanar Waveguide 2B2A"
                 b = _DiffOffsetCoplanarWaveguide2B2A
             Case "Diff Surface Coplanar Strips 1B"
                 b = _DiffSurfaceCoplanarStrips1B
@@ -195,9 +195,9 @@ Partial Public Class CStructuresMain
                 b = _OffsetCoplanarStrips2B1A
             ' This pair is reached by the strings "434" and "435" and by the "Offset Coplanar
             ' Strips 1B2A" or "2B2A" display names.
-            Case CStr(434), "Offset Coplanar Strips 1B2A"
+            Case CStr(eSTRUCTURE.OffsetCoplanarStrips1B2A), "Offset Coplanar Strips 1B2A"
                 b = _OffsetCoplanarStrips1B2A
-            Case CStr(435), "Offset Coplanar Strips 2B2A"
+            Case CStr(eSTRUCTURE.OffsetCoplanarStrips2B2A), "Offset Coplanar Strips 2B2A"
                 b = _OffsetCoplanarStrips2B2A
             Case "Offset Coplanar Waveguide 1B1A"
                 b = _OffsetCoplanarWaveguide1B1A
@@ -205,9 +205,9 @@ Partial Public Class CStructuresMain
                 b = _OffsetCoplanarWaveguide2B1A
             ' This pair is reached by the strings "234" and "235" and by the "Offset Coplanar
             ' Waveguide 1B2A" or "2B2A" display names.
-            Case CStr(234), "Offset Coplanar Waveguide 1B2A"
+            Case CStr(eSTRUCTURE.OffsetCoplanarWaveguide1B2A), "Offset Coplanar Waveguide 1B2A"
                 b = _OffsetCoplanarWaveguide1B2A
-            Case CStr(235), "Offset Coplanar Waveguide 2B2A"
+            Case CStr(eSTRUCTURE.OffsetCoplanarWaveguide2B2A), "Offset Coplanar Waveguide 2B2A"
                 b = _OffsetCoplanarWaveguide2B2A
             Case "Offset Stripline 1B1A"
                 b = _OffsetStripline1B1A
