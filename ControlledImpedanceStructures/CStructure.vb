@@ -571,10 +571,10 @@ End Property
 
        ' Only 0 (single-ended) and 1 (differential) are handled. Any other value leaves the probe
        ' test type and channel selection as they were before the call.
-       If pintProbeChannelType = 0 Then
+       If pintProbeChannelType = MConstants.eCITS_PROBE_TEST_TYPE.SINGLE_ENDED Then
            Me.CITSTEST_ProbeTestType = MConstants.eCITS_PROBE_TEST_TYPE.SINGLE_ENDED
            Me.CITSTEST_ProbeChannelSelection = pCitsGlobalSettings.ProbeChannelSelection_SingleEnded
-       ElseIf pintProbeChannelType = 1 Then
+       ElseIf pintProbeChannelType = MConstants.eCITS_PROBE_TEST_TYPE.DIFFERENTIAL Then
            Me.CITSTEST_ProbeTestType = MConstants.eCITS_PROBE_TEST_TYPE.DIFFERENTIAL
            Me.CITSTEST_ProbeChannelSelection = pCitsGlobalSettings.ProbeChannelSelection_Differential
        End If
@@ -695,8 +695,8 @@ Public Overrides Function ToString() As String
        ' meaning. A factor of 1 returns the constants themselves. A factor of 1000 gives about
        ' (6, 6, 20, 10, 10, 20), and Single rounding may leave small fractions. Nothing on the
        ' instance is read or changed.
-       Return (0.006! * psngUnitsFactor, 0.006! * psngUnitsFactor, 0.02! * psngUnitsFactor,
-           0.01! * psngUnitsFactor, 0.01! * psngUnitsFactor, 0.02! * psngUnitsFactor)
+       Return (_sngDEFAULT_LOSS_SET2DIL_TRACEWIDTH_PROBEEXIT_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_SET2DIL_TRACEWIDTH_LEADIN_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_SET2DIL_SIGNALPAD_SIZE_INCH * psngUnitsFactor,
+           _sngDEFAULT_LOSS_SET2DIL_ANTIPAD_ADDITIONAL_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_SET2DIL_VIAHOLE_SIZE_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_SET2SEIL_TRACESEPARATION_INCH * psngUnitsFactor)
 
    End Function
 
@@ -706,7 +706,7 @@ Public Overrides Function ToString() As String
        ' Returns five fixed defaults scaled by psngUnitsFactor, in positional order like the
        ' SET2DIL set. A factor of 1000 gives about (5.5, 5, 18, 32, 10). The instance is not read
        ' or changed.
-       Return (0.0055! * psngUnitsFactor, 0.005! * psngUnitsFactor, 0.018! * psngUnitsFactor, 0.032! * psngUnitsFactor, 0.01! * psngUnitsFactor)
+       Return (_sngDEFAULT_LOSS_DELTAL_TRACEWIDTH_PROBEEXIT_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_DELTAL_TRACEWIDTH_LEADIN_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_DELTAL_SIGNALPAD_SIZE_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_DELTAL_ANTIPAD_ADDITIONAL_INCH * psngUnitsFactor, _sngDEFAULT_LOSS_DELTAL_VIAHOLE_SIZE_INCH * psngUnitsFactor)
 
    End Function
 

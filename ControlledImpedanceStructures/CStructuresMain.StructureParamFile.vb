@@ -38,7 +38,7 @@ Partial Public Class CStructuresMain
 
         ' _strUSER_APPDATA_ROAMING_CGEN_PATH must end with a directory separator because the file
         ' name is appended directly.
-        strFilename = _strUSER_APPDATA_ROAMING_CGEN_PATH & "structures.svf" 'Save to Roaming appdata
+        strFilename = _strUSER_APPDATA_ROAMING_CGEN_PATH & _strDEFAULTSTRUCTURE_PARAM_FILENAME 'Save to Roaming appdata
 
         bolIsOldVersion = False
 
@@ -273,7 +273,7 @@ Partial Public Class CStructuresMain
         Dim sngTemp As Single
         Select Case UnitFrom
             Case eUNITS.INCH
-                sngTemp = 1
+                sngTemp = _sngMULTIPLIER_INCH
             Case eUNITS.MICRONS
                 sngTemp = _sngMULTIPLIER_MICRON
             Case eUNITS.MM
@@ -281,13 +281,13 @@ Partial Public Class CStructuresMain
             Case eUNITS.MILS
                 sngTemp = _sngMULTIPLIER_THOU_MILS
             Case eUNITS.PIXEL
-                sngTemp = 1
+                sngTemp = _sngMULTIPLIER_PIXEL
         End Select
         sngValue = sngValue / sngTemp
 
         Select Case UnitTo
             Case eUNITS.INCH
-                sngTemp = 1
+                sngTemp = _sngMULTIPLIER_INCH
             Case eUNITS.MICRONS
                 sngTemp = _sngMULTIPLIER_MICRON
             Case eUNITS.MM
@@ -295,7 +295,7 @@ Partial Public Class CStructuresMain
             Case eUNITS.MILS
                 sngTemp = _sngMULTIPLIER_THOU_MILS
             Case eUNITS.PIXEL
-                sngTemp = 1
+                sngTemp = _sngMULTIPLIER_PIXEL
         End Select
         sngValue = sngValue * sngTemp
         Return sngValue

@@ -163,7 +163,7 @@ Partial Public Class CStructuresMain
     End Sub
 
     ''' <summary>
-    ''' The literals are inch values, so psngUnitsFactor must be the per-inch multiplier of the
+    ''' The defaults are inch values, so psngUnitsFactor must be the per-inch multiplier of the
     ''' target units. Example: with _sngMULTIPLIER_THOU_MILS the signal pad is 0.02 * 1000 = 20
     ''' mils.
     ''' </summary>
@@ -172,12 +172,12 @@ Partial Public Class CStructuresMain
         ' The element names on this literal are not part of the declared return type. Callers read
         ' Item1 to Item6 in this order: probe exit, lead in, signal pad, antipad addition, via
         ' hole, trace separation.
-        Return (Loss_Structure_Trace_Width_Probe_Exit:=0.006F * psngUnitsFactor, _
-                Loss_Structure_Trace_Width_Lead_In:=0.006F * psngUnitsFactor, _
-                Loss_Structure_Signal_Pad_Size:=0.02F * psngUnitsFactor, _
-                Loss_Structure_AntiPad_Additional_Size:=0.01F * psngUnitsFactor, _
-                Loss_Structure_Via_Hole_Size:=0.01F * psngUnitsFactor, _
-                Loss_Structure_SET2SEIL_Trace_Separation:=0.02F * psngUnitsFactor)
+        Return (Loss_Structure_Trace_Width_Probe_Exit:=_sngDEFAULT_LOSS_SET2DIL_TRACEWIDTH_PROBEEXIT_INCH * psngUnitsFactor, _
+                Loss_Structure_Trace_Width_Lead_In:=_sngDEFAULT_LOSS_SET2DIL_TRACEWIDTH_LEADIN_INCH * psngUnitsFactor, _
+                Loss_Structure_Signal_Pad_Size:=_sngDEFAULT_LOSS_SET2DIL_SIGNALPAD_SIZE_INCH * psngUnitsFactor, _
+                Loss_Structure_AntiPad_Additional_Size:=_sngDEFAULT_LOSS_SET2DIL_ANTIPAD_ADDITIONAL_INCH * psngUnitsFactor, _
+                Loss_Structure_Via_Hole_Size:=_sngDEFAULT_LOSS_SET2DIL_VIAHOLE_SIZE_INCH * psngUnitsFactor, _
+                Loss_Structure_SET2SEIL_Trace_Separation:=_sngDEFAULT_LOSS_SET2SEIL_TRACESEPARATION_INCH * psngUnitsFactor)
 
     End Function
 
@@ -187,12 +187,12 @@ Partial Public Class CStructuresMain
     ''' _sngMULTIPLIER_MILLIMETER the signal pad is 0.018 * 25.4 = 0.4572 mm.
     ''' </summary>
     Public Function Get_DELTA_L_LossParam_Defaults(ByVal psngUnitsFactor As Single) As (Single, Single, Single, Single, Single, Single)
-        Return (Loss_Structure_Trace_Width_Probe_Exit:=0.0055F * psngUnitsFactor, _
-                Loss_Structure_Trace_Width_Lead_In:=0.005F * psngUnitsFactor, _
-                Loss_Structure_Signal_Pad_Size:=0.018F * psngUnitsFactor, _
-                Loss_Structure_AntiPad_Additional_Size:=0.032F * psngUnitsFactor, _
-                Loss_Structure_Via_Hole_Size:=0.01F * psngUnitsFactor, _
-                Loss_Structure_SET2SEIL_Trace_Separation:=0.02F * psngUnitsFactor)
+        Return (Loss_Structure_Trace_Width_Probe_Exit:=_sngDEFAULT_LOSS_DELTAL_TRACEWIDTH_PROBEEXIT_INCH * psngUnitsFactor, _
+                Loss_Structure_Trace_Width_Lead_In:=_sngDEFAULT_LOSS_DELTAL_TRACEWIDTH_LEADIN_INCH * psngUnitsFactor, _
+                Loss_Structure_Signal_Pad_Size:=_sngDEFAULT_LOSS_DELTAL_SIGNALPAD_SIZE_INCH * psngUnitsFactor, _
+                Loss_Structure_AntiPad_Additional_Size:=_sngDEFAULT_LOSS_DELTAL_ANTIPAD_ADDITIONAL_INCH * psngUnitsFactor, _
+                Loss_Structure_Via_Hole_Size:=_sngDEFAULT_LOSS_DELTAL_VIAHOLE_SIZE_INCH * psngUnitsFactor, _
+                Loss_Structure_SET2SEIL_Trace_Separation:=_sngDEFAULT_LOSS_SET2SEIL_TRACESEPARATION_INCH * psngUnitsFactor)
     End Function
 
     ''' <summary>
@@ -202,13 +202,13 @@ Partial Public Class CStructuresMain
     Public Sub Set_DELTA_L_LossParam_Defaults_ForCurrentlyUsedStructures(ByVal psngUnitsFactor As Single)
         For Each [Structure] As CStructure In Me.StructuresUsedList
             With [Structure]
-                .Loss_Structure_Trace_Width_Probe_Exit = 0.0055F * psngUnitsFactor
-                .Loss_Structure_Trace_Width_Lead_In = 0.005F * psngUnitsFactor
-                .Loss_Structure_Signal_Pad_Size = 0.018F * psngUnitsFactor
-                .Loss_Structure_AntiPad_Additional_Size = 0.032F * psngUnitsFactor
+                .Loss_Structure_Trace_Width_Probe_Exit = _sngDEFAULT_LOSS_DELTAL_TRACEWIDTH_PROBEEXIT_INCH * psngUnitsFactor
+                .Loss_Structure_Trace_Width_Lead_In = _sngDEFAULT_LOSS_DELTAL_TRACEWIDTH_LEADIN_INCH * psngUnitsFactor
+                .Loss_Structure_Signal_Pad_Size = _sngDEFAULT_LOSS_DELTAL_SIGNALPAD_SIZE_INCH * psngUnitsFactor
+                .Loss_Structure_AntiPad_Additional_Size = _sngDEFAULT_LOSS_DELTAL_ANTIPAD_ADDITIONAL_INCH * psngUnitsFactor
                 ' Loss_Structure_SET2SEIL_Trace_Separation is not assigned in this loop, so each
                 ' structure keeps its current separation.
-                .Loss_Structure_Via_Hole_Size = 0.01F * psngUnitsFactor
+                .Loss_Structure_Via_Hole_Size = _sngDEFAULT_LOSS_DELTAL_VIAHOLE_SIZE_INCH * psngUnitsFactor
             End With
         Next
     End Sub
@@ -221,12 +221,12 @@ Partial Public Class CStructuresMain
 
         For Each [Structure] As CStructure In Me.StructuresUsedList
             With [Structure]
-                .Loss_Structure_Trace_Width_Probe_Exit = 0.006F * psngUnitsFactor
-                .Loss_Structure_Trace_Width_Lead_In = 0.006F * psngUnitsFactor
-                .Loss_Structure_Signal_Pad_Size = 0.02F * psngUnitsFactor
-                .Loss_Structure_AntiPad_Additional_Size = 0.01F * psngUnitsFactor
-                .Loss_Structure_Via_Hole_Size = 0.01F * psngUnitsFactor
-                .Loss_Structure_SET2SEIL_Trace_Separation = 0.02F * psngUnitsFactor
+                .Loss_Structure_Trace_Width_Probe_Exit = _sngDEFAULT_LOSS_SET2DIL_TRACEWIDTH_PROBEEXIT_INCH * psngUnitsFactor
+                .Loss_Structure_Trace_Width_Lead_In = _sngDEFAULT_LOSS_SET2DIL_TRACEWIDTH_LEADIN_INCH * psngUnitsFactor
+                .Loss_Structure_Signal_Pad_Size = _sngDEFAULT_LOSS_SET2DIL_SIGNALPAD_SIZE_INCH * psngUnitsFactor
+                .Loss_Structure_AntiPad_Additional_Size = _sngDEFAULT_LOSS_SET2DIL_ANTIPAD_ADDITIONAL_INCH * psngUnitsFactor
+                .Loss_Structure_Via_Hole_Size = _sngDEFAULT_LOSS_SET2DIL_VIAHOLE_SIZE_INCH * psngUnitsFactor
+                .Loss_Structure_SET2SEIL_Trace_Separation = _sngDEFAULT_LOSS_SET2SEIL_TRACESEPARATION_INCH * psngUnitsFactor
             End With
         Next
     End Sub
