@@ -642,47 +642,47 @@ End Property
 ''' </summary>
 Public Overrides Function ToString() As String
 
-	Dim strTemp As New StringBuilder(String.Empty)
+	Dim sbSummary As New StringBuilder(String.Empty)
 
-       strTemp.Append(String.Format("Structure ID={0}{1}{2}", Me._StructureID, ControlChars.NewLine, ControlChars.Tab))
-	strTemp.Append("Structure Name=" & Me._StructureName & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append(String.Format("Structure ID={0}{1}{2}", Me._StructureID, ControlChars.NewLine, ControlChars.Tab))
+	sbSummary.Append("Structure Name=" & Me._StructureName & ControlChars.NewLine & ControlChars.Tab)
 
-       strTemp.Append("Sig Layer1 =" & CStr(Me._signalLayer1) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Sig Layer2 =" & CStr(Me._signalLayer2) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Ref Layer Upper =" & CStr(Me._ref_plane_layer_upper) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Ref Layer Lower =" & CStr(Me._ref_plane_layer_lower) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Sig Layer1 =" & CStr(Me._signalLayer1) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Sig Layer2 =" & CStr(Me._signalLayer2) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Ref Layer Upper =" & CStr(Me._ref_plane_layer_upper) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Ref Layer Lower =" & CStr(Me._ref_plane_layer_lower) & ControlChars.NewLine & ControlChars.Tab)
 
        ' CStr on an enum gives its underlying number, not its name.
-       strTemp.Append("Structure Type=" & CStr(Me._StructureMainType) & ControlChars.NewLine & ControlChars.Tab)
-	strTemp.Append("Structure Number=" & CStr(Me._StructureNumber) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Structure Type=" & CStr(Me._StructureMainType) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("Structure Number=" & CStr(Me._StructureNumber) & ControlChars.NewLine & ControlChars.Tab)
 
-	strTemp.Append("W1=" & CStr(Me._Structure_W1_Value) & ControlChars.NewLine & ControlChars.Tab)
-	strTemp.Append("W2=" & CStr(Me._Structure_W2_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("W1=" & CStr(Me._Structure_W1_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("W2=" & CStr(Me._Structure_W2_Value) & ControlChars.NewLine & ControlChars.Tab)
 
-	strTemp.Append("S1=" & CStr(Me._Structure_S1_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("S1=" & CStr(Me._Structure_S1_Value) & ControlChars.NewLine & ControlChars.Tab)
 
-	strTemp.Append("G1=" & CStr(Me._Structure_G1_Value) & ControlChars.NewLine & ControlChars.Tab)
-	strTemp.Append("G2=" & CStr(Me._Structure_G2_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("G1=" & CStr(Me._Structure_G1_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("G2=" & CStr(Me._Structure_G2_Value) & ControlChars.NewLine & ControlChars.Tab)
 
-	strTemp.Append("D1=" & CStr(Me._Structure_D1_Value) & ControlChars.NewLine & ControlChars.Tab)
-	strTemp.Append("T1=" & CStr(Me._Structure_T1_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("D1=" & CStr(Me._Structure_D1_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("T1=" & CStr(Me._Structure_T1_Value) & ControlChars.NewLine & ControlChars.Tab)
 
-	strTemp.Append("O1=" & CStr(Me._Structure_O1_Value) & ControlChars.NewLine & ControlChars.Tab)
+	sbSummary.Append("O1=" & CStr(Me._Structure_O1_Value) & ControlChars.NewLine & ControlChars.Tab)
 
-       strTemp.Append("ZO=" & CStr(Me._targetImpedance) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("TOL=" & CStr(Me._targetTolerance) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("ZO=" & CStr(Me._targetImpedance) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("TOL=" & CStr(Me._targetTolerance) & ControlChars.NewLine & ControlChars.Tab)
 
-       strTemp.Append("Loss_Trace_Width_Probe_Exit =" & CStr(Me._Loss_Structure_Trace_Width_Probe_Exit) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Loss_Trace_Width_Lead_In =" & CStr(Me._Loss_Structure_Trace_Width_Lead_In) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Loss_Signal_Pad_Size =" & CStr(Me._Loss_Structure_Signal_Pad_Size) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Loss_AntiPad_Additional_Size =" & CStr(Me._Loss_Structure_AntiPad_Additional_Size) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Loss_Via_Hole_Size =" & CStr(Me._Loss_Structure_Via_Hole_Size) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Loss_Via_Layer_Start =" & CStr(Me._Loss_Structure_Via_Hole_Layer_Start) & ControlChars.NewLine & ControlChars.Tab)
-       strTemp.Append("Loss_Via_Layer_End =" & CStr(Me._Loss_Structure_Via_Hole_Layer_End) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_Trace_Width_Probe_Exit =" & CStr(Me._Loss_Structure_Trace_Width_Probe_Exit) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_Trace_Width_Lead_In =" & CStr(Me._Loss_Structure_Trace_Width_Lead_In) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_Signal_Pad_Size =" & CStr(Me._Loss_Structure_Signal_Pad_Size) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_AntiPad_Additional_Size =" & CStr(Me._Loss_Structure_AntiPad_Additional_Size) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_Via_Hole_Size =" & CStr(Me._Loss_Structure_Via_Hole_Size) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_Via_Layer_Start =" & CStr(Me._Loss_Structure_Via_Hole_Layer_Start) & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("Loss_Via_Layer_End =" & CStr(Me._Loss_Structure_Via_Hole_Layer_End) & ControlChars.NewLine & ControlChars.Tab)
 
-       strTemp.Append("To Be Generated=" & Me._blnToBeGenerated.ToString & ControlChars.NewLine & ControlChars.Tab)
+       sbSummary.Append("To Be Generated=" & Me._blnToBeGenerated.ToString & ControlChars.NewLine & ControlChars.Tab)
 
-       Return strTemp.ToString
+       Return sbSummary.ToString
 
    End Function
 

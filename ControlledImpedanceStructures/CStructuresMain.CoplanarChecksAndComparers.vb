@@ -66,8 +66,8 @@ Partial Public Class CStructuresMain
     Public Function ToBeGeneratedCount() As Integer
         Dim count As Integer = 0
 
-        For Each tmpStr As CStructure In _structuresUsedList
-            If tmpStr.ToBeGenerated Then
+        For Each oStruct As CStructure In _structuresUsedList
+            If oStruct.ToBeGenerated Then
                 count += 1
             End If
         Next

@@ -8,14 +8,14 @@ Partial Public Class CStructuresMain
     ''' Returns the stored template for a numeric structure code. A recognised code returns whatever
     ''' the matching field holds when the call is made.
     ''' </summary>
-    Public Function GetStructureByNumber_FromMasterColl(p_strStructureNumber As Integer) As CStructure
+    Public Function GetStructureByNumber_FromMasterColl(p_intStructureNumber As Integer) As CStructure
         '---------------------------------------------------------------------------------------------------
         'Purpose:       To return the structure corresponding to the input structure number
         Dim l_Structure As New CStructure
         ' Select Case takes the first matching Case, so the order of the Cases has no effect while
         ' every code is distinct. If a code were repeated, only its first Case would ever run and
         ' the later one would be unreachable.
-        Select Case p_strStructureNumber
+        Select Case p_intStructureNumber
             ' 1132 and 1133 are the only four-digit codes. They have no single-ended counterpart
             ' in this table.
             Case eSTRUCTURE.BroadsideStripline2S : l_Structure = _BroadsideStripline2S
@@ -139,14 +139,14 @@ Partial Public Class CStructuresMain
     ''' GetStructureByNumber_FromMasterColl, so that a template and its name always come from the
     ''' same number.
     ''' </summary>
-    Public Function GetMasterStructureNameByNumber(p_strStructureNumber As Integer) As String
+    Public Function GetMasterStructureNameByNumber(p_intStructureNumber As Integer) As String
         '---------------------------------------------------------------------------------------------------
         'Purpose:       To return the master structure name given its number
         Dim l_MasterStructureName As String = ""
         ' Every code here should also appear in GetStructureByNumber_FromMasterColl. A code
         ' present in only one of the two methods gives either a name with no template or a
         ' template with an empty name.
-        Select Case p_strStructureNumber
+        Select Case p_intStructureNumber
             Case eSTRUCTURE.BroadsideStripline2S : l_MasterStructureName = "Broadside Stripline 2S"
             Case eSTRUCTURE.BroadsideStripline3S : l_MasterStructureName = "Broadside Stripline 3S"
             Case eSTRUCTURE.CoatedCoplanarStrips1B : l_MasterStructureName = "Coated Coplanar Strips 1B"

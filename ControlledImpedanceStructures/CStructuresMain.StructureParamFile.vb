@@ -63,35 +63,35 @@ Partial Public Class CStructuresMain
                     Select Case tReader.Name
                         Case "FILE_VERSION"
                             tReader.Read() 'Read the value of the xml tag
-                            Dim strTempValue As String = tReader.ReadContentAsString
+                            Dim strTagValue As String = tReader.ReadContentAsString
                             ' New Version throws on a malformed string. The Catch below then ends
                             ' the read, keeps the structures already applied and skips the name
                             ' refresh.
-                            Dim tmpVersion As New Version(strTempValue)
+                            Dim verFile As New Version(strTagValue)
                             ' Any mismatch, older or newer, triggers the name refresh after
                             ' reading. Version.CompareTo(Nothing) returns a positive value, so an
                             ' unset current version also counts as a mismatch.
-                            Select Case tmpVersion.CompareTo(_CURRENT_STRUCTURES_PARAM_FILE_VERSION)
+                            Select Case verFile.CompareTo(_CURRENT_STRUCTURES_PARAM_FILE_VERSION)
 
-                                Case Is < 0 'strTempValue is older than _CURRENT_STRUCTURES_PARAM_FILE_VERSION
+                                Case Is < 0 'strTagValue is older than _CURRENT_STRUCTURES_PARAM_FILE_VERSION
                                     bolIsOldVersion = True
                                     'If Targetimpedance and Targettolerance is not in the structure param svf file
                                     'It means that it is an older version...
                                     'so, if one is missing, flag the bolIsOldVersion bool to True and A read the file
                                     'will not be in error and will add missing tags defaulted at 0.
 
-                                Case Is > 0 'strTempValue is newer than _CURRENT_STRUCTURES_PARAM_FILE_VERSION
+                                Case Is > 0 'strTagValue is newer than _CURRENT_STRUCTURES_PARAM_FILE_VERSION
                                     bolIsOldVersion = True
                                     'This is to take into account if a future version changes the number and placement of element
 
-                                Case 0 'strTempValue is same as _CURRENT_STRUCTURES_PARAM_FILE_VERSION
+                                Case 0 'strTagValue is same as _CURRENT_STRUCTURES_PARAM_FILE_VERSION
                                     bolIsOldVersion = False
                             End Select
                         Case "UNITS"
                             tReader.Read() 'Read the value of the xml tag
-                            Dim strTempValue As String = tReader.ReadContentAsString
+                            Dim strTagValue As String = tReader.ReadContentAsString
                             ' An unrecognised UNITS string leaves FileUnits unchanged.
-                            Select Case strTempValue
+                            Select Case strTagValue
                                 Case "MICRON"
                                     FileUnits = eUNITS.MICRONS
                                 Case "THOU"
@@ -270,34 +270,34 @@ Partial Public Class CStructuresMain
     ''' PIXEL uses a factor of 1, so it is handled exactly like inches.
     ''' </summary>
     Public Function ConvertValueUnits(sngValue As Single, ByVal UnitFrom As eUNITS, ByVal UnitTo As eUNITS) As Single
-        Dim sngTemp As Single
+        Dim sngMultiplier As Single
         Select Case UnitFrom
             Case eUNITS.INCH
-                sngTemp = _sngMULTIPLIER_INCH
+                sngMultiplier = _sngMULTIPLIER_INCH
             Case eUNITS.MICRONS
-                sngTemp = _sngMULTIPLIER_MICRON
+                sngMultiplier = _sngMULTIPLIER_MICRON
             Case eUNITS.MM
-                sngTemp = _sngMULTIPLIER_MILLIMETER
+                sngMultiplier = _sngMULTIPLIER_MILLIMETER
             Case eUNITS.MILS
-                sngTemp = _sngMULTIPLIER_THOU_MILS
+                sngMultiplier = _sngMULTIPLIER_THOU_MILS
             Case eUNITS.PIXEL
-                sngTemp = _sngMULTIPLIER_PIXEL
+                sngMultiplier = _sngMULTIPLIER_PIXEL
         End Select
-        sngValue = sngValue / sngTemp
+        sngValue = sngValue / sngMultiplier
 
         Select Case UnitTo
             Case eUNITS.INCH
-                sngTemp = _sngMULTIPLIER_INCH
+                sngMultiplier = _sngMULTIPLIER_INCH
             Case eUNITS.MICRONS
-                sngTemp = _sngMULTIPLIER_MICRON
+                sngMultiplier = _sngMULTIPLIER_MICRON
             Case eUNITS.MM
-                sngTemp = _sngMULTIPLIER_MILLIMETER
+                sngMultiplier = _sngMULTIPLIER_MILLIMETER
             Case eUNITS.MILS
-                sngTemp = _sngMULTIPLIER_THOU_MILS
+                sngMultiplier = _sngMULTIPLIER_THOU_MILS
             Case eUNITS.PIXEL
-                sngTemp = _sngMULTIPLIER_PIXEL
+                sngMultiplier = _sngMULTIPLIER_PIXEL
         End Select
-        sngValue = sngValue * sngTemp
+        sngValue = sngValue * sngMultiplier
         Return sngValue
     End Function
     Public Sub SaveStructureParamFile(ByVal a_strFilename As String, ByVal a_CurrentUnits As eUNITS)
@@ -329,94 +329,94 @@ Partial Public Class CStructuresMain
             tWriter.WriteValue(eUNITS.INCH.ToString)
             tWriter.WriteFullEndElement()
 
-            Dim tmpStructure As CStructure
+            Dim oStructure As CStructure
             For idx As Integer = 0 To _structuresMasterList.Count - 1
-                tmpStructure = _structuresMasterList(idx)
+                oStructure = _structuresMasterList(idx)
 
                 tWriter.WriteStartElement("STRUCTURE")
 
                 tWriter.WriteStartElement("STRUCTURE_NAME")
-                tWriter.WriteValue(tmpStructure.Structure_Name.ToString)
+                tWriter.WriteValue(oStructure.Structure_Name.ToString)
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("STRUCTURE_NUMBER")
-                tWriter.WriteValue(tmpStructure.Structure_Number.ToString)
+                tWriter.WriteValue(oStructure.Structure_Number.ToString)
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_W1")
                 ' Lengths are stored in inches whatever the caller's units are. The reader
                 ' converts them back using the UNITS tag.
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_W1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_W1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_W2")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_W2, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_W2, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_S1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_S1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_S1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_G1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_G1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_G1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_G2")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_G2, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_G2, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_D1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_D1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_D1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
 
                 tWriter.WriteStartElement("PARAM_T1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_T1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_T1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_O1")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Structure_O1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Structure_O1, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("TARGET_IMP")
-                tWriter.WriteValue(tmpStructure.TargetImpedance.ToString(InvariantCulture))
+                tWriter.WriteValue(oStructure.TargetImpedance.ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("TARGET_TOL")
-                tWriter.WriteValue(tmpStructure.TargetTolerance.ToString(InvariantCulture))
+                tWriter.WriteValue(oStructure.TargetTolerance.ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_TRACE_WIDTH_PROBE_EXIT")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Trace_Width_Probe_Exit, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Loss_Structure_Trace_Width_Probe_Exit, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_TRACE_WIDTH_LEAD_IN")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Trace_Width_Lead_In, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Loss_Structure_Trace_Width_Lead_In, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_SET2SEIL_TRACE_SEPARATION")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_SET2SEIL_Trace_Separation, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Loss_Structure_SET2SEIL_Trace_Separation, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_SIGNAL_PAD_SIZE")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Signal_Pad_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Loss_Structure_Signal_Pad_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_ANTIPAD_ADDITIONAL_SIZE")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_AntiPad_Additional_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Loss_Structure_AntiPad_Additional_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_VIA_HOLE_SIZE")
-                tWriter.WriteValue(ConvertValueUnits(tmpStructure.Loss_Structure_Via_Hole_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
+                tWriter.WriteValue(ConvertValueUnits(oStructure.Loss_Structure_Via_Hole_Size, a_CurrentUnits, eUNITS.INCH).ToString(InvariantCulture))
                 tWriter.WriteFullEndElement()
 
                 ' The reader has no case for these two tags, so they are ignored on load.
                 tWriter.WriteStartElement("PARAM_LOSS_VIA_HOLE_LAYER_START")
-                tWriter.WriteValue(tmpStructure.Loss_Structure_Via_Hole_Layer_Start.ToString)
+                tWriter.WriteValue(oStructure.Loss_Structure_Via_Hole_Layer_Start.ToString)
                 tWriter.WriteFullEndElement()
 
                 tWriter.WriteStartElement("PARAM_LOSS_VIA_HOLE_LAYER_END")
-                tWriter.WriteValue(tmpStructure.Loss_Structure_Via_Hole_Layer_End.ToString)
+                tWriter.WriteValue(oStructure.Loss_Structure_Via_Hole_Layer_End.ToString)
                 tWriter.WriteFullEndElement()
 
                 ' Closes STRUCTURE. WriteFullEndElement always emits an explicit end tag, even for

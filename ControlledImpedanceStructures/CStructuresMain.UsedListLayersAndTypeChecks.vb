@@ -266,8 +266,8 @@ Partial Public Class CStructuresMain
             GetStructureInsertionIndex = intLastIndexOnLayer + 1
         ElseIf intLastIndexOnLayer = -1 AndAlso pintCurrentLayer > intFirstLayerNumber Then  'No structures on this current layer, and it is not the top layer.//
             'Search the layers above, nearest first, and insert after the last structure found//
-            For loopInt As Integer = pintCurrentLayer - 1 To intFirstLayerNumber Step -1
-                Dim intLastStructureIndexForLayer As Integer = LastStructureIndexOnLayer(loopInt)
+            For intLayer As Integer = pintCurrentLayer - 1 To intFirstLayerNumber Step -1
+                Dim intLastStructureIndexForLayer As Integer = LastStructureIndexOnLayer(intLayer)
                 If intLastStructureIndexForLayer > -1 Then
                     ' Inserting right after the nearest filled layer above puts the new structure
                     ' ahead of every structure on deeper layers.
