@@ -17,7 +17,7 @@ Partial Public Class CStructure
         Dim w As Single = _substrate(LBound(_substrate)).SubstrateWidth
         ' Each coating is 0.8 of the first trace's height. For example, a trace height of -10 or
         ' 10 gives h = 8.
-        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
         ' The offsets are computed while h is still positive. Moving this call below the If would
         ' pass a negative thickness in the normal orientation.
         Dim coating1Offsets As PointF = CalculateTraceCoatingOffsets(h)
@@ -110,7 +110,7 @@ Partial Public Class CStructure
         'first create the 1st Coating1 and get the offsets
         Dim substrateStart As PointF
         Dim w As Single = _substrate(LBound(_substrate)).SubstrateWidth
-        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
         Dim coatingOffsets As PointF = CalculateTraceCoatingOffsets(h)
         Dim oLeft As Single = coatingOffsets.X 'this is the topleft horizontal offset 
         Dim oRight As Single = coatingOffsets.Y 'this is the topright horizontal offset 
@@ -159,7 +159,7 @@ Partial Public Class CStructure
         Dim substrateStart, coating2Start As PointF
         Dim w As Single = _substrate(LBound(_substrate)).SubstrateWidth
         ' The example of 10 giving 8 applies here too, and h becomes -8 in the normal orientation.
-        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F 'coating 1 is 0.8 x total trace height
+        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR 'coating 1 is 0.8 x total trace height
         Dim coatingOffsets As PointF = CalculateTraceCoatingOffsets(h)
         Dim oLeft As Single = coatingOffsets.X 'this is the topleft horizontal offset 
         Dim oRight As Single = coatingOffsets.Y 'this is the topright horizontal offset 
@@ -242,7 +242,7 @@ Partial Public Class CStructure
         Dim tr As CTrace = _trace(LBound(_trace))
         Dim substrateStart As PointF
         Dim w As Single = _substrate(LBound(_substrate)).SubstrateWidth
-        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
         ' The 0.1 moves the outline start left of the substrate by a tenth of its width.
         Dim ohx As Single = 0.1 'ratio of substrate width by which to extend horizontally
         Dim coating1Offsets As PointF = CalculateTraceCoatingOffsets(h)
@@ -315,7 +315,7 @@ Partial Public Class CStructure
         Dim tr As CTrace = _trace(LBound(_trace))
         Dim substrateStart, coating2Start As PointF
         Dim w As Single = _substrate(LBound(_substrate)).SubstrateWidth
-        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F 'coating 1 is 0.8 x total trace height
+        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR 'coating 1 is 0.8 x total trace height
         Dim ohx As Single = 0.1 'ratio of substrate width by which to extend horizontally
         Dim coating1Offsets As PointF = CalculateTraceCoatingOffsets(h)
         Dim tOLeft As Single = coating1Offsets.X 'this is the topleft horizontal offset 
@@ -436,7 +436,7 @@ Partial Public Class CStructure
         Dim tr2 As CTrace = _trace(UBound(_trace))
         Dim substrateStart As PointF
         Dim w As Single = _substrate(LBound(_substrate)).SubstrateWidth
-        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        Dim h As Single = Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
         Dim coating1Offsets As PointF = CalculateTraceCoatingOffsets(h)
         Dim tOLeft As Single = coating1Offsets.X 'this is the topleft horizontal offset 
         Dim tORight As Single = coating1Offsets.Y 'this is the topright horizontal offset 

@@ -37,7 +37,7 @@ Partial Public Class CStructure
 		psngCoatingWidth = _substrate(LBound(_substrate)).SubstrateWidth
 		' Abs ignores the sign of TraceHeight; a trace height of -10 or 10 gives a coating
 		' thickness of 8.
-		psngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight * 0.8!)
+		psngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight * sngCOATINGHEIGHT_FACTOR)
 
 		pptTraceCoatingOffset = CalculateTraceCoatingOffsets(psngCoatingHeight)
 		sngTraceXOffset = pptTraceCoatingOffset.X

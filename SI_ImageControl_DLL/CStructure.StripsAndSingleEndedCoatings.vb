@@ -238,7 +238,7 @@ Partial Public Class CStructure
         ' The height depends only on the drawing surface width: Width × 0.8 / 4 × 0.6 × 0.2 =
         ' Width × 0.024, so a 500-unit surface gives 12. Traces, ground strips and waveguides all
         ' take their height from here. The Double product is narrowed to Single on return.
-        Return _szeDrawSurface.Width * 0.8F / 4 * 0.6 * 0.2
+        Return _szeDrawSurface.Width * sngTOTALSUBSTRATE_WIDTH_FACTOR / 4 * 0.6 * 0.2
     End Function
 
 
@@ -381,7 +381,7 @@ Partial Public Class CStructure
         sngSubstrateWidth = _substrate(LBound(_substrate)).SubstrateWidth
         ' The coating thickness is 0.8 of the first trace's height, so a trace height of 12 gives
         ' 9.6.
-        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
 
         Dim pntCoatingOffsets As PointF = CalculateTraceCoatingOffsets(sngCoatingHeight)
         sngCoatingUpperWidth = pntCoatingOffsets.X
@@ -436,7 +436,7 @@ Partial Public Class CStructure
 
         ''Add a coating To the first substrate
         sngBaseSubstrateWidth = _substrate(LBound(_substrate)).SubstrateWidth
-        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
 
 
         Dim pntCoatingOffsets As PointF = CalculateTraceCoatingOffsets(sngCoatingHeight)
@@ -527,7 +527,7 @@ Partial Public Class CStructure
 
         'Get the base substrate Width/Height
         sngSubstrateWidth = _substrate(LBound(_substrate)).SubstrateWidth
-        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
         ' The coating overhangs the substrate's left edge by 10% of its width but ends exactly at
         ' the right edge, because point 1 adds the same 10% back. Example: left edge 50 and width
         ' 200 give X from 30 to 250.
@@ -623,7 +623,7 @@ Partial Public Class CStructure
         'Get the base substrate Width/Height
         sngSubstrateWidth = _substrate(LBound(_substrate)).SubstrateWidth
         sngCoatingWidthOffset = 0.1
-        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
 
 
         'Get the Trace Triangle dimensions based on the Coating Height and add the Coating Height above each trace
@@ -774,7 +774,7 @@ Partial Public Class CStructure
 
         'Get the base substrate Width/Height
         sngSubstrateWidth = _substrate(LBound(_substrate)).SubstrateWidth
-        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * 0.8F
+        sngCoatingHeight = Math.Abs(_trace(LBound(_trace)).TraceHeight) * sngCOATINGHEIGHT_FACTOR
 
 
         'Get the Trace Triangle dimensions based on the Coating Height and add the Coating Height above each trace

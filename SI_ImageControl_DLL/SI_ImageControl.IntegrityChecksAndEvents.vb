@@ -20,25 +20,25 @@ Partial Public Class SI_ImageControl
 
         'Ensure that the subtrate counts are in range under various structure types
         If (pint_StructureType = MConstants.eStructureType.SURFACE) OrElse (pint_StructureType = MConstants.eStructureType.COATED) OrElse (pint_StructureType = MConstants.eStructureType.DUAL_COATED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
             ' Surface-style traces allow no substrate above, so 0 is the only passing value.
-            If (pint_NumOfSubstratesAboveTrace < 0) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < _intMIN_SUBSTRATESABOVETRACE) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.EMBEDDED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.OFFSET) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         End If
 
         'Differential structures traces must equal 2
-        If pint_TotalNumOfTraces <> 2 Then lblnStructureIntegrity = False
+        If pint_TotalNumOfTraces <> _intDIFFERENTIAL_TRACES Then lblnStructureIntegrity = False
 
         ' A coplanar structure must be ground strips or waveguide. Any other integer fails.
         If (pint_GroundStripsOrWaveguide <> MConstants.eCoplanarType.GROUNDSTRIPS) AndAlso (pint_GroundStripsOrWaveguide <> MConstants.eCoplanarType.WAVEGUIDE) Then lblnStructureIntegrity = False
@@ -61,24 +61,24 @@ Partial Public Class SI_ImageControl
             lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.SURFACE) OrElse (pint_StructureType = MConstants.eStructureType.COATED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 0) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < _intMIN_SUBSTRATESABOVETRACE) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.EMBEDDED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.OFFSET) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         End If
 
         'Single ended structures traces must equal 1
-        If pint_TotalNumOfTraces <> 1 Then lblnStructureIntegrity = False
+        If pint_TotalNumOfTraces <> _intSINGLE_ENDED_TRACES Then lblnStructureIntegrity = False
 
         If (pint_GroundStripsOrWaveguide <> MConstants.eCoplanarType.GROUNDSTRIPS) AndAlso (pint_GroundStripsOrWaveguide <> MConstants.eCoplanarType.WAVEGUIDE) Then lblnStructureIntegrity = False
 
@@ -91,9 +91,9 @@ Partial Public Class SI_ImageControl
     ''' </summary>
     Private Function Check_Differential_BroadsideStructureIntegrity(ByVal pint_TotalNumOfBroadsideSubstrates As Integer, ByVal pint_TotalNumOfTraces As Integer, ByVal pbln_TraceIsInverted As Boolean) As Boolean
         Dim lblnStructureIntegrity As Boolean = True
-        If (pint_TotalNumOfBroadsideSubstrates <> 2) AndAlso (pint_TotalNumOfBroadsideSubstrates <> 3) Then lblnStructureIntegrity = False
+        If (pint_TotalNumOfBroadsideSubstrates <> _intMIN_BROADSIDE_SUBSTRATES) AndAlso (pint_TotalNumOfBroadsideSubstrates <> _intMAX_BROADSIDE_SUBSTRATES) Then lblnStructureIntegrity = False
         If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
-        If pint_TotalNumOfTraces <> 2 Then lblnStructureIntegrity = False
+        If pint_TotalNumOfTraces <> _intDIFFERENTIAL_TRACES Then lblnStructureIntegrity = False
 
         Return lblnStructureIntegrity
     End Function
@@ -108,23 +108,23 @@ Partial Public Class SI_ImageControl
 
         'Ensure that the subtrate counts are in range under various structure types
         If (pint_StructureType = MConstants.eStructureType.SURFACE) OrElse (pint_StructureType = MConstants.eStructureType.COATED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 0) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < _intMIN_SUBSTRATESABOVETRACE) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.EMBEDDED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.OFFSET) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         End If
 
         'Differential structures traces must equal 2
-        If pint_TotalNumOfTraces <> 2 Then lblnStructureIntegrity = False
+        If pint_TotalNumOfTraces <> _intDIFFERENTIAL_TRACES Then lblnStructureIntegrity = False
 
         Return lblnStructureIntegrity
     End Function
@@ -139,23 +139,23 @@ Partial Public Class SI_ImageControl
             lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.SURFACE) OrElse (pint_StructureType = MConstants.eStructureType.COATED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 0) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < _intMIN_SUBSTRATESABOVETRACE) OrElse (pint_NumOfSubstratesAboveTrace > 0) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.EMBEDDED) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
 
         ElseIf (pint_StructureType = MConstants.eStructureType.OFFSET) Then
-            If (pint_NumOfSubstratesBelowTrace < 1) OrElse (pint_NumOfSubstratesBelowTrace > 3) Then lblnStructureIntegrity = False
-            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > 3) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesBelowTrace < _intMIN_SUBSTRATESBELOWTRACE) OrElse (pint_NumOfSubstratesBelowTrace > _intMAX_SUBSTRATESBELOWTRACE) Then lblnStructureIntegrity = False
+            If (pint_NumOfSubstratesAboveTrace < 1) OrElse (pint_NumOfSubstratesAboveTrace > _intMAX_SUBSTRATESABOVETRACE) Then lblnStructureIntegrity = False
             If pbln_TraceIsInverted = True Then lblnStructureIntegrity = False
 
         End If
 
         'Single ended structures traces must equal 1
-        If pint_TotalNumOfTraces <> 1 Then lblnStructureIntegrity = False
+        If pint_TotalNumOfTraces <> _intSINGLE_ENDED_TRACES Then lblnStructureIntegrity = False
 
         Return lblnStructureIntegrity
     End Function
