@@ -594,7 +594,7 @@ Partial Public Class CStructure
         Next
 
         'Draw URL at bottom of last substrate
-        Dim blushPolarURL As New SolidBrush(Color.FromArgb(156, 33, 47, 100))
+        Dim brshPolarURL As New SolidBrush(Color.FromArgb(156, 33, 47, 100))
         Dim szURL As SizeF = New SizeF(grfGraphics.MeasureString(_strPolarURL, _fntURLFont))
         Dim pntURLText As Point = Nothing
         Dim strslfURL As StringFormat
@@ -609,9 +609,9 @@ Partial Public Class CStructure
                                     szURL.Height)
         strslfURL = New StringFormat
         strslfURL.FormatFlags = StringFormatFlags.DirectionRightToLeft
-        grfGraphics.DrawString(_strPolarURL, _fntURLFont, blushPolarURL, pntURLText.X, pntURLText.Y, strslfURL)
+        grfGraphics.DrawString(_strPolarURL, _fntURLFont, brshPolarURL, pntURLText.X, pntURLText.Y, strslfURL)
         strslfURL.Dispose()
-        blushPolarURL.Dispose()
+        brshPolarURL.Dispose()
 
     End Sub
     Private Sub ScaleParameterFontLineSize()

@@ -41,22 +41,22 @@ Partial Public Class CStructure
         TotalTraces = 2
 
 
-        ' sngXX moves trace 1 right and trace 2 left by 5 units, so their bases overlap by 10
+        ' sngTraceShiftX moves trace 1 right and trace 2 left by 5 units, so their bases overlap by 10
         ' units about the centre. Example: centre 100 and substrate width 200 give base 30 and
         ' upper width 15. Trace 1's base runs from 75 to 105 and its narrow face from 82.5 to
         ' 97.5. Trace 2's base runs from 95 to 125 and its narrow face from 102.5 to 117.5.
-        Dim sngXX As Single
-        sngXX = 5
+        Dim sngTraceShiftX As Single
+        sngTraceShiftX = 5
         ' Vertices go base-left, base-right, narrow-right, narrow-left. The coating and resin
         ' builders pick corners by these indices, so the order must not change. The narrow face
         ' sits a quarter of the base in from each end, so it is centred on the base.
-        pntTracePoints(0).X = sngDrawSurface_CentreX - sngTraceBaseWidth + sngXX
+        pntTracePoints(0).X = sngDrawSurface_CentreX - sngTraceBaseWidth + sngTraceShiftX
         pntTracePoints(0).Y = sngY1
-        pntTracePoints(1).X = sngDrawSurface_CentreX + sngXX
+        pntTracePoints(1).X = sngDrawSurface_CentreX + sngTraceShiftX
         pntTracePoints(1).Y = sngY1
-        pntTracePoints(2).X = sngDrawSurface_CentreX - sngTraceBaseWidth / 4 + sngXX
+        pntTracePoints(2).X = sngDrawSurface_CentreX - sngTraceBaseWidth / 4 + sngTraceShiftX
         pntTracePoints(2).Y = sngY1 + sngTraceHeight
-        pntTracePoints(3).X = sngDrawSurface_CentreX - sngTraceBaseWidth / 4 - sngTraceUpperWidth + sngXX
+        pntTracePoints(3).X = sngDrawSurface_CentreX - sngTraceBaseWidth / 4 - sngTraceUpperWidth + sngTraceShiftX
         pntTracePoints(3).Y = sngY1 + sngTraceHeight
 
 
@@ -64,13 +64,13 @@ Partial Public Class CStructure
 
 
         ''Trace 2
-        pntLowerTracePoints(0).X = sngDrawSurface_CentreX - sngXX
+        pntLowerTracePoints(0).X = sngDrawSurface_CentreX - sngTraceShiftX
         pntLowerTracePoints(0).Y = sngY2
-        pntLowerTracePoints(1).X = sngDrawSurface_CentreX + sngTraceBaseWidth - sngXX
+        pntLowerTracePoints(1).X = sngDrawSurface_CentreX + sngTraceBaseWidth - sngTraceShiftX
         pntLowerTracePoints(1).Y = sngY2
-        pntLowerTracePoints(2).X = sngDrawSurface_CentreX + sngTraceBaseWidth / 4 + sngTraceUpperWidth - sngXX
+        pntLowerTracePoints(2).X = sngDrawSurface_CentreX + sngTraceBaseWidth / 4 + sngTraceUpperWidth - sngTraceShiftX
         pntLowerTracePoints(2).Y = sngY2 - sngTraceHeight
-        pntLowerTracePoints(3).X = sngDrawSurface_CentreX + sngTraceBaseWidth / 4 - sngXX
+        pntLowerTracePoints(3).X = sngDrawSurface_CentreX + sngTraceBaseWidth / 4 - sngTraceShiftX
         pntLowerTracePoints(3).Y = sngY2 - sngTraceHeight
 
 
