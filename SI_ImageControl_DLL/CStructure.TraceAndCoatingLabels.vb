@@ -6,7 +6,7 @@ Partial Public Class CStructure
     Private Sub CreateLabel_TraceT1(ByVal pstrLabel As String, ByRef pCurrentTrace As CTrace, ByRef pCurrentSubstrate As CSubstrate, ByRef pgrfGraphics As System.Drawing.Graphics)
         Dim pntLabelPosition As PointF
         Dim grfLabelSize As New SizeF
-        Dim udtVerticalTraceHeightDimension, udtHorizontalTraceLengthDimension1, udtHorizontalTraceLengthDimension2 As udtLineCoordinateType
+        Dim udtVerticalTraceHeightDimension, udtHorizontalTraceLengthDimension2 As udtLineCoordinateType
         Dim arrudtTraceArrowsDimensions(0) As udtLineCoordinateType
         Dim intUpperVertexofTopTrace As Integer
         ' Vertex 2 is used when vertex 0 lies above it (smaller Y, since screen Y grows downward);
