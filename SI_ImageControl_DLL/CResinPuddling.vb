@@ -39,8 +39,8 @@ Public Sub New(ByVal ppntVertices() As PointF, ByVal pblnWireFrame As Boolean)
     Dim intWidth1 As Single
     Dim intWidth2 As Single
 
-    intWidth1 = CSng(Math.Abs(ppntVertices(0).X - ppntVertices(1).X))
-    intWidth2 = CSng(Math.Abs(ppntVertices(2).X - ppntVertices(3).X))
+    intWidth1 = Math.Abs(ppntVertices(0).X - ppntVertices(1).X)
+    intWidth2 = Math.Abs(ppntVertices(2).X - ppntVertices(3).X)
 
     ' Equal widths go to the Else branch, which gives the same value for both.
     If intWidth1 < intWidth2 Then

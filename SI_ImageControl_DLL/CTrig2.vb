@@ -12,9 +12,7 @@ Public NotInheritable Class CTrig2
     Public Function Calc_Hypotenuse_MidPoint(ByVal ppnt_A As PointF, ByVal ppnt_B As PointF) As PointF
         ' Midpoint of A and B, for example (0,0) and (4,2) give (2,1). It does not read or change
         ' the stored triangle.
-        Dim lpnt As New PointF(CSng((ppnt_A.X + ppnt_B.X) / 2), CSng((ppnt_A.Y + ppnt_B.Y) / 2))
-
-        Return lpnt
+        Return New PointF((ppnt_A.X + ppnt_B.X) / 2, (ppnt_A.Y + ppnt_B.Y) / 2)
     End Function
 
     Public Sub New()
