@@ -25,7 +25,7 @@ Partial Public Class CStructure
 
         Dim pntArrowHead As System.Drawing.PointF
 
-        ' Builds one label with a single extension line that uses style 4. In a coplanar group
+        ' Builds one label with a single extension line that uses style SOLID_SINGLEBALLCAP. In a coplanar group
         ' whose coplanar type is neither GROUNDSTRIPS nor WAVEGUIDE, the arrow head keeps its
         ' default of (0, 0).
         Dim sngTextWidth, sngTextHeight As Single
@@ -91,7 +91,7 @@ Partial Public Class CStructure
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngTraceY + pFirstTrace.TraceHeight + (sngSpacingVertical * 1.5)
         'Set the line style
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 4
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEBALLCAP
 
         If (StructureGroup = MConstants.eStructureGroup.SINGLE_ENDED) Or (StructureGroup = MConstants.eStructureGroup.DIFFERENTIAL) Then
             ' Single-ended and differential groups drop the trace height. Example: TraceY 100,
@@ -194,7 +194,7 @@ Partial Public Class CStructure
         ' next one runs from 116 to 101, so 91 to 101 stays open.
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngSubstrateY - sngSpacingVertical - 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -213,7 +213,7 @@ Partial Public Class CStructure
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngSubstrateY + 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -289,7 +289,7 @@ Partial Public Class CStructure
         udtReferenceHeightHolder._pntStart = pFirstTrace.Vertices(3)
         udtReferenceHeightHolder._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtReferenceHeightHolder._pntEnd.Y = pFirstTrace.Vertices(3).Y
-        udtReferenceHeightHolder._intLineStyle = 1
+        udtReferenceHeightHolder._intLineStyle = eLineStyles.DASHLINE
 
         'Line
         udtReferenceLineHolder._pntStart.X = pFirstTrace.Vertices(3).X
@@ -301,7 +301,7 @@ Partial Public Class CStructure
         udtReferenceLineHolder._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtReferenceLineHolder._pntEnd.Y = pCoating.Vertices(5).Y
 
-        udtReferenceLineHolder._intLineStyle = 1
+        udtReferenceLineHolder._intLineStyle = eLineStyles.DASHLINE
 
         If _eStructureGroup = MConstants.eStructureGroup.SINGLE_ENDED Then
             udtReferenceLineHolder._pntStart.Y = pCoating.Vertices(5).Y
@@ -326,7 +326,7 @@ Partial Public Class CStructure
         ' that 1 px to the other side.
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = udtReferenceLineHolder._pntEnd.Y - 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -343,7 +343,7 @@ Partial Public Class CStructure
         ' trace-height reference line.
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = udtReferenceHeightHolder._pntEnd.Y + 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -438,7 +438,7 @@ Partial Public Class CStructure
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngSubstrateY - sngSpacingVertical - 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -453,7 +453,7 @@ Partial Public Class CStructure
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngSubstrateY + 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -547,7 +547,7 @@ Partial Public Class CStructure
         ' at 109 and the second runs from 84 to 99.
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngSubstrateY - (sngSpacingVertical * 2) - 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then
@@ -562,7 +562,7 @@ Partial Public Class CStructure
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.X = pntArrowHead.X - (sngTextWidth / 2)
         udtLineHolderArray(UBound(udtLineHolderArray))._pntEnd.Y = sngSubstrateY - sngSpacingVertical + 1
         'Set the line style to dashed
-        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = 2
+        udtLineHolderArray(UBound(udtLineHolderArray))._intLineStyle = eLineStyles.SOLID_SINGLEARROWCAP
 
         'Take care of inversion
         If StructureIsInverted = True Then

@@ -320,20 +320,20 @@ Partial Public Class CStructure
 		pudt0._pntStart = pCurrentSubstrate.TopLeft
 		pudt0._pntEnd.X = pptPoint.X
 		pudt0._pntEnd.Y = pCurrentSubstrate.TopLeft.Y
-		pudt0._intLineStyle = 1
+		pudt0._intLineStyle = eLineStyles.DASHLINE
 
 		pudt1._pntStart.X = pCurrentSubstrate.TopLeft.X
 		pudt1._pntStart.Y = pCurrentSubstrate.TopLeft.Y + pCurrentSubstrate.SubstrateHeight
 		pudt1._pntEnd.X = pptPoint.X
 		pudt1._pntEnd.Y = pCurrentSubstrate.TopLeft.Y + pCurrentSubstrate.SubstrateHeight
-		pudt1._intLineStyle = 1
+		pudt1._intLineStyle = eLineStyles.DASHLINE
 
 		pudtLine(UBound(pudtLine))._pntStart.X = pptPoint.X
 		' The dimension line is kept 1 unit inside the top and bottom edges.
 		pudtLine(UBound(pudtLine))._pntStart.Y = pCurrentSubstrate.TopLeft.Y + 1
 		pudtLine(UBound(pudtLine))._pntEnd.X = pptPoint.X
 		pudtLine(UBound(pudtLine))._pntEnd.Y = pCurrentSubstrate.TopLeft.Y + pCurrentSubstrate.SubstrateHeight - 1
-		pudtLine(UBound(pudtLine))._intLineStyle = 3
+		pudtLine(UBound(pudtLine))._intLineStyle = eLineStyles.SOLID_DOUBLEARROWCAP
 
 		_parameter(UBound(_parameter)) = New CParamLabel(pstrLabel, _fntLabelFont, intParameter_LineWidth, pptPoint, pudt0, pudt1, pudtLine, _
 				_sngArrowHeadWidth, _sngArrowHeadHeight, pgrfGraphics)
@@ -410,12 +410,12 @@ Partial Public Class CStructure
 		pudt0._pntStart = pCurrentTrace.Vertices(0)
 		pudt0._pntEnd.X = pCurrentTrace.Vertices(0).X
 		pudt0._pntEnd.Y = pptPoint.Y
-		pudt0._intLineStyle = 1
+		pudt0._intLineStyle = eLineStyles.DASHLINE
 
 		pudt1._pntStart = pCurrentTrace.Vertices(1)
 		pudt1._pntEnd.X = pCurrentTrace.Vertices(1).X
 		pudt1._pntEnd.Y = pptPoint.Y
-		pudt1._intLineStyle = 1
+		pudt1._intLineStyle = eLineStyles.DASHLINE
 
 		' When the label is above the structure, the extension lines stop one text height below
 		' its Y, under the text. When it is below, they stop 0.3 text height above its Y.
@@ -443,7 +443,7 @@ Partial Public Class CStructure
 		pudtLine(UBound(pudtLine))._pntStart.Y = pudt0._pntEnd.Y
 		pudtLine(UBound(pudtLine))._pntEnd.X = pCurrentTrace.Vertices(0).X + pCurrentTrace.LowerWidth - 1
 		pudtLine(UBound(pudtLine))._pntEnd.Y = pudt0._pntEnd.Y
-		pudtLine(UBound(pudtLine))._intLineStyle = 3
+		pudtLine(UBound(pudtLine))._intLineStyle = eLineStyles.SOLID_DOUBLEARROWCAP
 
 		_parameter(UBound(_parameter)) = New CParamLabel(pstrLabel, _fntLabelFont, intParameter_LineWidth, pptPoint, pudt0, pudt1, pudtLine, _
 				_sngArrowHeadWidth, _sngArrowHeadHeight, pgrfGraphics)
@@ -495,12 +495,12 @@ Partial Public Class CStructure
 		pudt0._pntStart = pCurrentTrace.Vertices(3)
 		pudt0._pntEnd.X = pCurrentTrace.Vertices(3).X
 		pudt0._pntEnd.Y = pptPoint.Y + pszeLabel.Height * 1.2
-		pudt0._intLineStyle = 1
+		pudt0._intLineStyle = eLineStyles.DASHLINE
 
 		pudt1._pntStart = pCurrentTrace.Vertices(2)
 		pudt1._pntEnd.X = pCurrentTrace.Vertices(2).X
 		pudt1._pntEnd.Y = pptPoint.Y + pszeLabel.Height * 1.2
-		pudt1._intLineStyle = 1
+		pudt1._intLineStyle = eLineStyles.DASHLINE
 
 		' These branches set the final extension line ends, following the same above and below
 		' rule as CreateLabel_TraceW1.
@@ -527,7 +527,7 @@ Partial Public Class CStructure
 		pudtLine(UBound(pudtLine))._pntStart.Y = pudt0._pntEnd.Y
 		pudtLine(UBound(pudtLine))._pntEnd.X = pCurrentTrace.Vertices(2).X - 1
 		pudtLine(UBound(pudtLine))._pntEnd.Y = pudt0._pntEnd.Y
-		pudtLine(UBound(pudtLine))._intLineStyle = 3
+		pudtLine(UBound(pudtLine))._intLineStyle = eLineStyles.SOLID_DOUBLEARROWCAP
 
 		_parameter(UBound(_parameter)) = New CParamLabel(pstrLabel, _fntLabelFont, intParameter_LineWidth, pptPoint, pudt0, pudt1, pudtLine, _
 				_sngArrowHeadWidth, _sngArrowHeadHeight, pgrfGraphics)
@@ -562,12 +562,12 @@ Partial Public Class CStructure
 		pudt0._pntStart = pFirstTrace.Vertices(1)
 		pudt0._pntEnd.X = pFirstTrace.Vertices(1).X
 		pudt0._pntEnd.Y = pptPoint.Y + pszeLabel.Height * 1
-		pudt0._intLineStyle = 1
+		pudt0._intLineStyle = eLineStyles.DASHLINE
 
 		pudt1._pntStart = pSecondTrace.Vertices(1)
 		pudt1._pntEnd.X = pSecondTrace.Vertices(1).X
 		pudt1._pntEnd.Y = pptPoint.Y + pszeLabel.Height * 1
-		pudt1._intLineStyle = 1
+		pudt1._intLineStyle = eLineStyles.DASHLINE
 
 		' The line runs from the first trace to the second, inset 1 at each end; the first trace
 		' must lie left of the second for this to hold.
@@ -575,7 +575,7 @@ Partial Public Class CStructure
 		pudtLine(UBound(pudtLine))._pntStart.Y = pudt0._pntEnd.Y
 		pudtLine(UBound(pudtLine))._pntEnd.X = pSecondTrace.Vertices(1).X - 1
 		pudtLine(UBound(pudtLine))._pntEnd.Y = pudt1._pntEnd.Y
-		pudtLine(UBound(pudtLine))._intLineStyle = 3
+		pudtLine(UBound(pudtLine))._intLineStyle = eLineStyles.SOLID_DOUBLEARROWCAP
 
 		' The label goes into the spare slot at UBound, and the array then grows to provide the
 		' next one.
