@@ -5,7 +5,7 @@
 Public Class CUnits
 
     ''' <summary>
-    ''' One value per unit. 002 writes INCH.ToString into structures.svf and reads "INCH" back.
+    ''' One value per unit. ControlledImpedanceStructures writes INCH.ToString into structures.svf and reads "INCH" back.
     ''' </summary>
     Public Enum eUNITS
         UNKNOWN = 0

@@ -9,7 +9,7 @@ Imports StackLayerData
 Imports Metrics.CUnits
 
 ''' <summary>
-''' The coupon engine (003) driven the way frmMain.11 drives it once the licence check has passed:
+''' The coupon engine (CouponEngine) driven the way frmMain drives it once the licence check has passed:
 ''' ResetEngine, CouponSize, NumberOfLayers, the probe footprints and Generate_STYLE..., then the
 ''' Gerber and NC-drill exports and the coupon properties file.
 ''' </summary>
@@ -39,7 +39,7 @@ Public Class CouponEngineTests
     End Function
 
     ''' <summary>
-    ''' Generates one style as frmMain.11's Generate_Coupon_Style_... does (the loss styles with the
+    ''' Generates one style as frmMain's Generate_Coupon_Style_... does (the loss styles with the
     ''' loss parameters its tool-button handler sets first) and returns that style's errors.
     ''' </summary>
     Private Shared Function Generate(ByVal oEngine As CCouponEngine, ByVal strStyle As String) As CCouponError_Collection

@@ -6,7 +6,7 @@ Imports StackLayerData
 Imports Metrics.CUnits
 
 ''' <summary>
-''' Coupon styles 4 and SMA 1 (003), generated through CCouponEngine.Generate_STYLE4 and
+''' Coupon styles 4 and SMA 1 (CouponEngine), generated through CCouponEngine.Generate_STYLE4 and
 ''' Generate_STYLE_SMA1 as the main form does once the licence check has passed.
 ''' </summary>
 Public Class CouponStyles4SMA1Tests

@@ -3,7 +3,7 @@ Imports StringTools
 Imports ApplicationSettings
 
 ''' <summary>
-''' The helper libraries: units (007), file-name helpers (008) and the per-user settings (009).
+''' The helper libraries: units (Metrics), file-name helpers (StringTools) and the per-user settings (ApplicationSettings).
 ''' </summary>
 Public Class LibrariesTests
 
@@ -16,7 +16,7 @@ Public Class LibrariesTests
 
     <Fact>
     Public Sub UnitSpellings_AreOneUnit_AndINCHWritesItsOwnName()
-        ' 002 converts with the structures.svf names and gets the engine's units, so they must be equal.
+        ' ControlledImpedanceStructures converts with the structures.svf names and gets the engine's units, so they must be equal.
         Assert.Equal(CUnits.eUNITS.INCH, CUnits.eUNITS.INCH)
         Assert.Equal(CUnits.eUNITS.MILS, CUnits.eUNITS.MILS)
         Assert.Equal(CUnits.eUNITS.MM, CUnits.eUNITS.MM)

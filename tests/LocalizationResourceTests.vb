@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Resources
 
 ''' <summary>
-''' The string resources of LocalizationResource (005): every key that the code asks for, listed
+''' The string resources of LocalizationResource: every key that the code asks for, listed
 ''' by the resource its ResourceManager loads, resolves to a text.
 ''' </summary>
 Public Class LocalizationResourceTests

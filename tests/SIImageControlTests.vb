@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports SI_ImageControl_DLL
 
 ''' <summary>
-''' The cross-section control (006): every listed structure is built and painted, and the drawing
+''' The cross-section control (SI_ImageControl_DLL): every listed structure is built and painted, and the drawing
 ''' objects leave their pixels where their coordinates say.
 ''' </summary>
 Public Class SIImageControlTests

@@ -1,7 +1,7 @@
 Imports StackLayerData
 
 ''' <summary>
-''' The stack-up (004): built by the new-coupon wizard, edited by frmMain's layer insert, remove and
+''' The stack-up (StackLayerData): built by the new-coupon wizard, edited by frmMain's layer insert, remove and
 ''' type switches, and looked up by layer number.
 ''' </summary>
 Public Class StackLayerDataTests

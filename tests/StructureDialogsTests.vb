@@ -7,7 +7,7 @@ Imports StackLayerData
 Imports Metrics.CUnits
 
 ''' <summary>
-''' The structure and probe dialogs of 001 (frmImpedanceProperties, frmEditImpedanceStructure_Params,
+''' The structure and probe dialogs of CouponGen (frmImpedanceProperties, frmEditImpedanceStructure_Params,
 ''' frmProbes), driven through their controls as a user would, on an engine set up as the main form
 ''' sets it up.
 ''' </summary>

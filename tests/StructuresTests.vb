@@ -4,7 +4,7 @@ Imports ControlledImpedanceStructures.MConstants
 Imports Metrics.CUnits
 
 ''' <summary>
-''' The impedance structures (002): the master catalogue that InitialiseAll builds, the structure
+''' The impedance structures (ControlledImpedanceStructures): the master catalogue that InitialiseAll builds, the structure
 ''' parameter file, unit conversion of the collections and the CITS test defaults. Both files live
 ''' in the user data folder, so each test moves the user's copy aside and puts it back after.
 ''' </summary>
