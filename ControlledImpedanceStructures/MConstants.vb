@@ -88,8 +88,6 @@ Public Module MConstants
     Public Enum eSTRUCTURE_SORT_TYPE
         SingleEnded = 1
         Differential = 2
-        SORT_TYPE_SINGLE_ENDED = SingleEnded
-        SORT_TYPE_DIFFERENTIAL = Differential
     End Enum
 
     ''' <summary>
@@ -203,8 +201,6 @@ Public Module MConstants
     Public Enum eCITS_PROBE_TEST_TYPE
         SINGLE_ENDED = 0
         DIFFERENTIAL = 1
-        eCITS_PT_SINGLE_ENDED = SINGLE_ENDED
-        eCITS_PT_DIFFERENTIAL = DIFFERENTIAL
         ''' <summary>
         ''' NONE is 100 in each CITS enum, clear of the real members, so members added below 100
         ''' stay distinct from it.
@@ -223,36 +219,12 @@ Public Module MConstants
         ''' </summary>
         CH1_AND_CH2 = 12
         CH3_AND_CH4 = 34
-        eCITS_PCS_1 = CH1
-        eCITS_PCS_2 = CH2
-        eCITS_PCS_3 = CH3
-        eCITS_PCS_4 = CH4
-        eCITS_PCS_12 = CH1_AND_CH2
-        eCITS_PCS_34 = CH3_AND_CH4
-        PROBE_S1 = CH1
-        PROBE_S2 = CH2
-        PROBE_S3 = CH3
-        PROBE_S4 = CH4
-        PROBE_S1PlusS2 = CH1_AND_CH2
-        PROBE_S3PlusS4 = CH3_AND_CH4
-        Ch12 = CH1_AND_CH2
-        Ch34 = CH3_AND_CH4
-        ' The Ingun style names the channels by probe row.
-        SINGLE_ENDED_CHANNEL_ROW_1 = CH1
-        SINGLE_ENDED_CHANNEL_ROW_2 = CH2
-        SINGLE_ENDED_CHANNEL_ROW_3 = CH3
-        SINGLE_ENDED_CHANNEL_ROW_4 = CH4
-        ROW_1_PAIRS = CH1_AND_CH2
-        ROW_2_PAIRS = CH3_AND_CH4
         NONE = 100
     End Enum
 
     Public Enum eCITS_TOLERANCE_MODE
         PERCENTAGE = 0
         OHMS = 1
-        eCITS_TOLERANCE_MODE_PERCENT = PERCENTAGE
-        eCITS_TOLERANCE_MODE_OHM = OHMS
-        Percent = PERCENTAGE
         NONE = 100
     End Enum
 
@@ -263,31 +235,12 @@ Public Module MConstants
         MILLIMETER = 3
         NANO_SECOND = 4
         PICO_SECOND = 5
-        eCITS_UNIT_FEET = FEET
-        eCITS_UNIT_INCH = INCH
-        eCITS_UNIT_METRE = METRE
-        eCITS_UNIT_MILLIMETER = MILLIMETER
-        eCITS_UNIT_NANO_SECOND = NANO_SECOND
-        eCITS_UNIT_PICO_SECOND = PICO_SECOND
-        HORIZONTAL_UNIT_FEET = FEET
-        HORIZONTAL_UNIT_INCHES = INCH
-        HORIZONTAL_UNIT_METRES = METRE
-        HORIZONTAL_UNIT_MILLIMETRES = MILLIMETER
-        HORIZONTAL_UNIT_NanoSeconds = NANO_SECOND
-        HORIZONTAL_UNIT_PicoSeconds = PICO_SECOND
-        Millimetre = MILLIMETER
-        Nanosecond = NANO_SECOND
-        Picosecond = PICO_SECOND
         NONE = 100
     End Enum
 
     Public Enum eCITS_HORIZONTAL_TEST_METHOD
         AVERAGE = 0
         ABSOLUTE = 1
-        eCITS_TM_AVERAGE = AVERAGE
-        eCITS_TM_ABSOLUTE = ABSOLUTE
-        HORIZONTAL_TEST_AVERAGE = AVERAGE
-        HORIZONTAL_TEST_ABSOLUTE = ABSOLUTE
         NONE = 100
     End Enum
 #End Region

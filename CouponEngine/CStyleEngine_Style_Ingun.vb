@@ -216,13 +216,13 @@ Label_CANNOT_BE_GENERATED_4:
     Private Sub Update_CITS_Channel_Data_SingleEnded(ByVal intSignalPadID As Integer, ByRef struct As CStructure)
         Select Case intSignalPadID
             Case 1, 8, 9, 16
-                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.SINGLE_ENDED_CHANNEL_ROW_1
+                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1
             Case 3, 6, 11, 14
-                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.SINGLE_ENDED_CHANNEL_ROW_2
+                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH2
             Case 4, 5, 12, 13
-                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.SINGLE_ENDED_CHANNEL_ROW_3
+                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3
             Case 2, 7, 10, 15
-                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.SINGLE_ENDED_CHANNEL_ROW_4
+                struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH4
         End Select
     End Sub
 
@@ -234,28 +234,28 @@ Label_CANNOT_BE_GENERATED_4:
     ''' </summary>
     Private Sub Update_CITS_Channel_Data_Differential(ByVal intSignalPadID1 As Integer, ByVal intSignalPadID2 As Integer, ByRef struct As CStructure)
         If (intSignalPadID1 = 1 AndAlso intSignalPadID2 = 3) Or (intSignalPadID1 = 3 AndAlso intSignalPadID2 = 1) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_1_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
             Exit Sub
         ElseIf (intSignalPadID1 = 5 AndAlso intSignalPadID2 = 7) Or (intSignalPadID1 = 7 AndAlso intSignalPadID2 = 5) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_2_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
             Exit Sub
         ElseIf (intSignalPadID1 = 16 AndAlso intSignalPadID2 = 14) Or (intSignalPadID1 = 14 AndAlso intSignalPadID2 = 16) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_1_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
             Exit Sub
         ElseIf (intSignalPadID1 = 12 AndAlso intSignalPadID2 = 10) Or (intSignalPadID1 = 10 AndAlso intSignalPadID2 = 12) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_2_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
             Exit Sub
         ElseIf (intSignalPadID1 = 8 AndAlso intSignalPadID2 = 6) Or (intSignalPadID1 = 6 AndAlso intSignalPadID2 = 8) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_1_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
             Exit Sub
         ElseIf (intSignalPadID1 = 4 AndAlso intSignalPadID2 = 2) Or (intSignalPadID1 = 2 AndAlso intSignalPadID2 = 4) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_2_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
             Exit Sub
         ElseIf (intSignalPadID1 = 9 AndAlso intSignalPadID2 = 11) Or (intSignalPadID1 = 11 AndAlso intSignalPadID2 = 9) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_1_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
             Exit Sub
         ElseIf (intSignalPadID1 = 13 AndAlso intSignalPadID2 = 15) Or (intSignalPadID1 = 15 AndAlso intSignalPadID2 = 13) Then
-            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.ROW_2_PAIRS
+            struct.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
             Exit Sub
         End If
     End Sub

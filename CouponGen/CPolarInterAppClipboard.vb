@@ -444,9 +444,9 @@ Public Class CPolarInterAppClipboard
                 NewS.Structure_D1 = PolarPara_D1
 
                 If CStructuresMain.IsTypeAnySingleEnded(NewS.Structure_MainType) = True Then
-                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_SINGLE_ENDED
+                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SingleEnded
                 ElseIf CStructuresMain.IsTypeAnyDifferential(NewS.Structure_MainType) = True Then
-                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_DIFFERENTIAL
+                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.Differential
                 End If
 
                 _structures.StructuresUsedList.Add(NewS)                        'Adds a Structure
@@ -559,9 +559,9 @@ Public Class CPolarInterAppClipboard
                 NewS.TargetTolerance = PolarTolerance
 
                 If CStructuresMain.IsTypeAnySingleEnded(NewS.Structure_MainType) = True Then
-                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_SINGLE_ENDED
+                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SingleEnded
                 ElseIf CStructuresMain.IsTypeAnyDifferential(NewS.Structure_MainType) = True Then
-                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_DIFFERENTIAL
+                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.Differential
                 End If
 
                 _structures.StructuresUsedList.Add(NewS)                        'Adds a Structure
@@ -696,9 +696,9 @@ Public Class CPolarInterAppClipboard
                 ' A type that is neither single-ended nor differential keeps its default sort
                 ' type.
                 If CStructuresMain.IsTypeAnySingleEnded(NewS.Structure_MainType) = True Then
-                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_SINGLE_ENDED
+                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SingleEnded
                 ElseIf CStructuresMain.IsTypeAnyDifferential(NewS.Structure_MainType) = True Then
-                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_DIFFERENTIAL
+                    NewS.Structure_SortType = eSTRUCTURE_SORT_TYPE.Differential
                 End If
 
 

@@ -150,17 +150,17 @@ Public Class frmCITS_Export
                 ' These strings go into the file as written. A units value not listed here writes
                 ' an empty <Horizontal Units> value.
                 Select Case aStructure.CITSTEST_Horizontal_Units
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_FEET
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.FEET
                         strUnit = "Feet"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_INCHES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.INCH
                         strUnit = "Inches"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_METRES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.METRE
                         strUnit = "Metres"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_MILLIMETRES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
                         strUnit = "Millimetres"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_NanoSeconds
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
                         strUnit = "Nano-Seconds"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_PicoSeconds
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
                         strUnit = "PicoSeconds"
 
                 End Select
@@ -179,13 +179,13 @@ Public Class frmCITS_Export
                     ' A selection other than S1 to S4 leaves probeChannelSetup at 0, so "<Channel
                     ' Setup> 0" is written.
                     Select Case aStructure.CITSTEST_ProbeChannelSelection
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S1
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH1
                             probeChannelSetup = 1
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S2
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH2
                             probeChannelSetup = 2
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S3
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH3
                             probeChannelSetup = 3
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S4
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH4
                             probeChannelSetup = 4
                     End Select
                     sw.WriteLine("<Channel Setup> " & probeChannelSetup.ToString())
@@ -197,9 +197,9 @@ Public Class frmCITS_Export
                     ' The two channel numbers are joined as digits. S1 plus S2 is written as 12,
                     ' and S3 plus S4 as 34. Any other selection writes 0.
                     Select Case aStructure.CITSTEST_ProbeChannelSelection
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S1PlusS2
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                             probeChannelSetup = 12
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S3PlusS4
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                             probeChannelSetup = 34
                     End Select
 
@@ -214,9 +214,9 @@ Public Class frmCITS_Export
 
                 ' An unlisted method writes an empty <Test Method> value.
                 Select Case aStructure.CITSTEST_Horizontal_TestMethod
-                    Case eCITS_HORIZONTAL_TEST_METHOD.HORIZONTAL_TEST_AVERAGE
+                    Case eCITS_HORIZONTAL_TEST_METHOD.AVERAGE
                         strHorizTestMethod = "Average"
-                    Case eCITS_HORIZONTAL_TEST_METHOD.HORIZONTAL_TEST_ABSOLUTE
+                    Case eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                         strHorizTestMethod = "Absolute"
                 End Select
                 sw.WriteLine("<Test Method> " & strHorizTestMethod.ToString())
@@ -249,17 +249,17 @@ Public Class frmCITS_Export
                 sw.WriteLine("<Impedance> " + aStructure.CITSTEST_Impedance.ToString())
                 Dim strUnit As String = ""
                 Select Case aStructure.CITSTEST_Horizontal_Units
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_FEET
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.FEET
                         strUnit = "Feet"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_INCHES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.INCH
                         strUnit = "Inches"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_METRES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.METRE
                         strUnit = "Metres"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_MILLIMETRES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
                         strUnit = "Millimetres"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_NanoSeconds
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
                         strUnit = "Nano-Seconds"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_PicoSeconds
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
                         strUnit = "PicoSeconds"
 
 
@@ -275,13 +275,13 @@ Public Class frmCITS_Export
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
                     Select Case aStructure.CITSTEST_ProbeChannelSelection
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S1
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH1
                             probeChannelSetup = 1
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S2
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH2
                             probeChannelSetup = 2
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S3
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH3
                             probeChannelSetup = 3
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S4
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH4
                             probeChannelSetup = 4
                     End Select
                     sw.WriteLine("<Channel Setup> " & probeChannelSetup.ToString())
@@ -291,9 +291,9 @@ Public Class frmCITS_Export
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
                     Select Case aStructure.CITSTEST_ProbeChannelSelection
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S1PlusS2
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                             probeChannelSetup = 12
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S3PlusS4
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                             probeChannelSetup = 34
                     End Select
 
@@ -307,9 +307,9 @@ Public Class frmCITS_Export
                 sw.WriteLine("<Tolerance Minus> " + aStructure.CITSTEST_Tolerance_Minus.ToString())
 
                 Select Case aStructure.CITSTEST_Horizontal_TestMethod
-                    Case eCITS_HORIZONTAL_TEST_METHOD.HORIZONTAL_TEST_AVERAGE
+                    Case eCITS_HORIZONTAL_TEST_METHOD.AVERAGE
                         strHorizTestMethod = "Average"
-                    Case eCITS_HORIZONTAL_TEST_METHOD.HORIZONTAL_TEST_ABSOLUTE
+                    Case eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                         strHorizTestMethod = "Absolute"
                 End Select
                 sw.WriteLine("<Test Method> " & strHorizTestMethod.ToString())
@@ -364,17 +364,17 @@ Public Class frmCITS_Export
                 sw.WriteLine("<Impedance> " + aStructure.CITSTEST_Impedance.ToString())
                 Dim strUnit As String = ""
                 Select Case aStructure.CITSTEST_Horizontal_Units
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_FEET
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.FEET
                         strUnit = "Feet"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_INCHES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.INCH
                         strUnit = "Inches"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_METRES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.METRE
                         strUnit = "Metres"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_MILLIMETRES
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
                         strUnit = "Millimetres"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_NanoSeconds
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
                         strUnit = "Nano-Seconds"
-                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.HORIZONTAL_UNIT_PicoSeconds
+                    Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
                         strUnit = "PicoSeconds"
 
                 End Select
@@ -389,13 +389,13 @@ Public Class frmCITS_Export
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
                     Select Case aStructure.CITSTEST_ProbeChannelSelection
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S1
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH1
                             probeChannelSetup = 1
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S2
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH2
                             probeChannelSetup = 2
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S3
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH3
                             probeChannelSetup = 3
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S4
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH4
                             probeChannelSetup = 4
                     End Select
                     sw.WriteLine("<Channel Setup> " & probeChannelSetup.ToString())
@@ -405,9 +405,9 @@ Public Class frmCITS_Export
                     sw.WriteLine("<Test Type> " & strTestType)
                     Dim probeChannelSetup As Integer
                     Select Case aStructure.CITSTEST_ProbeChannelSelection
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S1PlusS2
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                             probeChannelSetup = 12
-                        Case eCITS_PROBE_CHANNEL_SELECTION.PROBE_S3PlusS4
+                        Case eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                             probeChannelSetup = 34
                     End Select
 
@@ -421,9 +421,9 @@ Public Class frmCITS_Export
                 sw.WriteLine("<Tolerance Minus> " + aStructure.CITSTEST_Tolerance_Minus.ToString())
 
                 Select Case aStructure.CITSTEST_Horizontal_TestMethod
-                    Case eCITS_HORIZONTAL_TEST_METHOD.HORIZONTAL_TEST_AVERAGE
+                    Case eCITS_HORIZONTAL_TEST_METHOD.AVERAGE
                         strHorizTestMethod = "Average"
-                    Case eCITS_HORIZONTAL_TEST_METHOD.HORIZONTAL_TEST_ABSOLUTE
+                    Case eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                         strHorizTestMethod = "Absolute"
                 End Select
                 sw.WriteLine("<Test Method> " & strHorizTestMethod.ToString())

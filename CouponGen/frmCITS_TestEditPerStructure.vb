@@ -73,11 +73,11 @@ Public Class frmCITS_TestEditPerStructure
                 ComboBox_Units.SelectedIndex = 1
             Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Metre
                 ComboBox_Units.SelectedIndex = 2
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Millimetre
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
                 ComboBox_Units.SelectedIndex = 3
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Nanosecond
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
                 ComboBox_Units.SelectedIndex = 4
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Picosecond
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
                 ComboBox_Units.SelectedIndex = 5
         End Select
         txtTestFrom.Text = _structBeingEdited.CITSTEST_Horizontal_TestFrom.ToString
@@ -123,9 +123,9 @@ Public Class frmCITS_TestEditPerStructure
         ElseIf _structBeingEdited.CITSTEST_ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.Differential Then
             RadioButton_ProbeChannelSelect_Diff.Checked = True
             Select Case _structBeingEdited.CITSTEST_ProbeChannelSelection
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                     ComboBoxProbeChannelSelect_Differential.SelectedIndex = 0
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                     ComboBoxProbeChannelSelect_Differential.SelectedIndex = 1
             End Select
         End If
@@ -138,7 +138,7 @@ Public Class frmCITS_TestEditPerStructure
         _structBeingEdited.CITSTEST_ToleranceLocked = True
 
         Select Case _structBeingEdited.CITSTEST_ToleranceMode
-            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Percent
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.PERCENTAGE
                 RadioButton_Tolerance_Percent.Checked = True
             Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Ohms
                 RadioButton_Tolerance_Ohms.Checked = True
@@ -214,11 +214,11 @@ Public Class frmCITS_TestEditPerStructure
             Case 2
                 _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Metre
             Case 3
-                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Millimetre
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
             Case 4
-                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Nanosecond
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
             Case 5
-                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.Picosecond
+                _structBeingEdited.CITSTEST_Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
         End Select
 
         If txtTestFrom.Text.Length = 0 Then txtTestFrom.Text = "0"
@@ -266,16 +266,16 @@ Public Class frmCITS_TestEditPerStructure
         ElseIf _structBeingEdited.CITSTEST_ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.Differential Then
             Select Case ComboBoxProbeChannelSelect_Differential.SelectedIndex
                 Case 0
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                 Case 1
-                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
+                    _structBeingEdited.CITSTEST_ProbeChannelSelection = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
             End Select
         End If
 
         ' This is set again on every OK, whatever the tolerance fields contain.
         _structBeingEdited.CITSTEST_ToleranceLocked = True
         If RadioButton_Tolerance_Percent.Checked Then
-            _structBeingEdited.CITSTEST_ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Percent
+            _structBeingEdited.CITSTEST_ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.PERCENTAGE
         ElseIf RadioButton_Tolerance_Ohms.Checked Then
             _structBeingEdited.CITSTEST_ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.Ohms
         End If
@@ -351,7 +351,7 @@ Public Class frmCITS_TestEditPerStructure
             Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch4
                 intIndex = 3
         End Select
-        ' A channel that is not single-ended, e.g. Ch12, leaves intIndex at 0 and selects Ch1.
+        ' A channel that is not single-ended, e.g. CH1_AND_CH2, leaves intIndex at 0 and selects Ch1.
         ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = intIndex
     End Sub
     Private Sub RadioButton_ProbeChannelSelect_Diff_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton_ProbeChannelSelect_Diff.CheckedChanged
@@ -359,9 +359,9 @@ Public Class frmCITS_TestEditPerStructure
         ComboBoxProbeChannelSelect_Differential.Visible = True
         Dim intIndex As Integer
         Select Case _structBeingEdited.CITSTEST_ProbeChannelSelection
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch12
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                 intIndex = 0
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.Ch34
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                 intIndex = 1
         End Select
         ' A channel that is not a pair, e.g. Ch3, leaves intIndex at 0 and selects "Ch1 & Ch2".

@@ -49,17 +49,17 @@ Public Class frmCITS_TestProperties
         ' SelectedIndexChanged, which writes the same unit back. An unmatched value leaves nothing
         ' selected.
         Select Case _CITS_Global_SettingsRef.Horizontal_Units
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_FEET
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.FEET
                 ComboBox_Units.SelectedIndex = 0
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_INCH
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.INCH
                 ComboBox_Units.SelectedIndex = 1
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_METRE
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.METRE
                 ComboBox_Units.SelectedIndex = 2
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_MILLIMETER
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
                 ComboBox_Units.SelectedIndex = 3
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_NANO_SECOND
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
                 ComboBox_Units.SelectedIndex = 4
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_PICO_SECOND
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
                 ComboBox_Units.SelectedIndex = 5
         End Select
 
@@ -67,9 +67,9 @@ Public Class frmCITS_TestProperties
         txtTestTo.Text = _CITS_Global_SettingsRef.Horizontal_TestTo.ToString
 
         Select Case _CITS_Global_SettingsRef.Horizontal_TestMethod
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.eCITS_TM_AVERAGE
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.AVERAGE
                 RadioButton_TestMethod_Average.Checked = True
-            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.eCITS_TM_ABSOLUTE
+            Case ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                 RadioButton_TestMethod_Absolute.Checked = True
         End Select
 
@@ -92,32 +92,32 @@ Public Class frmCITS_TestProperties
 
         ' Checking the radio button runs its CheckedChanged handler, which sets combo visibility
         ' and a selection. The Select Case below then sets the selection again.
-        If (_CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_SINGLE_ENDED) Then
+        If (_CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.SINGLE_ENDED) Then
             RadioButton_ProbeChannelSelect_SE.Checked = True
             Select Case _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_1
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 0
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_2
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH2
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 1
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_3
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 2
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_4
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH4
                     ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = 3
             End Select
-        ElseIf (_CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_DIFFERENTIAL) Then
+        ElseIf (_CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.DIFFERENTIAL) Then
             RadioButtonProbeChannelSelect_Diff.Checked = True
             Select Case _CITS_Global_SettingsRef.ProbeChannelSelection_Differential
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_12
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                     ComboBoxProbeChannelSelect_Differential.SelectedIndex = 0
-                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_34
+                Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                     ComboBoxProbeChannelSelect_Differential.SelectedIndex = 1
             End Select
         End If
 
         Select Case _CITS_Global_SettingsRef.ToleranceMode
-            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.eCITS_TOLERANCE_MODE_PERCENT
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.PERCENTAGE
                 RadioButton_Tolerance_Percent.Checked = True
-            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.eCITS_TOLERANCE_MODE_OHM
+            Case ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.OHMS
                 RadioButton_Tolerance_Ohms.Checked = True
         End Select
         txtTolerancePlus.Text = _CITS_Global_SettingsRef.Tolerance_Plus.ToString
@@ -191,19 +191,19 @@ Public Class frmCITS_TestProperties
         ComboBoxProbeChannelSelect_Differential.Visible = False
         Dim idx As Integer
         Select Case _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_1
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1
                 idx = 0
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_2
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH2
                 idx = 1
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_3
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3
                 idx = 2
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_4
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH4
                 idx = 3
         End Select
         ' ProbeTestType is also set here, because the combo SelectedIndexChanged handlers run only
         ' when the index actually changes.
         If RadioButton_ProbeChannelSelect_SE.Checked Then
-            _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_SINGLE_ENDED
+            _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.SINGLE_ENDED
         End If
         ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex = idx
     End Sub
@@ -213,13 +213,13 @@ Public Class frmCITS_TestProperties
         ComboBoxProbeChannelSelect_Differential.Visible = True
         Dim idx As Integer
         Select Case _CITS_Global_SettingsRef.ProbeChannelSelection_Differential
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_12
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
                 idx = 0
-            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_34
+            Case ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
                 idx = 1
         End Select
         If RadioButtonProbeChannelSelect_Diff.Checked Then
-            _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_DIFFERENTIAL
+            _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.DIFFERENTIAL
         End If
         ComboBoxProbeChannelSelect_Differential.SelectedIndex = idx
     End Sub
@@ -268,17 +268,17 @@ Public Class frmCITS_TestProperties
     Private Sub ComboBox_Units_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox_Units.SelectedIndexChanged
         Select Case ComboBox_Units.SelectedIndex
             Case 0
-                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_FEET
+                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.FEET
             Case 1
-                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_INCH
+                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.INCH
             Case 2
-                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_METRE
+                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.METRE
             Case 3
-                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_MILLIMETER
+                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.MILLIMETER
             Case 4
-                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_NANO_SECOND
+                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.NANO_SECOND
             Case 5
-                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.eCITS_UNIT_PICO_SECOND
+                _CITS_Global_SettingsRef.Horizontal_Units = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_UNITS.PICO_SECOND
         End Select
     End Sub
 
@@ -288,9 +288,9 @@ Public Class frmCITS_TestProperties
     ''' </summary>
     Private Sub RadioButton_TestMethod_Average_Absolute_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton_TestMethod_Average.CheckedChanged, RadioButton_TestMethod_Absolute.CheckedChanged
         If (RadioButton_TestMethod_Absolute.Checked) Then
-            _CITS_Global_SettingsRef.Horizontal_TestMethod = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.eCITS_TM_ABSOLUTE
+            _CITS_Global_SettingsRef.Horizontal_TestMethod = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
         ElseIf (RadioButton_TestMethod_Average.Checked) Then
-            _CITS_Global_SettingsRef.Horizontal_TestMethod = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.eCITS_TM_AVERAGE
+            _CITS_Global_SettingsRef.Horizontal_TestMethod = ControlledImpedanceStructures.MConstants.eCITS_HORIZONTAL_TEST_METHOD.AVERAGE
         End If
     End Sub
 
@@ -319,16 +319,16 @@ Public Class frmCITS_TestProperties
     ''' Choosing a single-ended channel also switches the test type to single-ended.
     ''' </summary>
     Private Sub ComboBoxProbeChannelSelect_SE_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxProbeChannelSelect_SingleEnded.SelectedIndexChanged
-        _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_SINGLE_ENDED
+        _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.SINGLE_ENDED
         Select Case ComboBoxProbeChannelSelect_SingleEnded.SelectedIndex
             Case 0
-                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_1
+                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1
             Case 1
-                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_2
+                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH2
             Case 2
-                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_3
+                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3
             Case 3
-                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_4
+                _CITS_Global_SettingsRef.ProbeChannelSelection_SingleEnded = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH4
         End Select
     End Sub
 
@@ -336,12 +336,12 @@ Public Class frmCITS_TestProperties
     ''' Choosing a differential pair also switches the test type to differential.
     ''' </summary>
     Private Sub ComboBoxProbeChannelSelect_DIFF_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBoxProbeChannelSelect_Differential.SelectedIndexChanged
-        _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.eCITS_PT_DIFFERENTIAL
+        _CITS_Global_SettingsRef.ProbeTestType = ControlledImpedanceStructures.MConstants.eCITS_PROBE_TEST_TYPE.DIFFERENTIAL
         Select Case ComboBoxProbeChannelSelect_Differential.SelectedIndex
             Case 0
-                _CITS_Global_SettingsRef.ProbeChannelSelection_Differential = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_12
+                _CITS_Global_SettingsRef.ProbeChannelSelection_Differential = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH1_AND_CH2
             Case 1
-                _CITS_Global_SettingsRef.ProbeChannelSelection_Differential = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.eCITS_PCS_34
+                _CITS_Global_SettingsRef.ProbeChannelSelection_Differential = ControlledImpedanceStructures.MConstants.eCITS_PROBE_CHANNEL_SELECTION.CH3_AND_CH4
         End Select
     End Sub
 
@@ -366,11 +366,11 @@ Public Class frmCITS_TestProperties
     ''' </summary>
     Private Sub RadioButton_Tolerance_Percent_Ohms_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton_Tolerance_Percent.CheckedChanged, RadioButton_Tolerance_Ohms.CheckedChanged
         If (RadioButton_Tolerance_Percent.Checked) Then
-            _CITS_Global_SettingsRef.ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.eCITS_TOLERANCE_MODE_PERCENT
+            _CITS_Global_SettingsRef.ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.PERCENTAGE
             lblTolUnit1.Text = "%"
             lblTolUnit2.Text = "%"
         ElseIf (RadioButton_Tolerance_Ohms.Checked) Then
-            _CITS_Global_SettingsRef.ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.eCITS_TOLERANCE_MODE_OHM
+            _CITS_Global_SettingsRef.ToleranceMode = ControlledImpedanceStructures.MConstants.eCITS_TOLERANCE_MODE.OHMS
             lblTolUnit1.Text = "Ω"
             lblTolUnit2.Text = "Ω"
         End If

@@ -411,9 +411,9 @@ Partial Public Class frmImpedanceProperties
             .Structure_MainType = _eSelectedStructureType
             .Structure_DisplayType = _currentSelectedStructure.Structure_DisplayType
             If CStructuresMain.IsTypeAnySingleEnded(_eSelectedStructureType) Then
-                .Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_SINGLE_ENDED
+                .Structure_SortType = eSTRUCTURE_SORT_TYPE.SingleEnded
             Else
-                .Structure_SortType = eSTRUCTURE_SORT_TYPE.SORT_TYPE_DIFFERENTIAL
+                .Structure_SortType = eSTRUCTURE_SORT_TYPE.Differential
             End If
             .SignalLayer1 = _intSigLayer
             .SignalLayer2 = _intSigLayer2_broadside

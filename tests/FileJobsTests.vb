@@ -286,7 +286,7 @@ Public Class FileJobsTests
         If blnCopied Then File.Copy(Path.Combine(Path.GetDirectoryName(GetType(CouponGen.frmMain).Assembly.Location), "CreateCitsFile.exe"), strConverter)
         Dim lstStructures As New List(Of CStructure) From {
             New CStructure With {.Structure_ID = 3, .Structure_MainType = eSTRUCTURE_MAINTYPE.SingleEnded_Surf, .ToBeGenerated = True,
-                .CITSTEST_StructureDescription = "SE 50", .CITSTEST_ProbeChannelSelection = eCITS_PROBE_CHANNEL_SELECTION.PROBE_S2},
+                .CITSTEST_StructureDescription = "SE 50", .CITSTEST_ProbeChannelSelection = eCITS_PROBE_CHANNEL_SELECTION.CH2},
             New CStructure With {.Structure_ID = 4, .ToBeGenerated = False, .CITSTEST_StructureDescription = "Not generated"}}
         Try
             Using dlg As New CouponGen.frmCITS_Export(New CCITS_GlobalSettings(), lstStructures, New CCouponEngine())
