@@ -238,14 +238,14 @@ Partial Public Class CStructure
 				'check if it is the last upper substrate
 				If i = TotalSubstrates - BroadsideSubstrates And i <> 1 Then
 					_substrate(UBound(_substrate)) = New CSubstrate(CShort(i), psngIndividualSubstrateWidth, _
-									psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, -1, Me.WireFrame)
+									psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, intSUBSTRATE_BROADSIDETRACK, Me.WireFrame)
 				ElseIf i = 1 Then
 					'check if it is the lowest substrate
 					_substrate(UBound(_substrate)) = New CSubstrate(CShort(BroadsideSubstrates), psngIndividualSubstrateWidth, _
-							psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, -1, Me.WireFrame)
+							psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, intSUBSTRATE_BROADSIDETRACK, Me.WireFrame)
 				Else
 					_substrate(UBound(_substrate)) = New CSubstrate(CShort(i - b), psngIndividualSubstrateWidth, _
-									psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, -1, Me.WireFrame)
+									psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, intSUBSTRATE_BROADSIDETRACK, Me.WireFrame)
 				End If
 
 				' Each substrate starts exactly one height below the previous one, so the layers
