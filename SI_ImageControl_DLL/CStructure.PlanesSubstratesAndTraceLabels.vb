@@ -227,8 +227,8 @@ Partial Public Class CStructure
 		pptBroadsideStartAufpunkt.Y = pptMillimeterStartAufpunkt.Y - (TotalSubstrates * (psngIndividualSubstrateHeight) / 2) + 10
 
 		If StructureType = eStructureType.BROADSIDE Then
-			Dim b As Integer
-			b = BroadsideSubstrates - 1
+			Dim intNumberShift As Integer
+			intNumberShift = BroadsideSubstrates - 1
 
 			' Substrates are created from top to bottom in drawing order, but the number passed is
 			' not always the loop index. The lowest one gets BroadsideSubstrates, the one at
@@ -244,7 +244,7 @@ Partial Public Class CStructure
 					_substrate(UBound(_substrate)) = New CSubstrate(CShort(BroadsideSubstrates), psngIndividualSubstrateWidth, _
 							psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, intSUBSTRATE_BROADSIDETRACK, Me.WireFrame)
 				Else
-					_substrate(UBound(_substrate)) = New CSubstrate(CShort(i - b), psngIndividualSubstrateWidth, _
+					_substrate(UBound(_substrate)) = New CSubstrate(CShort(i - intNumberShift), psngIndividualSubstrateWidth, _
 									psngIndividualSubstrateHeight, pptBroadsideStartAufpunkt, intSUBSTRATE_BROADSIDETRACK, Me.WireFrame)
 				End If
 
