@@ -23,7 +23,6 @@ Partial Public Class CStructure
 		Dim sngTraceYOffset As Single
 		Dim sngGroundXOffset As Single
 		Dim sngGroundYOffset As Single
-		Dim pptTemp As PointF
 		Dim pptTraceCoatingOffset As PointF
 		Dim pptGroundCoatingOffset As PointF
 
@@ -100,9 +99,8 @@ Partial Public Class CStructure
 
 		' The second coating starts at the X of point 15 and the Y of point 13, which already
 		' carry one coating height.
-		pptTemp.X = pptCoatingRec(15).X
-		pptTemp.Y = pptCoatingRec(13).Y
-		pptStartSecondCoatingPoint = pptTemp
+		pptStartSecondCoatingPoint.X = pptCoatingRec(15).X
+		pptStartSecondCoatingPoint.Y = pptCoatingRec(13).Y
 
 		Dim pptSecondCoatingRec(15) As PointF
 		' Each point repeats the matching first-coating point shifted by one more coating height,
