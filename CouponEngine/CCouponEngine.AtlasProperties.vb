@@ -2,12 +2,8 @@ Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports ControlledImpedanceStructures
 Imports System.Windows
-Imports CouponEngine.CTransform
-Imports CouponEngine.CRectangle
 Imports System.Drawing.Imaging
-Imports Gerber
 Imports StringTools
-Imports CouponEngine.CircuitJobs
 Imports System.Drawing.Text
 Imports StackLayerData
 Imports ApplicationSettings

@@ -3,21 +3,11 @@ Option Explicit On
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports CouponEngine.MConstants_MISC
-Imports ApplicationSettings.MGeneral
 Imports StackLayerData.CLayer
 Imports StackLayerData
-Imports ControlledImpedanceStructures.MGlobals_Originating_Classes
-Imports CouponEngine.CCouponLayerImage
 Imports System.ComponentModel
-Imports CouponEngine.CImpedanceCouponStructure
-Imports CouponEngine.MGlobals_CopperThievingParameters
 Imports ControlledImpedanceStructures
 Imports Metrics
-Imports StringTools.MStringMain
-Imports CouponEngine.MGlobals_ImpedanceModelText
-Imports CouponEngine.MGlobals_CouponText
-Imports CouponEngine.MConstants_QA_Coupons
-Imports CouponEngine.MGlobals_ConstantValues
 
 Partial Public Class CCouponEngine
 

@@ -2,7 +2,6 @@ Imports ApplicationSettings.MConstants
 Imports ControlledImpedanceStructures
 Imports CouponEngine.MConstants_MISC
 
-Imports StringTools.MConstants
 
 Imports System.Reflection
 

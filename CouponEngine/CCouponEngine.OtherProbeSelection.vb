@@ -1,7 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports CouponEngine.CConstants
-Imports CouponEngine.GlobalDeclarations
 Imports ControlledImpedanceStructures
 Imports Metrics
 Imports System.Math

@@ -1,5 +1,4 @@
 Imports Metrics.CUnits.eUNITS
-Imports StringTools.NumbersAsStringsFixedDecimal
 Imports CouponEngine.MConstants_MISC
 Imports ApplicationSettings
 

@@ -1,8 +1,5 @@
 Imports CouponEngine.MConstants_MISC
 Imports System.Drawing
-Imports StackLayerData.CELEMENT
-Imports StackLayerData.CConstants.eCircuit_Type
-Imports Metrics.MMetrics
 Imports StackLayerData
 
 Imports System.Math

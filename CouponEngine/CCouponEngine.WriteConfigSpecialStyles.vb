@@ -8,8 +8,6 @@ Imports System.Math
 
 Imports Metrics
 
-Imports ControlledImpedanceStructures.CommonData
-Imports ControlledImpedanceStructures.IPC_2581
 
 Imports StringTools
 

@@ -1,4 +1,3 @@
-Imports CStackLayerData
 Imports Metrics
 Imports System.Drawing
 

@@ -1,15 +1,12 @@
 Option Strict Off
 Option Explicit On
 
-Imports Enums_Probes.Probes
 
 Imports System.Runtime.InteropServices
 Imports System.Runtime.InteropServices.Marshal
 Imports System.Runtime.CompilerServices.RuntimeHelpers
 Imports Microsoft.VisualBasic
 Imports Metrics
-Imports _ExceptionMessages
-Imports ENUM_InnerViaType
 Imports System.Reflection.MethodBase
 Imports StringTools
 

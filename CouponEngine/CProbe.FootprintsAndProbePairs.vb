@@ -1,8 +1,4 @@
-Imports ApplicationSettings.GlobalSettings
-Imports CouponEngine.MConstants_CouponGeomData
 Imports CouponEngine.MConstants_MISC
-Imports CouponEngine.MConstants_Layer
-Imports CouponEngine.MConstants_ErrorVals
 
 Partial Public NotInheritable Class CProbe
 

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Math
-Imports Metrics.Calculations
 
 
 Partial Public NotInheritable Class CProbe

@@ -1,5 +1,3 @@
-Imports Metrics.Math
-Imports CouponEngine.MConstants_MISC.eCATEGORY
 Imports Microsoft.Win32
 Imports Metrics
 
