@@ -92,12 +92,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If player.LayerType = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(player.LayerNumber) Then
 
             CEngineRef.Add_AntiPad(pntStartTrackCorner,
-                                   MConstants_MISC.eSHAPE.CIRCLE,
+                                   MConstants_MISC.eSHAPE.ROUND,
                                    pintSignalID,
                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 
             CEngineRef.Add_AntiPad(pntStartTrack_2,
-                                    MConstants_MISC.eSHAPE.CIRCLE,
+                                    MConstants_MISC.eSHAPE.ROUND,
                                     pintSignalID + 2,
                                     CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 
@@ -243,12 +243,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             ' Far-end anti-pads use IDs +1 and +3 to pair with the far signal pads below.
             CEngineRef.Add_AntiPad(pntPin1Origin_ExitVia,
-                                    MConstants_MISC.eSHAPE.CIRCLE,
+                                    MConstants_MISC.eSHAPE.ROUND,
                                     pintSignalID + 1,
                                     CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 
             CEngineRef.Add_AntiPad(pntPin2Origin_ExitVia,
-                                    MConstants_MISC.eSHAPE.CIRCLE,
+                                    MConstants_MISC.eSHAPE.ROUND,
                                     pintSignalID + 3,
                                     CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
 

@@ -103,9 +103,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
     If pLayer.LayerType <> CConstants.eLAYERTYPE.PLANE AndAlso Not CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then GoTo SKIP_COPLANAR_PAD_ANTIPAD_GENERATION
 
     'Autogenerate the anti-pads.
-    Me.CEngineRef.Add_AntiPad(pntd1copgnd_hole1_pos, eSHAPE.CIRCLE, pintSignalID, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+    Me.CEngineRef.Add_AntiPad(pntd1copgnd_hole1_pos, eSHAPE.ROUND, pintSignalID, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
     'Autogenerate the anti-pads.
-    Me.CEngineRef.Add_AntiPad(New Drawing.PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGndPinCoupledTraceDelta), eSHAPE.CIRCLE, pintSignalID + 2, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+    Me.CEngineRef.Add_AntiPad(New Drawing.PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGndPinCoupledTraceDelta), eSHAPE.ROUND, pintSignalID + 2, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
 SKIP_COPLANAR_PAD_ANTIPAD_GENERATION:
 
@@ -208,9 +208,9 @@ SKIP_COPLANAR_TRACE_GENERATION:
     If pLayer.LayerType <> CConstants.eLAYERTYPE.PLANE AndAlso Not CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then GoTo SKIP_SIGNAL_COPPAD_GENERATION
 
     'Autogenerate the anti-pads.
-    Me.CEngineRef.Add_AntiPad(pntdleft_diffsigpad1_pos, eSHAPE.CIRCLE, pintSignalID + 1, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+    Me.CEngineRef.Add_AntiPad(pntdleft_diffsigpad1_pos, eSHAPE.ROUND, pintSignalID + 1, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
     'Autogenerate the anti-pads.
-    Me.CEngineRef.Add_AntiPad(pntdleft_diffsigpad3_pos, eSHAPE.CIRCLE, pintSignalID + 3, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+    Me.CEngineRef.Add_AntiPad(pntdleft_diffsigpad3_pos, eSHAPE.ROUND, pintSignalID + 3, Me.CEngineRef.STYLE1_Signal_Pad_Size + Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
 SKIP_SIGNAL_COPPAD_GENERATION:
 

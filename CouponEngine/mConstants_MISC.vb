@@ -251,7 +251,6 @@ Public Module MConstants_MISC
         ROUND = 1
         SQUARE = 2
         RECTANGLE = 6
-        CIRCLE = ROUND
     End Enum
     Public Enum eLINE_PEN_SHAPE
         ROUND = 1

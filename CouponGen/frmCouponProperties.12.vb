@@ -381,9 +381,9 @@ Partial Public NotInheritable Class frmCouponProperties
             '***MISC PROPERTIES MENU*****
             '--------------------------------------------------------------------------
             Select Case ComboBox_ThievingPadShape.SelectedIndex
-                ' Index 0 maps to CIRCLE and 1 to SQUARE, so the combo's item order must match.
+                ' Index 0 maps to ROUND and 1 to SQUARE, so the combo's item order must match.
                 ' Any other index, including -1 for no selection, leaves the shape as it was.
-                Case 0 : _CEngineRef.CopperThievingPadShape = eSHAPE.CIRCLE
+                Case 0 : _CEngineRef.CopperThievingPadShape = eSHAPE.ROUND
                 Case 1 : _CEngineRef.CopperThievingPadShape = eSHAPE.SQUARE
             End Select
 

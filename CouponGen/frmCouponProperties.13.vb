@@ -48,12 +48,12 @@ Partial Public NotInheritable Class frmCouponProperties
         If _blnIsScrubbing = False Then
             Dim intIndex As Integer
             intIndex = Me.ComboBox_ThievingPadShape.SelectedIndex
-            ' The case numbers follow the order of the combo items: 0 gives CIRCLE and 1 gives
+            ' The case numbers follow the order of the combo items: 0 gives ROUND and 1 gives
             ' SQUARE. No selection (-1) or any other index leaves the engine's shape unchanged.
             ' Reordering the list changes which shape is stored.
             Select Case intIndex
                 Case 0 'Round
-                    _CEngineRef.CopperThievingPadShape = eSHAPE.CIRCLE
+                    _CEngineRef.CopperThievingPadShape = eSHAPE.ROUND
                 Case 1 'Square
                     _CEngineRef.CopperThievingPadShape = eSHAPE.SQUARE
             End Select

@@ -278,7 +278,7 @@ Public Class DialogsTests
                          AnsweringDialogs(Sub() frm.MenuItem_DEBUG_OutputStackLayerData.PerformClick()))
             Assert.Equal({"dlgDebug: 1" & vbTab & "RegionType=VIAHOLE | Layer=2 | Bounds={X=1,Y=2,Width=3,Height=4} | Units=MILS" & vbCrLf},
                          AnsweringDialogs(Sub() frm.MenuItem_DEBUG_CopperThieving_KeepOut_Data.PerformClick()))
-            Assert.Equal({"dlgDebug: Structure_ID=7 | HoleType=NORMAL | Layers=1-4 | Position={X=5, Y=6} | Shape=CIRCLE | Size={Width=8, Height=8} | Style=NEGATIVE" & vbCrLf},
+            Assert.Equal({"dlgDebug: Structure_ID=7 | HoleType=NORMAL | Layers=1-4 | Position={X=5, Y=6} | Shape=ROUND | Size={Width=8, Height=8} | Style=NEGATIVE" & vbCrLf},
                          AnsweringDialogs(Sub() frm.MenuItem_DEBUG_OutputHolesData.PerformClick()))
         Finally
             frm.Dispose()
