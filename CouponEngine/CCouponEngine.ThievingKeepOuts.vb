@@ -41,7 +41,7 @@ Partial Public Class CCouponEngine
         pDestinationMasterRegionClone.MakeEmpty()
 
         'Only include GerberStrings which are estimated as Structure.
-        If Text_RenderMode = MConstants_MISC.eIMPEDANCE_TEXT_RENDER_MODE.TEXT Then
+        If Text_RenderMode = MConstants_MISC.eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
             'If you want to inset the keep out from the actual text, then add the min clearance seting to the stroke width
             For Each pGerberString As CCouponGerberString In GerberStringList
                 If pGerberString.Layer = pintLayerNumber Then

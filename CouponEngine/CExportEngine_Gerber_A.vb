@@ -198,7 +198,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
 
             ' In TEXT mode, text is drawn into the copper file of its own layer. In IDENT mode it
             ' goes into the ident files further down.
-            If _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.TEXT Then
+            If _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
                 Dim strText As String = String.Empty
                 For j As Integer = 0 To UBound(_textDCodeArray) - 1
                     If _textDCodeArray(j).Layer = intLayerNumber Then

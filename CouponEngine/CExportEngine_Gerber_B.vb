@@ -424,10 +424,10 @@ Public NotInheritable Class CExportEngine_Gerber_B
 
             'if the text rendering is set to aperture, the call back in for exporting that text
             'Export all of the text that is being used for the ident text
-            If _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.APERTURE Then
+            If _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
 
                 strTopBottomLayerCurrent_Individual_DCode_String = String.Empty
-                ' In APERTURE mode text strokes go into the copper files according to their layer
+                ' In COPPER mode text strokes go into the copper files according to their layer
                 ' number. In IDENT mode this block is skipped and the strokes go to the ident
                 ' files instead, so text is never written in both places.
                 For intCount_Text_DCodes As Integer = 0 To UBound(_textDCodeArray) - 1
@@ -518,7 +518,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         'export the ident upper
         If _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT Then
 
-            ' Ident files are written only in IDENT mode. In APERTURE mode the text has already
+            ' Ident files are written only in IDENT mode. In COPPER mode the text has already
             ' gone into the copper files and no ident files are created.
             Dim strIdentUpperLayer_Full_Filename As String = a_strDirectory & "\" & a_strIdentUpper_Filename & strFileExtension 'name and path of the gerber file for the ident upper
             Dim Ident_Upper_Layer_Output_StreamWriter As System.IO.StreamWriter = _
@@ -561,7 +561,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                 strTopBottomLayerCurrent_Individual_DCode_String = String.Empty
                 ' Uses the same first-layer filter as the crosshairs. In IDENT mode, strokes on
                 ' inner layers are written to no file, because the copper loop writes text only in
-                ' APERTURE mode.
+                ' COPPER mode.
                 For intCount_TextDCodes As Integer = 0 To UBound(_textDCodeArray) - 1
                     'Block has all of the coupon generated Text Strokes being exported, by the time this code executes all of the texts DCode arrays have been poulated
                     'and they will be exported to the top and bottom layer file by calling the Build_Text_DCode_String sub from here

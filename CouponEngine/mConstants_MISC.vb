@@ -170,9 +170,6 @@ Public Module MConstants_MISC
     Public Enum eIMPEDANCE_TEXT_RENDER_MODE
         COPPER = 0
         IDENT = 1
-        'other spellings the callers use for the same modes
-        TEXT = COPPER : APERTURE = COPPER : COPPER_TRACE_TEXT = COPPER : NORMAL_COPPER = COPPER
-        IDENT_LAYER_TEXT = IDENT : IDENTIFICATION = IDENT
     End Enum
     Public Enum eLANGUAGE
         ENGLISH

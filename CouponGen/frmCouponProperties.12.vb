@@ -373,9 +373,9 @@ Partial Public NotInheritable Class frmCouponProperties
             ' With neither render-mode button checked, Text_RenderMode keeps whatever the engine
             ' held before.
             If RadioButton_TextRenderMode_Copper.Checked = True Then
-                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.NORMAL_COPPER
+                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER
             ElseIf RadioButton_TextRenderMode_Ident.Checked = True Then
-                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENTIFICATION
+                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT
             End If
 
             '***MISC PROPERTIES MENU*****

@@ -25,9 +25,9 @@ Partial Public NotInheritable Class frmCouponProperties
 
             ' If neither radio button is checked, Text_RenderMode keeps its previous value.
             If Me.RadioButton_TextRenderMode_Copper.Checked = True Then
-                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER_TRACE_TEXT
+                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER
             ElseIf Me.RadioButton_TextRenderMode_Ident.Checked = True Then
-                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT_LAYER_TEXT
+                _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT
             End If
         End If
 
