@@ -135,7 +135,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
             Dim strPlaneLine As String = String.Empty
             ' Reads the same PlaneDrawMode as Generate_Apertures_And_DCodes, so this reads
             ' whichever plane array that method filled.
-            If _CEngineRef.PlaneDrawMode = ePLANE_DRAW_MODE.TRACE Then
+            If _CEngineRef.PlaneDrawMode = ePLANE_DRAW_MODE.AS_TRACE Then
                 For j As Integer = 0 To UBound(_planes_Trace_DCodeArray) - 1
                     If _planes_Trace_DCodeArray(j).Layer = intLayerNumber Then
                         strPlaneLine = Build_Planes_Trace_DCode_String(j, sngMultiplicationFactor, blnPlaneIsNeg)
@@ -502,7 +502,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
         Dim intDCode As Integer = INT_STARTING_DCODE
         intDCode = Process_CouponOutline(intDCode)
 
-        If _CEngineRef.PlaneDrawMode = ePLANE_DRAW_MODE.TRACE Then
+        If _CEngineRef.PlaneDrawMode = ePLANE_DRAW_MODE.AS_TRACE Then
             intDCode = Process_Planes_As_Traces(intDCode)
         Else
             intDCode = Process_Planes_As_FlashPads(intDCode)

@@ -215,7 +215,6 @@ Public Module MConstants_MISC
     Public Enum ePLANE_DRAW_MODE
         AS_TRACE = 0
         AS_FLASH_PAD = 1
-        TRACE = AS_TRACE
     End Enum
     Public Enum eLAYER_WHICH_HALF
         TOP_HALF
