@@ -235,9 +235,9 @@ Partial Public Class CCouponEngine
                 mHoleHalfSize = 0.05F * GetCurrentUnitsConversionFactor() / 2
             Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L
                 mHoleHalfSize = 0.041F * GetCurrentUnitsConversionFactor() / 2
-            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L_REV2
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4
                 mHoleHalfSize = 0.041F * GetCurrentUnitsConversionFactor() / 2
-            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L_REV3
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
                 mHoleHalfSize = 0.041F * GetCurrentUnitsConversionFactor() / 2
         End Select
         For pindex As Integer = 0 To HoleList.Count - 1

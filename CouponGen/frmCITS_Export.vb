@@ -43,7 +43,7 @@ Public Class frmCITS_Export
         _StructuresRef = impstructsColl
         _CEngineRef = pCE
 
-        If (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_2) Or (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_3) Then
+        If (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE2) Or (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE3) Then
             _blnIsStyle2and3 = True
             Me.GroupBox.Enabled = True
         Else

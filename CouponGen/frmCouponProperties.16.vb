@@ -54,16 +54,16 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "TabPage_CouponStyle1"
                 ' The style is set and the coupon rebuilt only when the style actually changes.
                 ' Reselecting the tab of the current style leaves the coupon and zoom untouched.
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE1 Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE1
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE1 Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     ' Zooming runs after the FULL update so that it frames the rebuilt coupon.
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle1M"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE1M Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE1M
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE1M Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
@@ -72,7 +72,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' This tab covers two styles. If either is already active, nothing is rebuilt.
                 ' Otherwise this form sets no style itself; the choice is left to the dialog,
                 ' which gets the engine reference.
-                If Not (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE2 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE3) Then
+                If Not (_CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE2 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE3) Then
                     Dim frmTabSwitched As New frmCouponProperties_TabSwitched With {.Message = _locStringResource.GetString("STR_PROPERTY_TAB_SWITCHED_STYLE2_3")}
                     frmTabSwitched.SetCouponEngineRef(_CEngineRef)
                     ' ShowDialog blocks until the dialog closes, so the FULL update below uses
@@ -84,68 +84,64 @@ Partial Public NotInheritable Class frmCouponProperties
                 End If
 
             Case "TabPage_CouponStyle4"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE4 Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE4
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE4 Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE4
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_SMA1"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE_SMA1 Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_SMA1
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_SMA_1 Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_1
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_SMA2"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE_SMA2 Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_SMA2
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_SMA_2 Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_2
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_RIE"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE_RIE Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_RIE
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_RIE Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_RIE
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_Ingun"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_STYLE_INGUN Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_STYLE_INGUN
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_INGUN Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_INGUN
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_ATLAS_SPP"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_SPP Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_SPP
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_ATLAS_SPP Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_ATLAS_DELTA_L3"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L3 Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L3
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_ATLAS_DELTA_L3 Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L3
                     Save_FormData_And_Update(eUPDATE_MODE.FULL)
                     _gfxSurface.ZoomExtents()
                 End If
 
             Case "TabPage_CouponStyle_ATLAS_DELTA_L4"
-                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE AndAlso _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE
-                ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_2LINE
-                ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE Then
-                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE
+                If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
+                    _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
                 End If
                 ' Unlike the other style tabs, this one always rebuilds and re-zooms, even when
                 ' the tab is reselected.

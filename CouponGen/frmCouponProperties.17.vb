@@ -47,18 +47,18 @@ Partial Public NotInheritable Class frmCouponProperties
         Dim tabStyle As TabPage = Nothing
 
         Select Case _CEngineRef.Current_Coupon_Style_Used
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE1 : tabStyle = TabPage_CouponStyle1
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE1M : tabStyle = TabPage_CouponStyle1M
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE2, MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE3 : tabStyle = TabPage_CouponStyle2_3
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE4 : tabStyle = TabPage_CouponStyle4
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE_SMA1 : tabStyle = TabPage_CouponStyle_SMA1
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE_SMA2 : tabStyle = TabPage_CouponStyle_SMA2
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE_RIE : tabStyle = TabPage_CouponStyle_RIE
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_STYLE_INGUN : tabStyle = TabPage_CouponStyle_Ingun
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 : tabStyle = TabPage_CouponStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_ATLAS_SPP : tabStyle = TabPage_CouponStyle_ATLAS_SPP
-            Case MConstants_MISC.eCOUPONSTYLE.COUPON_ATLAS_DELTA_L3 : tabStyle = TabPage_CouponStyle_ATLAS_DELTA_L3
-            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4, MConstants_MISC.eCOUPONSTYLE.COUPON_ATLAS_DELTA_L4_3LINE : tabStyle = TabPage_CouponStyle_ATLAS_DELTA_L4
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE1 : tabStyle = TabPage_CouponStyle1
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE1M : tabStyle = TabPage_CouponStyle1M
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE2, MConstants_MISC.eCOUPONSTYLE.STYLE3 : tabStyle = TabPage_CouponStyle2_3
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE4 : tabStyle = TabPage_CouponStyle4
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_SMA_1 : tabStyle = TabPage_CouponStyle_SMA1
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_SMA_2 : tabStyle = TabPage_CouponStyle_SMA2
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_RIE : tabStyle = TabPage_CouponStyle_RIE
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_INGUN : tabStyle = TabPage_CouponStyle_Ingun
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 : tabStyle = TabPage_CouponStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_SPP : tabStyle = TabPage_CouponStyle_ATLAS_SPP
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L3 : tabStyle = TabPage_CouponStyle_ATLAS_DELTA_L3
+            Case MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4, MConstants_MISC.eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL : tabStyle = TabPage_CouponStyle_ATLAS_DELTA_L4
         End Select
 
         If tabStyle IsNot Nothing Then TabControl_Properties.SelectedTab = tabStyle

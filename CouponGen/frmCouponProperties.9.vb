@@ -223,8 +223,8 @@ Partial Public NotInheritable Class frmCouponProperties
                                 Application.DoEvents()
                                 ' Only styles 2 and 3 honour the ignore-minimum checkbox. For any
                                 ' other style it has no effect, even when checked.
-                                If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.iStyle2 OrElse _
-                                    _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.iStyle3 Then
+                                If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE2 OrElse _
+                                    _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE3 Then
                                     ''IgnoreMinimumLimit
                                     If Me.chk_Style2_3_IgnoreMinimumLimit.Checked = True Then
                                         'Note: Metric vs English
@@ -383,8 +383,8 @@ Partial Public NotInheritable Class frmCouponProperties
                             ' as the left branch.
                             Case Else
                                 Application.DoEvents()
-                                If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.iStyle2 OrElse _
-                                    _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.iStyle3 Then
+                                If _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE2 OrElse _
+                                    _CEngineRef.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE3 Then
                                     ''IgnoreMinimumLimit
                                     If Me.chk_Style2_3_IgnoreMinimumLimit.Checked = True Then
                                         'Note: Metric vs English

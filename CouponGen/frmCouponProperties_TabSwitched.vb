@@ -36,12 +36,12 @@ Public Class frmCouponProperties_TabSwitched
     ''' Closing from the title bar leaves the engine's coupon style unchanged.
     ''' </summary>
     Private Sub btn_Style2_Click(sender As Object, e As EventArgs) Handles btn_Style2.Click
-        _cEngine_Ref.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.COUPON2
+        _cEngine_Ref.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE2
         Me.Close()
     End Sub
 
     Private Sub btn_Style3_Click(sender As Object, e As EventArgs) Handles btn_Style3.Click
-        _cEngine_Ref.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.COUPON3
+        _cEngine_Ref.Current_Coupon_Style_Used = MConstants_MISC.eCOUPONSTYLE.STYLE3
         Me.Close()
     End Sub
 

@@ -204,13 +204,13 @@ Partial Public Class frmMain
             Case eCOUPONSTYLE.Style4
                 Generate_Coupon_Style_04()
 
-            Case eCOUPONSTYLE.STYLE_SMA1
+            Case eCOUPONSTYLE.STYLE_SMA_1
                 Generate_Coupon_Style_SMA_01()
 
-            Case eCOUPONSTYLE.STYLE_SMA2
+            Case eCOUPONSTYLE.STYLE_SMA_2
                 Generate_Coupon_Style_SMA_02()
 
-            Case eCOUPONSTYLE.STYLE_RIE_Style3_Style4
+            Case eCOUPONSTYLE.STYLE_RIE
                 Generate_Coupon_Style_RIE()
 
             Case eCOUPONSTYLE.STYLE_INGUN
@@ -219,7 +219,7 @@ Partial Public Class frmMain
             ' REV1 and REV2 coupons are rebuilt by the REV3 generator, so regenerating an older
             ' GGB coupon produces the REV3 layout. In the no-layer or no-structure case the
             ' recorded style also becomes ATLAS_GGB_SET2DIL_REV3.
-            Case eCOUPONSTYLE.ATLAS_GGB_SET2DIL, eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV1, eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV2
+            Case eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL, eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_REV2
                 ' Loss coupon styles are generated only when LossCouponsEnabled is True. Otherwise
                 ' the current coupon is left as it is and only the validation after the Select
                 ' runs.
@@ -227,22 +227,22 @@ Partial Public Class frmMain
                     Generate_Coupon_Style_ATLAS_GGB_SET2DIL_REV3()
                 End If
 
-            Case eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV3
+            Case eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                 If _CEngineRef.LossCouponsEnabled Then
                     Generate_Coupon_Style_ATLAS_GGB_SET2DIL_REV3()
                 End If
 
-            Case eCOUPONSTYLE.ATLAS_SPP
+            Case eCOUPONSTYLE.STYLE_ATLAS_SPP
                 If _CEngineRef.LossCouponsEnabled Then
                     Generate_Coupon_Style_ATLAS_SPP()
                 End If
 
-            Case eCOUPONSTYLE.ATLAS_Delta_L_3
+            Case eCOUPONSTYLE.STYLE_ATLAS_DELTA_L3
                 If _CEngineRef.LossCouponsEnabled Then
                     Generate_Coupon_Style_ATLAS_DELTA_L3()
                 End If
 
-            Case eCOUPONSTYLE.ATLAS_Delta_L_4_FINAL
+            Case eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
                 If _CEngineRef.LossCouponsEnabled Then
                     Generate_Coupon_Style_ATLAS_DELTA_L4_FINAL()
                 End If
@@ -508,7 +508,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA1
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_1
 
                 _graphicsSurface.Invalidate()
 
@@ -549,7 +549,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA2
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_2
 
                 _graphicsSurface.Invalidate()
 
@@ -591,7 +591,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_RIE_Style3_Style4
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_RIE
 
                 _graphicsSurface.Invalidate()
 
@@ -674,7 +674,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV3
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
 
                 _graphicsSurface.Invalidate()
             End If
@@ -713,7 +713,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.ATLAS_Delta_L_3
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L3
 
                 _graphicsSurface.Invalidate()
             End If
@@ -750,7 +750,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.ATLAS_Delta_L_4_FINAL
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
 
                 _graphicsSurface.Invalidate()
             End If
@@ -791,7 +791,7 @@ Partial Public Class frmMain
                 _CEngineRef.ResetEngine()
 
                 ' set current coupon style: 
-                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.ATLAS_SPP
+                _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP
 
                 _graphicsSurface.Invalidate()
             End If

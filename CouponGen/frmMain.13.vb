@@ -101,15 +101,15 @@ Partial Public Class frmMain
                             Case "STYLE4"
                                 FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE4
                             Case "STYLE_SMA_1"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_SMA_50OHMS
+                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_SMA_1
                             Case "STYLE_SMA_2"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_SMA_75OHMS
+                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_SMA_2
                             Case "STYLE_RIE"
                                 FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_RIE
                             Case "STYLE_INGUN"
                                 FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_INGUN
                             Case "STYLE_ATLAS_GGB_SET2DIL_REV3", "STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_REV3
+                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                             Case "STYLE_ATLAS_SPP"
                                 FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP
                             Case "STYLE_ATLAS_DELTA_L", "STYLE_ATLAS_DELTA_L3"

@@ -321,7 +321,7 @@ Partial Public Class frmMain
         Select Case _CEngineRef.Current_Coupon_Style_Used
             Case eCOUPONSTYLE.Style1M
                 Return CheckAndReportForValidReferencePlanesForAllStructures_Style_1M(blnForceOpen)
-            Case eCOUPONSTYLE.ATLAS_Delta_L_4_FINAL
+            Case eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
                 Return CheckAndReportForValidReferencePlanesForAllStructures_Style_DeltaL4_Final(blnForceOpen)
             Case Else
                 Return CheckAndReportForValidReferencePlanesForAllStructures_All_Other_Styles(blnForceOpen)
@@ -343,8 +343,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function IsLossCouponStyle() As Boolean
         Select Case _CEngineRef.Current_Coupon_Style_Used
-            Case eCOUPONSTYLE.ATLAS_GGB_SET2DIL, eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV1, eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV2,
-                 eCOUPONSTYLE.ATLAS_GGB_SET2DIL_REV3, eCOUPONSTYLE.ATLAS_SPP, eCOUPONSTYLE.ATLAS_Delta_L_3, eCOUPONSTYLE.ATLAS_Delta_L_4_FINAL
+            Case eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL, eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_REV2,
+                 eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3, eCOUPONSTYLE.STYLE_ATLAS_SPP, eCOUPONSTYLE.STYLE_ATLAS_DELTA_L3, eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
                 Return True
             Case Else
                 Return False

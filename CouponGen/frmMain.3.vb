@@ -630,7 +630,7 @@ Partial Public Class frmMain
 
         ' The question comes before generation so the user's answer is in effect when the coupon
         ' is built.
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_01) 'Coupon2
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE1) 'Coupon2
         Me.Cursor = Cursors.WaitCursor
         ' DoEvents lets the wait cursor appear before the generation call runs.
         System.Windows.Forms.Application.DoEvents()
@@ -648,7 +648,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub ToolStripButton_Generate_Style_01M_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_01M.Click, MenuItem_Tools_GenerateCoupon_Style1M.Click
 
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_01M) 'Coupon2M
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE1M) 'Coupon2M
         Me.Cursor = Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
         Generate_Coupon_Style_01M()
@@ -663,7 +663,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub ToolStripButton_Generate_Style_02_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_02.Click, MenuItem_Tools_GenerateCoupon_Style2.Click
 
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_02) 'Legacy Style 2
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE2) 'Legacy Style 2
         Me.Cursor = Cursors.WaitCursor
         Generate_Coupon_Style_02()
         UpdatePropertiesFormTab_StyleUsed()
@@ -675,7 +675,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub ToolStripButton_Generate_Style_03_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_03.Click, MenuItem_Tools_GenerateCoupon_Style3.Click
 
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_03) 'Legacy Style 3
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE3) 'Legacy Style 3
         Me.Cursor = Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
         Generate_Coupon_Style_03()
@@ -688,7 +688,7 @@ Partial Public Class frmMain
     End Sub
     Private Sub ToolStripButton_Generate_Style_04_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_04.Click, MenuItem_Tools_GenerateCoupon_Style4.Click
 
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_04) 'Legacy Style 4
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE4) 'Legacy Style 4
         Me.Cursor = Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
         Generate_Coupon_Style_04()
@@ -700,7 +700,7 @@ Partial Public Class frmMain
         ValidateStructuresAndLayers(False) 'Do first Pass at Validation
     End Sub
     Private Sub ToolStripButton_Generate_Style_SMA_01_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_SMA_01.Click, MenuItem_Tools_GenerateCoupon_Style_SMA1.Click
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_SMA_01) 'Legacy Style SMA
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE_SMA_1) 'Legacy Style SMA
         Me.Cursor = Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
         Generate_Coupon_Style_SMA_01()
@@ -712,7 +712,7 @@ Partial Public Class frmMain
         ValidateStructuresAndLayers(False) 'Do first Pass at Validation
     End Sub
     Private Sub ToolStripButton_Generate_Style_SMA_02_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButton_Generate_Style_SMA_02.Click, MenuItem_Tools_GenerateCoupon_Style_SMA2.Click
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.COUPON_STYLE_SMA_02) 'Legacy Style SMA
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE_SMA_2) 'Legacy Style SMA
         Me.Cursor = Cursors.WaitCursor
         System.Windows.Forms.Application.DoEvents()
         Generate_Coupon_Style_SMA_02()

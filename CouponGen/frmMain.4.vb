@@ -102,7 +102,7 @@ Partial Public Class frmMain
 
     Private Sub ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3_Click(sender As Object, e As EventArgs) Handles ToolStripButton_Generate_Style_ATLAS_GGB_SET2DIL_REV3.Click, MenuItem_Tools_GenerateCoupon_StyleGGBSET2DIL_REV3.Click
 
-        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_REV3)
+        AskToEnableAllStructuresBeforeSwitchingStyles(eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3)
 
         'Need to add the SET2DIL loss param setup structure when switching to SET2DIL core material
 
@@ -222,7 +222,7 @@ Partial Public Class frmMain
     ''' generation and a regeneration of the same style skip the dialog.
     ''' </summary>
     Private Sub AskToEnableAllStructuresBeforeSwitchingStyles(targetStyle As eCOUPONSTYLE)
-        If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.NOT_SELECTED AndAlso _CEngineRef.Current_Coupon_Style_Used <> targetStyle Then
+        If _CEngineRef.Current_Coupon_Style_Used <> eCOUPONSTYLE.NONE AndAlso _CEngineRef.Current_Coupon_Style_Used <> targetStyle Then
             Dim DlgEnableAllStucts As CustomMessageBox = New CustomMessageBox(_locStringResource.GetString("STR_SWITCH_STYLE_ENABLE_ALL_STRUCTS"), MessageBoxButtons.YesNoCancel)
             Dim AskToEnableAll As DialogResult = DlgEnableAllStucts.ShowDialog()
             Select Case AskToEnableAll

@@ -98,7 +98,7 @@ Partial Public Class frmMain
                     ' or a mixed layer processed as signal. Styles 2 and 3 need a mixed layer
                     ' processed as plane. Every other style rejects waveguides.
                     If CStructuresMain.IsTypeAnyCoplanarWaveguide(loc_Structure.Structure_MainType) = True Then
-                        If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_01 Then
+                        If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1 Then
                             If _CEngineRef.IsSignalLayer(loc_Structure.SignalLayer1) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsSignal(loc_Structure.SignalLayer1) = False Then
                                 tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_WAVEGUIDES_ON_STYLE1"))
                                 tup2.Item2 = Color.Red
@@ -107,7 +107,7 @@ Partial Public Class frmMain
                                 tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
                                 tup2.Item2 = Color.Green
                             End If
-                        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_02 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_03 Then
+                        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE2 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE3 Then
                             ' Styles 2 and 3: a waveguide is accepted when its layer is a mixed layer processed as plane (ground fill)
                             If _CEngineRef.IsMixedLayerProcessedAsPlane(loc_Structure.SignalLayer1) Then
                                 tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
@@ -282,14 +282,14 @@ Partial Public Class frmMain
 
         Dim lstIncompatibleOnStyle As List(Of CUnGeneratedStructure) = New List(Of CUnGeneratedStructure)
 
-        If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_01 Then
-        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_02 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_03 Then
+        If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1 Then
+        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE2 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE3 Then
             lstIncompatibleOnStyle = _CEngineRef.StyleEngine_02_03.GetListOfIncompatibleStructures()
-        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_04 Then
+        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE4 Then
             lstIncompatibleOnStyle = _CEngineRef.StyleEngine_04.GetListOfIncompatibleStructures()
-        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_01 Then
+        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_1 Then
             lstIncompatibleOnStyle = _CEngineRef.StyleEngine_SMA_01.GetListOfIncompatibleStructures()
-        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_02 Then
+        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_SMA_2 Then
             lstIncompatibleOnStyle = _CEngineRef.StyleEngine_SMA_02.GetListOfIncompatibleStructures()
         ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_RIE Then
             lstIncompatibleOnStyle = _CEngineRef.StyleEngine_RIE.GetListOfIncompatibleStructures()
@@ -298,7 +298,7 @@ Partial Public Class frmMain
         ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
             lstIncompatibleOnStyle = _CEngineRef.StyleEngine_ATLAS_SPP.GetListOfIncompatibleStructures()
 
-        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_INLINE_REWORK Then
+        ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3 Then
 
             ' This style has two engines; the inline mode flag decides which one supplies the
             ' incompatible list.
