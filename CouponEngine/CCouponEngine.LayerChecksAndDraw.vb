@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Text
 Imports System.Drawing
 Imports System.Collections.Generic
-Imports Instances = ControlledImpedanceStructures.CStructuresMain
+Imports ControlledImpedanceStructures
 
 
 Partial Public Class CCouponEngine
@@ -152,9 +152,9 @@ Partial Public Class CCouponEngine
             For intCount = 0 To _impStructuresRef.StructuresUsedList.Count - 1
                 If _impStructuresRef.StructuresUsedList(intCount).ToBeGenerated Then
                     Dim eMainType As ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE = _impStructuresRef.StructuresUsedList(intCount).Structure_MainType
-                    If Instances.IsTypeAnySingleEnded(eMainType) Then
+                    If CStructuresMain.IsTypeAnySingleEnded(eMainType) Then
                         intTotalPads += 1
-                    ElseIf Instances.IsTypeAnyDifferential(eMainType) OrElse Instances.IsTypeOnlyBroadside(eMainType) Then
+                    ElseIf CStructuresMain.IsTypeAnyDifferential(eMainType) OrElse CStructuresMain.IsTypeOnlyBroadside(eMainType) Then
                         intTotalPads += 2
                     Else
                         ' Unknown types show a message once per structure and add no pads, so
@@ -177,9 +177,9 @@ Partial Public Class CCouponEngine
             For intCount = 0 To _impStructuresRef.StructuresUsedList.Count - 1
                 If _impStructuresRef.StructuresUsedList(intCount).ToBeGenerated Then
                     Dim eMainType As ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE = _impStructuresRef.StructuresUsedList(intCount).Structure_MainType
-                    If Instances.IsTypeAnySingleEnded(eMainType) Then
+                    If CStructuresMain.IsTypeAnySingleEnded(eMainType) Then
                         intSinglePads += 1
-                    ElseIf Instances.IsTypeAnyDifferential(eMainType) OrElse Instances.IsTypeOnlyBroadside(eMainType) Then
+                    ElseIf CStructuresMain.IsTypeAnyDifferential(eMainType) OrElse CStructuresMain.IsTypeOnlyBroadside(eMainType) Then
                         intDiffPads += 2
                     Else
                         MsgBox(_locStringResource.GetString("STR_UNKNOWN_STRUCTURE_FOUND"), MsgBoxStyle.OkOnly)
@@ -215,9 +215,9 @@ Partial Public Class CCouponEngine
         For intCount = 0 To _impStructuresRef.StructuresUsedList.Count - 1
             If _impStructuresRef.StructuresUsedList(intCount).ToBeGenerated Then
                 Dim eMainType As ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE = _impStructuresRef.StructuresUsedList(intCount).Structure_MainType
-                If Instances.IsTypeAnySingleEnded(eMainType) Then
+                If CStructuresMain.IsTypeAnySingleEnded(eMainType) Then
                     intTotalPads += 1
-                ElseIf Instances.IsTypeAnyDifferential(eMainType) OrElse Instances.IsTypeOnlyBroadside(eMainType) Then
+                ElseIf CStructuresMain.IsTypeAnyDifferential(eMainType) OrElse CStructuresMain.IsTypeOnlyBroadside(eMainType) Then
                     intTotalPads += 2
                 Else
                     MsgBox(_locStringResource.GetString("STR_UNKNOWN_STRUCTURE_FOUND"), MsgBoxStyle.OkOnly)
@@ -239,9 +239,9 @@ Partial Public Class CCouponEngine
         For intCount = 0 To _impStructuresRef.StructuresUsedList.Count - 1
             If _impStructuresRef.StructuresUsedList(intCount).ToBeGenerated Then
                 Dim eMainType As ControlledImpedanceStructures.MConstants.eSTRUCTURE_MAINTYPE = _impStructuresRef.StructuresUsedList(intCount).Structure_MainType
-                If Instances.IsTypeAnySingleEnded(eMainType) Then
+                If CStructuresMain.IsTypeAnySingleEnded(eMainType) Then
                     intTotalPads += 1
-                ElseIf Instances.IsTypeAnyDifferential(eMainType) OrElse Instances.IsTypeOnlyBroadside(eMainType) Then
+                ElseIf CStructuresMain.IsTypeAnyDifferential(eMainType) OrElse CStructuresMain.IsTypeOnlyBroadside(eMainType) Then
                     intTotalPads += 2
                 Else
                     MsgBox(_locStringResource.GetString("STR_UNKNOWN_STRUCTURE_FOUND"), MsgBoxStyle.OkOnly)
