@@ -80,8 +80,8 @@ Partial Public Class CCouponEngine
 
         CharArray = TextAsString.ToCharArray
         ' Font coordinates are scaled by size / 25, so text size 50 gives a multiplier of 2.
-        Dim dblSizeMultiplier = UserCouponTextSize / 25.0F
-        Dim dblSingleCharOffset As Single = 0
+        Dim sngSizeMultiplier = UserCouponTextSize / 25.0F
+        Dim sngSingleCharOffset As Single = 0
         ' Read the count before this string is added, so the new string gets the next order
         ' number.
         Dim l_intCouponOptionString1_GerberStringOrder As Integer = GerberStringList.Count + 1
@@ -93,23 +93,23 @@ Partial Public Class CCouponEngine
             ' Characters are placed at a fixed pitch of size plus spacing, whatever their drawn
             ' width. With size 50, spacing 10 and the fourth character (index 3), the offset is
             ' 180.
-            dblSingleCharOffset = (UserCouponTextSize + UserCouponTextAdditionalCharacterSpacing) * intChar
+            sngSingleCharOffset = (UserCouponTextSize + UserCouponTextAdditionalCharacterSpacing) * intChar
             For Each l_CouponFontLine As CGerberCharFontLine In LineListOneCharacter
 
-                Dim l_sngStartPoint_X As Single = l_CouponFontLine.StartPoint.X * dblSizeMultiplier
-                Dim l_sngStartPoint_Y As Single = l_CouponFontLine.StartPoint.Y * dblSizeMultiplier
-                Dim l_sngEndPoint_X As Single = l_CouponFontLine.EndPoint.X * dblSizeMultiplier
-                Dim l_sngEndPoint_Y As Single = l_CouponFontLine.EndPoint.Y * dblSizeMultiplier
+                Dim l_sngStartPoint_X As Single = l_CouponFontLine.StartPoint.X * sngSizeMultiplier
+                Dim l_sngStartPoint_Y As Single = l_CouponFontLine.StartPoint.Y * sngSizeMultiplier
+                Dim l_sngEndPoint_X As Single = l_CouponFontLine.EndPoint.X * sngSizeMultiplier
+                Dim l_sngEndPoint_Y As Single = l_CouponFontLine.EndPoint.Y * sngSizeMultiplier
 
                 l_CouponFontLine.StartPoint = New PointF(l_sngStartPoint_X, l_sngStartPoint_Y)
                 l_CouponFontLine.EndPoint = New PointF(l_sngEndPoint_X, l_sngEndPoint_Y)
 
-                Dim l_sngGlobalOffset_StartPoint_X As Single = l_CouponFontLine.StartPoint.X + ppntOrigin.X + dblSingleCharOffset
+                Dim l_sngGlobalOffset_StartPoint_X As Single = l_CouponFontLine.StartPoint.X + ppntOrigin.X + sngSingleCharOffset
                 ' The origin was already moved down by the full string height, so glyphs end up
                 ' 1.5 heights below the caller's Y. For example, with height 40 and origin Y 100,
                 ' a glyph point at scaled y 0 lands at 40.
                 Dim l_sngGlobalOffset_StartPoint_Y As Single = l_CouponFontLine.StartPoint.Y + ppntOrigin.Y - GerberStringSize.Height / 2
-                Dim l_sngGlobalOffset_EndPoint_X As Single = l_CouponFontLine.EndPoint.X + ppntOrigin.X + dblSingleCharOffset
+                Dim l_sngGlobalOffset_EndPoint_X As Single = l_CouponFontLine.EndPoint.X + ppntOrigin.X + sngSingleCharOffset
                 Dim l_sngGlobalOffset_EndPoint_Y As Single = l_CouponFontLine.EndPoint.Y + ppntOrigin.Y - GerberStringSize.Height / 2
                 l_CouponFontLine.StartPoint = New PointF(l_sngGlobalOffset_StartPoint_X, l_sngGlobalOffset_StartPoint_Y)
                 l_CouponFontLine.EndPoint = New PointF(l_sngGlobalOffset_EndPoint_X, l_sngGlobalOffset_EndPoint_Y)
@@ -184,8 +184,8 @@ Partial Public Class CCouponEngine
         ppntOrigin.Y = ppntOrigin.Y - GerberStringSize.Height
         Dim intLayerNumber As Integer = StackupRef.LastLayerNumber
         CharArray = TextAsString.ToCharArray
-        Dim dblSizeMultiplier = UserCouponTextSize / 25.0F
-        Dim dblSingleCharOffset As Single = 0
+        Dim sngSizeMultiplier = UserCouponTextSize / 25.0F
+        Dim sngSingleCharOffset As Single = 0
         Dim l_intCouponOptionString1_GerberStringOrder As Integer = GerberStringList.Count + 1
 
         For intChar As Integer = 0 To CharArray.Length - 1
@@ -193,24 +193,24 @@ Partial Public Class CCouponEngine
             LineListOneCharacter.Clear()
             LineListOneCharacter = CouponFont.Generate_Lines_For_Character(CharAsString)
 
-            dblSingleCharOffset = (UserCouponTextSize + UserCouponTextAdditionalCharacterSpacing) * intChar
+            sngSingleCharOffset = (UserCouponTextSize + UserCouponTextAdditionalCharacterSpacing) * intChar
             For Each l_CouponFontLine As CGerberCharFontLine In LineListOneCharacter
                 ' Mirror each glyph in raw font units before scaling: x becomes 24 - x, so x = 0
                 ' maps to 24 and x = 24 maps to 0, while y is unchanged.
                 l_CouponFontLine.StartPoint = New System.Drawing.Point(-l_CouponFontLine.StartPoint.X + 24, l_CouponFontLine.StartPoint.Y)
                 l_CouponFontLine.EndPoint = New System.Drawing.Point(-l_CouponFontLine.EndPoint.X + 24, l_CouponFontLine.EndPoint.Y)
 
-                Dim l_sngStartPoint_X As Single = l_CouponFontLine.StartPoint.X * dblSizeMultiplier
-                Dim l_sngStartPoint_Y As Single = l_CouponFontLine.StartPoint.Y * dblSizeMultiplier
-                Dim l_sngEndPoint_X As Single = l_CouponFontLine.EndPoint.X * dblSizeMultiplier
-                Dim l_sngEndPoint_Y As Single = l_CouponFontLine.EndPoint.Y * dblSizeMultiplier
+                Dim l_sngStartPoint_X As Single = l_CouponFontLine.StartPoint.X * sngSizeMultiplier
+                Dim l_sngStartPoint_Y As Single = l_CouponFontLine.StartPoint.Y * sngSizeMultiplier
+                Dim l_sngEndPoint_X As Single = l_CouponFontLine.EndPoint.X * sngSizeMultiplier
+                Dim l_sngEndPoint_Y As Single = l_CouponFontLine.EndPoint.Y * sngSizeMultiplier
 
                 l_CouponFontLine.StartPoint = New PointF(l_sngStartPoint_X, l_sngStartPoint_Y)
                 l_CouponFontLine.EndPoint = New PointF(l_sngEndPoint_X, l_sngEndPoint_Y)
 
-                Dim l_sngGlobalOffset_StartPoint_X As Single = l_CouponFontLine.StartPoint.X + ppntOrigin.X + dblSingleCharOffset
+                Dim l_sngGlobalOffset_StartPoint_X As Single = l_CouponFontLine.StartPoint.X + ppntOrigin.X + sngSingleCharOffset
                 Dim l_sngGlobalOffset_StartPoint_Y As Single = l_CouponFontLine.StartPoint.Y + ppntOrigin.Y - GerberStringSize.Height / 2
-                Dim l_sngGlobalOffset_EndPoint_X As Single = l_CouponFontLine.EndPoint.X + ppntOrigin.X + dblSingleCharOffset
+                Dim l_sngGlobalOffset_EndPoint_X As Single = l_CouponFontLine.EndPoint.X + ppntOrigin.X + sngSingleCharOffset
                 Dim l_sngGlobalOffset_EndPoint_Y As Single = l_CouponFontLine.EndPoint.Y + ppntOrigin.Y - GerberStringSize.Height / 2
                 l_CouponFontLine.StartPoint = New PointF(l_sngGlobalOffset_StartPoint_X, l_sngGlobalOffset_StartPoint_Y)
                 l_CouponFontLine.EndPoint = New PointF(l_sngGlobalOffset_EndPoint_X, l_sngGlobalOffset_EndPoint_Y)

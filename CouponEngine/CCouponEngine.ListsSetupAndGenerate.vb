@@ -188,13 +188,13 @@ Partial Public Class CCouponEngine
     ''' </summary>
     Public Property GerberExport_A_FileExtension() As String
         Get
-            Return (_sngGerberExport_A_FileExtension)
+            Return (_strGerberExport_A_FileExtension)
         End Get
         Set(ByVal sngGerberExport_A_FileExtension As String)
             ' VB string <> treats Nothing and "" as equal. Switching between them does not mark
             ' the data changed.
-            If _sngGerberExport_A_FileExtension <> sngGerberExport_A_FileExtension Then
-                _sngGerberExport_A_FileExtension = sngGerberExport_A_FileExtension
+            If _strGerberExport_A_FileExtension <> sngGerberExport_A_FileExtension Then
+                _strGerberExport_A_FileExtension = sngGerberExport_A_FileExtension
                 _blnDataHasChanged = True
             End If
         End Set
@@ -202,99 +202,99 @@ Partial Public Class CCouponEngine
 
     Public Property GerberExport_A_Layer_Suffix() As String
         Get
-            Return (_sngGerberExport_A_Layer_Suffix)
+            Return (_strGerberExport_A_Layer_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_Layer_Suffix As String)
-            If _sngGerberExport_A_Layer_Suffix <> sngGerberExport_A_Layer_Suffix Then
-                _sngGerberExport_A_Layer_Suffix = sngGerberExport_A_Layer_Suffix
+            If _strGerberExport_A_Layer_Suffix <> sngGerberExport_A_Layer_Suffix Then
+                _strGerberExport_A_Layer_Suffix = sngGerberExport_A_Layer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_SoldermaskUpper_Suffix() As String
         Get
-            Return (_sngGerberExport_A_SoldermaskUpper_Suffix)
+            Return (_strGerberExport_A_SoldermaskUpper_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_SoldermaskLayer_Suffix As String)
-            If _sngGerberExport_A_SoldermaskUpper_Suffix <> sngGerberExport_A_SoldermaskLayer_Suffix Then
-                _sngGerberExport_A_SoldermaskUpper_Suffix = sngGerberExport_A_SoldermaskLayer_Suffix
+            If _strGerberExport_A_SoldermaskUpper_Suffix <> sngGerberExport_A_SoldermaskLayer_Suffix Then
+                _strGerberExport_A_SoldermaskUpper_Suffix = sngGerberExport_A_SoldermaskLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_SoldermaskLower_Suffix() As String
         Get
-            Return (_sngGerberExport_A_SoldermaskLower_Suffix)
+            Return (_strGerberExport_A_SoldermaskLower_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_SoldermaskLayer_Suffix As String)
-            If _sngGerberExport_A_SoldermaskLower_Suffix <> sngGerberExport_A_SoldermaskLayer_Suffix Then
-                _sngGerberExport_A_SoldermaskLower_Suffix = sngGerberExport_A_SoldermaskLayer_Suffix
+            If _strGerberExport_A_SoldermaskLower_Suffix <> sngGerberExport_A_SoldermaskLayer_Suffix Then
+                _strGerberExport_A_SoldermaskLower_Suffix = sngGerberExport_A_SoldermaskLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_CoverlayUpper_Suffix() As String
         Get
-            Return (_sngGerberExport_A_CoverlayUpper_Suffix)
+            Return (_strGerberExport_A_CoverlayUpper_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_CoverlayLayer_Suffix As String)
-            If _sngGerberExport_A_CoverlayUpper_Suffix <> sngGerberExport_A_CoverlayLayer_Suffix Then
-                _sngGerberExport_A_CoverlayUpper_Suffix = sngGerberExport_A_CoverlayLayer_Suffix
+            If _strGerberExport_A_CoverlayUpper_Suffix <> sngGerberExport_A_CoverlayLayer_Suffix Then
+                _strGerberExport_A_CoverlayUpper_Suffix = sngGerberExport_A_CoverlayLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_CoverlayLower_Suffix() As String
         Get
-            Return (_sngGerberExport_A_CoverlayLower_Suffix)
+            Return (_strGerberExport_A_CoverlayLower_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_CoverlayLayer_Suffix As String)
-            If _sngGerberExport_A_CoverlayLower_Suffix <> sngGerberExport_A_CoverlayLayer_Suffix Then
-                _sngGerberExport_A_CoverlayLower_Suffix = sngGerberExport_A_CoverlayLayer_Suffix
+            If _strGerberExport_A_CoverlayLower_Suffix <> sngGerberExport_A_CoverlayLayer_Suffix Then
+                _strGerberExport_A_CoverlayLower_Suffix = sngGerberExport_A_CoverlayLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_Drills_Suffix() As String
         Get
-            Return (_sngGerberExport_A_Drills_Suffix)
+            Return (_strGerberExport_A_Drills_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_Drills_Suffix As String)
-            If _sngGerberExport_A_Drills_Suffix <> sngGerberExport_A_Drills_Suffix Then
-                _sngGerberExport_A_Drills_Suffix = sngGerberExport_A_Drills_Suffix
+            If _strGerberExport_A_Drills_Suffix <> sngGerberExport_A_Drills_Suffix Then
+                _strGerberExport_A_Drills_Suffix = sngGerberExport_A_Drills_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_CouponOutline_Suffix() As String
         Get
-            Return (_sngGerberExport_A_CouponOutline_Suffix)
+            Return (_strGerberExport_A_CouponOutline_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_CouponOutline_Suffix As String)
-            If _sngGerberExport_A_CouponOutline_Suffix <> sngGerberExport_A_CouponOutline_Suffix Then
-                _sngGerberExport_A_CouponOutline_Suffix = sngGerberExport_A_CouponOutline_Suffix
+            If _strGerberExport_A_CouponOutline_Suffix <> sngGerberExport_A_CouponOutline_Suffix Then
+                _strGerberExport_A_CouponOutline_Suffix = sngGerberExport_A_CouponOutline_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_IdentUpper_Suffix() As String
         Get
-            Return (_sngGerberExport_A_IdentUpper_Suffix)
+            Return (_strGerberExport_A_IdentUpper_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_IdentUpper_Suffix As String)
-            If _sngGerberExport_A_IdentUpper_Suffix <> sngGerberExport_A_IdentUpper_Suffix Then
-                _sngGerberExport_A_IdentUpper_Suffix = sngGerberExport_A_IdentUpper_Suffix
+            If _strGerberExport_A_IdentUpper_Suffix <> sngGerberExport_A_IdentUpper_Suffix Then
+                _strGerberExport_A_IdentUpper_Suffix = sngGerberExport_A_IdentUpper_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_A_IdentLower_Suffix() As String
         Get
-            Return (_sngGerberExport_A_IdentLower_Suffix)
+            Return (_strGerberExport_A_IdentLower_Suffix)
         End Get
         Set(ByVal sngGerberExport_A_IdentLower_Suffix As String)
-            If _sngGerberExport_A_IdentLower_Suffix <> sngGerberExport_A_IdentLower_Suffix Then
-                _sngGerberExport_A_IdentLower_Suffix = sngGerberExport_A_IdentLower_Suffix
+            If _strGerberExport_A_IdentLower_Suffix <> sngGerberExport_A_IdentLower_Suffix Then
+                _strGerberExport_A_IdentLower_Suffix = sngGerberExport_A_IdentLower_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -317,143 +317,143 @@ Partial Public Class CCouponEngine
     End Property
     Public Property GerberExport_B_TopLayer_Filename() As String
         Get
-            Return (_sngGerberExport_B_TopLayer_Filename)
+            Return (_strGerberExport_B_TopLayer_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_TopLayer_Filename <> value Then
-                _sngGerberExport_B_TopLayer_Filename = value
+            If _strGerberExport_B_TopLayer_Filename <> value Then
+                _strGerberExport_B_TopLayer_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_BottomLayer_Filename() As String
         Get
-            Return (_sngGerberExport_B_BottomLayer_Filename)
+            Return (_strGerberExport_B_BottomLayer_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_BottomLayer_Filename <> value Then
-                _sngGerberExport_B_BottomLayer_Filename = value
+            If _strGerberExport_B_BottomLayer_Filename <> value Then
+                _strGerberExport_B_BottomLayer_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_CouponOutline_Filename() As String
         Get
-            Return (_sngGerberExport_B_CouponOutline_Filename)
+            Return (_strGerberExport_B_CouponOutline_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_CouponOutline_Filename <> value Then
-                _sngGerberExport_B_CouponOutline_Filename = value
+            If _strGerberExport_B_CouponOutline_Filename <> value Then
+                _strGerberExport_B_CouponOutline_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_Drills_Filename() As String
         Get
-            Return (_sngGerberExport_B_Drills_Filename)
+            Return (_strGerberExport_B_Drills_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_Drills_Filename <> value Then
-                _sngGerberExport_B_Drills_Filename = value
+            If _strGerberExport_B_Drills_Filename <> value Then
+                _strGerberExport_B_Drills_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_FileExtension() As String
         Get
-            Return (_sngGerberExport_B_FileExtension)
+            Return (_strGerberExport_B_FileExtension)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_FileExtension <> value Then
-                _sngGerberExport_B_FileExtension = value
+            If _strGerberExport_B_FileExtension <> value Then
+                _strGerberExport_B_FileExtension = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_InnerPlaneLayer_Filename() As String
         Get
-            Return (_sngGerberExport_B_InnerPlaneLayer_Filename)
+            Return (_strGerberExport_B_InnerPlaneLayer_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_InnerPlaneLayer_Filename <> value Then
-                _sngGerberExport_B_InnerPlaneLayer_Filename = value
+            If _strGerberExport_B_InnerPlaneLayer_Filename <> value Then
+                _strGerberExport_B_InnerPlaneLayer_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_InnerSignalLayer_Filename() As String
         Get
-            Return (_sngGerberExport_B_InnerSignalLayer_Filename)
+            Return (_strGerberExport_B_InnerSignalLayer_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_InnerSignalLayer_Filename <> value Then
-                _sngGerberExport_B_InnerSignalLayer_Filename = value
+            If _strGerberExport_B_InnerSignalLayer_Filename <> value Then
+                _strGerberExport_B_InnerSignalLayer_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_SoldermaskLower_Filename() As String
         Get
-            Return (_sngGerberExport_B_SoldermaskLower_Filename)
+            Return (_strGerberExport_B_SoldermaskLower_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_SoldermaskLower_Filename <> value Then
-                _sngGerberExport_B_SoldermaskLower_Filename = value
+            If _strGerberExport_B_SoldermaskLower_Filename <> value Then
+                _strGerberExport_B_SoldermaskLower_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_SoldermaskUpper_Filename() As String
         Get
-            Return (_sngGerberExport_B_SoldermaskUpper_Filename)
+            Return (_strGerberExport_B_SoldermaskUpper_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_SoldermaskUpper_Filename <> value Then
-                _sngGerberExport_B_SoldermaskUpper_Filename = value
+            If _strGerberExport_B_SoldermaskUpper_Filename <> value Then
+                _strGerberExport_B_SoldermaskUpper_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_CoverlayLower_Filename() As String
         Get
-            Return (_sngGerberExport_B_CoverlayLower_Filename)
+            Return (_strGerberExport_B_CoverlayLower_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_CoverlayLower_Filename <> value Then
-                _sngGerberExport_B_CoverlayLower_Filename = value
+            If _strGerberExport_B_CoverlayLower_Filename <> value Then
+                _strGerberExport_B_CoverlayLower_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_CoverlayUpper_Filename() As String
         Get
-            Return (_sngGerberExport_B_CoverlayUpper_Filename)
+            Return (_strGerberExport_B_CoverlayUpper_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_CoverlayUpper_Filename <> value Then
-                _sngGerberExport_B_CoverlayUpper_Filename = value
+            If _strGerberExport_B_CoverlayUpper_Filename <> value Then
+                _strGerberExport_B_CoverlayUpper_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_IdentLower_Filename() As String
         Get
-            Return (_sngGerberExport_B_IdentLower_Filename)
+            Return (_strGerberExport_B_IdentLower_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_IdentLower_Filename <> value Then
-                _sngGerberExport_B_IdentLower_Filename = value
+            If _strGerberExport_B_IdentLower_Filename <> value Then
+                _strGerberExport_B_IdentLower_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set
     End Property
     Public Property GerberExport_B_IdentUpper_Filename() As String
         Get
-            Return (_sngGerberExport_B_IdentUpper_Filename)
+            Return (_strGerberExport_B_IdentUpper_Filename)
         End Get
         Set(ByVal value As String)
-            If _sngGerberExport_B_IdentUpper_Filename <> value Then
-                _sngGerberExport_B_IdentUpper_Filename = value
+            If _strGerberExport_B_IdentUpper_Filename <> value Then
+                _strGerberExport_B_IdentUpper_Filename = value
                 _blnDataHasChanged = True
             End If
         End Set

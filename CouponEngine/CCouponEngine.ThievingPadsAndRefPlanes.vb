@@ -1135,8 +1135,8 @@ End Class
 ''' </summary>
 Public NotInheritable Class CGerberCharFontLine
     Private _intID As Integer
-    Private _sngStartPoint As PointF
-    Private _sngEndPoint As PointF
+    Private _pntStartPoint As PointF
+    Private _pntEndPoint As PointF
 
     Public Property ID() As Integer
         Get
@@ -1148,31 +1148,31 @@ Public NotInheritable Class CGerberCharFontLine
     End Property
     Public Property StartPoint() As PointF
         Get
-            Return _sngStartPoint
+            Return _pntStartPoint
         End Get
         Set(ByVal value As PointF)
-            _sngStartPoint = value
+            _pntStartPoint = value
         End Set
     End Property
     Public Property EndPoint() As PointF
         Get
-            Return _sngEndPoint
+            Return _pntEndPoint
         End Get
         Set(ByVal value As PointF)
-            _sngEndPoint = value
+            _pntEndPoint = value
         End Set
     End Property
 
     Public Sub New()
-        _sngStartPoint = New PointF(0, 0)
-        _sngEndPoint = New PointF(0, 0)
+        _pntStartPoint = New PointF(0, 0)
+        _pntEndPoint = New PointF(0, 0)
 
     End Sub
 
 
     Public Sub New(ByVal a_pntStartPoint As PointF, ByVal a_pntEndPoint As PointF)
-        _sngStartPoint = a_pntStartPoint
-        _sngEndPoint = a_pntEndPoint
+        _pntStartPoint = a_pntStartPoint
+        _pntEndPoint = a_pntEndPoint
     End Sub
 
     Public Function IsDiagonal() As Boolean
@@ -1185,7 +1185,7 @@ Public NotInheritable Class CGerberCharFontLine
         ' Exact equality of X or of Y makes the line non-diagonal, so vertical, horizontal and
         ' zero-length lines all return False. A nearly vertical line with a tiny X difference
         ' counts as diagonal.
-        If _sngStartPoint.X = _sngEndPoint.X OrElse _sngStartPoint.Y = _sngEndPoint.Y Then
+        If _pntStartPoint.X = _pntEndPoint.X OrElse _pntStartPoint.Y = _pntEndPoint.Y Then
             blnIsDiagonal = False
         End If
 

@@ -76,7 +76,7 @@ Partial Public Class CCouponEngine
     ''' <summary>
     ''' Held as a Boolean; Coupon_AutoWidthLegacy converts it to and from Single.
     ''' </summary>
-    Private _sngLEGACY_Coupon_AutoWidth As Boolean
+    Private _blnLEGACY_Coupon_AutoWidth As Boolean
 
     Private _sngLEGACY_Signal_Pad_Size As Single
     Private _sngLEGACY_Ground_Pad_Size As Single
@@ -405,30 +405,30 @@ Partial Public Class CCouponEngine
     Private _intRulerViewOpacityPercent As Integer
 
     ' Gerber Export Related Stuff
-    Private _sngGerberExport_A_Layer_Suffix As String
-    Private _sngGerberExport_A_SoldermaskUpper_Suffix As String
-    Private _sngGerberExport_A_SoldermaskLower_Suffix As String
-    Private _sngGerberExport_A_CoverlayUpper_Suffix As String
-    Private _sngGerberExport_A_CoverlayLower_Suffix As String
-    Private _sngGerberExport_A_Drills_Suffix As String
-    Private _sngGerberExport_A_CouponOutline_Suffix As String
-    Private _sngGerberExport_A_FileExtension As String
-    Private _sngGerberExport_A_IdentUpper_Suffix As String
-    Private _sngGerberExport_A_IdentLower_Suffix As String
-    Private _sngGerberExport_B_TopLayer_Filename As String
-    Private _sngGerberExport_B_BottomLayer_Filename As String
-    Private _sngGerberExport_B_InnerPlaneLayer_Filename As String
-    Private _sngGerberExport_B_InnerSignalLayer_Filename As String
-    Private _sngGerberExport_B_SoldermaskUpper_Filename As String
-    Private _sngGerberExport_B_SoldermaskLower_Filename As String
-    Private _sngGerberExport_B_CoverlayUpper_Filename As String
-    Private _sngGerberExport_B_CoverlayLower_Filename As String
-    Private _sngGerberExport_B_IdentLower_Filename As String
-    Private _sngGerberExport_B_IdentUpper_Filename As String
-    Private _sngGerberExport_B_CouponOutline_Filename As String
-    Private _sngGerberExport_B_Drills_Filename As String
+    Private _strGerberExport_A_Layer_Suffix As String
+    Private _strGerberExport_A_SoldermaskUpper_Suffix As String
+    Private _strGerberExport_A_SoldermaskLower_Suffix As String
+    Private _strGerberExport_A_CoverlayUpper_Suffix As String
+    Private _strGerberExport_A_CoverlayLower_Suffix As String
+    Private _strGerberExport_A_Drills_Suffix As String
+    Private _strGerberExport_A_CouponOutline_Suffix As String
+    Private _strGerberExport_A_FileExtension As String
+    Private _strGerberExport_A_IdentUpper_Suffix As String
+    Private _strGerberExport_A_IdentLower_Suffix As String
+    Private _strGerberExport_B_TopLayer_Filename As String
+    Private _strGerberExport_B_BottomLayer_Filename As String
+    Private _strGerberExport_B_InnerPlaneLayer_Filename As String
+    Private _strGerberExport_B_InnerSignalLayer_Filename As String
+    Private _strGerberExport_B_SoldermaskUpper_Filename As String
+    Private _strGerberExport_B_SoldermaskLower_Filename As String
+    Private _strGerberExport_B_CoverlayUpper_Filename As String
+    Private _strGerberExport_B_CoverlayLower_Filename As String
+    Private _strGerberExport_B_IdentLower_Filename As String
+    Private _strGerberExport_B_IdentUpper_Filename As String
+    Private _strGerberExport_B_CouponOutline_Filename As String
+    Private _strGerberExport_B_Drills_Filename As String
     Private _blnGerberExport_B_UseFileExension As Boolean   ' Otherwise it's assumed there are no full stops in file names
-    Private _sngGerberExport_B_FileExtension As String
+    Private _strGerberExport_B_FileExtension As String
     Private _sngGerberExport_Global_Soldermask_Pad_Oversize As Single  ' Pad Diameter + sngGerberExport_Global_Soldermask_Pad_Oversize (from form value)
 
 #End Region
@@ -663,15 +663,15 @@ Partial Public Class CCouponEngine
     ''' </summary>
     Public Property Coupon_AutoWidthLegacy As Single
         Get
-            Return CSng(_sngLEGACY_Coupon_AutoWidth)
+            Return CSng(_blnLEGACY_Coupon_AutoWidth)
         End Get
         Set(value As Single)
             ' The comparison is made on the Single form, so only -1 and 0 can ever match the
             ' stored state, and any other number counts as a change. CBool then stores True for
             ' every non-zero value. For example, 1, -1 and 0.5 all end up as True and read back as
             ' -1, while only 0 gives False.
-            If CSng(_sngLEGACY_Coupon_AutoWidth) <> value Then
-                _sngLEGACY_Coupon_AutoWidth = CBool(value)
+            If CSng(_blnLEGACY_Coupon_AutoWidth) <> value Then
+                _blnLEGACY_Coupon_AutoWidth = CBool(value)
                 _blnDataHasChanged = True
             End If
         End Set

@@ -8,7 +8,7 @@ Public Class CCouponGroundContactTrace
     ''' <summary>
     ''' Holds the text form of the Integer structure ID passed to the constructor.
     ''' </summary>
-    Private _intStructureID As String
+    Private _strStructureID As String
     Private _intLayer As Integer
     Private _eStyle As MConstants_MISC.ePAD_AND_TRACE_RENDERING_STYLE
     Private _pntStartPoint As PointF
@@ -27,10 +27,10 @@ Public Class CCouponGroundContactTrace
 
     Public Property StructureID() As String
         Get
-            Return _intStructureID
+            Return _strStructureID
         End Get
         Set(ByVal value As String)
-            _intStructureID = value
+            _strStructureID = value
         End Set
     End Property
 
@@ -121,7 +121,7 @@ Public Class CCouponGroundContactTrace
         Dim strSeparator As String
         Dim strResult As String = ""
         strSeparator = " | " & vbTab & vbTab
-        strResult = strResult & "Structure_ID=" & _intStructureID & strSeparator
+        strResult = strResult & "Structure_ID=" & _strStructureID & strSeparator
         strResult = strResult & "Layer=" & CStr(Layer) & strSeparator
         strResult = strResult & "Style=" & Style.ToString() & strSeparator
         strResult = strResult & "Start=" & StartPoint.ToString() & strSeparator

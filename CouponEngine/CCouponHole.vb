@@ -8,7 +8,7 @@ Imports CouponEngine.MConstants_MISC
 ''' circle-style ellipse in the colour the caller passes.
 ''' </summary>
 Public NotInheritable Class CCouponHole
-    Private _intStructureID As String
+    Private _strStructureID As String
     Private _intStartLayer As Integer
     Private _intEndLayer As Integer
     Private _eHoleShape As eSHAPE
@@ -30,10 +30,10 @@ Public NotInheritable Class CCouponHole
 
     Public Property StructureID() As String
         Get
-            Return _intStructureID
+            Return _strStructureID
         End Get
         Set(ByVal Value As String)
-            _intStructureID = Value
+            _strStructureID = Value
         End Set
     End Property
 

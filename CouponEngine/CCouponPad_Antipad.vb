@@ -102,14 +102,14 @@ Public NotInheritable Class CCouponPad_Antipad
     End Sub
 
     Public Sub New(ByVal a_intAssociatedSignalID As Integer, ByVal a_pntPadPosition As PointF, _
-     ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_pntPadSize As SizeF, _
+     ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_szePadSize As SizeF, _
      ByVal a_lngLayer As Long)
         AssociatedSignalID = a_intAssociatedSignalID
         ' a_lngLayer is a Long narrowed into the Integer PadLayer. A layer number outside the
         ' Integer range cannot be stored.
         PadLayer = a_lngLayer
         PadShape = a_ePadShape
-        PadSize = a_pntPadSize
+        PadSize = a_szePadSize
         PadCenterPoint = a_pntPadPosition
         PadType = a_ePadType
         'Initialize the style to "NEGATIVE"
@@ -125,15 +125,15 @@ Public NotInheritable Class CCouponPad_Antipad
                 ' axes.
                 sngRadius = PadSize.Width / 2
                 _region = New Region(New RectangleF(a_pntPadPosition.X - sngRadius, a_pntPadPosition.Y - sngRadius, _
-                 a_pntPadSize.Width, a_pntPadSize.Height))
+                 a_szePadSize.Width, a_szePadSize.Height))
             Case eSHAPE.RECTANGLE
-                _region = New Region(New RectangleF(a_pntPadPosition.X - a_pntPadSize.Width / 2, _
-                 a_pntPadPosition.Y - a_pntPadSize.Height / 2, _
-                 a_pntPadSize.Width, a_pntPadSize.Height))
+                _region = New Region(New RectangleF(a_pntPadPosition.X - a_szePadSize.Width / 2, _
+                 a_pntPadPosition.Y - a_szePadSize.Height / 2, _
+                 a_szePadSize.Width, a_szePadSize.Height))
             Case eSHAPE.SQUARE
-                _region = New Region(New RectangleF(a_pntPadPosition.X - a_pntPadSize.Width / 2, _
-                 a_pntPadPosition.Y - a_pntPadSize.Height / 2, _
-                 a_pntPadSize.Width, a_pntPadSize.Height))
+                _region = New Region(New RectangleF(a_pntPadPosition.X - a_szePadSize.Width / 2, _
+                 a_pntPadPosition.Y - a_szePadSize.Height / 2, _
+                 a_szePadSize.Width, a_szePadSize.Height))
         End Select
     End Sub
 

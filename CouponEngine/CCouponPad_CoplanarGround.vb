@@ -8,7 +8,7 @@ Imports CouponEngine.MConstants_MISC
 ''' ellipse itself.
 ''' </summary>
 Public NotInheritable Class CCouponPad_CoplanarGround
-    Private _intStructureID As String
+    Private _strStructureID As String
     Private _intLayer As Integer
     Private _eStyle As ePAD_AND_TRACE_RENDERING_STYLE
     Private _PadCenterPoint As PointF
@@ -33,10 +33,10 @@ Public NotInheritable Class CCouponPad_CoplanarGround
 
     Public Property StructureID() As String
         Get
-            Return _intStructureID
+            Return _strStructureID
         End Get
         Set(ByVal Value As String)
-            _intStructureID = Value
+            _strStructureID = Value
         End Set
     End Property
 
@@ -107,12 +107,12 @@ Public NotInheritable Class CCouponPad_CoplanarGround
     End Sub
 
     Public Sub New(ByVal a_intStructureID As Integer, ByVal a_pntPadPosition As PointF, _
-     ByVal a_pntPadSize As SizeF, ByVal a_intLayer As Integer)
+     ByVal a_szePadSize As SizeF, ByVal a_intLayer As Integer)
         ' The integer ID is stored in its text form.
         StructureID = a_intStructureID
         PadLayer = a_intLayer
         PadShape = eSHAPE.ROUND
-        PadSize = a_pntPadSize
+        PadSize = a_szePadSize
         PadCenterPoint = a_pntPadPosition
         _ePadType = ePADTYPE.COPLANAR_GROUND
         Style = ePAD_AND_TRACE_RENDERING_STYLE.POSITIVE
@@ -124,7 +124,7 @@ Public NotInheritable Class CCouponPad_CoplanarGround
         ' edge and not its bounding box.
         Dim path As GraphicsPath = New GraphicsPath
         path.AddEllipse(New RectangleF(a_pntPadPosition.X - PadRadius, a_pntPadPosition.Y - PadRadius, _
-         a_pntPadSize.Width, a_pntPadSize.Height))
+         a_szePadSize.Width, a_szePadSize.Height))
         _region = New Region(path)
         path.Dispose()
     End Sub

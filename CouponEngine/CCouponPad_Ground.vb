@@ -116,14 +116,14 @@ Public NotInheritable Class CCouponPad_Ground
     End Sub
 
     Public Sub New(ByVal a_intGroundID As Integer, ByVal a_pntPadPosition As PointF, _
-     ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_pntPadSize As SizeF, _
+     ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_szePadSize As SizeF, _
      ByVal a_lngLayer As Long)
         GroundID = a_intGroundID
         ' a_lngLayer is a Long narrowed into the Integer PadLayer. A layer number outside the
         ' Integer range cannot be stored.
         PadLayer = a_lngLayer
         PadShape = a_ePadShape
-        PadSize = a_pntPadSize
+        PadSize = a_szePadSize
         PadCenterPoint = a_pntPadPosition
         _ePadType = a_ePadType
         _sngHalfPadWidth = PadSize.Width / 2

@@ -173,7 +173,7 @@ Public NotInheritable Class CCouponPad_Signal
     ''' PadPosition is the pad center, not its top-left corner. Size, shape and position are
     ''' fixed into the cached halves and the region here.
     ''' </summary>
-    Public Sub New(ByVal a_intStructureID As Integer, ByVal a_intSignalID As Integer, ByVal a_pntPadPosition As PointF, ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_pntPadSize As SizeF, ByVal a_intLayer As Integer)
+    Public Sub New(ByVal a_intStructureID As Integer, ByVal a_intSignalID As Integer, ByVal a_pntPadPosition As PointF, ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_szePadSize As SizeF, ByVal a_intLayer As Integer)
         'on new instantiation, place default values into all the object's attribute private global variables
         StructureID = a_intStructureID
         SignalID = a_intSignalID
@@ -181,7 +181,7 @@ Public NotInheritable Class CCouponPad_Signal
 
         PadLayer = a_intLayer
         PadShape = a_ePadShape
-        PadSize = a_pntPadSize
+        PadSize = a_szePadSize
         PadCenterPoint = a_pntPadPosition
         _ePadType = a_ePadType
         Style = ePAD_AND_TRACE_RENDERING_STYLE.POSITIVE
@@ -198,16 +198,16 @@ Public NotInheritable Class CCouponPad_Signal
             ' Example: a center of (10,5) and a size of 4 x 2 give the box (8,4) to (12,6).
             ' Any shape other than these three leaves the region as Nothing.
             Case eSHAPE.SQUARE
-                _region = New Region(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_pntPadSize.Width, a_pntPadSize.Height))
+                _region = New Region(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_szePadSize.Width, a_szePadSize.Height))
             Case eSHAPE.ROUND
                 ' Round pads hit-test on the ellipse inscribed in the same box, so the corners
                 ' of the box do not count as hits.
                 Using pPath As New GraphicsPath()
-                    pPath.AddEllipse(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_pntPadSize.Width, a_pntPadSize.Height))
+                    pPath.AddEllipse(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_szePadSize.Width, a_szePadSize.Height))
                     _region = New Region(pPath)
                 End Using
             Case eSHAPE.RECTANGLE
-                _region = New Region(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_pntPadSize.Width, a_pntPadSize.Height))
+                _region = New Region(New RectangleF(a_pntPadPosition.X - _sngHalfPadWidth, a_pntPadPosition.Y - _sngHalfPadHeight, a_szePadSize.Width, a_szePadSize.Height))
         End Select
 
         _traceRoutingDirection = eTRACE_ROUTING_DIRECTION.NONE

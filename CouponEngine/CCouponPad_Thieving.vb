@@ -103,11 +103,11 @@ Public NotInheritable Class CCouponPad_Thieving
     ''' <param name="ppntPadPosition">Pad position is defined as the center of the pad.</param>
     ''' <param name="pePadShape">Shape of the pad to be created</param>
     ''' <remarks></remarks>
-    Public Sub New(ByVal ppntPadPosition As PointF, ByVal pePadShape As MConstants_MISC.eSHAPE, ByVal pePadType As MConstants_MISC.ePADTYPE, ByVal ppntPadSize As SizeF, ByVal pintLayer As Integer)
+    Public Sub New(ByVal ppntPadPosition As PointF, ByVal pePadShape As MConstants_MISC.eSHAPE, ByVal pePadType As MConstants_MISC.ePADTYPE, ByVal pszePadSize As SizeF, ByVal pintLayer As Integer)
         PadLayer = pintLayer
         PadShape = pePadShape
         PadType = pePadType
-        PadSize = ppntPadSize
+        PadSize = pszePadSize
         ' PadSize must be assigned before this, because the halves are derived from it.
         _sngHalfPadWidth = PadSize.Width / 2
         _sngHalfPadHeight = PadSize.Height / 2

@@ -451,14 +451,14 @@ End Property
         ' Maps a cell of 25 font units onto a_sngTextSize. At size 50 the factor is 2, so a Y
         ' of 24 becomes 48.
         Dim sngCharacterScaleFactor As Single = a_sngTextSize / 25.0!
-        Dim intCurrentCharacterPosition As Single = 0.0!
+        Dim sngCurrentCharacterPosition As Single = 0.0!
         For i As Integer = 0 To chars.Length - 1
             c = chars(i)
             arrLinesForCurrentChar = Generate_Lines_For_Character(CStr(c))
             ' Characters sit at a fixed pitch of text size plus extra spacing, regardless of
             ' glyph width. At size 50 with spacing 10, the third character (i = 2) is offset
             ' by 120.
-            intCurrentCharacterPosition = (a_sngTextSize + a_sngAdditionalCharSpacing) * i
+            sngCurrentCharacterPosition = (a_sngTextSize + a_sngAdditionalCharSpacing) * i
             For Each lineSeg As CGerberCharFontLine In arrLinesForCurrentChar
                 ' Scaled points are written back into lineSeg. The segments come from a fresh
                 ' Generate_Lines_For_Character call, so the stored coordinate streams are not
@@ -471,14 +471,14 @@ End Property
                 lineSeg.EndPoint = New PointF(sngEndPointX, sngEndPointY)
                 Dim sngNewStartPntX As Single
                 If i > 0 Then
-                    sngNewStartPntX = lineSeg.StartPoint.X + intCurrentCharacterPosition
+                    sngNewStartPntX = lineSeg.StartPoint.X + sngCurrentCharacterPosition
                 Else
                     sngNewStartPntX = lineSeg.StartPoint.X
                 End If
                 Dim sngNewStartPntY As Single = lineSeg.StartPoint.Y
                 Dim sngNewEndPntX As Single
                 If i > 0 Then
-                    sngNewEndPntX = lineSeg.EndPoint.X + intCurrentCharacterPosition
+                    sngNewEndPntX = lineSeg.EndPoint.X + sngCurrentCharacterPosition
                 Else
                     sngNewEndPntX = lineSeg.EndPoint.X
                 End If

@@ -18,7 +18,7 @@ Public Class CUnGeneratedStructure
 
     Public ReadOnly Property StructureName() As String
         Get
-            Return _intStructureName
+            Return _strStructureName
         End Get
     End Property
 
@@ -40,7 +40,7 @@ Public Class CUnGeneratedStructure
     Public Sub New(ByVal pintStructureIndex As Integer, ByVal pintStructureID As Integer, ByVal pstrStructureName As String, ByVal pintLayer As Integer, ByVal peUngeneratedCode As eUnGeneratedReasonCode)
         _intStructureIndex = pintStructureIndex
         _intStructureID = pintStructureID
-        _intStructureName = pstrStructureName
+        _strStructureName = pstrStructureName
         _intStructureLayer = pintLayer
         _eUngenerated_Code = peUngeneratedCode
 
@@ -81,7 +81,7 @@ Public Class CUnGeneratedStructure
 #Region "Increment_Me"
     Private _intStructureIndex As Integer
     Private _intStructureID As Integer
-    Private _intStructureName As String
+    Private _strStructureName As String
     Private _intStructureLayer As Integer
     Private _eUngenerated_Code As eUnGeneratedReasonCode
 

@@ -5,7 +5,7 @@ Imports System.Drawing.Drawing2D
 
 Public NotInheritable Class CCouponTrace
     Implements IDisposable
-    Private _intStructureID As String
+    Private _strStructureID As String
     Private _intLayer As Integer
     Private _eStyle As ePAD_AND_TRACE_RENDERING_STYLE
     Private _pntStartPoint As PointF
@@ -32,10 +32,10 @@ Public NotInheritable Class CCouponTrace
 
     Property StructureID() As String
         Get
-            Return (_intStructureID)
+            Return (_strStructureID)
         End Get
         Set(ByVal newvalue As String)
-            _intStructureID = newvalue
+            _strStructureID = newvalue
         End Set
     End Property
 
@@ -172,7 +172,7 @@ Public NotInheritable Class CCouponTrace
         Dim szBreak As String = " | " & vbTab & vbTab
         ' can add to this for additional properties if needed
 
-        _szResult = _szResult & "Structure_ID=" & _intStructureID & szBreak
+        _szResult = _szResult & "Structure_ID=" & _strStructureID & szBreak
         _szResult = _szResult & "Layer=" & CStr(Layer) & szBreak
         _szResult = _szResult & "TraceType=" & TraceType.ToString & szBreak
         _szResult = _szResult & "Style=" & Style.ToString & szBreak
