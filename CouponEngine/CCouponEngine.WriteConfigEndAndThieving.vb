@@ -516,13 +516,13 @@ CHECK_LAST_LAYER:
                 ' and added on the right. The top gets no clearance here. Example: stroke 8,
                 ' clearance 10, extents bottom 50 and top 70 give Y = 36 and height |36 - 74| = 38.
                 Dim rectfUserText As New RectangleF(sngUserText_LeftLimit - CopperThievingMinClearance, sngUserText_BottomLimit - CopperThievingMinClearance, sngUserText_RightLimit + CopperThievingMinClearance - (sngUserText_LeftLimit - CopperThievingMinClearance), Math.Abs(sngUserText_BottomLimit - CopperThievingMinClearance - sngUserText_TopLimit))
-                Dim regControlledImpedanceText As New Region(rectfUserText)
+                Dim regUserText As New Region(rectfUserText)
                 ' The clone must be taken before Transform_Region_Thou_Scale changes
-                ' regControlledImpedanceText in place. The _InThouScale copy therefore keeps the
+                ' regUserText in place. The _InThouScale copy therefore keeps the
                 ' untransformed coordinates, and the other region carries the transformed ones.
-                Dim regControlledImpedanceText_InThouScale As Region = regControlledImpedanceText.Clone
-                Transform_Region_Thou_Scale(regControlledImpedanceText)
-                AddCopperThievingKeepOut_Region_MasterList(regControlledImpedanceText, regControlledImpedanceText_InThouScale, MConstants_MISC.eREGIONTYPE.USERTEXTAREA, pintLayerNumber)
+                Dim regUserText_InThouScale As Region = regUserText.Clone
+                Transform_Region_Thou_Scale(regUserText)
+                AddCopperThievingKeepOut_Region_MasterList(regUserText, regUserText_InThouScale, MConstants_MISC.eREGIONTYPE.USERTEXTAREA, pintLayerNumber)
             End If
         Next
     End Sub
@@ -534,14 +534,14 @@ CHECK_LAST_LAYER:
         Dim sngUserText_TopLimit As Single = -1000000
         Dim sngUserText_RightLimit As Single = -1000000
         Dim sngUserText_BottomLimit As Single = 1000000
-        Dim regStructureFootprint As Region
-        Dim regStructureFootprint_InThouScale As Region
-        Dim rectfRIE_Text As Region = New Region
-        Dim rectfRIE_Text_InThouScale As Region = New Region
+        Dim regRIE_Label As Region
+        Dim regRIE_Label_InThouScale As Region
+        Dim regRIE_Text As Region = New Region
+        Dim regRIE_Text_InThouScale As Region = New Region
         ' New Region() is infinite until MakeEmpty runs. Both accumulators must be emptied before
         ' the Unions, or every RIE keep-out becomes unbounded.
-        rectfRIE_Text.MakeEmpty()
-        rectfRIE_Text_InThouScale.MakeEmpty()
+        regRIE_Text.MakeEmpty()
+        regRIE_Text_InThouScale.MakeEmpty()
         ' Every RIE label is unioned, so a label anywhere in the list widens the keep-out on this
         ' layer.
         For Each gerberstring As CCouponGerberString In GerberStringList
@@ -553,16 +553,16 @@ CHECK_LAST_LAYER:
                 ' Here the clearance is applied on all four sides. Example: stroke 0, clearance
                 ' 10, bottom 50 and top 70 give Y = 40 and height |40 - 80| = 40.
                 Dim rectfUserText As New RectangleF(sngUserText_LeftLimit - CopperThievingMinClearance, sngUserText_BottomLimit - CopperThievingMinClearance, sngUserText_RightLimit + CopperThievingMinClearance - (sngUserText_LeftLimit - CopperThievingMinClearance), Math.Abs(sngUserText_BottomLimit - CopperThievingMinClearance - (sngUserText_TopLimit + CopperThievingMinClearance)))
-                regStructureFootprint = New Region(rectfUserText)
+                regRIE_Label = New Region(rectfUserText)
                 ' Clone before transforming, as above. Both unions then get the same footprint,
                 ' one untransformed and one transformed.
-                regStructureFootprint_InThouScale = regStructureFootprint.Clone
-                Transform_Region_Thou_Scale(regStructureFootprint)
-                rectfRIE_Text.Union(regStructureFootprint)
-                rectfRIE_Text_InThouScale.Union(regStructureFootprint_InThouScale)
+                regRIE_Label_InThouScale = regRIE_Label.Clone
+                Transform_Region_Thou_Scale(regRIE_Label)
+                regRIE_Text.Union(regRIE_Label)
+                regRIE_Text_InThouScale.Union(regRIE_Label_InThouScale)
             End If
         Next
-        AddCopperThievingKeepOut_Region_MasterList(rectfRIE_Text, rectfRIE_Text_InThouScale, MConstants_MISC.eREGIONTYPE.USERTEXTAREA, pintLayerNumber)
+        AddCopperThievingKeepOut_Region_MasterList(regRIE_Text, regRIE_Text_InThouScale, MConstants_MISC.eREGIONTYPE.USERTEXTAREA, pintLayerNumber)
     End Sub
     Private Sub Generate_CopperThievingKeepOut_Regions_ImpedanceText(ByVal pintLayerNumber As Integer)
         '-----Note the rectF region is ALREADY in THOU unless converted below using the Scale_To_Thou function----

@@ -248,20 +248,20 @@ Public NotInheritable Class CCouponGerberString
     ''' Draws every stroke with the shared pen. Its colour is changed on each call and is not
     ''' restored afterwards.
     ''' </summary>
-    Public Sub Draw(ByRef pgfx As Graphics, ByRef _couponEngine As CCouponEngine, ByVal pintTextRenderMode As Integer)
+    Public Sub Draw(ByRef pgfx As Graphics, ByRef pCouponEngine As CCouponEngine, ByVal pintTextRenderMode As Integer)
 
         ' Highlight takes precedence over the render mode. For a render mode other than 0 or 1,
         ' the pen keeps the colour it last had, which is white before the first draw.
         If _blnIsHighlighted = True Then
-            _clrThicknessPen.Color = _couponEngine.Color_Coupon_Structure_Highlight
+            _clrThicknessPen.Color = pCouponEngine.Color_Coupon_Structure_Highlight
         ElseIf pintTextRenderMode = 0 Then
             If _eTextDrawMode = eTEXT_DRAW_MODE.POSITIVE Then
-                _clrThicknessPen.Color = _couponEngine.Color_Coupon_Copper
+                _clrThicknessPen.Color = pCouponEngine.Color_Coupon_Copper
             Else
-                _clrThicknessPen.Color = _couponEngine.Color_Coupon_AntiPad_AntiTrace
+                _clrThicknessPen.Color = pCouponEngine.Color_Coupon_AntiPad_AntiTrace
             End If
         ElseIf pintTextRenderMode = 1 Then
-            _clrThicknessPen.Color = _couponEngine.Color_Coupon_Ident
+            _clrThicknessPen.Color = pCouponEngine.Color_Coupon_Ident
         End If
 
         For Each line As CGerberCharFontLine In _StringCharLines_ArrayList
@@ -279,7 +279,7 @@ Public NotInheritable Class CCouponGerberString
     ''' Polarity is not consulted here: render mode 0 always uses traceColor, whatever TextDrawMode
     ''' is.
     ''' </summary>
-    Public Sub DrawTransparencyMode(ByRef pgfx As Graphics, ByRef traceColor As Color, ByRef indentColor As Color,
+    Public Sub DrawTransparencyMode(ByRef pgfx As Graphics, ByRef traceColor As Color, ByRef identColor As Color,
                                             ByRef traceHighlightColor As Color, ByVal pintTextRenderMode As Integer)
 
         If _blnIsHighlighted = True Then
@@ -289,7 +289,7 @@ Public NotInheritable Class CCouponGerberString
         ElseIf pintTextRenderMode = 0 Then
             _clrThicknessPen.Color = Color.FromArgb(128, traceColor)
         ElseIf pintTextRenderMode = 1 Then
-            _clrThicknessPen.Color = Color.FromArgb(128, indentColor)
+            _clrThicknessPen.Color = Color.FromArgb(128, identColor)
         End If
 
         For Each line As CGerberCharFontLine In _StringCharLines_ArrayList

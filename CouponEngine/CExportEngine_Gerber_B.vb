@@ -1566,7 +1566,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
 
         'create a temp SizeF structure to hold the apertures wdith and height multiplied by the multiplication factor to convert it
         'to the output units
-        Dim tmpSizeF As New SizeF(_apertures_DCode_Array(a_apertureIndex).ApertureSize.Width * sngMultiplicationFactor, _
+        Dim sizeAperture As New SizeF(_apertures_DCode_Array(a_apertureIndex).ApertureSize.Width * sngMultiplicationFactor, _
                                   _apertures_DCode_Array(a_apertureIndex).ApertureSize.Height * sngMultiplicationFactor)
 
         'call a function to set the parameters for the number format used for the different strings being exported as well as the separator
@@ -1575,12 +1575,12 @@ Public NotInheritable Class CExportEngine_Gerber_B
         'depending on this the aperture command is completed appropriately, a round is completely defined by only the overall diameter a 
         'square or rectngle is defined by both the X and Y lengths of the square or rectangle
         If strCircleOrRectangle = "R" Then
-            sbCurrent_Aperture_DCode_String.Append("," & tmpSizeF.Width.ToString("N", nfStringFormatInfo) & _
-            "X" & tmpSizeF.Height.ToString("N", nfStringFormatInfo))
+            sbCurrent_Aperture_DCode_String.Append("," & sizeAperture.Width.ToString("N", nfStringFormatInfo) & _
+            "X" & sizeAperture.Height.ToString("N", nfStringFormatInfo))
         ElseIf strCircleOrRectangle = "C" Then
             ' A circle is defined by its diameter alone, so Height is never written for round
             ' apertures.
-            sbCurrent_Aperture_DCode_String.Append("," & tmpSizeF.Width.ToString("N", nfStringFormatInfo))
+            sbCurrent_Aperture_DCode_String.Append("," & sizeAperture.Width.ToString("N", nfStringFormatInfo))
         End If
 
         'next add the characters to the row that define the end of the string so that it is in the correct format to be entered into the gerber file

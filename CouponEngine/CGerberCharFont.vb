@@ -38,7 +38,7 @@ End Property
     ''' rather than an error.
     ''' </summary>
     Public Function Generate_Lines_For_Character(a_strCharacterSymbol As String) As ArrayList
-        Dim arrLnsFoCharacter As New ArrayList
+        Dim arrLinesForCharacter As New ArrayList
         Dim strCoordArry() As String
         Dim strCoordinateStream As String = GetCoordinateStream(a_strCharacterSymbol)
         ' Split with no delimiter breaks on single spaces, so a doubled space yields an empty
@@ -68,18 +68,18 @@ End Property
                     pntEndPt = New PointF(CInt(strPtData(1) & strPtData(2)), CInt(strPtData(3) & strPtData(4)))
                     ' Remembered so that following "0" tokens chain on from this point.
                     pntPriorEndPt = pntEndPt
-                    arrLnsFoCharacter.Add(New CGerberCharFontLine(pntStartPt, pntEndPt))
+                    arrLinesForCharacter.Add(New CGerberCharFontLine(pntStartPt, pntEndPt))
                 ElseIf strPtData(0) = "0" Then
                     ' A "0" token seen before any "1" token starts from the default PointF,
                     ' (0,0).
                     pntStartPt = pntPriorEndPt
                     pntEndPt = New PointF(CInt(strPtData(1) & strPtData(2)), CInt(strPtData(3) & strPtData(4)))
                     pntPriorEndPt = pntEndPt
-                    arrLnsFoCharacter.Add(New CGerberCharFontLine(pntStartPt, pntEndPt))
+                    arrLinesForCharacter.Add(New CGerberCharFontLine(pntStartPt, pntEndPt))
                 End If
             Next
         Next
-        Return arrLnsFoCharacter
+        Return arrLinesForCharacter
     End Function
     ''' <summary>
     ''' One structure variable is refilled and added for every symbol. Every coordinate in the
