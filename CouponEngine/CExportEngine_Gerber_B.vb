@@ -1,4 +1,4 @@
-#Region "Option Strides"
+#Region "Option Statements"
 
 Option Strict Off
 Option Explicit On

@@ -2,16 +2,16 @@ Imports CouponEngine.MConstants_MISC
 
 Partial Public NotInheritable Class CProbe
 
-#Region "Increment_Me"
+#Region "Variables"
 #End Region
 
-#Region "Increment_Me"
+#Region "Footprint Structures"
     'Structures to hold the Probe footprint definitions.
 
 
 #End Region
 
-#Region "Increment_Me"
+#Region "Properties"
 
     ''' <summary>
     ''' Returns the field itself, not a copy. Writing an element through this array changes the
@@ -158,7 +158,7 @@ Partial Public NotInheritable Class CProbe
 
 #End Region
 
-#Region "Increment_Me"
+#Region "Probe Pairs"
 
     ''' <summary>
     ''' True only when both selections equal the literals below exactly. In those literals a

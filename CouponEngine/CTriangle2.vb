@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class CTriangle2
 
-#Region "Increment_Me"
+#Region "Member Variables"
     Private _sngSide_C_Hypotenuse As Single = 0
     Private _sngSide_A As Single = 0        'Side opposite Angle A.
     Private _sngSide_B As Single = 0        'Side opposite Angle B.
@@ -18,7 +18,7 @@ Public Class CTriangle2
     Private _sngArea As Single = 0
 #End Region
 
-#Region "Increment_Me"
+#Region "Properties"
 
     Public Property Area() As Single
         Get

@@ -5,7 +5,7 @@
 ''' </summary>
 Public NotInheritable Class CTrig2
 
-#Region "Increment_Me"
+#Region "Member Variables"
     ''' <summary>
     ''' Shared by every Calc_ method, so one CTrig2 cannot hold two triangles at once.
     ''' </summary>
@@ -13,7 +13,7 @@ Public NotInheritable Class CTrig2
     Private _pntHypotenuseMidPoint As New PointF 'New point to hold the location of the center of the hypotenuse
 #End Region
 
-#Region "Increment_Me"
+#Region "Points"
 
     ''' <summary>
     ''' Straight-line distance, the same for either point order; e.g. (0,0) to (3,4) gives 5.
@@ -37,7 +37,7 @@ Public NotInheritable Class CTrig2
     End Function
 #End Region
 
-#Region "Increment_Me"
+#Region "Triangle Solvers"
 
     ''' <summary>
     ''' Angle B is the complement, 90 - A. Example: A = 30, c = 10 gives a = 5, b ≈ 8.66, area ≈
@@ -190,7 +190,7 @@ Public NotInheritable Class CTrig2
 
 #End Region
 
-#Region "Increment_Me"
+#Region "Results"
 
     Public ReadOnly Property Get_SideC_Hypotenuse As Single
         Get

@@ -78,7 +78,7 @@ Public Class CUnGeneratedStructure
 
     End Function
 
-#Region "Increment_Me"
+#Region "Member Variables"
     Private _intStructureIndex As Integer
     Private _intStructureID As Integer
     Private _strStructureName As String
@@ -96,7 +96,7 @@ Public Class CUnGeneratedStructure
 
 #End Region
 
-#Region "Increment_Me"
+#Region "Reason Codes"
 
     ''' <summary>
     ''' Values are spaced by ten and matched by value only. NoSpaceOrPadAvailable is 0, the
