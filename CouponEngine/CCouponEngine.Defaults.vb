@@ -8,7 +8,7 @@ Partial Public Class CCouponEngine
 
 
     ''' <summary>
-    ''' Resets defaults for one group of coupon settings, or for every group when the argument is 0.
+    ''' Resets defaults for one group of coupon settings, or for every group when the argument is ALL.
     ''' Groups not selected keep their current values. Lengths are written in inches and multiplied
     ''' by the unit factor.
     ''' </summary>
@@ -32,9 +32,9 @@ Partial Public Class CCouponEngine
             Case CUnits.eUNITS.PIXEL : f_DefaultSizeConst = 1.0F
         End Select
 
-        ' Each block runs when the argument is 0 or exactly equals that block's member. A nonzero
+        ' Each block runs when the argument is ALL or exactly equals that block's member. Any other
         ' value that matches no member sets nothing.
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.GLOBAL_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.GLOBAL_ONLY Then
 
             ' Default value for the box text
             UserCouponText = "NORTHWIND LABS"
@@ -63,7 +63,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.COPPER_THIEVING_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.COPPER_THIEVING_ONLY Then
 
             ' Default value for Copper Thieving
             CopperThievingOn = True
@@ -87,7 +87,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_1_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_1_ONLY Then
 
             ' Setup the default coupon length
             STYLE1_Coupon_Length = 8.0F * f_DefaultSizeConst
@@ -145,7 +145,7 @@ Partial Public Class CCouponEngine
         End If
 
         ' This group has no width or AutoWidth default, unlike the other styles.
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_1M_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_1M_ONLY Then
             'In EMC mode, there is a gnd partner choice. For Edge mode, always Ground-Signal-Ground
 
             ' Setup the default coupon length
@@ -197,7 +197,7 @@ Partial Public Class CCouponEngine
             STYLE1M_ShowImpedanceTextOnInnerLayers_RelevantStructsOnly = False
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_2_3_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_2_3_ONLY Then
 
             ' Setup the default coupon length
             STYLE2_3_Coupon_Length = 8.0F * f_DefaultSizeConst
@@ -246,7 +246,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_4_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_4_ONLY Then
 
             ' Setup the default coupon length
             STYLE4_Coupon_Length = 8.0F * f_DefaultSizeConst
@@ -287,7 +287,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SMA1_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SMA1_ONLY Then
 
             ' Setup the default coupon length
             STYLE_SMA1_Coupon_Length = 8.0F * f_DefaultSizeConst
@@ -326,7 +326,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SMA2_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SMA2_ONLY Then
 
             ' Setup the default coupon length
             STYLE_SMA2_Coupon_Length = 8.0F * f_DefaultSizeConst
@@ -367,7 +367,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_RIE_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_RIE_ONLY Then
 
             ' Setup the default coupon length
             STYLE_RIE_Coupon_Length = 15.0F * f_DefaultSizeConst
@@ -407,7 +407,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_INGUN_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_INGUN_ONLY Then
 
             ' These odd inch values give whole numbers once converted to MM units: 5.7086616 →
             ' 145.0, 0.6692913 → 17.0 and 3.8582678 → 98.0.
@@ -444,7 +444,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_GGB_SET2DIL_REV3_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_GGB_SET2DIL_REV3_ONLY Then
 
             ' SetDefault_GGB_SET2DIL_REV3_CouponLength_Non_InLineMode writes the same 6.0 in. Keep
             ' the two in step.
@@ -482,7 +482,7 @@ Partial Public Class CCouponEngine
             STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_DualLaunchMode = False
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SPP_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SPP_ONLY Then
             STYLE_ATLAS_SPP_Coupon_Length = 7.0F * f_DefaultSizeConst
             STYLE_ATLAS_SPP_Coupon_Width = 0.0F * f_DefaultSizeConst
             STYLE_ATLAS_SPP_Coupon_AutoWidth = True
@@ -511,7 +511,7 @@ Partial Public Class CCouponEngine
 
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L3_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L3_ONLY Then
             STYLE_ATLAS_DELTA_L3_Coupon_Length = 10.7F * f_DefaultSizeConst
             STYLE_ATLAS_DELTA_L3_Coupon_Width = 0.0F * f_DefaultSizeConst
             STYLE_ATLAS_DELTA_L3_Coupon_AutoWidth = True
@@ -545,7 +545,7 @@ Partial Public Class CCouponEngine
             STYLE_ATLAS_DELTA_L3__2OR3_Line = 2
         End If
 
-        If ePropertiesToSet = 0 OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L4_ONLY Then
+        If ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.ALL OrElse ePropertiesToSet = MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L4_ONLY Then
             STYLE_ATLAS_DELTA_L4_Coupon_Length = 10.7F * f_DefaultSizeConst
             STYLE_ATLAS_DELTA_L4_Coupon_Width = 0.0F * f_DefaultSizeConst
             STYLE_ATLAS_DELTA_L4_Coupon_AutoWidth = True

@@ -80,7 +80,7 @@ Partial Public Class CCouponEngine
 
         CharArray = TextAsString.ToCharArray
         ' Font coordinates are scaled by size / 25, so text size 50 gives a multiplier of 2.
-        Dim sngSizeMultiplier = UserCouponTextSize / 25.0F
+        Dim sngSizeMultiplier = UserCouponTextSize / MConstants_MISC._intCHARACTER_RESOLUTION
         Dim sngSingleCharOffset As Single = 0
         ' Read the count before this string is added, so the new string gets the next order
         ' number.
@@ -184,7 +184,7 @@ Partial Public Class CCouponEngine
         ppntOrigin.Y = ppntOrigin.Y - GerberStringSize.Height
         Dim intLayerNumber As Integer = StackupRef.LastLayerNumber
         CharArray = TextAsString.ToCharArray
-        Dim sngSizeMultiplier = UserCouponTextSize / 25.0F
+        Dim sngSizeMultiplier = UserCouponTextSize / MConstants_MISC._intCHARACTER_RESOLUTION
         Dim sngSingleCharOffset As Single = 0
         Dim l_intCouponOptionString1_GerberStringOrder As Integer = GerberStringList.Count + 1
 

@@ -422,11 +422,12 @@ Partial Public Class CCouponEngine
         ' Keep-outs are shown only on signal layers and on mixed layers processed as signal.
         If IsSignalLayer(a_CurrentLayerOnView) OrElse IsMixedLayerProcessedAsSignal(a_CurrentLayerOnView) Then
 
-            ' Mode 1 draws each region with its own Draw call. Mode 2 merges them first. No
-            ' other mode value draws anything. Under Mono, libgdiplus cannot merge the polygon
-            ' keep-outs of a full-length coupon, so mode 2 draws as mode 1 there.
-            If intMode = 2 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then intMode = 1
-            If intMode = 1 Then
+            ' Individual_Bitmaps draws each region with its own Draw call. Combined_Bitmap merges
+            ' them first. No other mode value draws anything. Under Mono, libgdiplus cannot merge
+            ' the polygon keep-outs of a full-length coupon, so Combined_Bitmap draws as
+            ' Individual_Bitmaps there.
+            If intMode = MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Combined_Bitmap AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then intMode = MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Individual_Bitmaps
+            If intMode = MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Individual_Bitmaps Then
                 Dim arrLayers As ArrayList = Get_CopperThieving_Previous_Layers_To_Be_Applied_To_Current_Layer(a_CurrentLayerOnView)
                 Dim lstRegions As List(Of CCouponCopperThieving_Keepout) = Get_CopperThieving_Drawing_Regions_For_Layers(arrLayers)
 
@@ -448,7 +449,7 @@ Partial Public Class CCouponEngine
                 End If
             End If
 
-            If intMode = 2 Then
+            If intMode = MConstants_MISC.eCu_Thieving_Exclusion_Zone_Draw_Modes.Combined_Bitmap Then
                 Dim arrLayers As ArrayList = Get_CopperThieving_Previous_Layers_To_Be_Applied_To_Current_Layer(a_CurrentLayerOnView)
                 Dim lstRegions As List(Of CCouponCopperThieving_Keepout) = Get_CopperThieving_Drawing_Regions_For_Layers(arrLayers)
                 ' Keep-outs are unioned and filled once, so overlapping areas get a single

@@ -143,12 +143,12 @@ Partial Public Class CCouponEngine
                             ' The render mode is stored as an integer, not as an enum name.
                             ' Non-numeric text throws here.
                             Dim intTextMode As Int32 = xmlReader.ReadContentAsInt
-                            ' Only 0 and 1 are mapped. Any other number leaves the current render
-                            ' mode in place.
+                            ' Only the numbers of COPPER and IDENT are mapped. Any other number leaves the
+                            ' current render mode in place.
                             Select Case intTextMode
-                                Case 0 'Default Value
+                                Case eIMPEDANCE_TEXT_RENDER_MODE.COPPER 'Default Value
                                     Me.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER
-                                Case 1
+                                Case eIMPEDANCE_TEXT_RENDER_MODE.IDENT
                                     Me.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT
                             End Select
 

@@ -754,9 +754,9 @@ Partial Public Class CCouponEngine
     ''' <summary>
     ''' Collects the reference layers for a signal layer by walking LayersList outward in stack
     ''' order, first toward index 0 and then toward the end. STYLE1M and STYLE_ATLAS_DELTA_L4_FINAL
-    ''' collect every mixed layer they pass until the first layer of LayerType 2, which is added and
-    ''' ends that direction. STYLE_ATLAS_SPP never stops, so it collects every LayerType 2 or mixed
-    ''' layer in that direction. Other styles take only the nearest LayerType 2 layer or mixed layer
+    ''' collect every mixed layer they pass until the first PLANE layer, which is added and
+    ''' ends that direction. STYLE_ATLAS_SPP never stops, so it collects every PLANE or mixed
+    ''' layer in that direction. Other styles take only the nearest PLANE layer or mixed layer
     ''' processed as plane.
     ''' </summary>
     Public Function GetRefPlaneLayersList(pintStructureSignalLayer As Integer) As List(Of Integer)
@@ -784,7 +784,7 @@ Partial Public Class CCouponEngine
 
                 If blnRefPlaneAbove = False Then
                     If CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M Then
-                        If objLayer.LayerType = 2 Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneAbove = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                             Exit For
@@ -796,7 +796,7 @@ Partial Public Class CCouponEngine
                             End If
                         End If
                     ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
-                        If objLayer.LayerType = 2 Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneAbove = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                             Exit For
@@ -810,13 +810,13 @@ Partial Public Class CCouponEngine
 
 
                     ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
-                        If objLayer.LayerType = 2 OrElse IsMixedlayer(objLayer.LayerNumber) Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse IsMixedlayer(objLayer.LayerNumber) Then
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                         Else
                             'nothing
                         End If
                     Else
-                        If objLayer.LayerType = 2 OrElse IsMixedLayerProcessedAsPlane(objLayer.LayerNumber) = True Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse IsMixedLayerProcessedAsPlane(objLayer.LayerNumber) = True Then
                             blnRefPlaneAbove = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                             Exit For
@@ -836,7 +836,7 @@ Partial Public Class CCouponEngine
 
                 If blnRefPlaneBelow = False Then
                     If CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M Then
-                        If objLayer.LayerType = 2 Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneBelow = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                             Exit For
@@ -848,7 +848,7 @@ Partial Public Class CCouponEngine
                             End If
                         End If
                     ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
-                        If objLayer.LayerType = 2 Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneBelow = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                             Exit For
@@ -860,13 +860,13 @@ Partial Public Class CCouponEngine
                             End If
                         End If
                     ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
-                        If objLayer.LayerType = 2 OrElse IsMixedlayer(objLayer.LayerNumber) Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse IsMixedlayer(objLayer.LayerNumber) Then
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                         Else
                             'nothing
                         End If
                     Else
-                        If objLayer.LayerType = 2 OrElse IsMixedLayerProcessedAsPlane(objLayer.LayerNumber) = True Then
+                        If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse IsMixedLayerProcessedAsPlane(objLayer.LayerNumber) = True Then
                             blnRefPlaneBelow = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                             Exit For

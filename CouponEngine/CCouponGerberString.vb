@@ -250,17 +250,17 @@ Public NotInheritable Class CCouponGerberString
     ''' </summary>
     Public Sub Draw(ByRef pgfx As Graphics, ByRef pCouponEngine As CCouponEngine, ByVal pintTextRenderMode As Integer)
 
-        ' Highlight takes precedence over the render mode. For a render mode other than 0 or 1,
+        ' Highlight takes precedence over the render mode. For a render mode other than COPPER or IDENT,
         ' the pen keeps the colour it last had, which is white before the first draw.
         If _blnIsHighlighted = True Then
             _clrThicknessPen.Color = pCouponEngine.Color_Coupon_Structure_Highlight
-        ElseIf pintTextRenderMode = 0 Then
+        ElseIf pintTextRenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
             If _eTextDrawMode = eTEXT_DRAW_MODE.POSITIVE Then
                 _clrThicknessPen.Color = pCouponEngine.Color_Coupon_Copper
             Else
                 _clrThicknessPen.Color = pCouponEngine.Color_Coupon_AntiPad_AntiTrace
             End If
-        ElseIf pintTextRenderMode = 1 Then
+        ElseIf pintTextRenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT Then
             _clrThicknessPen.Color = pCouponEngine.Color_Coupon_Ident
         End If
 
@@ -276,7 +276,7 @@ Public NotInheritable Class CCouponGerberString
     End Sub
 
     ''' <summary>
-    ''' Polarity is not consulted here: render mode 0 always uses traceColor, whatever TextDrawMode
+    ''' Polarity is not consulted here: render mode COPPER always uses traceColor, whatever TextDrawMode
     ''' is.
     ''' </summary>
     Public Sub DrawTransparencyMode(ByRef pgfx As Graphics, ByRef traceColor As Color, ByRef identColor As Color,
@@ -286,9 +286,9 @@ Public NotInheritable Class CCouponGerberString
             ' An alpha of 128 out of 255 gives about 50% opacity and replaces the alpha of the
             ' colour passed in.
             _clrThicknessPen.Color = Color.FromArgb(128, traceHighlightColor)
-        ElseIf pintTextRenderMode = 0 Then
+        ElseIf pintTextRenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
             _clrThicknessPen.Color = Color.FromArgb(128, traceColor)
-        ElseIf pintTextRenderMode = 1 Then
+        ElseIf pintTextRenderMode = eIMPEDANCE_TEXT_RENDER_MODE.IDENT Then
             _clrThicknessPen.Color = Color.FromArgb(128, identColor)
         End If
 

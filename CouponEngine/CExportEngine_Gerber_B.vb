@@ -1656,7 +1656,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             ' into the spare slot at UBound and the array is then grown by one, so the code
             ' a_intDCode now belongs to this aperture. The same code must be given to the pad
             ' entry below before the counter advances.
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_AntiPads.Item(intCount).PadSize.Width
@@ -1725,7 +1725,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         For intCount = 0 To List_CoplanarGroundPads.Count - 1
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(List_CoplanarGroundPads.Item(intCount).PadSize, List_CoplanarGroundPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_CoplanarGroundPads.Item(intCount).PadSize.Width
@@ -1803,7 +1803,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                           List_SignalPads.Item(intCount).PadSize.Height + _CEngineRef.Soldermask_Pad_Oversize), _
                                           List_SignalPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_SignalPads.Item(intCount).PadShape
@@ -1849,7 +1849,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                           List_GroundPads.Item(intCount).PadSize.Height + _CEngineRef.Soldermask_Pad_Oversize), _
                                           List_GroundPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_GroundPads.Item(intCount).PadSize.Width + _CEngineRef.Soldermask_Pad_Oversize
@@ -1895,7 +1895,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                           List_CoplanarGroundPads.Item(intCount).PadSize.Height + _CEngineRef.Soldermask_Pad_Oversize), _
                                           List_CoplanarGroundPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_CoplanarGroundPads.Item(intCount).PadSize.Width + _CEngineRef.Soldermask_Pad_Oversize
@@ -1941,7 +1941,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                                           List_GroundContactPads.Item(intCount).PadSize.Height + _CEngineRef.Soldermask_Pad_Oversize), _
                                                           List_GroundContactPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_GroundContactPads.Item(intCount).PadShape
@@ -1990,7 +1990,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                           List_Holes.Item(intCount).HoleSize.Height + _CEngineRef.Soldermask_Pad_Oversize), _
                                           List_Holes.Item(intCount).HoleShape)
 
-                If intPad_dcode = -1 Then
+                If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                     'if the traces are not already in the project add the tracesthat are to be added to the new array position
                     _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                     _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_Holes(intCount).HoleSize.Width + _CEngineRef.Soldermask_Pad_Oversize
@@ -2067,7 +2067,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                           List_GroundContactTraces.Item(intCount).TraceWidth + _CEngineRef.Soldermask_Pad_Oversize), _
                                           List_GroundContactTraces.Item(intCount).TracePenShape)
 
-            If intTrace_dcode = -1 Then
+            If intTrace_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_GroundContactTraces.Item(intCount).TracePenShape
@@ -2132,7 +2132,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(List_SignalPads.Item(intCount).PadSize, _
                                                             List_SignalPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
 
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
@@ -2246,7 +2246,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(List_GroundPads.Item(intCount).PadSize, _
                                                             List_GroundPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_GroundPads.Item(intCount).PadShape
@@ -2307,7 +2307,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(List_GroundContactPads.Item(intCount).PadSize, _
                                                             List_GroundContactPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_GroundContactPads.Item(intCount).PadShape
@@ -2368,7 +2368,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(List_Holes.Item(intCount).HoleSize, _
                                                             List_Holes.Item(intCount).HoleShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_Holes.Item(intCount).HoleShape
@@ -2437,7 +2437,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
         For intCount = 0 To List_thievingPads.Count - 1
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(List_thievingPads.Item(intCount).PadSize, List_thievingPads.Item(intCount).PadShape)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_thievingPads.Item(intCount).PadShape
@@ -2501,7 +2501,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intLine_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_outline.Item(intCount).OutlineWidth, _
                                 List_outline.Item(intCount).OutlineWidth), List_outline.Item(intCount).OutlinePenShape)
 
-            If intLine_dcode = -1 Then
+            If intLine_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).Shape = List_outline.Item(intCount).OutlinePenShape
@@ -2568,7 +2568,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intTrace_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_AntiTraces.Item(intCount).AntiTraceWidth, _
                                     List_AntiTraces.Item(intCount).AntiTraceWidth), List_AntiTraces.Item(intCount).AntiTracePenShape)
 
-            If intTrace_dcode = -1 Then
+            If intTrace_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_AntiTraces.Item(intCount).AntiTraceWidth
@@ -2633,7 +2633,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intTrace_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_GroundContactTraces.Item(intCount).TraceWidth, _
                                     List_GroundContactTraces.Item(intCount).TraceWidth), List_GroundContactTraces.Item(intCount).TracePenShape)
 
-            If intTrace_dcode = -1 Then
+            If intTrace_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_GroundContactTraces.Item(intCount).TraceWidth
@@ -2698,7 +2698,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intTrace_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_Traces.Item(intCount).TraceWidth, _
                         List_Traces.Item(intCount).TraceWidth), List_Traces.Item(intCount).TracePenShape)
 
-            If intTrace_dcode = -1 Then
+            If intTrace_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 'if the traces are not already in the project add the tracesthat are to be added to the new array position
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_Traces.Item(intCount).TraceWidth
@@ -2763,7 +2763,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intCrosshair_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_CrossHairLine.Item(intCount).LineWidth, _
                         List_CrossHairLine.Item(intCount).LineWidth), List_CrossHairLine.Item(intCount).TracePenShape)
 
-            If intCrosshair_dcode = -1 Then
+            If intCrosshair_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_CrossHairLine.Item(intCount).LineWidth
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Height = List_CrossHairLine.Item(intCount).LineWidth
@@ -2817,7 +2817,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intTrace_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_Planes.Item(intCount).PlaneLength, _
                         List_Planes.Item(intCount).PlaneWidth), List_Planes.Item(intCount).PlanePenShape)
 
-            If intTrace_dcode = -1 Then
+            If intTrace_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_Planes.Item(intCount).PlaneLength
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Height = List_Planes.Item(intCount).PlaneWidth
@@ -2871,7 +2871,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
             intPad_dcode = CheckAperture_DCode_AlreadyAdded(New SizeF(List_Planes.Item(intCount).PlaneLength, _
                         List_Planes.Item(intCount).PlaneWidth), eGERBER_APERTURE_SHAPE.RECTANGLE)
 
-            If intPad_dcode = -1 Then
+            If intPad_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = List_Planes.Item(intCount).PlaneLength
                 _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Height = List_Planes.Item(intCount).PlaneWidth
@@ -2924,7 +2924,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                                                                            CouponGerberString.LineStrokeWidth), _
                                                                            CouponGerberString.LinePenShape)
 
-                If intText_dcode = -1 Then
+                If intText_dcode = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
                     _apertures_DCode_Array(UBound(_apertures_DCode_Array)).DCode = "D" & CStr(a_intDCode)
                     _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Width = CouponGerberString.LineStrokeWidth
                     _apertures_DCode_Array(UBound(_apertures_DCode_Array)).ApertureSize.Height = CouponGerberString.LineStrokeWidth
@@ -2989,7 +2989,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
 
         Dim intCount As Integer
         'index of the aperture that already has the requested size and shape, -1 if there is none
-        Dim intFoundDCode As Integer = -1
+        Dim intFoundDCode As Integer = CInt(eGERBER_RETURN_CODES.NO_APERTURE_FOUND)
         'search the aperture information array looking for an existing entry that has the same size and shape
         For intCount = 0 To UBound(_apertures_DCode_Array)
             ' Sizes are compared with exact Single equality. Two widths that should be equal but

@@ -123,7 +123,7 @@ Public Class CExportEngine_NCDrill
             ' Sizes match only when width and height are exactly equal; the first match wins.
             Dim intIndex As Integer = Aperture_TCode_AlreadyAdded(tHolesList(intHole).HoleSize)
             ' Check if the aperture is already added to the array
-            If intIndex = -1 Then
+            If intIndex = CInt(MConstants_MISC.eGERBER_RETURN_CODES.NO_APERTURE_FOUND) Then
 
                 ' The new aperture goes into the empty trailing slot, which is then replaced by a
                 ' fresh one.
@@ -187,7 +187,7 @@ Public Class CExportEngine_NCDrill
     End Function
     Private Function Aperture_TCode_AlreadyAdded(ByVal a_aperturesize As SizeF) As Integer
 
-        Dim ret_intIndex As Integer = -1
+        Dim ret_intIndex As Integer = CInt(MConstants_MISC.eGERBER_RETURN_CODES.NO_APERTURE_FOUND)
         For i As Integer = 0 To UBound(_apertures_TCode_Array)
             If _apertures_TCode_Array(i).ApertureSize.Width = a_aperturesize.Width AndAlso _
             _apertures_TCode_Array(i).ApertureSize.Height = a_aperturesize.Height Then

@@ -450,7 +450,7 @@ End Property
         Dim c As Char
         ' Maps a cell of 25 font units onto a_sngTextSize. At size 50 the factor is 2, so a Y
         ' of 24 becomes 48.
-        Dim sngCharacterScaleFactor As Single = a_sngTextSize / 25.0!
+        Dim sngCharacterScaleFactor As Single = a_sngTextSize / _intCHARACTER_RESOLUTION
         Dim sngCurrentCharacterPosition As Single = 0.0!
         For i As Integer = 0 To chars.Length - 1
             c = chars(i)
