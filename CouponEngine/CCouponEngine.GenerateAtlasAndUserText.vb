@@ -52,9 +52,7 @@ Partial Public Class CCouponEngine
 
         Dim TextAsString As String = UserCouponText.ToString
 
-        Dim GerberStringSize As SizeF = CouponFont.Get_Gerber_String_Size(TextAsString, UserCouponTextSize, UserCouponTextAdditionalCharacterSpacing)
-
-        Return GerberStringSize
+        Return CouponFont.Get_Gerber_String_Size(TextAsString, UserCouponTextSize, UserCouponTextAdditionalCharacterSpacing)
 
     End Function
 

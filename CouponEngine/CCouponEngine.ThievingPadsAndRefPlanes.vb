@@ -163,8 +163,8 @@ Partial Public Class CCouponEngine
         Style2and3_AdditionalCheck = pblnPadIsInRegion
 
         'if style 2 or style 3, if a layer has no ground pads on it, dont show text on inner layers
-        If CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE2 _
-            OrElse CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE3 Then
+        If Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE2 _
+            OrElse Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE3 Then
 
             If IsInnerLayer(currentLayer) Then
                 If STYLE2_3_ShowImpedanceTextOnInnerLayers = True Then
@@ -179,7 +179,7 @@ Partial Public Class CCouponEngine
                     End If
                 End If
             End If
-        ElseIf CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1 Then
+        ElseIf Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1 Then
             If IsInnerLayer(currentLayer) Then
                 If STYLE1_ShowImpedanceTextOnInnerLayers = True Then
                     If region.RegionType = eREGIONTYPE.IMPEDANCETEXTAREA Then
@@ -193,7 +193,7 @@ Partial Public Class CCouponEngine
                     End If
                 End If
             End If
-        ElseIf CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M Then
+        ElseIf Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M Then
             If IsInnerLayer(currentLayer) Then
                 If STYLE1M_ShowImpedanceTextOnInnerLayers = True Then
                     If region.RegionType = eREGIONTYPE.IMPEDANCETEXTAREA Then
@@ -783,7 +783,7 @@ Partial Public Class CCouponEngine
                 objLayer = StackupRef.LayersList(intRefIndex)
 
                 If blnRefPlaneAbove = False Then
-                    If CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M Then
+                    If Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M Then
                         If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneAbove = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
@@ -795,7 +795,7 @@ Partial Public Class CCouponEngine
                                 'nothing
                             End If
                         End If
-                    ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
+                    ElseIf Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
                         If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneAbove = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
@@ -809,7 +809,7 @@ Partial Public Class CCouponEngine
                         End If
 
 
-                    ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
+                    ElseIf Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
                         If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse IsMixedlayer(objLayer.LayerNumber) Then
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                         Else
@@ -835,7 +835,7 @@ Partial Public Class CCouponEngine
                 objLayer = StackupRef.LayersList(intRefIndex)
 
                 If blnRefPlaneBelow = False Then
-                    If CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M Then
+                    If Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M Then
                         If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneBelow = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
@@ -847,7 +847,7 @@ Partial Public Class CCouponEngine
                                 'nothing
                             End If
                         End If
-                    ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
+                    ElseIf Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
                         If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                             blnRefPlaneBelow = True
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
@@ -859,7 +859,7 @@ Partial Public Class CCouponEngine
                                 'nothing
                             End If
                         End If
-                    ElseIf CType(Current_Coupon_Style_Used, MConstants_MISC.eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
+                    ElseIf Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP Then
                         If objLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse IsMixedlayer(objLayer.LayerNumber) Then
                             intReferencePlaneLayersList.Add(objLayer.LayerNumber)
                         Else
@@ -1066,7 +1066,7 @@ Partial Public Class CCouponEngine
         GetNextUpperReferencePlane = 0
 
         For intUpperLayerIndex As Integer = pintSignalLayer - 1 To 1 Step -1
-            If CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M OrElse CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
+            If Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M OrElse Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
                 If IsPlaneLayer(intUpperLayerIndex) OrElse IsMixedlayer(intUpperLayerIndex) Then
                     GetNextUpperReferencePlane = intUpperLayerIndex
                     Exit For
@@ -1094,7 +1094,7 @@ Partial Public Class CCouponEngine
         GetNextLowerReferencePlane = 0
 
         For intLowerLayerIndex As Integer = pintSignalLayer + 1 To intLastLayerNum Step 1
-            If CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE1M OrElse CType(Current_Coupon_Style_Used, eCOUPONSTYLE) = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
+            If Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M OrElse Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then
                 If IsPlaneLayer(intLowerLayerIndex) OrElse IsMixedlayer(intLowerLayerIndex) Then
                     GetNextLowerReferencePlane = intLowerLayerIndex
                     Exit For

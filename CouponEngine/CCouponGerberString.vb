@@ -318,7 +318,7 @@ Public NotInheritable Class CCouponGerberString
         ' The extents are listed in the order left, bottom, right, top.
         s += String.Format("Extents = {0}, {1}, {2}, {3}, ", _sngLeftExtent, _sngBottomExtent, _sngRightExtent, _sngTopExtent)
         'Show results in string format.
-        Return s.ToString
+        Return s
     End Function
 
 End Class

@@ -135,7 +135,7 @@ End Sub
         strString += "Shape=" & PadShape.ToString & delim
         strString += "Size=" & PadSize.ToString & delim
         strString += "Orientation=" & PadOrientation.ToString & delim
-        Return strString.ToString
+        Return strString
     End Function
     ''' <summary>
     ''' The SmoothingMode set here stays on pgfx, so the caller's later drawing inherits it. A

@@ -127,7 +127,7 @@ Public Class CCouponGroundContactTrace
         strResult = strResult & "Start=" & StartPoint.ToString() & strSeparator
         strResult = strResult & "End=" & EndPoint.ToString() & strSeparator
         strResult = strResult & "Width=" & TraceWidth.ToString() & strSeparator
-        Return strResult.ToString()
+        Return strResult
     End Function
 
     ''' <summary>

@@ -154,7 +154,7 @@ Public NotInheritable Class CCouponPad_Antipad
          "Shape=" & PadShape.ToString & strSpacer & _
          "Size=" & PadSize.ToString & strSpacer & ""
 
-        Return strReturn.ToString
+        Return strReturn
     End Function
 
 

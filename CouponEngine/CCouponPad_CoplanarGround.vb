@@ -146,7 +146,7 @@ Public NotInheritable Class CCouponPad_CoplanarGround
          "Size=" & PadSize.ToString & strSpacer & _
          "Radius=" & PadRadius
 
-        Return strReturn.ToString
+        Return strReturn
     End Function
 
 

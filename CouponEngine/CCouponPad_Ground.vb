@@ -164,7 +164,7 @@ Public NotInheritable Class CCouponPad_Ground
          "Shape=" & PadShape.ToString & strSpacer & _
          "Size=" & PadSize.ToString & strSpacer & ""
 
-        Return strReturn.ToString
+        Return strReturn
     End Function
 
 

@@ -165,7 +165,7 @@ Public NotInheritable Class CCouponPad_Thieving
         ls_FriendlyOutput = ls_FriendlyOutput & "Layer=" & PadLayer & ls_spacer
         ls_FriendlyOutput = ls_FriendlyOutput & "PadType=" & PadType.ToString & ls_spacer
         ls_FriendlyOutput = ls_FriendlyOutput & "Position=" & PadCenterPoint.ToString & ls_spacer
-        Return ls_FriendlyOutput.ToString
+        Return ls_FriendlyOutput
     End Function
 
 #End Region

@@ -32,7 +32,7 @@ Public NotInheritable Class CCouponPlane
         ' The center lies half the width to the right of StartPoint at the same Y, so the plane is
         ' centered vertically on StartPoint.Y. Example: a start of (0,1), width 4 and height 0.5
         ' give a center of (2,1) and a fill from (0,0.75) to (4,1.25).
-        CenterPoint = New PointF(CSng(StartPoint.X + (psngWidth / 2)), StartPoint.Y)
+        CenterPoint = New PointF(StartPoint.X + (psngWidth / 2), StartPoint.Y)
         PlaneWidth = psngHeight
         PlaneLength = psngWidth
         _planePenShape = eLINE_PEN_SHAPE.SQUARE

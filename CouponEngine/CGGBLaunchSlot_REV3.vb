@@ -83,9 +83,7 @@ Public NotInheritable Class CGGBLaunchSlotCollection_REV3
     End Property
 
     Public Function Add(ByVal Item As CGGBLaunchSlot_REV3) As Integer
-        Dim intIndex As Integer
-        intIndex = List.Add(Item)
-        Return intIndex
+        Return List.Add(Item)
     End Function
 
     Public Sub Insert(ByVal Index As Integer, ByVal Item As CGGBLaunchSlot_REV3)
@@ -113,8 +111,7 @@ Public NotInheritable Class CGGBLaunchSlotCollection_REV3
 
     Public Function IsSlotOccupied_BySlotNumber(ByVal pintSlotIndex As Integer) As Integer
         ' No -1 fallback here: an index outside 0 to Count-1 throws from the underlying list.
-        Dim intSlotStatus As Integer = Me.Item(pintSlotIndex).Occupied
-        Return intSlotStatus
+        Return Me.Item(pintSlotIndex).Occupied
     End Function
 
 End Class

@@ -30,9 +30,7 @@ Public NotInheritable Class CTrig2
     ''' </summary>
     Public Function Calc_Hypotenuse_MidPoint(ByVal ppnt_A As PointF, ByVal ppnt_B As PointF) As PointF
 
-        Dim pntMidPoint As New PointF((ppnt_A.X + ppnt_B.X) / 2.0F, (ppnt_A.Y + ppnt_B.Y) / 2.0F)
-
-        Return pntMidPoint
+        Return New PointF((ppnt_A.X + ppnt_B.X) / 2.0F, (ppnt_A.Y + ppnt_B.Y) / 2.0F)
 
     End Function
 #End Region

@@ -180,7 +180,7 @@ Public NotInheritable Class CCouponTrace
         _szResult = _szResult & "End=" & EndPoint.ToString & szBreak
         _szResult = _szResult & "Width=" & TraceWidth.ToString & szBreak
 
-        Return (_szResult.ToString)
+        Return (_szResult)
     End Function
 
 
