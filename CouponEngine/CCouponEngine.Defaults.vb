@@ -27,7 +27,7 @@ Partial Public Class CCouponEngine
             Case CUnits.eUNITS.MICRONS : f_DefaultSizeConst = 25.4F * 1000.0F
             Case CUnits.eUNITS.MM : f_DefaultSizeConst = 25.4F
             Case CUnits.eUNITS.MILS : f_DefaultSizeConst = 1000.0F
-            ' PIXELS uses the same factor as INCHES, so pixel defaults are the same numbers as the
+            ' PIXEL uses the same factor as INCH, so pixel defaults are the same numbers as the
             ' inch defaults.
             Case CUnits.eUNITS.PIXEL : f_DefaultSizeConst = 1.0F
         End Select

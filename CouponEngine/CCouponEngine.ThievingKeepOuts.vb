@@ -446,7 +446,7 @@ Partial Public Class CCouponEngine
 
     ''' <summary>
     ''' Returns the layer numbers reached by walking the stackup records both ways from
-    ''' pintCurrentLayer, sorted by layer number. A dielectric record ends each walk. Signal layers
+    ''' pintCurrentLayer, sorted by layer number. A PLANE record ends each walk. Signal layers
     ''' and mixed layers processed as signals are added, and the walk goes on past them. If
     ''' pintCurrentLayer is not in the stackup, mIntL0 stays 0 and the walk starts as if it were the
     ''' bottom record, yet pintCurrentLayer is still in the result.
@@ -486,7 +486,7 @@ Partial Public Class CCouponEngine
                 'Get the layer assocaited with the current Stackup record
                 Dim mLayerUnderTest As Integer = StackupRef.LayersList(ctr).LayerNumber  'The layer number of the layer under test
                 Dim mLayerType As CConstants.eLAYERTYPE = StackupRef.LayersList(ctr).LayerType
-                ' The dielectric record is the boundary. With pblnIncludeRefs it is reported
+                ' The PLANE record is the boundary. With pblnIncludeRefs it is reported
                 ' itself before the walk stops.
                 If mLayerType = CConstants.eLAYERTYPE.PLANE Then
                     If pblnIncludeRefs Then
@@ -603,7 +603,7 @@ Partial Public Class CCouponEngine
     ''' Walks both ways from the structure's SignalLayer1. A mixed plane that
     ''' LayerIsStructureRefPlane reports as a reference of this structure ends the walk, and is
     ''' added only with pblnIncludeRefs. Any other mixed plane counts as influenced and the walk
-    ''' continues. Record types other than dielectric, signal and PLANE_LAYER_MIXED match no Case
+    ''' continues. Record types other than PLANE, SIGNAL and MIXED match no Case
     ''' and are passed over. If the signal layer is not found, the walk starts from the bottom
     ''' record.
     ''' </summary>
@@ -700,7 +700,7 @@ Partial Public Class CCouponEngine
     End Function
 
     ''' <summary>
-    ''' Works like the Style1M walk but has no pblnIncludeRefs. Dielectric records and reference
+    ''' Works like the Style1M walk but has no pblnIncludeRefs. PLANE records and reference
     ''' mixed planes end the walk without being added, and a mixed plane in the first or last
     ''' stackup record is never added.
     ''' </summary>
@@ -803,10 +803,10 @@ Partial Public Class CCouponEngine
     Private Sub Transform_Region_Thou_Scale(ByRef pKeepOutRegion As Region)
 
         ' The region is scaled in place about the origin, so position changes as well as size. The
-        ' factors are Milli 39.3701, Microns 0.0393701, Thou 1 and Inch 1000, the same scale
+        ' factors are MM 39.3701, MICRONS 0.0393701, MILS 1 and INCH 1000, the same scale
         ' Generate_Copper_Thieving_For_Layers applies to the thieving pad rectangles tested against
         ' these regions. For example, a 2 by 2 mm square at (1, 1) becomes 78.74 by 78.74 at
-        ' (39.37, 39.37) under Milli. A Units value with no Case leaves the region unchanged.
+        ' (39.37, 39.37) under MM. A Units value with no Case leaves the region unchanged.
         Dim mTransformMatrix As Drawing2D.Matrix
 
         'All rectangles (regions) are built in the local units specified by the user (on the

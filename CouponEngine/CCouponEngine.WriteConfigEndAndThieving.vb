@@ -245,7 +245,7 @@ Partial Public Class CCouponEngine
         lst_pintLayers_of_influence = New List(Of Integer)
         If CopperThievingApply_On_All_Layers = True Then
             For Each layer As StackLayerData.CLayer In StackupRef.LayersList
-                ' BOUNDARY layers are always padded. Any other layer is padded only when it is a
+                ' SIGNAL layers are always padded. Any other layer is padded only when it is a
                 ' mixed layer processed as a signal layer.
                 If Not layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                     If Not IsMixedLayerProcessedAsSignal(layer.LayerNumber) Then
@@ -297,7 +297,7 @@ Partial Public Class CCouponEngine
                 End If
 
             End If
-' The last layer uses the same BOUNDARY or mixed-as-signal rule as the first layer.
+' The last layer uses the same SIGNAL or mixed-as-signal rule as the first layer.
 CHECK_LAST_LAYER:
             If Not lastlayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                 If Not IsMixedLayerProcessedAsSignal(lastlayer.LayerNumber) Then
@@ -363,7 +363,7 @@ CHECK_LAST_LAYER:
             ' Without all-layers mode, inner layers are skipped and only outer layers go on to the
             ' type checks below.
             If IsInnerLayer(layer.LayerNumber) = True And CopperThievingApply_On_All_Layers = False Then Continue For
-            ' BOUNDARY layers are always padded once they pass the check above.
+            ' SIGNAL layers are always padded once they pass the check above.
             If layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL Then
                 If CopperThieving_Alternating_Pattern = False Then
                     'Generate the Pads Grid
@@ -379,7 +379,7 @@ CHECK_LAST_LAYER:
             ElseIf layer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
                 ' For plane layers, the structure's signal layer gets pads unless the structure is
                 ' any coplanar-waveguide type. The structure's reference plane gets none, and any
-                ' other plane gets pads. Layers that are neither BOUNDARY nor PLANE get no pads
+                ' other plane gets pads. Layers that are neither SIGNAL nor PLANE get no pads
                 ' here.
                 If LayerIsStructureSignalLayer(layer.LayerNumber, pintStructureIndex) Then
                     If ControlledImpedanceStructures.CStructuresMain.IsTypeAnyCoplanarWaveguide(enumStructureType) = True Then
