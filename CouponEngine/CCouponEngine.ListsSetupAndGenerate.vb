@@ -190,11 +190,11 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_FileExtension)
         End Get
-        Set(ByVal sngGerberExport_A_FileExtension As String)
+        Set(ByVal strGerberExport_A_FileExtension As String)
             ' VB string <> treats Nothing and "" as equal. Switching between them does not mark
             ' the data changed.
-            If _strGerberExport_A_FileExtension <> sngGerberExport_A_FileExtension Then
-                _strGerberExport_A_FileExtension = sngGerberExport_A_FileExtension
+            If _strGerberExport_A_FileExtension <> strGerberExport_A_FileExtension Then
+                _strGerberExport_A_FileExtension = strGerberExport_A_FileExtension
                 _blnDataHasChanged = True
             End If
         End Set
@@ -204,9 +204,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_Layer_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_Layer_Suffix As String)
-            If _strGerberExport_A_Layer_Suffix <> sngGerberExport_A_Layer_Suffix Then
-                _strGerberExport_A_Layer_Suffix = sngGerberExport_A_Layer_Suffix
+        Set(ByVal strGerberExport_A_Layer_Suffix As String)
+            If _strGerberExport_A_Layer_Suffix <> strGerberExport_A_Layer_Suffix Then
+                _strGerberExport_A_Layer_Suffix = strGerberExport_A_Layer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -215,9 +215,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_SoldermaskUpper_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_SoldermaskLayer_Suffix As String)
-            If _strGerberExport_A_SoldermaskUpper_Suffix <> sngGerberExport_A_SoldermaskLayer_Suffix Then
-                _strGerberExport_A_SoldermaskUpper_Suffix = sngGerberExport_A_SoldermaskLayer_Suffix
+        Set(ByVal strGerberExport_A_SoldermaskLayer_Suffix As String)
+            If _strGerberExport_A_SoldermaskUpper_Suffix <> strGerberExport_A_SoldermaskLayer_Suffix Then
+                _strGerberExport_A_SoldermaskUpper_Suffix = strGerberExport_A_SoldermaskLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -226,9 +226,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_SoldermaskLower_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_SoldermaskLayer_Suffix As String)
-            If _strGerberExport_A_SoldermaskLower_Suffix <> sngGerberExport_A_SoldermaskLayer_Suffix Then
-                _strGerberExport_A_SoldermaskLower_Suffix = sngGerberExport_A_SoldermaskLayer_Suffix
+        Set(ByVal strGerberExport_A_SoldermaskLayer_Suffix As String)
+            If _strGerberExport_A_SoldermaskLower_Suffix <> strGerberExport_A_SoldermaskLayer_Suffix Then
+                _strGerberExport_A_SoldermaskLower_Suffix = strGerberExport_A_SoldermaskLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -237,9 +237,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_CoverlayUpper_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_CoverlayLayer_Suffix As String)
-            If _strGerberExport_A_CoverlayUpper_Suffix <> sngGerberExport_A_CoverlayLayer_Suffix Then
-                _strGerberExport_A_CoverlayUpper_Suffix = sngGerberExport_A_CoverlayLayer_Suffix
+        Set(ByVal strGerberExport_A_CoverlayLayer_Suffix As String)
+            If _strGerberExport_A_CoverlayUpper_Suffix <> strGerberExport_A_CoverlayLayer_Suffix Then
+                _strGerberExport_A_CoverlayUpper_Suffix = strGerberExport_A_CoverlayLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -248,9 +248,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_CoverlayLower_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_CoverlayLayer_Suffix As String)
-            If _strGerberExport_A_CoverlayLower_Suffix <> sngGerberExport_A_CoverlayLayer_Suffix Then
-                _strGerberExport_A_CoverlayLower_Suffix = sngGerberExport_A_CoverlayLayer_Suffix
+        Set(ByVal strGerberExport_A_CoverlayLayer_Suffix As String)
+            If _strGerberExport_A_CoverlayLower_Suffix <> strGerberExport_A_CoverlayLayer_Suffix Then
+                _strGerberExport_A_CoverlayLower_Suffix = strGerberExport_A_CoverlayLayer_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -259,9 +259,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_Drills_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_Drills_Suffix As String)
-            If _strGerberExport_A_Drills_Suffix <> sngGerberExport_A_Drills_Suffix Then
-                _strGerberExport_A_Drills_Suffix = sngGerberExport_A_Drills_Suffix
+        Set(ByVal strGerberExport_A_Drills_Suffix As String)
+            If _strGerberExport_A_Drills_Suffix <> strGerberExport_A_Drills_Suffix Then
+                _strGerberExport_A_Drills_Suffix = strGerberExport_A_Drills_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -270,9 +270,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_CouponOutline_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_CouponOutline_Suffix As String)
-            If _strGerberExport_A_CouponOutline_Suffix <> sngGerberExport_A_CouponOutline_Suffix Then
-                _strGerberExport_A_CouponOutline_Suffix = sngGerberExport_A_CouponOutline_Suffix
+        Set(ByVal strGerberExport_A_CouponOutline_Suffix As String)
+            If _strGerberExport_A_CouponOutline_Suffix <> strGerberExport_A_CouponOutline_Suffix Then
+                _strGerberExport_A_CouponOutline_Suffix = strGerberExport_A_CouponOutline_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -281,9 +281,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_IdentUpper_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_IdentUpper_Suffix As String)
-            If _strGerberExport_A_IdentUpper_Suffix <> sngGerberExport_A_IdentUpper_Suffix Then
-                _strGerberExport_A_IdentUpper_Suffix = sngGerberExport_A_IdentUpper_Suffix
+        Set(ByVal strGerberExport_A_IdentUpper_Suffix As String)
+            If _strGerberExport_A_IdentUpper_Suffix <> strGerberExport_A_IdentUpper_Suffix Then
+                _strGerberExport_A_IdentUpper_Suffix = strGerberExport_A_IdentUpper_Suffix
                 _blnDataHasChanged = True
             End If
         End Set
@@ -292,9 +292,9 @@ Partial Public Class CCouponEngine
         Get
             Return (_strGerberExport_A_IdentLower_Suffix)
         End Get
-        Set(ByVal sngGerberExport_A_IdentLower_Suffix As String)
-            If _strGerberExport_A_IdentLower_Suffix <> sngGerberExport_A_IdentLower_Suffix Then
-                _strGerberExport_A_IdentLower_Suffix = sngGerberExport_A_IdentLower_Suffix
+        Set(ByVal strGerberExport_A_IdentLower_Suffix As String)
+            If _strGerberExport_A_IdentLower_Suffix <> strGerberExport_A_IdentLower_Suffix Then
+                _strGerberExport_A_IdentLower_Suffix = strGerberExport_A_IdentLower_Suffix
                 _blnDataHasChanged = True
             End If
         End Set

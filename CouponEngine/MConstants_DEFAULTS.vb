@@ -569,7 +569,7 @@ Public Module MConstants_DEFAULTS
     Public Const _strDEFAULT_GERBERFILE_IDENT_SUFFIX_TOP As String = "_IDT"
     Public Const _strDEFAULT_GERBERFILE_IDENT_SUFFIX_BOTTOM As String = "_IDB"
     ''' <summary>
-    ''' Holds the leading dot. The export extension _sngDEFAULT_GERBEREXPORT_B_FILEEXTENSION is
+    ''' Holds the leading dot. The export extension _strDEFAULT_GERBEREXPORT_B_FILEEXTENSION is
     ''' "GER" without one, so the two are not interchangeable as written.
     ''' </summary>
     Public Const _strDEFAULT_GERBERFILE_EXTENSION As String = ".GER"
@@ -582,26 +582,23 @@ Public Module MConstants_DEFAULTS
 
 #Region "_Gerber Export"
     ' Debug/testing Constants (Gerber export)
-    Public Const _sngDEFAULT_GERBEREXPORT_B_TOPLAYER_FILENAME As String = "TOP"
-    ''' <summary>
-    ''' Like every export name in this region, this is a String despite its prefix.
-    ''' </summary>
-    Public Const _sngDEFAULT_GERBEREXPORT_B_BOTTOMLAYER_FILENAME As String = "SOLDER"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_INNERPLANELAYER_FILENAME As String = "GND_"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_INNERSIGNALLAYER_FILENAME As String = "SIG_"
+    Public Const _strDEFAULT_GERBEREXPORT_B_TOPLAYER_FILENAME As String = "TOP"
+    Public Const _strDEFAULT_GERBEREXPORT_B_BOTTOMLAYER_FILENAME As String = "SOLDER"
+    Public Const _strDEFAULT_GERBEREXPORT_B_INNERPLANELAYER_FILENAME As String = "GND_"
+    Public Const _strDEFAULT_GERBEREXPORT_B_INNERSIGNALLAYER_FILENAME As String = "SIG_"
 
     ' Suffix for Solder Mask Top and Bottom
-    Public Const _sngDEFAULT_GERBEREXPORT_B_SOLDERMASKUPPER_FILENAME As String = "SM_TOP"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_SOLDERMASKLOWER_FILENAME As String = "SM_BOTTOM"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_COVERLAYUPPER_FILENAME As String = "CL_TOP"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_COVERLAYLOWER_FILENAME As String = "CL_BOTTOM"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_COUPONOUTLINE_FILENAME As String = "OUTLINE"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_IDENT_TOP_FILENAME As String = "IDENT_TOP"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_IDENT_BOTTOM_FILENAME As String = "IDENT_BOTTOM"
-    Public Const _sngDEFAULT_GERBEREXPORT_B_DRILLS_FILENAME As String = "DRILLS"
+    Public Const _strDEFAULT_GERBEREXPORT_B_SOLDERMASKUPPER_FILENAME As String = "SM_TOP"
+    Public Const _strDEFAULT_GERBEREXPORT_B_SOLDERMASKLOWER_FILENAME As String = "SM_BOTTOM"
+    Public Const _strDEFAULT_GERBEREXPORT_B_COVERLAYUPPER_FILENAME As String = "CL_TOP"
+    Public Const _strDEFAULT_GERBEREXPORT_B_COVERLAYLOWER_FILENAME As String = "CL_BOTTOM"
+    Public Const _strDEFAULT_GERBEREXPORT_B_COUPONOUTLINE_FILENAME As String = "OUTLINE"
+    Public Const _strDEFAULT_GERBEREXPORT_B_IDENT_TOP_FILENAME As String = "IDENT_TOP"
+    Public Const _strDEFAULT_GERBEREXPORT_B_IDENT_BOTTOM_FILENAME As String = "IDENT_BOTTOM"
+    Public Const _strDEFAULT_GERBEREXPORT_B_DRILLS_FILENAME As String = "DRILLS"
 
     Public Const _blnDEFAULT_GERBEREXPORT_B_USEFILEEXENSION As Boolean = True
-    Public Const _sngDEFAULT_GERBEREXPORT_B_FILEEXTENSION As String = "GER"
+    Public Const _strDEFAULT_GERBEREXPORT_B_FILEEXTENSION As String = "GER"
 
 #End Region '"Gerber Defaults"
 
