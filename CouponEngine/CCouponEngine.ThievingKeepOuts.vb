@@ -77,7 +77,7 @@ Partial Public Class CCouponEngine
                     End If
                 End If
             Next
-            ' In TEXT mode this is called once per layer whether or not any string matched. Other
+            ' In COPPER mode this is called once per layer whether or not any string matched. Other
             ' render modes add no text keep-out at all.
             Call AddCopperThievingKeepOut_Region_MasterList(pDestinationMasterRegion, pDestinationMasterRegionClone, MConstants_MISC.eREGIONTYPE.IMPEDANCE_ID, pintLayerNumber)
         End If

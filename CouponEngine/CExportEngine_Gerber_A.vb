@@ -196,7 +196,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
                 End If
             Next
 
-            ' In TEXT mode, text is drawn into the copper file of its own layer. In IDENT mode it
+            ' In COPPER mode, text is drawn into the copper file of its own layer. In IDENT mode it
             ' goes into the ident files further down.
             If _CEngineRef.Text_RenderMode = eIMPEDANCE_TEXT_RENDER_MODE.COPPER Then
                 Dim strText As String = String.Empty

@@ -218,7 +218,7 @@ Partial Public Class frmMain
 
             ' REV1 and REV2 coupons are rebuilt by the REV3 generator, so regenerating an older
             ' GGB coupon produces the REV3 layout. In the no-layer or no-structure case the
-            ' recorded style also becomes ATLAS_GGB_SET2DIL_REV3.
+            ' recorded style also becomes STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3.
             Case eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL, eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_REV2
                 ' Loss coupon styles are generated only when LossCouponsEnabled is True. Otherwise
                 ' the current coupon is left as it is and only the validation after the Select
@@ -559,7 +559,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The no-data branch records STYLE_RIE_Style3_Style4, which ReGenerate maps back to this
+    ''' The no-data branch records STYLE_RIE, which ReGenerate maps back to this
     ''' method.
     ''' </summary>
     Friend Sub Generate_Coupon_Style_RIE()
