@@ -83,32 +83,32 @@ Public Class frmCITS_Export
             ' the part RemoveFileExtension returns. The converter receives this text file, not the
             ' .cif name.
             strFile = strFile.Replace(StringTools.CStringFunctions.RemoveFileExtension(strFile), StringTools.CStringFunctions.RemoveFileExtension(strFile) & ".txt")
-            Dim strweOb As New System.IO.StreamWriter(strFile)
+            Dim swCits As New System.IO.StreamWriter(strFile)
             Dim ret As Integer = 0
             Try
                 ' Board data goes first, followed by one record per structure.
-                _CITSBoard.WriteToFile(strweOb)
+                _CITSBoard.WriteToFile(swCits)
 
 
                 ' Coupon style 101 always writes in launch-pad order, whatever radio button is
                 ' checked.
                 If _CEngineRef.Current_Coupon_Style_Used = 101 Then
-                    WriteStructureCITS_Test_LaunchPadPriorityMode_For_Ingun(strweOb)
+                    WriteStructureCITS_Test_LaunchPadPriorityMode_For_Ingun(swCits)
                 Else
                     ' Styles other than 2 and 3 have no structure-type grouping, so they are
                     ' written in structure ID order.
                     If RadioButton_ID_Order.Checked Or Not _blnIsStyle2and3 Then
-                        WriteStructureCITS_Test_LayerPriorityMode(strweOb)
+                        WriteStructureCITS_Test_LayerPriorityMode(swCits)
                     Else
-                        WriteStructureCITS_Test_LayerPriority_WithStructureTypeGrouping_Mode(strweOb)
+                        WriteStructureCITS_Test_LayerPriority_WithStructureTypeGrouping_Mode(swCits)
                     End If
                 End If
 
                 ' The writer must be flushed and closed before the converter starts, or the
                 ' converter may read a partly written file.
-                strweOb.Flush()
+                swCits.Flush()
 
-                strweOb.Close()
+                swCits.Close()
 
                 ' The converter path and the text file path are each wrapped in quotes so paths
                 ' with spaces stay single arguments. Style 6 starts it minimized without focus.
@@ -120,7 +120,7 @@ Public Class frmCITS_Export
                 ' the message is shown and the dialog stays open for another try.
                 Me.Close()
             Catch ex As Exception
-                strweOb.Dispose()
+                swCits.Dispose()
                 MsgBox(ex.Message, MsgBoxStyle.Information, "CITs Test")
             End Try
 
@@ -239,10 +239,10 @@ Public Class frmCITS_Export
         Dim GroupedSructureTypesList As List(Of Integer) = _CEngineRef.Style2_3_GroupedStructureTypesList
 
 
-        For Each eStructureListMainType As Integer In GroupedSructureTypesList
+        For Each intStructureID As Integer In GroupedSructureTypesList
             ' Every ID in the list must match a structure in _StructuresRef, because
             ' GetStructureByID returns Nothing when none matches.
-            Dim aStructure As CStructure = GetStructureByID(eStructureListMainType)
+            Dim aStructure As CStructure = GetStructureByID(intStructureID)
             If aStructure.ToBeGenerated Then
                 sw.WriteLine("<Description>" + aStructure.CITSTEST_StructureDescription.ToString() + "  (" & aStructure.Structure_ID & ")")
                 sw.WriteLine("<Layer> " + aStructure.CITSTEST_SignalLayer.ToString())
