@@ -90,9 +90,9 @@ Public Class frmCITS_Export
                 _CITSBoard.WriteToFile(swCits)
 
 
-                ' Coupon style 101 always writes in launch-pad order, whatever radio button is
-                ' checked.
-                If _CEngineRef.Current_Coupon_Style_Used = 101 Then
+                ' The INGUN coupon style always writes in launch-pad order, whatever radio button
+                ' is checked.
+                If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_INGUN Then
                     WriteStructureCITS_Test_LaunchPadPriorityMode_For_Ingun(swCits)
                 Else
                     ' Styles other than 2 and 3 have no structure-type grouping, so they are
