@@ -593,7 +593,7 @@ Public Class frmAppEnvironmentOptions
     ''' Any change of selection, by mouse or keyboard, refreshes the swatch, so the panel shows the
     ''' colour of the selected item.
     ''' </summary>
-    Private Sub ListBox_Color_Items_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox_Color_Items.SelectedIndexChanged
+    Private Sub ListBox_Color_Items_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox_Color_Items.SelectedIndexChanged
         LoadColorSetting_For_Item(ListBox_Color_Items.SelectedItem.ToString)
     End Sub
 

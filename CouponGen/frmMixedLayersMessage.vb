@@ -56,7 +56,7 @@ Public Class frmMixedLayersMessage
     ''' <summary>
     ''' Esc also ends here, since btnClose is the form's CancelButton.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
 
         Me.Close()
     End Sub

@@ -62,7 +62,7 @@ Public Class frmNCDrillExport
         Me.Close()
     End Sub
 
-    Private Sub frmGerberExport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmNCDrillExport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         txtFilename.Text = strDEFAULT_FILENAME
         txtDirectoryPath.Text = System.Windows.Forms.Application.StartupPath
     End Sub

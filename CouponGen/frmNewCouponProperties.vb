@@ -49,7 +49,7 @@ Public Class frmNewCouponProperties
 
     End Sub
 
-    Private Sub cboNumberOfLayers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As _
+    Private Sub cboLayerCount_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As _
      System.EventArgs) Handles cboLayerCount.SelectedIndexChanged
 
         SetNumberOfLayers()
@@ -166,12 +166,12 @@ Public Class frmNewCouponProperties
 
     End Sub
 
-    Private Sub frmStackProperties_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Private Sub frmNewCouponProperties_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
      Handles MyBase.Load
 
         picLayerType.BackColor = System.Drawing.SystemColors.Control
 
-        ' This fires cboNumberOfLayers_SelectedIndexChanged, which builds the default all-signal
+        ' This fires cboLayerCount_SelectedIndexChanged, which builds the default all-signal
         ' stack and loads it into the main grid before the user picks anything.
         cboLayerCount.SelectedIndex = 0
 

@@ -72,7 +72,7 @@ Public Class frmReferenceLayersMessage
         Me.Label6BC.Text = str6BC_
     End Sub
 
-    Private Sub Label4_Click(sender As Object, e As EventArgs) Handles Label5A.Click
+    Private Sub Label5A_Click(sender As Object, e As EventArgs) Handles Label5A.Click
 
     End Sub
 End Class
