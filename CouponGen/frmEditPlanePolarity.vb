@@ -126,11 +126,11 @@ Public Class frmEditPlanePolarity
 
                 If _couponEngineRef.PlaneLayerPolarityList(i).Polarity = MConstants_MISC.ePOLARITY.NEGATIVE Then
                     ' set red background
-                    Dim testStyle = New DataGridViewCellStyle()
-                    testStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    testStyle.BackColor = Color.Red
+                    Dim negativeStyle = New DataGridViewCellStyle()
+                    negativeStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    negativeStyle.BackColor = Color.Red
 
-                    .Cells(2).Style = testStyle
+                    .Cells(2).Style = negativeStyle
                 End If
 
                 .Height = 24

@@ -15,13 +15,13 @@ Public Class frmGerberExport_A
 
   
     Private Sub frmGerberExport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim pstrExportPath As String
+        Dim strExportPath As String
 
-        pstrExportPath = Read_RecentlyUsedExportDirectory_Setting()
+        strExportPath = Read_RecentlyUsedExportDirectory_Setting()
         ' Directory.Exists is False for the empty string stored on first run, so a fresh install
         ' starts in the application folder.
-        If IO.Directory.Exists(pstrExportPath) Then
-            txtDirectoryPath.Text = pstrExportPath
+        If IO.Directory.Exists(strExportPath) Then
+            txtDirectoryPath.Text = strExportPath
         Else
             txtDirectoryPath.Text = System.Windows.Forms.Application.StartupPath  'default to applciation install directory
         End If

@@ -97,7 +97,7 @@ Public Class frmGerberExport_B
     ''' Otherwise it shows the empty-fields message or selects the oversize box, and returns False.
     ''' </summary>
     Private Function CheckFilenames() As Boolean
-        Dim bolErrorStatus As Boolean = True
+        Dim bolFilenamesOk As Boolean = True
         ' Every file name must be filled in. The extension is required only while its checkbox is
         ' ticked.
         If txtGerberExport_B_BottomLayer.TextLength = 0 Or
@@ -116,14 +116,14 @@ Public Class frmGerberExport_B
             (CheckBox_GerberExport_B_UseFileExtension.Checked And (txtGerberExport_B_FileExtension.TextLength = 0)) Then
 
             MsgBox(_locStringResource.GetString("STR_EMPTYFIELDS"))
-            bolErrorStatus = False
+            bolFilenamesOk = False
         ElseIf txtSoldermask_Coverlay_Pad_Oversize.Text.Length > 0 AndAlso Not IsNumeric(txtSoldermask_Coverlay_Pad_Oversize.Text) Then
             txtSoldermask_Coverlay_Pad_Oversize.Focus()
             txtSoldermask_Coverlay_Pad_Oversize.SelectAll()
-            bolErrorStatus = False
+            bolFilenamesOk = False
         End If
 
-        Return bolErrorStatus
+        Return bolFilenamesOk
     End Function
 
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click

@@ -446,8 +446,8 @@ Public Class frmNewCouponProperties
         Dim intIncrement As Integer = 10 'inital value
 
         If (Me.Height <= (pintTargetHeight)) Then  'does the form start below (grow) or above (shrink) the target height
-            Dim intNumerator As Integer = Me.Height
-            Do While intNumerator < pintTargetHeight
+            Dim intHeight As Integer = Me.Height
+            Do While intHeight < pintTargetHeight
                 ' adjust incremental speed
                 If FormHeightDiff(pintTargetHeight) > 300 Then
                     intIncrement = 40
@@ -462,10 +462,10 @@ Public Class frmNewCouponProperties
                 End If
 
                 ' set the height to whatever the current counter is
-                Me.Height = intNumerator
+                Me.Height = intHeight
                 ' The counter can pass the target, so the assignment after the loop sets the exact
                 ' height.
-                intNumerator += intIncrement
+                intHeight += intIncrement
 
                 ' refresh the display
                 System.Windows.Forms.Application.DoEvents()

@@ -34,7 +34,7 @@ Public Class frmReferenceLayersMessage
         
         ' Set the string to be displayed in the Label control.
 
-        Dim str123$ = "    "
+        Dim strIndent$ = "    "
         Dim str123_ = ""
         Dim str4A_ = ""
         Dim str4B_ = ""
@@ -50,12 +50,12 @@ Public Class frmReferenceLayersMessage
         str123_ = str123_ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_3") & vbNewLine & vbNewLine
 
         str4A_ = str4A_ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_4A") & vbNewLine
-        ' Only the B and C example lines get the four-space str123$ indent.
-        str4B_ = str4B_ & str123$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_4B") & vbNewLine & vbNewLine
-        str4C_ = str4C_ & str123$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_4C") & vbNewLine & vbNewLine
+        ' Only the B and C example lines get the four-space strIndent$ indent.
+        str4B_ = str4B_ & strIndent$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_4B") & vbNewLine & vbNewLine
+        str4C_ = str4C_ & strIndent$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_4C") & vbNewLine & vbNewLine
         str5A_ = str5A_ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_5A") & vbNewLine
-        str5B_ = str5B_ & str123$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_5B") & vbNewLine & vbNewLine
-        str5C_ = str5C_ & str123$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_5C") & vbNewLine & vbNewLine
+        str5B_ = str5B_ & strIndent$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_5B") & vbNewLine & vbNewLine
+        str5C_ = str5C_ & strIndent$ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_5C") & vbNewLine & vbNewLine
         str6A_ = str6A_ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_6A") & vbNewLine
         ' Parts 6B and 6C share one label, and each is followed by a blank line.
         str6BC_ = str6BC_ & _locStringResource.GetString("STR_REFERENCE_PLANES_INFO_PART_6B") & vbNewLine & vbNewLine

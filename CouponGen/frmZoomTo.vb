@@ -37,10 +37,10 @@ Public Class frmZoomTo
     Private Sub CommitZoomValue_And_Close()
 
         If txtPercent.Text.Length > 0 Then
-            Dim znum As Single
-            If Not Single.TryParse(txtPercent.Text, znum) Then Return
+            Dim sngPercent As Single
+            If Not Single.TryParse(txtPercent.Text, sngPercent) Then Return
             ' The box holds a percentage and ZoomTo takes a factor, so 150 becomes 1.5.
-            _gfxSurfaceRef.ZoomTo(znum / 100)
+            _gfxSurfaceRef.ZoomTo(sngPercent / 100)
         End If
 
         Me.Close()
@@ -50,7 +50,7 @@ Public Class frmZoomTo
 #End Region
 
 
-#Region "txtLength_KeyPress ******************************************************************"
+#Region "txtPercent_KeyPress ******************************************************************"
     Private Sub txtPercent_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtPercent.KeyPress
 
         e.Handled = TrapKey(Asc(e.KeyChar))
