@@ -541,15 +541,15 @@ Public Class CPolarSpeedstackXML_Importer
 
         NewStructure.Loss_Structure_SET2SEIL_Trace_Separation = fltLoss_Structure_SET2SEIL_Trace_Separation
 
-        Dim intResultIs1on1 As Integer
+        Dim intProbeChannelType As Integer
         If CStructuresMain.IsTypeAnySingleEnded(NewStructure.Structure_MainType) = True Then
-            intResultIs1on1 = 0
+            intProbeChannelType = 0
         Else
-            intResultIs1on1 = 1
+            intProbeChannelType = 1
         End If
 
         ' The second argument is 0 for any single-ended type and 1 for every other type.
-        NewStructure.Assign_CITs_Test_Settings_From_Global_Defaults(_CITS_DefaultGlobalSettingsRef, intResultIs1on1)
+        NewStructure.Assign_CITs_Test_Settings_From_Global_Defaults(_CITS_DefaultGlobalSettingsRef, intProbeChannelType)
 
         _structures.StructuresUsedList.Add(NewStructure)
 
@@ -701,9 +701,9 @@ Public Class CPolarSpeedstackXML_Importer
     ''' The end check covers every copper wrapper name used by the Foil, Core and RCC handlers.
     ''' </summary>
     Private Sub GetCopperData(ByRef xmlreader As XmlTextReader)
-        Dim lngLayerNumber As Integer
-        Dim lngLayerType As Integer
-        Dim strLayerType As CConstants.eLAYERTYPE
+        Dim intLayerNumber As Integer
+        Dim intLayerType As Integer
+        Dim eLayerType As CConstants.eLAYERTYPE
 
         While (xmlreader.Read())
             ' Do some work here on the data.
@@ -712,13 +712,13 @@ Public Class CPolarSpeedstackXML_Importer
                 Select Case node_name
                     Case "LayerType"
                         xmlreader.Read()
-                        lngLayerType = xmlreader.ReadContentAsInt
+                        intLayerType = xmlreader.ReadContentAsInt
                     Case "ElectricalLayer"
                         xmlreader.Read()
-                        lngLayerNumber = xmlreader.ReadContentAsInt
+                        intLayerNumber = xmlreader.ReadContentAsInt
                         ' ElectricalLayer ends the copper read, so LayerType must come before it.
-                        ' If it does not, lngLayerType stays 0 and the layer is added as a
-                        ' conductor layer.
+                        ' If it does not, intLayerType stays 0 and the layer is added as a
+                        ' signal layer.
                         Exit While
                 End Select
             Else
@@ -735,26 +735,26 @@ Public Class CPolarSpeedstackXML_Importer
 
 
         'Convert LayerType Number to CGen Layer Type Constant
-        Select Case lngLayerType
+        Select Case intLayerType
             Case Is = 0
-                strLayerType = CConstants.eLAYERTYPE.SIGNAL
+                eLayerType = CConstants.eLAYERTYPE.SIGNAL
             Case Is = 1
-                strLayerType = CConstants.eLAYERTYPE.PLANE
+                eLayerType = CConstants.eLAYERTYPE.PLANE
             Case Is = 2
-                strLayerType = CConstants.eLAYERTYPE.PLANE
+                eLayerType = CConstants.eLAYERTYPE.PLANE
             Case Is = 3
-                strLayerType = CConstants.eLAYERTYPE.SIGNAL
+                eLayerType = CConstants.eLAYERTYPE.SIGNAL
             ' An unrecognised layer type code adds no layer and shows no message.
             Case Else
                 Exit Sub
         End Select
 
-        ' Only power planes get the power-plane mixed-layer flag. All other copper layers are
-        ' added with eNone.
-        If strLayerType = CConstants.eLAYERTYPE.PLANE Then
-            _stackUpRef.LayersList.Add(New CLayer(lngLayerNumber, strLayerType, CConstants.eMixedLayerProcessing.ProcessAsPlane, False))
+        ' Only planes get ProcessAsPlane. All other copper layers are added with
+        ' NotMixedLayer.
+        If eLayerType = CConstants.eLAYERTYPE.PLANE Then
+            _stackUpRef.LayersList.Add(New CLayer(intLayerNumber, eLayerType, CConstants.eMixedLayerProcessing.ProcessAsPlane, False))
         Else
-            _stackUpRef.LayersList.Add(New CLayer(lngLayerNumber, strLayerType, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+            _stackUpRef.LayersList.Add(New CLayer(intLayerNumber, eLayerType, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
         End If
 
