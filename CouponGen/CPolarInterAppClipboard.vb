@@ -122,20 +122,20 @@ Public Class CPolarInterAppClipboard
         Dim iData As IDataObject = Clipboard.GetDataObject()
 
         Dim strFromClipboard As String
-        Dim arr1() As String
+        Dim arrFieldValuePairs() As String
 
 
         If (iData.GetDataPresent(DataFormats.Text)) Then
             strFromClipboard = CType(iData.GetData(DataFormats.Text), String)
-            arr1 = Split(strFromClipboard, "|")
+            arrFieldValuePairs = Split(strFromClipboard, "|")
 
-            Dim fieldValueData As _struFieldValueData = ExtractFieldAndValue(arr1(0))
+            Dim fieldValueData As _struFieldValueData = ExtractFieldAndValue(arrFieldValuePairs(0))
 
             If fieldValueData.Field = "POLAR SISTRUCTURE" Then
                 ' The loop starts at the header piece again. That piece matches no case and
                 ' changes nothing.
-                For i As Integer = 0 To UBound(arr1)
-                    fieldValueData = ExtractFieldAndValue(arr1(i))
+                For i As Integer = 0 To UBound(arrFieldValuePairs)
+                    fieldValueData = ExtractFieldAndValue(arrFieldValuePairs(i))
 
                     Select Case fieldValueData.Field
                         Case "STRUCTURE NUMBER"
@@ -304,13 +304,13 @@ Public Class CPolarInterAppClipboard
             If (iData.GetDataPresent(DataFormats.Text)) Then
 
                 Dim strFromClipboard As String = CType(iData.GetData(DataFormats.Text), String)
-                Dim ClipboardCRLFSplit() As String = Split(strFromClipboard, "*")
+                Dim ClipboardLineSplit() As String = Split(strFromClipboard, "*")
 
-                If ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V10_01" Then
+                If ClipboardLineSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V10_01" Then
                     errorCode = eSPEEDSTACK_IMPORT_ERROR.NO_ERROR
-                ElseIf ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V3_2" Then
+                ElseIf ClipboardLineSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V3_2" Then
                     errorCode = eSPEEDSTACK_IMPORT_ERROR.OLDER_FORMAT
-                ElseIf ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN" Then
+                ElseIf ClipboardLineSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN" Then
                     errorCode = eSPEEDSTACK_IMPORT_ERROR.OLDER_FORMAT
                 Else
                     errorCode = eSPEEDSTACK_IMPORT_ERROR.UNRECOGNISED_FORMAT
@@ -348,10 +348,10 @@ Public Class CPolarInterAppClipboard
             If (iData.GetDataPresent(DataFormats.Text)) Then
 
                 Dim strFromClipboard As String = CType(iData.GetData(DataFormats.Text), String)
-                Dim ClipboardCRLFSplit() As String = Split(strFromClipboard, "*")
+                Dim ClipboardLineSplit() As String = Split(strFromClipboard, "*")
 
-                If ClipboardCRLFSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V10_01" Then
-                    Import_Speedstack_v10_01(ClipboardCRLFSplit)
+                If ClipboardLineSplit(0) = "POLAR_SPEEDSTACK_COUPONGEN_V10_01" Then
+                    Import_Speedstack_v10_01(ClipboardLineSplit)
                 End If
 
 
@@ -384,25 +384,25 @@ Public Class CPolarInterAppClipboard
     ''' no second signal layer, reference planes, W2, T1 or tolerance, and SignalLayer2 is set to 0.
     ''' Layer types are compared case-sensitively here, unlike in the newer importers.
     ''' </summary>
-    Private Sub Import_Speedstack_vLegacy(ClipboardCRLFSplit() As String)              'stores located at this index store the nessecary structure definition parameters
+    Private Sub Import_Speedstack_vLegacy(ClipboardLineSplit() As String)              'stores located at this index store the nessecary structure definition parameters
 
         Dim i As Integer = 0
-        Dim ClipboardLogSplit() As String            'Stores each line seperated 
-        For i = 0 To UBound(ClipboardCRLFSplit)      'Runs for each line
+        Dim ClipboardFieldSplit() As String            'Stores each line seperated 
+        For i = 0 To UBound(ClipboardLineSplit)      'Runs for each line
 
-            If InStr(ClipboardCRLFSplit(i), "LAYER") > 0 Then            'Line is a layer
-                ClipboardLogSplit = Split(ClipboardCRLFSplit(i), "|")    'Seperate each line | is used a delimiter
+            If InStr(ClipboardLineSplit(i), "LAYER") > 0 Then            'Line is a layer
+                ClipboardFieldSplit = Split(ClipboardLineSplit(i), "|")    'Seperate each line | is used a delimiter
 
-                If ClipboardLogSplit(1) = "SOLDERMASK" Then            'Creates a stackup layer
-                ElseIf ClipboardLogSplit(1) = "SIGNAL" Then
-                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-                ElseIf ClipboardLogSplit(1) = "PLANE" Then
-                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
-                ElseIf ClipboardLogSplit(1) = "MIXED" Then
-                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
+                If ClipboardFieldSplit(1) = "SOLDERMASK" Then            'Creates a stackup layer
+                ElseIf ClipboardFieldSplit(1) = "SIGNAL" Then
+                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+                ElseIf ClipboardFieldSplit(1) = "PLANE" Then
+                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+                ElseIf ClipboardFieldSplit(1) = "MIXED" Then
+                    _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
                 End If
-            ElseIf InStr(ClipboardCRLFSplit(i), "STRUCTURE") > 0 Then
-                Dim clipboardSplit() As String = Split(ClipboardCRLFSplit(i), "|")
+            ElseIf InStr(ClipboardLineSplit(i), "STRUCTURE") > 0 Then
+                Dim clipboardSplit() As String = Split(ClipboardLineSplit(i), "|")
 
 
                 ' Values are converted implicitly with the current culture rather than with
@@ -458,18 +458,18 @@ Public Class CPolarInterAppClipboard
     ''' Same line layout as the V10_01 importer, except that fields 6 to 13 are S1, W1, W2, G1, G2,
     ''' O1, D1, T1. S1 comes first here rather than third.
     ''' </summary>
-    Private Sub Import_Speedstack_v3_2(ClipboardCRLFSplit() As String)              'stores located at this index store the nessecary structure definition parameters
+    Private Sub Import_Speedstack_v3_2(ClipboardLineSplit() As String)              'stores located at this index store the nessecary structure definition parameters
 
         Dim i As Integer = 0
-        Dim ClipboardLogSplit() As String            'Stores each line seperated 
-        For i = 0 To UBound(ClipboardCRLFSplit)      'Runs for each line
-            If InStr(ClipboardCRLFSplit(i), "UNITS") > 0 Then
-                ClipboardLogSplit = Split(ClipboardCRLFSplit(i), "|")
+        Dim ClipboardFieldSplit() As String            'Stores each line seperated 
+        For i = 0 To UBound(ClipboardLineSplit)      'Runs for each line
+            If InStr(ClipboardLineSplit(i), "UNITS") > 0 Then
+                ClipboardFieldSplit = Split(ClipboardLineSplit(i), "|")
                 ' The old units are read before the assignment so that the engine properties and
                 ' the master structures can be converted from them. An unknown unit name changes
                 ' nothing.
                 Dim previousUnits As CUnits.eUNITS = _CEngineRef.Units
-                Select Case ClipboardLogSplit(1).ToUpper
+                Select Case ClipboardFieldSplit(1).ToUpper
                     Case "MILS" : _CEngineRef.Units = CUnits.eUNITS.MILS
                         _CEngineRef.ConvertPropertyUnits(previousUnits, CUnits.eUNITS.MILS)
                         _structures.ConvertUnits_MasterCollectionStructures(previousUnits, CUnits.eUNITS.MILS)
@@ -489,21 +489,21 @@ Public Class CPolarInterAppClipboard
                 End Select
             End If
 
-            If InStr(ClipboardCRLFSplit(i), "LAYER") > 0 Then            'Line is a layer
-                ClipboardLogSplit = Split(ClipboardCRLFSplit(i), "|")    'Seperate each line | is used a delimiter
+            If InStr(ClipboardLineSplit(i), "LAYER") > 0 Then            'Line is a layer
+                ClipboardFieldSplit = Split(ClipboardLineSplit(i), "|")    'Seperate each line | is used a delimiter
 
-                Select Case ClipboardLogSplit(1).ToUpper
+                Select Case ClipboardFieldSplit(1).ToUpper
                     Case "SOLDERMASK"            'Creates a stackup layer
 
-                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
+                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
                 End Select
-            ElseIf InStr(ClipboardCRLFSplit(i), "STRUCTURE") > 0 Then
+            ElseIf InStr(ClipboardLineSplit(i), "STRUCTURE") > 0 Then
 
-                Dim clipboardSplit() As String = Split(ClipboardCRLFSplit(i), "|")
+                Dim clipboardSplit() As String = Split(ClipboardLineSplit(i), "|")
 
 
                 Dim PolarSignalLayer1 As Integer = clipboardSplit(1).ToString
@@ -575,17 +575,17 @@ Public Class CPolarInterAppClipboard
     ''' containing "STRUCTURE" as a structure. The test is a plain substring match, so the keyword
     ''' may sit anywhere in the line.
     ''' </summary>
-    Private Sub Import_Speedstack_v10_01(ClipboardCRLFSplit() As String)              'stores located at this index store the nessecary structure definition parameters
+    Private Sub Import_Speedstack_v10_01(ClipboardLineSplit() As String)              'stores located at this index store the nessecary structure definition parameters
 
         Dim i As Integer
-        Dim ClipboardLogSplit() As String            'Stores each line seperated
+        Dim ClipboardFieldSplit() As String            'Stores each line seperated
 
         Dim bHatchDetected As Boolean = False
 
-        For i = 0 To UBound(ClipboardCRLFSplit)      'Runs for each line
-            If InStr(ClipboardCRLFSplit(i), "UNITS") > 0 Then
-                ClipboardLogSplit = Split(ClipboardCRLFSplit(i), "|")
-                Select Case ClipboardLogSplit(1).ToUpper
+        For i = 0 To UBound(ClipboardLineSplit)      'Runs for each line
+            If InStr(ClipboardLineSplit(i), "UNITS") > 0 Then
+                ClipboardFieldSplit = Split(ClipboardLineSplit(i), "|")
+                Select Case ClipboardFieldSplit(1).ToUpper
                     Case "MILS" : 'Units are changed via the ComboBox SelectedIndexChanged event.
                         ' An unrecognised unit name matches no case and leaves the selected units
                         ' as they are.
@@ -604,34 +604,34 @@ Public Class CPolarInterAppClipboard
                 End Select
             End If
 
-            If InStr(ClipboardCRLFSplit(i), "LAYER") > 0 Then            'Line is a layer
-                ClipboardLogSplit = Split(ClipboardCRLFSplit(i), "|")    'Seperate each line | is used a delimiter
+            If InStr(ClipboardLineSplit(i), "LAYER") > 0 Then            'Line is a layer
+                ClipboardFieldSplit = Split(ClipboardLineSplit(i), "|")    'Seperate each line | is used a delimiter
 
-                Select Case ClipboardLogSplit(1).ToUpper
+                Select Case ClipboardFieldSplit(1).ToUpper
                     Case "SOLDERMASK" 'skip these
                     Case "COVERLAY"    'skip these
                     ' Layer lines are "LAYER|type|number". The type is compared
                     ' case-insensitively, and the number must convert with CInt or the import
                     ' fails. SOLDERMASK, COVERLAY and unknown types add no layer.
-                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+                    Case "SIGNAL" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.SIGNAL, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
+                    Case "PLANE" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.PLANE, CConstants.eMixedLayerProcessing.NotMixedLayer, False))
 
-                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardLogSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
+                    Case "MIXED" : _stackUpRef.LayersList.Add(New CLayer(CInt(ClipboardFieldSplit(2)), CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsSignal, False))
 
                     Case "HATCH"
                         'hatched planes are skipped, the user is warned after the import
                         bHatchDetected = True
 
                 End Select
-            ElseIf InStr(ClipboardCRLFSplit(i), "STRUCTURE") > 0 Then
+            ElseIf InStr(ClipboardLineSplit(i), "STRUCTURE") > 0 Then
 
                 ' A structure line needs at least 16 "|"-separated fields. Fields 1 and 2 are the
                 ' signal layers, 3 and 4 the reference planes above and below, and 5 the structure
                 ' number. Fields 6 to 13 are W1, W2, S1, G1, G2, O1, D1 and T1, 14 is the target
                 ' impedance and 15 the tolerance. A shorter line throws IndexOutOfRangeException
                 ' and aborts the whole import.
-                Dim clipboardSplit() As String = Split(ClipboardCRLFSplit(i), "|")
+                Dim clipboardSplit() As String = Split(ClipboardLineSplit(i), "|")
 
 
                 ' Integer fields use implicit String-to-Integer conversion, which throws on
