@@ -407,20 +407,20 @@ Public Class CPolarInterAppClipboard
 
                 ' Values are converted implicitly with the current culture rather than with
                 ' ToSingle_Fixed_Decimal, so the decimal mark must be the culture's own.
-                Dim PolarSignalLayer1 As Integer = clipboardSplit(1).ToString
+                Dim PolarSignalLayer1 As Integer = clipboardSplit(1)
 
 
-                Dim PolarStructNum As Integer = clipboardSplit(2).ToString
+                Dim PolarStructNum As Integer = clipboardSplit(2)
 
 
-                Dim PolarPara_S1 As Single = clipboardSplit(3).ToString    'Import specific structure properties by delimiter index
-                Dim PolarPara_W1 As Single = clipboardSplit(4).ToString
-                Dim PolarPara_G1 As Single = clipboardSplit(5).ToString
-                Dim PolarPara_G2 As Single = clipboardSplit(6).ToString
-                Dim PolarPara_O1 As Single = clipboardSplit(7).ToString
-                Dim PolarPara_D1 As Single = clipboardSplit(8).ToString
+                Dim PolarPara_S1 As Single = clipboardSplit(3)    'Import specific structure properties by delimiter index
+                Dim PolarPara_W1 As Single = clipboardSplit(4)
+                Dim PolarPara_G1 As Single = clipboardSplit(5)
+                Dim PolarPara_G2 As Single = clipboardSplit(6)
+                Dim PolarPara_O1 As Single = clipboardSplit(7)
+                Dim PolarPara_D1 As Single = clipboardSplit(8)
 
-                Dim PolarTargetImpedance As Single = clipboardSplit(9).ToString
+                Dim PolarTargetImpedance As Single = clipboardSplit(9)
 
 
                 Dim NewS As New CStructure
@@ -506,13 +506,13 @@ Public Class CPolarInterAppClipboard
                 Dim clipboardSplit() As String = Split(ClipboardLineSplit(i), "|")
 
 
-                Dim PolarSignalLayer1 As Integer = clipboardSplit(1).ToString
-                Dim PolarSignalLayer2 As Integer = clipboardSplit(2).ToString
-                Dim PolarRefPlaneOverLayer As Integer = clipboardSplit(3).ToString
-                Dim PolarRefPlaneUnderLayer As Integer = clipboardSplit(4).ToString
+                Dim PolarSignalLayer1 As Integer = clipboardSplit(1)
+                Dim PolarSignalLayer2 As Integer = clipboardSplit(2)
+                Dim PolarRefPlaneOverLayer As Integer = clipboardSplit(3)
+                Dim PolarRefPlaneUnderLayer As Integer = clipboardSplit(4)
 
-                Dim PolarStructNum As Integer = clipboardSplit(5).ToString
-                Dim strFrequency As String = clipboardSplit(6).ToString
+                Dim PolarStructNum As Integer = clipboardSplit(5)
+                Dim strFrequency As String = clipboardSplit(6)
 
                 Dim separators(3) As String
                 separators(0) = "."
@@ -520,17 +520,17 @@ Public Class CPolarInterAppClipboard
                 separators(2) = ";"
                 separators(3) = ":"
 
-                Dim PolarPara_S1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(6).ToString, separators)    'Import specific structure properties by delimiter index
-                Dim PolarPara_W1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(7).ToString, separators)
-                Dim PolarPara_W2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(8).ToString, separators)
-                Dim PolarPara_G1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(9).ToString, separators)
-                Dim PolarPara_G2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(10).ToString, separators)
-                Dim PolarPara_O1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(11).ToString, separators)
-                Dim PolarPara_D1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(12).ToString, separators)
-                Dim PolarPara_T1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(13).ToString, separators)
+                Dim PolarPara_S1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(6), separators)    'Import specific structure properties by delimiter index
+                Dim PolarPara_W1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(7), separators)
+                Dim PolarPara_W2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(8), separators)
+                Dim PolarPara_G1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(9), separators)
+                Dim PolarPara_G2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(10), separators)
+                Dim PolarPara_O1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(11), separators)
+                Dim PolarPara_D1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(12), separators)
+                Dim PolarPara_T1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(13), separators)
 
-                Dim PolarTargetImpedance As Single = ToSingle_Fixed_Decimal(clipboardSplit(14).ToString, separators)
-                Dim PolarTolerance As Single = ToSingle_Fixed_Decimal(clipboardSplit(15).ToString, separators)
+                Dim PolarTargetImpedance As Single = ToSingle_Fixed_Decimal(clipboardSplit(14), separators)
+                Dim PolarTolerance As Single = ToSingle_Fixed_Decimal(clipboardSplit(15), separators)
 
 
                 Dim NewS As New CStructure
@@ -637,14 +637,14 @@ Public Class CPolarInterAppClipboard
                 ' Integer fields use implicit String-to-Integer conversion, which throws on
                 ' non-numeric text. The Single fields go through ToSingle_Fixed_Decimal, so any of
                 ' the four separators is read as the decimal mark.
-                Dim PolarSignalLayer1 As Integer = clipboardSplit(1).ToString
-                Dim PolarSignalLayer2 As Integer = clipboardSplit(2).ToString
+                Dim PolarSignalLayer1 As Integer = clipboardSplit(1)
+                Dim PolarSignalLayer2 As Integer = clipboardSplit(2)
 
-                Dim PolarRefPlaneOverLayer As Integer = clipboardSplit(3).ToString
-                Dim PolarRefPlaneUnderLayer As Integer = clipboardSplit(4).ToString
+                Dim PolarRefPlaneOverLayer As Integer = clipboardSplit(3)
+                Dim PolarRefPlaneUnderLayer As Integer = clipboardSplit(4)
 
-                Dim PolarStructNum As Integer = clipboardSplit(5).ToString
-                Dim strFrequency As String = clipboardSplit(6).ToString
+                Dim PolarStructNum As Integer = clipboardSplit(5)
+                Dim strFrequency As String = clipboardSplit(6)
                 Dim strPresentation As String = clipboardSplit(7)
 
                 Dim separators(3) As String
@@ -653,17 +653,17 @@ Public Class CPolarInterAppClipboard
                 separators(2) = ";"
                 separators(3) = ":"
 
-                Dim PolarPara_W1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(6).ToString, separators)    'Import specific structure properties by delimiter index
-                Dim PolarPara_W2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(7).ToString, separators)    'Import specific structure properties by delimiter index
-                Dim PolarPara_S1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(8).ToString, separators)
-                Dim PolarPara_G1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(9).ToString, separators)
-                Dim PolarPara_G2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(10).ToString, separators)
-                Dim PolarPara_O1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(11).ToString, separators)
-                Dim PolarPara_D1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(12).ToString, separators)
-                Dim PolarPara_T1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(13).ToString, separators)
+                Dim PolarPara_W1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(6), separators)    'Import specific structure properties by delimiter index
+                Dim PolarPara_W2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(7), separators)    'Import specific structure properties by delimiter index
+                Dim PolarPara_S1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(8), separators)
+                Dim PolarPara_G1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(9), separators)
+                Dim PolarPara_G2 As Single = ToSingle_Fixed_Decimal(clipboardSplit(10), separators)
+                Dim PolarPara_O1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(11), separators)
+                Dim PolarPara_D1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(12), separators)
+                Dim PolarPara_T1 As Single = ToSingle_Fixed_Decimal(clipboardSplit(13), separators)
 
-                Dim PolarTargetImpedance As Single = ToSingle_Fixed_Decimal(clipboardSplit(14).ToString, separators)
-                Dim PolarTolerance As Single = ToSingle_Fixed_Decimal(clipboardSplit(15).ToString, separators)
+                Dim PolarTargetImpedance As Single = ToSingle_Fixed_Decimal(clipboardSplit(14), separators)
+                Dim PolarTolerance As Single = ToSingle_Fixed_Decimal(clipboardSplit(15), separators)
 
 
                 Dim NewS As New CStructure

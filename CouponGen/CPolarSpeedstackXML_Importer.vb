@@ -463,7 +463,7 @@ Public Class CPolarSpeedstackXML_Importer
         ' everything after the layer sort, so the final ID follows sort order, not file order.
         NewStructure.Structure_ID = ((_structures.StructuresUsedList.Count) + 1)
         NewStructure.Structure_Image = _structures.GetStructureImageByNumber(intStructNumber)
-        NewStructure.Structure_Name = StructName.ToString
+        NewStructure.Structure_Name = StructName
         NewStructure.Structure_Number = intStructNumber
         NewStructure.SignalLayer1 = intLayerSignal1
         NewStructure.SignalLayer2 = intLayerSignal2

@@ -129,7 +129,7 @@ Public Class frmAppEnvironmentOptions
 
         ' The key is spelled exactly as written in Apply_All_Settings; both places must keep the
         ' same spelling.
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Coupon_View_Backgound".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Coupon_View_Backgound")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_CouponViewBackground = _clrDEFAULT_COLOR_COUPON_VIEW_BACKGROUND
@@ -137,7 +137,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_CouponViewBackground = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Data_Box_Background".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Data_Box_Background")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_Databox_Background = _clrDEFAULT_COLOR_DATABOX_BACKGROUND
@@ -145,7 +145,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_Databox_Background = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Line".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Line")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_RulerLine = _clrDEFAULT_COLOR_RULER_LINE
@@ -153,7 +153,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_RulerLine = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_1".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_1")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_RulerPoint1 = _clrDEFAULT_COLOR_RULER_POINT_1
@@ -161,7 +161,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_RulerPoint1 = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_2".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_2")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_RulerPoint2 = _clrDEFAULT_COLOR_RULER_POINT_2
@@ -169,7 +169,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_RulerPoint2 = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Position_Coordinate_Text".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Position_Coordinate_Text")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_PositionCoordinateText = _clrDEFAULT_COLOR_POSITION_COORDINATE_TEXT
@@ -177,7 +177,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_PositionCoordinateText = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Structure_Highlight".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Structure_Highlight")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_StructureHighlight = _clrDEFAULT_COLOR_STRUCTURE_HIGHLIGHT
@@ -185,7 +185,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_StructureHighlight = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_Copper = _clrDEFAULT_COLOR_COPPER
@@ -193,7 +193,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_Copper = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground1".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground1")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_CopperGround1 = _clrDEFAULT_COLOR_COPPER_GROUND1
@@ -201,7 +201,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_CopperGround1 = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground2".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground2")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_CopperGround2 = _clrDEFAULT_COLOR_COPPER_GROUND2
@@ -209,7 +209,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_CopperGround2 = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground3".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground3")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_CopperGround3 = _clrDEFAULT_COLOR_COPPER_GROUND3
@@ -217,7 +217,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_CopperGround3 = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Thieving".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Copper_Thieving")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_CopperThieving = _clrDEFAULT_COLOR_COPPER_THIEVING
@@ -225,7 +225,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_CopperThieving = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ident".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Ident")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_Ident = _clrDEFAULT_COLOR_IDENT
@@ -233,7 +233,7 @@ Public Class frmAppEnvironmentOptions
             _clrColorItem_Ident = Color.FromArgb(CInt(strColor))
         End If
 
-        strColor = _regApplicationSettings.GetAppSettingValue("Color_Hole".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Color_Hole")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_Hole = _clrDEFAULT_COLOR_HOLE
@@ -243,7 +243,7 @@ Public Class frmAppEnvironmentOptions
 
         ' This key has no "Color_" prefix; it must stay identical to the key written in
         ' Apply_All_Settings.
-        strColor = _regApplicationSettings.GetAppSettingValue("Anti_Pad".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Anti_Pad")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_AntiPad = _clrDEFAULT_COLOR_ANTIPAD
@@ -253,7 +253,7 @@ Public Class frmAppEnvironmentOptions
 
         ' This key contains a space rather than an underscore; it must stay identical to the key
         ' written in Apply_All_Settings.
-        strColor = _regApplicationSettings.GetAppSettingValue("Coupon Outline".ToString)
+        strColor = _regApplicationSettings.GetAppSettingValue("Coupon Outline")
 
         If String.IsNullOrEmpty(strColor) Then
             _clrColorItem_CouponOutline = _clrDEFAULT_COLOR_COUPON_OUTLINE
@@ -526,26 +526,26 @@ Public Class frmAppEnvironmentOptions
         ' ToArgb packs alpha, red, green and blue into one Integer. Opaque colours therefore come
         ' out negative, e.g. opaque white is -1. LoadColorSettings_to_Temporary_Storage parses
         ' this back with CInt.
-        _regApplicationSettings.SetAppSettingValue("Color_Coupon_View_Backgound".ToString, _clrColorItem_CouponViewBackground.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Data_Box_Background".ToString, _clrColorItem_Databox_Background.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Ruler_Line".ToString, _clrColorItem_RulerLine.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Ruler_Point_1".ToString, _clrColorItem_RulerPoint1.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Ruler_Point_2".ToString, _clrColorItem_RulerPoint2.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Position_Coordinate_Text".ToString, _clrColorItem_PositionCoordinateText.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Structure_Highlight".ToString, _clrColorItem_StructureHighlight.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Copper".ToString, _clrColorItem_Copper.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground1".ToString, _clrColorItem_CopperGround1.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground2".ToString, _clrColorItem_CopperGround2.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground3".ToString, _clrColorItem_CopperGround3.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Copper_Thieving".ToString, _clrColorItem_CopperThieving.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Ident".ToString, _clrColorItem_Ident.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Color_Hole".ToString, _clrColorItem_Hole.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Anti_Pad".ToString, _clrColorItem_AntiPad.ToArgb.ToString)
-        _regApplicationSettings.SetAppSettingValue("Coupon Outline".ToString, _clrColorItem_CouponOutline.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Coupon_View_Backgound", _clrColorItem_CouponViewBackground.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Data_Box_Background", _clrColorItem_Databox_Background.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Ruler_Line", _clrColorItem_RulerLine.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Ruler_Point_1", _clrColorItem_RulerPoint1.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Ruler_Point_2", _clrColorItem_RulerPoint2.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Position_Coordinate_Text", _clrColorItem_PositionCoordinateText.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Structure_Highlight", _clrColorItem_StructureHighlight.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Copper", _clrColorItem_Copper.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground1", _clrColorItem_CopperGround1.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground2", _clrColorItem_CopperGround2.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground3", _clrColorItem_CopperGround3.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Copper_Thieving", _clrColorItem_CopperThieving.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Ident", _clrColorItem_Ident.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Color_Hole", _clrColorItem_Hole.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Anti_Pad", _clrColorItem_AntiPad.ToArgb.ToString)
+        _regApplicationSettings.SetAppSettingValue("Coupon Outline", _clrColorItem_CouponOutline.ToArgb.ToString)
 
         ' Opacities are stored as whole percentages 0 to 100, e.g. "78".
-        _regApplicationSettings.SetAppSettingValue("Databox_Opacity_Percent".ToString, TrackBar_DataBoxOpacity.Value.ToString)
-        _regApplicationSettings.SetAppSettingValue("Ruler_Tool_Percent".ToString, TrackBar_RulerToolOpacity.Value.ToString)
+        _regApplicationSettings.SetAppSettingValue("Databox_Opacity_Percent", TrackBar_DataBoxOpacity.Value.ToString)
+        _regApplicationSettings.SetAppSettingValue("Ruler_Tool_Percent", TrackBar_RulerToolOpacity.Value.ToString)
     End Sub
 
     ''' <summary>

@@ -164,7 +164,7 @@ Public Class frmCITS_Export
                         strUnit = "PicoSeconds"
 
                 End Select
-                sw.WriteLine("<Horizontal Units> " + strUnit.ToString())
+                sw.WriteLine("<Horizontal Units> " + strUnit)
                 sw.WriteLine("<Test From> " + aStructure.CITSTEST_Horizontal_TestFrom.ToString())
                 sw.WriteLine("<Test To> " + aStructure.CITSTEST_Horizontal_TestTo.ToString())
                 Dim strTestType As String = ""
@@ -219,7 +219,7 @@ Public Class frmCITS_Export
                     Case eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                         strHorizTestMethod = "Absolute"
                 End Select
-                sw.WriteLine("<Test Method> " & strHorizTestMethod.ToString())
+                sw.WriteLine("<Test Method> " & strHorizTestMethod)
                 ' Ends the record for this structure. Every record must finish with this line.
                 sw.WriteLine("<Commit Test> ")
 
@@ -264,7 +264,7 @@ Public Class frmCITS_Export
 
 
                 End Select
-                sw.WriteLine("<Horizontal Units> " + strUnit.ToString())
+                sw.WriteLine("<Horizontal Units> " + strUnit)
                 sw.WriteLine("<Test From> " + aStructure.CITSTEST_Horizontal_TestFrom.ToString())
                 sw.WriteLine("<Test To> " + aStructure.CITSTEST_Horizontal_TestTo.ToString())
                 Dim strTestType As String = ""
@@ -312,7 +312,7 @@ Public Class frmCITS_Export
                     Case eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                         strHorizTestMethod = "Absolute"
                 End Select
-                sw.WriteLine("<Test Method> " & strHorizTestMethod.ToString())
+                sw.WriteLine("<Test Method> " & strHorizTestMethod)
                 sw.WriteLine("<Commit Test> ")
 
             End If
@@ -378,7 +378,7 @@ Public Class frmCITS_Export
                         strUnit = "PicoSeconds"
 
                 End Select
-                sw.WriteLine("<Horizontal Units> " + strUnit.ToString())
+                sw.WriteLine("<Horizontal Units> " + strUnit)
                 sw.WriteLine("<Test From> " + aStructure.CITSTEST_Horizontal_TestFrom.ToString())
                 sw.WriteLine("<Test To> " + aStructure.CITSTEST_Horizontal_TestTo.ToString())
                 Dim strTestType As String = ""
@@ -426,7 +426,7 @@ Public Class frmCITS_Export
                     Case eCITS_HORIZONTAL_TEST_METHOD.ABSOLUTE
                         strHorizTestMethod = "Absolute"
                 End Select
-                sw.WriteLine("<Test Method> " & strHorizTestMethod.ToString())
+                sw.WriteLine("<Test Method> " & strHorizTestMethod)
                 sw.WriteLine("<Commit Test> ")
 
             End If

@@ -202,7 +202,7 @@ Public Class frmCITS_TestEditPerStructure
             MsgBox(_locStringResource.GetString("STR_INVALID_NUMERIC_FIELDS"))
             Exit Sub
         End If
-        _structBeingEdited.CITSTEST_StructureDescription = txtStructureDescription.Text.ToString
+        _structBeingEdited.CITSTEST_StructureDescription = txtStructureDescription.Text
 
         ' This is the reverse of the mapping in Load_CITS_Test_Data. An index of -1 matches no
         ' case and leaves the stored unit unchanged.

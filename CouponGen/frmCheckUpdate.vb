@@ -29,7 +29,7 @@ Public Class frmCheckUpdate
     Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
         ' Runs on the UI thread, so the label can be set here; DoWork passes its result only
         ' through ReportProgress.
-        lblMessage1.Text = CStr(e.UserState.ToString)
+        lblMessage1.Text = e.UserState.ToString
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted

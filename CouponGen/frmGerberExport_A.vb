@@ -91,7 +91,7 @@ Public Class frmGerberExport_A
         _couponEngineRef.Export_To_Gerber_A(txtDirectoryPath.Text + "\" + txtBaseFilename.Text, enumCoatingType, blnIncludeDrillFile, chkSuppressRedundantInnerLayerPads.Checked)
         ' This runs only after the export returns, so a failed export does not update the
         ' remembered directory.
-        Save_RecentlyUsedExportDirectory_Setting(txtDirectoryPath.Text.ToString)
+        Save_RecentlyUsedExportDirectory_Setting(txtDirectoryPath.Text)
         Me.Cursor = Cursors.Default
 
         Dim frmExportStatus As New frmGerberExportSuccess
@@ -217,13 +217,13 @@ Public Class frmGerberExport_A
 
         Dim dlg As New FolderBrowserDialog
 
-        dlg.SelectedPath = txtDirectoryPath.Text.ToString
+        dlg.SelectedPath = txtDirectoryPath.Text
         dlg.ShowNewFolderButton = True
         ' The dialog result is ignored. On Cancel, SelectedPath keeps the value set above, so the
         ' text box is unchanged.
         dlg.ShowDialog()
 
-        txtDirectoryPath.Text = dlg.SelectedPath.ToString
+        txtDirectoryPath.Text = dlg.SelectedPath
 
 
     End Sub
@@ -260,7 +260,7 @@ Public Class frmGerberExport_A
         If strSettingData Is Nothing OrElse String.IsNullOrEmpty(strSettingData) Then
             strSettingData = ""
             ' Save empty default setting since this setting was not previously defined.
-            _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportA_Dir", strSettingData.ToString)
+            _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportA_Dir", strSettingData)
         End If
 
         Return strSettingData
@@ -269,7 +269,7 @@ Public Class frmGerberExport_A
 
     Private Sub Save_RecentlyUsedExportDirectory_Setting(pstrPath As String)
         ' Saves the most recent Gerber export path setting
-        _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportA_Dir", pstrPath.ToString)
+        _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportA_Dir", pstrPath)
 
     End Sub
 

@@ -155,7 +155,7 @@ Public Class frmGerberExport_B
             _couponEngineRef.Export_To_Gerber_B(txtDirectoryPath.Text, bolSuppressRedundantPads, eCoatingType)
             ' The folder is remembered only after the export call returns, so if the export
             ' throws, the stored setting keeps the previous folder.
-            Save_RecentlyUsedExportDirectory_Setting(txtDirectoryPath.Text.ToString)
+            Save_RecentlyUsedExportDirectory_Setting(txtDirectoryPath.Text)
 
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
@@ -194,7 +194,7 @@ Public Class frmGerberExport_B
 
     Private Sub btnBrowseDirectory_Click(sender As Object, e As EventArgs) Handles btnBrowseDirectory.Click
         FolderBrowserDialog1.ShowNewFolderButton = True
-        FolderBrowserDialog1.SelectedPath = txtDirectoryPath.Text.ToString
+        FolderBrowserDialog1.SelectedPath = txtDirectoryPath.Text
         ' If the user cancels, SelectedPath keeps the value assigned just above, so the text box
         ' is left unchanged.
         FolderBrowserDialog1.ShowDialog()
@@ -231,12 +231,12 @@ Public Class frmGerberExport_B
         ' therefore always get a non-null path.
         If String.IsNullOrEmpty(strPath) Then
             strPath = ""
-            _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportB_Dir", strPath.ToString)
+            _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportB_Dir", strPath)
         End If
         Return strPath
     End Function
     Private Sub Save_RecentlyUsedExportDirectory_Setting(pstrPath As String)
-        _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportB_Dir", pstrPath.ToString)
+        _regApplicationSettings.SetAppSettingValue("Recent_Used_GerberExportB_Dir", pstrPath)
     End Sub
 #End Region
 

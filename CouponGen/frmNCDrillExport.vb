@@ -26,7 +26,7 @@ Public Class frmNCDrillExport
         Dim folderDlg As New FolderBrowserDialog
         folderDlg.ShowNewFolderButton = True
         If folderDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            txtDirectoryPath.Text = folderDlg.SelectedPath.ToString()
+            txtDirectoryPath.Text = folderDlg.SelectedPath
         End If
     End Sub
 
