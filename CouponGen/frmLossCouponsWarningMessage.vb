@@ -46,13 +46,11 @@ Public Class frmLossCouponsWarningMessage
     ''' </summary>
     Private Sub frmLossCouponsWarningMessage_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Dim regMy_Settings As New ApplicationSettings.CApplicationSettings
-        Dim bln_True As Boolean = True
-        Dim bln_False As Boolean = False
 
         If CheckBox_DoNotShowAgain.Checked = True Then
-            Call regMy_Settings.SetAppSettingValue("Display_Loss_Coupons_Message", bln_False.ToString)
+            Call regMy_Settings.SetAppSettingValue("Display_Loss_Coupons_Message", False.ToString)
         Else
-            Call regMy_Settings.SetAppSettingValue("Display_Loss_Coupons_Message", bln_True.ToString)
+            Call regMy_Settings.SetAppSettingValue("Display_Loss_Coupons_Message", True.ToString)
         End If
 
     End Sub

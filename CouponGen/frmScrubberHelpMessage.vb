@@ -26,18 +26,16 @@ Public Class frmScrubberHelpMessage
     Private Sub dlgScrubberHelpMessage_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         Dim objAPP_SET As New ApplicationSettings.CApplicationSettings
-        Dim bTrue As Boolean = True
-        Dim bFalse As Boolean = False
 
         If Me.CheckBox_DoNotShowAgain.Checked = True Then
 
             ' Don't display the scrubber help message again
-            objAPP_SET.SetAppSettingValue("Display_Scrubber_Help_Msg_On_Property_Form_Load", bFalse.ToString)
+            objAPP_SET.SetAppSettingValue("Display_Scrubber_Help_Msg_On_Property_Form_Load", False.ToString)
 
         Else
 
             ' Display the scrubber help message
-            objAPP_SET.SetAppSettingValue("Display_Scrubber_Help_Msg_On_Property_Form_Load", bTrue.ToString)
+            objAPP_SET.SetAppSettingValue("Display_Scrubber_Help_Msg_On_Property_Form_Load", True.ToString)
 
         End If
 
