@@ -386,19 +386,19 @@ Public Class frmCITS_TestProperties
 
     'Allows only digits, comma, period, backspace and Ctrl+C, Ctrl+V, Ctrl+Z to be entered
     Private Function TrapKey(ByVal a_CharCode As Integer) As Boolean
-        Dim iRetVal As Boolean = False
+        Dim blnRetVal As Boolean = False
 
         ' 48 to 57 are the digits, 8 is backspace, 44 and 46 are comma and period, and 3, 22 and
         ' 26 are the control characters for Ctrl+C, Ctrl+V and Ctrl+Z. The minus sign is rejected,
         ' so negative values cannot be typed. Pasted text skips this filter.
         If (((a_CharCode >= 48) And (a_CharCode <= 57)) Or (a_CharCode = 8) Or (a_CharCode = 44) Or (a_CharCode = 46) _
                  Or (a_CharCode = 3) Or (a_CharCode = 22) Or (a_CharCode = 26)) Then
-            iRetVal = False
+            blnRetVal = False
         Else
-            iRetVal = True
+            blnRetVal = True
         End If
 
-        Return iRetVal
+        Return blnRetVal
     End Function
 
     Private Sub MirrorLockedToleranceValues()

@@ -16,8 +16,8 @@ Public Class frmNewCouponProperties
     ''' <summary>
     ''' These are the form heights without and with the mixed processing group, 102 pixels apart.
     ''' </summary>
-    Private _intFromContractedHeight As Integer = 274
-    Private _intFromExpandedHeight As Integer = 376
+    Private _intFormContractedHeight As Integer = 274
+    Private _intFormExpandedHeight As Integer = 376
     Private _materialBitmaps As New CMaterialBitmaps
     ''' <summary>
     ''' The assembly is loaded while the fields are set up, so constructing the form throws if
@@ -430,12 +430,12 @@ Public Class frmNewCouponProperties
 
     Private Sub ExpandForm_ShowMixedMode()
         GroupBox_MixedLayerProcessing.Visible = True
-        animatedResize_Height_Only(_intFromExpandedHeight)
+        animatedResize_Height_Only(_intFormExpandedHeight)
     End Sub
 
     Private Sub ContractForm_HideMixedMode()
         GroupBox_MixedLayerProcessing.Visible = False
-        animatedResize_Height_Only(_intFromContractedHeight)
+        animatedResize_Height_Only(_intFormContractedHeight)
     End Sub
 
     Private Sub animatedResize_Height_Only(ByVal pintTargetHeight As Integer)
