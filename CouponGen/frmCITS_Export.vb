@@ -111,10 +111,10 @@ Public Class frmCITS_Export
                 swCits.Close()
 
                 ' The converter path and the text file path are each wrapped in quotes so paths
-                ' with spaces stay single arguments. Style 6 starts it minimized without focus.
+                ' with spaces stay single arguments. MinimizedNoFocus starts it minimized without focus.
                 ' Wait is True with a 10000 ms timeout: Shell returns 0 if the converter ends
                 ' within 10 seconds, or its process ID if it is still running.
-                ret = Shell(Chr(34) & strCITSFileExepathName & Chr(34) & " " & Chr(34) & strFile & Chr(34), 6, True, 10000)
+                ret = Shell(Chr(34) & strCITSFileExepathName & Chr(34) & " " & Chr(34) & strFile & Chr(34), AppWinStyle.MinimizedNoFocus, True, 10000)
 
                 ' The dialog closes only after the converter returns. If anything above throws,
                 ' the message is shown and the dialog stays open for another try.
