@@ -27,7 +27,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
             ' A move that leaves X unchanged, such as a purely vertical one, is ignored, because
             ' the value depends only on horizontal distance.
-            If e.X = _intPrevious_MouseX_Value Then Exit Sub
+            If e.X = _sngPrevious_MouseX_Value Then Exit Sub
 
             ' Only a drag with the left button changes the value. Plain hovering does nothing and
             ' leaves the previous X untouched.
@@ -417,7 +417,7 @@ Partial Public NotInheritable Class frmCouponProperties
 Exit_SUB:
                 ' Only the check at the top reads this value. The drag amount itself is always
                 ' measured from _Mouse_Scrub_StartValX.
-                _intPrevious_MouseX_Value = e.X
+                _sngPrevious_MouseX_Value = e.X
             End If
         Catch ex As Exception
 

@@ -24,7 +24,7 @@ Partial Public NotInheritable Class frmCouponProperties
         ' Processes queued window messages before the configuration file is written.
         System.Windows.Forms.Application.DoEvents()
         SaveConfig(System.Windows.Forms.Application.StartupPath & "\defaultconfig.ccg")
-        _Mouse_Scrub_StartValX = 0 : _intPrevious_MouseX_Value = 0.0F
+        _Mouse_Scrub_StartValX = 0 : _sngPrevious_MouseX_Value = 0.0F
         _sngProperty_MIN_INCH = 0.0F : _sngProperty_MAX_INCH = 0.0F : _sngProperty_MIN_DEGREE = 0.0F
         _sngProperty_MAX_DEGREE = 0.0F
         _intProperty_MIN_UNITLESS = 0 : _intProperty_MAX_UNITLESS = 0

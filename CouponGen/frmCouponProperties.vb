@@ -58,7 +58,7 @@ Partial Public NotInheritable Class frmCouponProperties
     ''' Declared Single, unlike the Integer start position above it, so it keeps fractional
     ''' positions. Subtracting _Mouse_Scrub_StartValX from it widens the result to Single.
     ''' </summary>
-    Private _intPrevious_MouseX_Value As Single
+    Private _sngPrevious_MouseX_Value As Single
     ''' <summary>
     ''' Every limit starts at zero, which makes each range the single point 0 until both ends are
     ''' assigned.
