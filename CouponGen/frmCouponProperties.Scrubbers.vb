@@ -129,22 +129,22 @@ Partial Public NotInheritable Class frmCouponProperties
         Dim TextboxNeedsToBeReset As Boolean = False
 
         ' Determine if we need to adjust the property in the Coupon Engine
-        Dim intValueOnForm As Single = _CurrentTextBox_Scrubbed.Text
-        If psngNewValue < psngMinimumValue AndAlso intValueOnForm > psngMinimumValue Then
+        Dim sngValueOnForm As Single = _CurrentTextBox_Scrubbed.Text
+        If psngNewValue < psngMinimumValue AndAlso sngValueOnForm > psngMinimumValue Then
             _CurrentTextBox_Scrubbed.Text = psngMinimumValue.ToString
             TextboxNeedsToBeReset = True
-        ElseIf psngNewValue < psngMinimumValue AndAlso intValueOnForm < psngMinimumValue Then
+        ElseIf psngNewValue < psngMinimumValue AndAlso sngValueOnForm < psngMinimumValue Then
             _CurrentTextBox_Scrubbed.Text = psngMinimumValue.ToString
             TextboxNeedsToBeReset = True
-        ElseIf psngNewValue < psngMinimumValue AndAlso intValueOnForm = psngMinimumValue Then
+        ElseIf psngNewValue < psngMinimumValue AndAlso sngValueOnForm = psngMinimumValue Then
             TextboxNeedsToBeReset = False
-        ElseIf psngNewValue > psngMaximumValue AndAlso intValueOnForm < psngMaximumValue Then
+        ElseIf psngNewValue > psngMaximumValue AndAlso sngValueOnForm < psngMaximumValue Then
             _CurrentTextBox_Scrubbed.Text = psngMaximumValue.ToString
             TextboxNeedsToBeReset = True
-        ElseIf psngNewValue > psngMaximumValue AndAlso intValueOnForm > psngMaximumValue Then
+        ElseIf psngNewValue > psngMaximumValue AndAlso sngValueOnForm > psngMaximumValue Then
             _CurrentTextBox_Scrubbed.Text = psngMaximumValue.ToString
             TextboxNeedsToBeReset = True
-        ElseIf psngNewValue > psngMaximumValue AndAlso intValueOnForm = psngMaximumValue Then
+        ElseIf psngNewValue > psngMaximumValue AndAlso sngValueOnForm = psngMaximumValue Then
             TextboxNeedsToBeReset = False
         Else
             ' A value inside the limits is always written back and reported as True.
