@@ -233,8 +233,8 @@ Partial Public NotInheritable Class frmCouponProperties
         ' The resource name is the root namespace plus the file name of the embedded icon. If it
         ' does not match, GetManifestResourceStream returns Nothing and no cursor can be built
         ' from it.
-        Dim lstPixinsightStream As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("CouponGen.hand_left_right.ico")
-        Cursor_ScrubberHand = New Cursor(lstPixinsightStream)
+        Dim stmScrubberHandIcon As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("CouponGen.hand_left_right.ico")
+        Cursor_ScrubberHand = New Cursor(stmScrubberHandIcon)
 
     End Sub
     Private Sub LoadApplicationSetting_Form_Metrics()
