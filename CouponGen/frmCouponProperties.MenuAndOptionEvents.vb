@@ -28,9 +28,7 @@ Partial Public NotInheritable Class frmCouponProperties
 	Private Sub MenuItem_RestorePropertiesToDefaults_GGBSET2DIL_REV3Only_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem_RestorePropertiesToDefaults_GGBSET2DIL_REV3Only.Click
 
 		Dim msg As New CustomMessageBox(_locStringResource.GetString("STR_CONFIG_RESET_WARNING"), MessageBoxButtons.YesNoCancel)
-		Dim z As DialogResult
-		z = msg.ShowDialog()
-		If z = Windows.Forms.DialogResult.Yes Then
+		If msg.ShowDialog() = Windows.Forms.DialogResult.Yes Then
 
 			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_GGB_SET2DIL_REV3_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
@@ -48,9 +46,7 @@ Partial Public NotInheritable Class frmCouponProperties
 	Private Sub MenuItem_RestorePropertiesToDefaults_SPP_Only_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem_RestorePropertiesToDefaults_SPP_Only.Click
 
 		Dim msg As New CustomMessageBox(_locStringResource.GetString("STR_CONFIG_RESET_WARNING"), MessageBoxButtons.YesNoCancel)
-		Dim z As DialogResult
-		z = msg.ShowDialog()
-		If z = Windows.Forms.DialogResult.Yes Then
+		If msg.ShowDialog() = Windows.Forms.DialogResult.Yes Then
 
 			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_SPP_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
@@ -68,9 +64,7 @@ Partial Public NotInheritable Class frmCouponProperties
 	Private Sub MenuItem_RestorePropertiesToDefaults_DELTA_L3_Only_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem_RestorePropertiesToDefaults_DELTA_L3_Only.Click
 
 		Dim msg As New CustomMessageBox(_locStringResource.GetString("STR_CONFIG_RESET_WARNING"), MessageBoxButtons.YesNoCancel)
-		Dim z As DialogResult
-		z = msg.ShowDialog()
-		If z = Windows.Forms.DialogResult.Yes Then
+		If msg.ShowDialog() = Windows.Forms.DialogResult.Yes Then
 
 			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L3_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
@@ -87,9 +81,7 @@ Partial Public NotInheritable Class frmCouponProperties
 	Private Sub MenuItem_RestorePropertiesToDefaults_DELTA_L4_Only_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem_RestorePropertiesToDefaults_DELTA_L4_Only.Click
 
 		Dim msg As New CustomMessageBox(_locStringResource.GetString("STR_CONFIG_RESET_WARNING"), MessageBoxButtons.YesNoCancel)
-		Dim z As DialogResult
-		z = msg.ShowDialog()
-		If z = Windows.Forms.DialogResult.Yes Then
+		If msg.ShowDialog() = Windows.Forms.DialogResult.Yes Then
 
 			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_DELTA_L4_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
@@ -107,9 +99,7 @@ Partial Public NotInheritable Class frmCouponProperties
 	Private Sub MenuItem_RestorePropertiesToDefaults_IngunOnly_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItem_RestorePropertiesToDefaults_IngunOnly.Click
 
 		Dim msg As New CustomMessageBox(_locStringResource.GetString("STR_CONFIG_RESET_WARNING"), MessageBoxButtons.YesNoCancel)
-		Dim z As DialogResult
-		z = msg.ShowDialog()
-		If z = Windows.Forms.DialogResult.Yes Then
+		If msg.ShowDialog() = Windows.Forms.DialogResult.Yes Then
 
 			_CEngineRef.SetDefaultCouponProperties(MConstants_MISC.eCOUPON_PROPERTIES.STYLE_INGUN_ONLY)
 			_CEngineRef.SetDefaultStructureParameters()
@@ -148,11 +138,9 @@ Partial Public NotInheritable Class frmCouponProperties
 			End If
 		Next
 		Dim msg As New CustomMessageBox(Txt, MessageBoxButtons.YesNoCancel)
-		Dim z As DialogResult
-		z = msg.ShowDialog()
 
 		' Only Yes goes on to import. No and Cancel leave the engine and the form as they are.
-		If z = Windows.Forms.DialogResult.Yes Then
+		If msg.ShowDialog() = Windows.Forms.DialogResult.Yes Then
 			' A cancelled open dialog leaves FileName empty, so Yes on the warning then does
 			' nothing.
 			If dlgOpenF.FileName.Length > 0 Then
@@ -160,8 +148,7 @@ Partial Public NotInheritable Class frmCouponProperties
 				' The file's units are applied to the engine and loaded onto the form before the
 				' file's values are read. The form is then loaded a second time so it shows the
 				' values that were read.
-				Dim WasUnitsMetric As CUnits.eUNITS = _CEngineRef.CheckConfigPropertiesFile_Units(dlgOpenF.FileName)
-				_CEngineRef.Units = WasUnitsMetric
+				_CEngineRef.Units = _CEngineRef.CheckConfigPropertiesFile_Units(dlgOpenF.FileName)
 				Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
 				_CEngineRef.ReadConfigPropertiesFile(dlgOpenF.FileName)
 				Load_CouponEngine_Members_To_Form(frmCouponProperties.eUPDATE_MODE.FULL)
@@ -407,8 +394,7 @@ Partial Public NotInheritable Class frmCouponProperties
 									  "accomodate the increased test trace length." + vbNewLine
 
 				msg = New CustomMessageBox(TextLine, MessageBoxButtons.OK)
-				Dim z As DialogResult
-				z = msg.ShowDialog()
+				msg.ShowDialog()
 
 			End If
 			Save_FormData_And_Update(eUPDATE_MODE.LITE)
