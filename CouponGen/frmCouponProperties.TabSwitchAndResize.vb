@@ -35,11 +35,10 @@ Partial Public NotInheritable Class frmCouponProperties
 #Region "TabControl_Properties Events"
     'Event Handler for clicking on a Tab Page Name in the TabControl
     Private Sub TabControl_Properties_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl_Properties.SelectedIndexChanged
-        Dim strPreviousTabName As String = _CurrentSelectedTabName
         ' This field must be updated before ResizeCouponPropertiesForm runs, because the resize
         ' picks its group box from _CurrentSelectedTabName, so the window fits the tab just
         ' chosen.
-        _CurrentSelectedTabName = TabControl_Properties.SelectedTab.Name.ToString
+        _CurrentSelectedTabName = TabControl_Properties.SelectedTab.Name
         ' The window is resized before any rebuild below, so it already fits the new tab while the
         ' coupon is regenerated.
         ResizeCouponPropertiesForm()
@@ -166,7 +165,6 @@ Partial Public NotInheritable Class frmCouponProperties
         Dim intBorder3DHeight As Integer
         Dim ptGroupBoxLocation As Point
         Dim intGroupBoxHeight, intPadding, intNewFormHeight As Integer
-        Dim intBorderHeight As Integer = SystemInformation.BorderSize.Height
         intBorder3DHeight = SystemInformation.Border3DSize.Height
         intGroupBoxHeight = 0
 
@@ -219,7 +217,6 @@ Partial Public NotInheritable Class frmCouponProperties
                 Exit Sub
         End Select
 
-        Dim ciCurrent As CultureInfo = CultureInfo.CurrentCulture
         Dim intTopOffset As Integer = intCaptionHeight + intBorder3DHeight * 2 + MainMenuStrip.Height
         ' RowCount multiplies the header height, so tab headers that wrap onto several rows push
         ' the content down and grow the window.
@@ -291,12 +288,10 @@ Partial Public NotInheritable Class frmCouponProperties
     Private Sub animatedResize_Height_Only(ByVal pintTargetHeight As Integer)
         TabControl_Properties.SuspendLayout()
         If Me.Height <= pintTargetHeight Then
-            Dim intCurrentHeight As Integer = Me.Height
             Application.DoEvents()
             Me.Invalidate()
             Me.Height = pintTargetHeight
         ElseIf Me.Height >= pintTargetHeight Then
-            Dim intCurrentHeight As Integer = Me.Height
             Application.DoEvents()
             Me.Invalidate()
             Me.Height = pintTargetHeight
