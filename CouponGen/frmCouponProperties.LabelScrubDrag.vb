@@ -3,7 +3,6 @@
 Option Explicit On
 Option Strict On
 
-Imports CGen.CommandLine_Operations
 Imports CouponEngine
 Imports StringTools
 Imports ApplicationSettings

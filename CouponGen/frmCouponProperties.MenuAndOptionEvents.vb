@@ -4,9 +4,7 @@ Option Infer Off
 
 Imports CouponEngine.CCouponEngine
 Imports Metrics
-Imports CouponEngine.CCOUPON_STRUCTURE_ROUTING_DATA
 Imports CouponEngine
-Imports CouponEngine.CStackup
 
 
 Partial Public NotInheritable Class frmCouponProperties

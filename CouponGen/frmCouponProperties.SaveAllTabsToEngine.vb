@@ -3,12 +3,7 @@ Option Explicit On
 Imports System.CodeDom
 Imports System.Data.Common
 Imports CouponEngine
-Imports CouponEngine.CDatafile_Gerber_X2.GerberNet
-Imports CouponEngine.CouponEngineMain
-Imports CouponEngine.CSimpleClasses
 Imports CouponGen.frmCouponProperties
-Imports CouponGen.frmStackProperties
-Imports CouponGen.XML_FILES.XML_CONFIG_FILES
 Imports StackLayerData
 Imports StringTools
 

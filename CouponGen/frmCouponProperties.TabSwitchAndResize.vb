@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports Microsoft.VisualBasic.ControlChars
-Imports CouponGen.CCpwGlobalConstants
 Imports CouponEngine.MConstants_MISC
 Imports Microsoft.Win32
 Imports System.Drawing.Drawing2D
@@ -10,7 +9,6 @@ Imports System.Math
 Imports System.Text
 Imports System.Threading
 Imports System.Threading.Thread
-Imports CouponGen.ControlledImpedanceStructures
 Imports CouponGen.MConstants
 
 

@@ -1,8 +1,6 @@
 #Region "Imports Directives"
 Imports System.Math
-Imports Common
 Imports CouponEngine
-Imports ControlledImpedanceStructures.StructureTypes
 Imports StringTools
 Imports System.Drawing.Drawing2D
 Imports ApplicationSettings

@@ -1,7 +1,6 @@
 Imports ControlledImpedanceStructures.MConstants
 Imports SI_ImageControl_DLL
 Imports StringTools
-Imports ControlledImpedanceStructures.COICController
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmImpedanceProperties
