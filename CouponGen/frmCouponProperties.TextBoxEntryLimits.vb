@@ -1,3 +1,5 @@
+Imports CouponEngine
+
 Partial Public NotInheritable Class frmCouponProperties
     Inherits System.Windows.Forms.Form
 
@@ -43,8 +45,8 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' The minimum is 0.001, so the outline cannot be entered as zero. Compare the
                 ' cutback below, which allows 0.
                 CurrentValue = _CEngineRef.CouponOutlineThickness
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_COUPON_OUTLINE_THICKNESS_INCH
+                MaxValue = _sngMAX_COUPON_OUTLINE_THICKNESS_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -52,8 +54,8 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.PowerPlane_Edge_Cutback
                 ' A lower limit of 0 lets the cutback be set to nothing, unlike pad and hole
                 ' sizes, whose minimum is 0.001.
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_POWERPLANE_EDGE_CUTBACK_INCH
+                MaxValue = _sngMAX_POWERPLANE_EDGE_CUTBACK_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -61,23 +63,23 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.UserCouponTextSize
                 ' Text size has a floor of 0.02, twenty times the 0.001 floor used for stroke
                 ' widths.
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_USERTEXTSIZE_INCH
+                MaxValue = _sngMAX_USERTEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtUserTextStrokeSize"
                 CurrentValue = _CEngineRef.UserCouponTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_USER_TEXT_STROKE_SIZE_INCH
+                MaxValue = _sngMAX_USER_TEXT_STROKE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtUserAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.UserCouponTextAdditionalCharacterSpacing
                 ' Extra character spacing may be 0, which adds no space between characters.
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_USER_TEXT_ADDITIONAL_CHARACTER_SPACING_INCH
+                MaxValue = _sngMAX_USER_TEXT_ADDITIONAL_CHARACTER_SPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -85,28 +87,28 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.CopperThievingPadSize
                 ' Thieving pad size and minimum clearance both have a floor of 0.01. Thieving
                 ' spacing below may be 0 and runs up to 0.3, double the usual cap.
-                MinValue = 0.01
-                MaxValue = 0.15
+                MinValue = _sngMIN_COPPER_THIEVING_PAD_SIZE_INCH
+                MaxValue = _sngMAX_COPPER_THIEVING_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtCopperThievingSpacing"
                 CurrentValue = _CEngineRef.CopperThievingSpacing
-                MinValue = 0
-                MaxValue = 0.3
+                MinValue = _sngMIN_COPPER_THIEVING_SPACING_INCH
+                MaxValue = _sngMAX_COPPER_THIEVING_SPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtCopperThievingMinClearance"
                 CurrentValue = _CEngineRef.CopperThievingMinClearance
-                MinValue = 0.01
-                MaxValue = 0.15
+                MinValue = _sngMIN_COPPER_THIEVING_MIN_CLEARANCE_INCH
+                MaxValue = _sngMAX_COPPER_THIEVING_MIN_CLEARANCE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle1_CouponLength"
                 CurrentValue = _CEngineRef.STYLE1_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 ' Coupon length goes through the length scrubber shared by the styles, not the
                 ' generic one. The same 2 to 40 range is repeated in each style's length case.
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
@@ -114,8 +116,8 @@ Partial Public NotInheritable Class frmCouponProperties
 
             Case "txtStyle1_CouponWidth"
                 CurrentValue = _CEngineRef.STYLE1_Coupon_Width
-                MinValue = 0.0
-                MaxValue = 5
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 ' Width has its own scrubber for this style. Other styles' width boxes call their
                 ' own width scrubbers with the same 0 to 5 range.
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style1_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
@@ -123,29 +125,29 @@ Partial Public NotInheritable Class frmCouponProperties
 
             Case "txtStyle1_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE1_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE1_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE1_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE1_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -153,15 +155,15 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' The X and Y parts of one offset point are separate boxes with different ranges.
                 ' Here X runs 0.1 to 5 and Y runs 0.1 to 0.5.
                 CurrentValue = _CEngineRef.STYLE1_FirstStructureOffset.X
-                MinValue = 0.1
-                MaxValue = 5
+                MinValue = _sngMIN_STYLE1_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE1_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE1_FirstStructureOffset.Y
-                MinValue = 0.1
-                MaxValue = 0.5
+                MinValue = _sngMIN_STYLE1_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE1_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -170,15 +172,15 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' The minimum is 60 mm in inches: 60.0 / 25.4 ≈ 2.3622. The division is done in
                 ' Double and then stored as a Single.
                 MinValue = 60.0 / 25.4
-                MaxValue = 30
+                MaxValue = _sngMAX_STYLE1_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_SpaceBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE1_SpaceBetweenStructures
                 ' Structures must sit at least 0.02 apart and at most 0.35.
-                MinValue = 0.02
-                MaxValue = 0.35
+                MinValue = _sngMIN_STYLE1_SPACEBETWEENSTRUCTURES_INCH
+                MaxValue = _sngMAX_STYLE1_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -186,29 +188,29 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE1_CoplanarWaveguideWidth
                 ' Waveguide width allows up to 10, well beyond the 0.15 cap on the pad sizes that
                 ' sit with it.
-                MinValue = 0.1
-                MaxValue = 10
+                MinValue = _sngMIN_COPLANAR_WAVEGUIDE_WIDTH_INCH
+                MaxValue = _sngMAX_COPLANAR_WAVEGUIDE_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_CoplanarGroundPadSize"
                 CurrentValue = _CEngineRef.STYLE1_CoplanarGroundPadSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_COPLANAR_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_COPLANAR_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_CoplanarGroundHoleSize"
                 CurrentValue = _CEngineRef.STYLE1_CoplanarGroundHoleSize
-                MinValue = 0.01
-                MaxValue = 0.15
+                MinValue = _sngMIN_COPLANAR_GROUND_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_COPLANAR_GROUND_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE1_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE1_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -216,15 +218,15 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE1_ImpedanceTextStrokeSize
                 ' The stroke size cap is 0.01, a fifteenth of the 0.15 text size cap. This keeps
                 ' the stroke thin relative to the largest allowed text.
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE1_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE1_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE1_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE1_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -232,15 +234,15 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE1_ImpedanceTextOffset.X
                 ' Text offsets may be negative. The X range is uneven, from -3.5 to 2.5, while Y
                 ' below is even at ±2.5.
-                MinValue = -3.5
-                MaxValue = 2.5
+                MinValue = _sngMIN_STYLE1_IMPEDANCETEXTOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE1_IMPEDANCETEXTOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1_ImpedanceTextOffsetY"
                 CurrentValue = _CEngineRef.STYLE1_ImpedanceTextOffset.Y
-                MinValue = -2.5
-                MaxValue = 2.5
+                MinValue = _sngMIN_STYLE1_IMPEDANCETEXTOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE1_IMPEDANCETEXTOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -248,50 +250,50 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' The Style1M boxes use the same limits as the matching Style1 boxes. A change to
                 ' one style's range does not carry over to the other.
                 CurrentValue = _CEngineRef.STYLE1M_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE1M_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1M_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1M_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE1M_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1M_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1M_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE1M_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1M_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1M_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE1M_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1M_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE1M_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE1M_FirstStructureOffset.X
-                MinValue = 0.1
-                MaxValue = 5
+                MinValue = _sngMIN_STYLE1M_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE1M_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE1M_FirstStructureOffset.Y
-                MinValue = 0.1
-                MaxValue = 0.5
+                MinValue = _sngMIN_STYLE1M_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE1M_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -299,70 +301,70 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE1M_TraceLength
                 ' Same 60 mm floor as the Style1 trace length: 60.0 / 25.4 ≈ 2.3622.
                 MinValue = 60.0 / 25.4
-                MaxValue = 30
+                MaxValue = _sngMAX_STYLE1M_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_SpaceBetweenCoupons"
                 CurrentValue = _CEngineRef.STYLE1M_SpaceBetweenCoupons
-                MinValue = 0.02
-                MaxValue = 0.35
+                MinValue = _sngMIN_STYLE1M_SPACEBETWEENCOUPONS_INCH
+                MaxValue = _SNGMAX_STYLE1M_SPACEBETWEENCOUPONS_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_CoplanarWaveguideWidth"
                 CurrentValue = _CEngineRef.STYLE1M_CoplanarWaveguideWidth
-                MinValue = 0.1
-                MaxValue = 10
+                MinValue = _sngMIN_COPLANAR_WAVEGUIDE_WIDTH_INCH
+                MaxValue = _sngMAX_COPLANAR_WAVEGUIDE_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_CoplanarGroundPadSize"
                 CurrentValue = _CEngineRef.STYLE1M_CoplanarGroundPadSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_COPLANAR_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_COPLANAR_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_CoplanarGroundHoleSize"
                 CurrentValue = _CEngineRef.STYLE1M_CoplanarGroundHoleSize
-                MinValue = 0.01
-                MaxValue = 0.15
+                MinValue = _sngMIN_COPLANAR_GROUND_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_COPLANAR_GROUND_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE1M_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1M_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE1M_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE1M_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE1M_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE1M_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE1M_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE1M_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE1M_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_ImpedanceTextOffsetX"
                 CurrentValue = _CEngineRef.STYLE1M_ImpedanceTextOffset.X
-                MinValue = -3.5
-                MaxValue = 2.5
+                MinValue = _sngMIN_STYLE1M_IMPEDANCETEXTOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE1M_IMPEDANCETEXTOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle1M_ImpedanceTextOffsetY"
                 CurrentValue = _CEngineRef.STYLE1M_ImpedanceTextOffset.Y
-                MinValue = -2.5
-                MaxValue = 2.5
+                MinValue = _sngMIN_STYLE1M_IMPEDANCETEXTOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE1M_IMPEDANCETEXTOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -370,8 +372,8 @@ Partial Public NotInheritable Class frmCouponProperties
 
             Case "txtStyle2_3_CouponLength"
                 CurrentValue = _CEngineRef.STYLE2_3_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -379,36 +381,36 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' Style2_3 width uses its own width scrubber. The range is the same 0 to 5 as the
                 ' other styles.
                 CurrentValue = _CEngineRef.STYLE2_3_Coupon_Width
-                MinValue = 0
-                MaxValue = 5
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style2_3_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE2_3_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE2_3_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE2_3_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE2_3_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE2_3_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE2_3_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE2_3_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE2_3_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE2_3_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE2_3_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE2_3_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE2_3_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -421,11 +423,11 @@ Partial Public NotInheritable Class frmCouponProperties
                     MinValue = 0
                 Else
                     ' 0.08 × 25.4 = 2.032 mm, which is the 2.0mm the note refers to, rounded.
-                    MinValue = 0.08   '2.0mm - Please also change in chk_Style2_3_IgnoreMinimumLimit_CheckedChanged()
+                    MinValue = _sngMIN_STYLE2_3_PADTOEDGEOFFSET_INCH   '2.0mm - Please also change in chk_Style2_3_IgnoreMinimumLimit_CheckedChanged()
                 End If
 
                 ' The maximum of 1.5 applies whether or not the minimum is overridden.
-                MaxValue = 1.5
+                MaxValue = _sngMAX_STYLE2_3_PADTOEDGEOFFSET_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -436,10 +438,10 @@ Partial Public NotInheritable Class frmCouponProperties
                     MinValue = 0
                 Else
                     ' With the checkbox clear, spacing may not go below 0.025.
-                    MinValue = 0.025
+                    MinValue = _sngMIN_STYLE2_3_SPACEBETWEENSTRUCTURES_INCH
                 End If
 
-                MaxValue = 0.25
+                MaxValue = _sngMAX_STYLE2_3_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -450,10 +452,10 @@ Partial Public NotInheritable Class frmCouponProperties
                     MinValue = 0
                 Else
                     ' With the checkbox clear, the extra Y offset may not go below 0.01.
-                    MinValue = 0.01
+                    MinValue = _sngMIN_STYLE2_3_ADDITIONALSTRUCTUREYOFFSET_INCH
                 End If
 
-                MaxValue = 0.25
+                MaxValue = _sngMAX_STYLE2_3_ADDITIONALSTRUCTUREYOFFSET_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -461,72 +463,72 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE2_3_AngledTraceDistance
                 ' The angled trace distance has no override checkbox, so its 0.05 floor always
                 ' applies.
-                MinValue = 0.05
-                MaxValue = 0.25
+                MinValue = _sngMIN_STYLE2_3_ANGLEDTRACEDISTANCE_INCH
+                MaxValue = _sngMAX_STYLE2_3_ANGLEDTRACEDISTANCE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE2_3_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE2_3_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE2_3_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE2_3_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE2_3_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE2_3_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle2_3_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE2_3_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE2_3_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
                 'SMA 1
 
             Case "txtStyle_SMA1_CouponLength"
                 CurrentValue = _CEngineRef.STYLE_SMA1_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_CouponWidth"
                 CurrentValue = _CEngineRef.STYLE_SMA1_Coupon_Width
-                MinValue = 0
-                MaxValue = 5
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style_SMA1_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA1_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA1_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA1_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA1_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA1_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA1_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA1_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA1_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -534,95 +536,95 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_SMA1_PadToEdgeOffset
                 ' SMA1 has no override checkbox. Its pad-to-edge minimum of 0.1 always applies,
                 ' and its maximum is 0.3 rather than Style2_3's 1.5.
-                MinValue = 0.1
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE_SMA1_PADTOEDGEOFFSET_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_PADTOEDGEOFFSET_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_AdditonalStructureYOffset"
                 CurrentValue = _CEngineRef.STYLE_SMA1_AdditionalStructureYOffset
                 ' Same 0.01 floor as the Style2_3 offset when not overridden, but fixed here.
-                MinValue = 0.01
-                MaxValue = 0.25
+                MinValue = _sngMIN_STYLE_SMA1_ADDITIONALSTRUCTUREYOFFSET_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_ADDITIONALSTRUCTUREYOFFSET_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_AngledTraceDistance"
                 CurrentValue = _CEngineRef.STYLE_SMA1_AngledTraceDistance
-                MinValue = 0.05
-                MaxValue = 0.25
+                MinValue = _sngMIN_STYLE_SMA1_ANGLEDTRACEDISTANCE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_ANGLEDTRACEDISTANCE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_SpaceBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE_SMA1_SpaceBetweenStructures
                 ' Same 0.025 floor as the Style2_3 spacing when not overridden, but fixed here.
-                MinValue = 0.025
-                MaxValue = 0.25
+                MinValue = _sngMIN_STYLE_SMA1_SPACEBETWEENSTRUCTURES_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_SMA1_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA1_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_SMA1_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_SMA1_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA1_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_SMA1_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA1_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_SMA1_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
                 'SMA 2
 
             Case "txtStyle_SMA2_CouponLength"
                 CurrentValue = _CEngineRef.STYLE_SMA2_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_CouponWidth"
                 CurrentValue = _CEngineRef.STYLE_SMA2_Coupon_Width
-                MinValue = 0
-                MaxValue = 5
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style_SMA2_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA2_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA2_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA2_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA2_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA2_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE_SMA2_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA2_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -630,15 +632,15 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_SMA2_FirstStructureOffset.X
                 ' SMA2 requires an X offset of at least 0.8 and a Y offset of at least 0.25. Both
                 ' floors are higher than in Style1.
-                MinValue = 0.8
-                MaxValue = 5
+                MinValue = _sngMIN_STYLE_SMA2_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE_SMA2_FirstStructureOffset.Y
-                MinValue = 0.25
-                MaxValue = 0.5
+                MinValue = _sngMIN_STYLE_SMA2_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -646,115 +648,115 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_SMA2_TraceLength
                 ' SMA2 trace length has a floor of 0.25, far lower than the 60 mm floor used by
                 ' Style1 and Style1M.
-                MinValue = 0.25
-                MaxValue = 30
+                MinValue = _sngMIN_STYLE_SMA2_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_SMA2_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA2_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_SMA2_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_SMA2_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_SMA2_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_SMA2_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_SMA2_ImpedanceTextOffsetX"
                 CurrentValue = _CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X
                 ' SMA2 text X offset runs from -5 to 0.3, so nearly the whole range is negative.
-                MinValue = -5
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE_SMA2_IMPEDANCETEXTOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_IMPEDANCETEXTOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_SMA2_ImpedanceTextOffsetY"
                 CurrentValue = _CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y
                 ' SMA2 text Y offset cannot go negative, unlike Style1's Y offset.
-                MinValue = 0.0
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE_SMA2_IMPEDANCETEXTOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_SMA2_IMPEDANCETEXTOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
                 'Style_RIE
 
             Case "txtStyle_RIE_CouponLength"
                 CurrentValue = _CEngineRef.STYLE_RIE_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_CouponWidth"
                 CurrentValue = _CEngineRef.STYLE_RIE_Coupon_Width
-                MinValue = 0
-                MaxValue = 5
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style_RIE_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_RIE_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_RIE_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_RIE_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_RIE_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_RIE_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_RIE_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE_RIE_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_RIE_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_RIE_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE_RIE_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_RIE_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_RIE_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE_RIE_FirstStructureOffset.X
-                MinValue = 0.8
+                MinValue = _sngMIN_STYLE_RIE_FIRSTSTRUCTUREOFFSETX_INCH
                 MaxValue = 5
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE_RIE_FirstStructureOffset.Y
-                MinValue = 0.25
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE_RIE_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_RIE_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_TestTraceLength"
                 ' RIE test traces may run to 15, while reference traces below are capped at 1.
                 CurrentValue = _CEngineRef.STYLE_RIE_TestTraceLength
-                MinValue = 0.1
-                MaxValue = 15
+                MinValue = _sngMIN_STYLE_RIE_TEST_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_RIE_TEST_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_RIE_ReferenceTraceLength"
                 CurrentValue = _CEngineRef.STYLE_RIE_ReferenceTraceLength
-                MinValue = 0.1
-                MaxValue = 1
+                MinValue = _sngMIN_STYLE_RIE_REFERENCE_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_RIE_REFERENCE_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -762,8 +764,8 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' Stored in degrees, as the property name says. This is the only case that routes
                 ' through the angle scrubber.
                 CurrentValue = _CEngineRef.STYLE_RIE_TraceAngle_Degrees
-                MinAngle = 0
-                MaxAngle = 80
+                MinAngle = _sngMIN_STYLE_RIE_TRACEANGLE_DEGREES
+                MaxAngle = _sngMAX_STYLE_RIE_TRACEANGLE_DEGREES
                 ' The angle scrubber receives MinAngle and MaxAngle, which are 0 and 80. MinValue
                 ' and MaxValue are left at 0 in this case.
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Angle_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinAngle, MaxAngle)
@@ -772,57 +774,57 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_RIE_SpacingBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE_RIE_SpaceBetweenStructures
                 ' Both the structure spacing and the zigzag segment length run 0.1 to 0.3.
-                MinValue = 0.1
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE_RIE_SPACEBETWEENSTRUCTURES_INCH
+                MaxValue = _sngMAX_STYLE_RIE_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_RIE_ZigZag_Routing_TestTraceSegmentLength"
                 CurrentValue = _CEngineRef.STYLE_RIE_ZigZag_Routing_Trace_Segment_Length
-                MinValue = 0.1
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE_RIE_ZIGZAG_TRACE_SEGMENT_LENGTH_INCH
+                MaxValue = _sngMAX_STYLE_RIE_ZIGZAG_TRACE_SEGMENT_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
                 'Style4 - GGB USB 1.1
 
             Case "txtStyle4_CouponLength"
                 CurrentValue = _CEngineRef.STYLE4_Coupon_Length
-                MinValue = 2
-                MaxValue = 40
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_CouponWidth"
                 CurrentValue = _CEngineRef.STYLE4_Coupon_Width
-                MinValue = 0
-                MaxValue = 5
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style4_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE4_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE4_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE4_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE4_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE4_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE4_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE4_Anti_Pad_Addition_Size
-                MinValue = 0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE4_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE4_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE4_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE4_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE4_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -831,52 +833,52 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' Both launch pad offsets may be 0, which places the pad at the edge or at the
                 ' center the names refer to.
                 CurrentValue = _CEngineRef.STYLE4_LaunchPadOffset_X_FromEdge
-                MinValue = 0.0
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE4_LAUNCHPADOFFSET_X_FROM_EDGE_INCH
+                MaxValue = _sngMAX_STYLE4_LAUNCHPADOFFSET_X_FROM_EDGE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_LaunchPadOffsetY_FromCenter"
                 CurrentValue = _CEngineRef.STYLE4_LaunchPadOffset_Y_FromCenter
-                MinValue = 0.0
-                MaxValue = 0.3
+                MinValue = _sngMIN_STYLE4_LAUNCHPADOFFSET_Y_FROM_CENTER_INCH
+                MaxValue = _sngMAX_STYLE4_LAUNCHPADOFFSET_Y_FROM_CENTER_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_SpaceBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE4_SpaceBetweenStructures
-                MinValue = 0.025
-                MaxValue = 0.25
+                MinValue = _sngMIN_STYLE4_SPACEBETWEENSTRUCTURES_INCH
+                MaxValue = _sngMAX_STYLE4_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_GuardTraceSeparation"
                 ' Guard trace separation may be 0 and runs up to 0.25.
                 CurrentValue = _CEngineRef.STYLE4_Guard_Trace_Separation
-                MinValue = 0.0
-                MaxValue = 0.25
+                MinValue = _sngMIN_STYLE4_GUARDRAIL_SEPARATION_INCH
+                MaxValue = _sngMAX_STYLE4_GUARDRAIL_SEPARATION_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
                 'New Atlas GEN3 M GGB Style - STOP
 
             Case "txtStyle4_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE4_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE4_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE4_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE4_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE4_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE4_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle4_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE4_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE4_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE4_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
                 'Style ATLAS GEN3 L GGB
@@ -884,8 +886,8 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize
 
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_IMPEDANCETEXTSIZE_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -893,16 +895,16 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize
 
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_IMPEDANCETEXTSTROKESIZE_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing
 
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -910,8 +912,8 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Coupon_Length"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Coupon_Length
 
-                MinValue = 2.0
-                MaxValue = 40.0
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -919,8 +921,8 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Coupon_Width"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Coupon_Width
 
-                MinValue = 0.0
-                MaxValue = 5.0
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
 
                 ' This width box calls a width scrubber for this style. The range is the usual 0
                 ' to 5.
@@ -930,32 +932,32 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FirstStructureOffset.X
                 ' X and Y floors of 0.05 are lower than the 0.1 used by Style1. X allows up to 5
                 ' and Y only up to 0.5.
-                MinValue = 0.05
-                MaxValue = 5
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FirstStructureOffset.Y
-                MinValue = 0.05
-                MaxValue = 0.5
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Reference_To_TestPads_Spacing"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Reference_To_TestPads_Spacing
 
-                MinValue = 0.0
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_REFERENCE_TO_TEST_PADS_SPACING_INCH
                 ' The spacing from the reference traces to the test pads may be 0 and runs up to
                 ' 1.
-                MaxValue = 1.0
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_REFERENCE_TO_TEST_PADS_SPACING_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Anti_Pad_Addition_Size
 
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_ANTI_PAD_ADDITION_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_ANTI_PAD_ADDITION_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -964,8 +966,8 @@ Partial Public NotInheritable Class frmCouponProperties
 
                 ' Test trace length runs 2 to 10 here, the same range as the separate SE and DIFF
                 ' test traces further down.
-                MinValue = 2.0
-                MaxValue = 10.0
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_TEST_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_TEST_TRACELENGTH_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -973,8 +975,8 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_SpacingBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_SpaceBetweenStructures
 
-                MinValue = 0.0
-                MaxValue = 0.2
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_SPACEBETWEENSTRUCTURES_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_SPACEBETWEENSTRUCTURES_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -983,8 +985,8 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Angle
                 ' These limits are plain numbers, not lengths, because the case goes through the
                 ' unitless scrubber.
-                MinValue = 0.0
-                MaxValue = 20.0
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_FIBREWEAVE_ANGLE_DEGREES
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_FIBREWEAVE_ANGLE_DEGREES
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_Float_Unitless(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -993,9 +995,9 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Ref_Thru_TraceWidth"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Ref_Thru_TraceWidth
 
-                MinValue = 0.001
+                MinValue = _sngMIN_STYLE_ATLAS_GGB_SET2DIL_REV3_REF_THRU_TRACE_WIDTH_INCH
                 ' Through trace width is capped at 0.03, a fifth of the 0.15 cap for pads.
-                MaxValue = 0.03
+                MaxValue = _sngMAX_STYLE_ATLAS_GGB_SET2DIL_REV3_REF_THRU_TRACE_WIDTH_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
                 'Style INGUN
@@ -1008,67 +1010,67 @@ Partial Public NotInheritable Class frmCouponProperties
 
             Case "txtStyle_Ingun_Signal_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_INGUN_Signal_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_INGUN_SIGNAL_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_SIGNAL_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_Ground_Pad_Size"
                 CurrentValue = _CEngineRef.STYLE_INGUN_Ground_Pad_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_INGUN_GROUND_PAD_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_GROUND_PAD_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE_INGUN_Anti_Pad_Addition_Size
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_INGUN_ANTI_PAD_ADDITIONAL_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_ANTI_PAD_ADDITIONAL_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_Via_Hole_Size"
                 CurrentValue = _CEngineRef.STYLE_INGUN_Via_Hole_Size
-                MinValue = 0.001
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_INGUN_VIA_HOLE_SIZE_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_VIA_HOLE_SIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE_INGUN_FirstStructureOffset.X
                 ' Stored as a Single, these limits keep only about seven significant digits. For
                 ' example, 0.866141732 becomes about 0.8661417.
-                MinValue = 0.19685039
-                MaxValue = 0.866141732
+                MinValue = _sngMIN_STYLE_INGUN_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_TestTraceLength"
                 CurrentValue = _CEngineRef.STYLE_INGUN_TestTraceLength
                 ' The test trace length window is narrow, from about 3.858 to 4.724, roughly 0.87
                 ' wide.
-                MinValue = 3.858267716
-                MaxValue = 4.724409449
+                MinValue = _sngMIN_STYLE_INGUN_TEST_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_TEST_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_INGUN_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_INGUN_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_INGUN_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_INGUN_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_Ingun_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_INGUN_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_INGUN_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_Coupon_Length"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_Coupon_Length
 
-                MinValue = 2.0
-                MaxValue = 40.0
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponLength_AllStyles_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -1076,45 +1078,45 @@ Partial Public NotInheritable Class frmCouponProperties
             Case "txtStyle_ATLAS_SPP_Coupon_Width"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_Coupon_Width
 
-                MinValue = 0.0
-                MaxValue = 5.0
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_CouponWidth_Style_ATLAS_SPP(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_FirstStructureOffset.X
                 ' Both offset parts run 0.3 to 1.0 for this style.
-                MinValue = 0.3
-                MaxValue = 1.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_SPP_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_FirstStructureOffset.Y
-                MinValue = 0.3
-                MaxValue = 1.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_Reference_To_Test_Spacing"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_Reference_To_Test_Spacing
                 ' The reference-to-test spacing has a floor of 0.1. Structure spacing below may be
                 ' 0.
-                MinValue = 0.1
-                MaxValue = 1.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_REFERENCE_TO_TEST_SPACING_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_REFERENCE_TO_TEST_SPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_SpacingBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_SpaceBetweenStructures
-                MinValue = 0.0
-                MaxValue = 0.5
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_SPACEBETWEENSTRUCTURES_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_SPP_SE_TestTraceLength"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_SE_TestTraceLength
 
-                MinValue = 2.0
-                MaxValue = 10.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_SE_TEST_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_SE_TEST_TRACELENGTH_INCH
 
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
@@ -1122,126 +1124,126 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_SE_Reference_TraceLength
                 ' Reference traces run 0.5 to 5, and test traces run 2 to 10. The SE and DIFF
                 ' boxes share these ranges.
-                MinValue = 0.5
-                MaxValue = 5.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_SE_REF_TRACE_LENGTH_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_SE_REF_TRACE_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_DIFF_TestTraceLength"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_DIFF_TestTraceLength
-                MinValue = 2.0
-                MaxValue = 10.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_DIFF_TEST_TRACELENGTH_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_DIFF_TEST_TRACELENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_DIFF_Ref_TraceLength"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_DIFF_Reference_TraceLength
-                MinValue = 0.5
-                MaxValue = 5.0
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_DIFF_REF_TRACE_LENGTH_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_DIFF_REF_TRACE_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_SPP_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_SPP_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_SPP_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_SPP_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_SPP_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
                 'GEN3 DELTA L3
             Case "txtStyle_ATLAS_DELTA_L3_Coupon_Length"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_Coupon_Length
-                MinValue = 2.0
-                MaxValue = 40.0
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L3_Coupon_Width"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_Coupon_Width
                 ' The width range is the usual 0 to 5, but this case goes through the generic
                 ' scrubber.
-                MinValue = 0.0
-                MaxValue = 5.0
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L3_Anti_Pad_Additional_Size"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_Anti_Pad_Additional_Size
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_ANTI_PAD_ADDITION_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_ANTI_PAD_ADDITION_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L3_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_FirstStructureOffset.X
                 ' Both offset parts are held to the narrow band 0.05 to 0.1.
-                MinValue = 0.05
-                MaxValue = 0.1
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L3_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_FirstStructureOffset.Y
-                MinValue = 0.05
-                MaxValue = 0.1
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L3_SpacingBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_SpacingBetweenStructures
-                MinValue = 0.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_SPACEBETWEENSTRUCTURES_INCH
                 ' Min and max are both 0, so the range holds only zero.
-                MaxValue = 0.0
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Short"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_TestTraceLength_2Inch
-                MinValue = 2.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_TEST_TRACELENGTH_2_INCH
                 ' Min equals max for each of the three test trace boxes, so each range holds a
                 ' single value: 2, 5 or 10.
-                MaxValue = 2.0
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_TEST_TRACELENGTH_2_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Med"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_TestTraceLength_5Inch
-                MinValue = 5.0
-                MaxValue = 5.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_TEST_TRACELENGTH_5_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_TEST_TRACELENGTH_5_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L3_TestTraceLength_Long"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_TestTraceLength_10Inch
-                MinValue = 10.0
-                MaxValue = 10.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_TEST_TRACELENGTH_10_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_TEST_TRACELENGTH_10_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L3_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L3_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L3_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
@@ -1251,14 +1253,14 @@ Partial Public NotInheritable Class frmCouponProperties
                 ' for short. The branches are tested in that order, so long wins if more than one
                 ' is checked. If none is checked, both limits keep their initial 0.
                 If RadioButton_DELTA_L3_FibreWeave_Long.Checked = True Then 'Changed to look at Radio buttons instad of Trace Length Setting
-                    MinValue = 0.0
-                    MaxValue = 8.0
+                    MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_FIBREWEAVE_ANGLE_DEGREES_LONG
+                    MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_FIBREWEAVE_ANGLE_DEGREES_LONG
                 ElseIf RadioButton_DELTA_L3_FibreWeave_Medium.Checked = True Then
-                    MinValue = 0.0
-                    MaxValue = 12.0
+                    MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_FIBREWEAVE_ANGLE_DEGREES_MEDIUM
+                    MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_FIBREWEAVE_ANGLE_DEGREES_MEDIUM
                 ElseIf RadioButton_DELTA_L3_FibreWeave_Short.Checked = True Then
-                    MinValue = 0.0
-                    MaxValue = 14.0
+                    MinValue = _sngMIN_STYLE_ATLAS_DELTA_L3_FIBREWEAVE_ANGLE_DEGREES_SHORT
+                    MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L3_FIBREWEAVE_ANGLE_DEGREES_SHORT
                 End If
                 ' Goes through the unitless scrubber, like the other fibre weave angle, so the
                 ' limits are plain numbers.
@@ -1270,79 +1272,79 @@ Partial Public NotInheritable Class frmCouponProperties
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_Coupon_Length
                 ' The L4 length and width ranges match L3, and both go through the generic
                 ' scrubber.
-                MinValue = 2.0
-                MaxValue = 40.0
+                MinValue = _sngMIN_GLOBAL_COUPON_LENGTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_LENGTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L4_Coupon_Width"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_Coupon_Width
-                MinValue = 0.0
-                MaxValue = 5.0
+                MinValue = _sngMIN_GLOBAL_COUPON_WIDTH_INCH
+                MaxValue = _sngMAX_GLOBAL_COUPON_WIDTH_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L4_FirstStructureOffsetX"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_FirstStructureOffset.X
                 ' The X offset runs 0.05 to 0.2 and the Y offset 0.1 to 0.2. Both ranges are wider
                 ' than L3's 0.05 to 0.1.
-                MinValue = 0.05
-                MaxValue = 0.2
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_FIRSTSTRUCTUREOFFSETX_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_FIRSTSTRUCTUREOFFSETX_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L4_FirstStructureOffsetY"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_FirstStructureOffset.Y
-                MinValue = 0.1
-                MaxValue = 0.2
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_FIRSTSTRUCTUREOFFSETY_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_FIRSTSTRUCTUREOFFSETY_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
             Case "txtStyle_ATLAS_DELTA_L4_SpacingBetweenStructures"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_SpacingBetweenStructures
-                MinValue = 0.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_SPACEBETWEENSTRUCTURES_INCH
                 ' As in L3, min and max are both 0, so only zero is in range.
-                MaxValue = 0.0
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_SPACEBETWEENSTRUCTURES_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L4_TestTraceLength_Short"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_TestTraceLength_Short
-                MinValue = 2.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_TEST_TRACELENGTH_SHORT_INCH
                 ' Short runs 2 to 5 and medium 5 to 9.4, so 5 lies in both ranges. Long starts at
                 ' 10 and runs to 20.
-                MaxValue = 5.0
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_TEST_TRACELENGTH_SHORT_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L4_TestTraceLength_Med"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_TestTraceLength_Medium
-                MinValue = 5.0
-                MaxValue = 9.4
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_TEST_TRACELENGTH_MEDIUM_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_TEST_TRACELENGTH_MEDIUM_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L4_TestTraceLength_Long"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_TestTraceLength_Long
-                MinValue = 10.0
-                MaxValue = 20.0
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_TEST_TRACELENGTH_LONG_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_TEST_TRACELENGTH_LONG_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L4_ImpedanceTextSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_ImpedanceTextSize
-                MinValue = 0.02
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_IMPEDANCETEXTSIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_IMPEDANCETEXTSIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L4_ImpedanceTextStrokeSize"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_ImpedanceTextStrokeSize
-                MinValue = 0.001
-                MaxValue = 0.01
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_IMPEDANCETEXTSTROKESIZE_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_IMPEDANCETEXTSTROKESIZE_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
             Case "txtStyle_ATLAS_DELTA_L4_ImpedanceTextAdditionalCharSpacing"
                 CurrentValue = _CEngineRef.STYLE_ATLAS_DELTA_L4_ImpedanceTextAdditionalCharSpacing
-                MinValue = 0.0
-                MaxValue = 0.15
+                MinValue = _sngMIN_STYLE_ATLAS_DELTA_L4_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
+                MaxValue = _sngMAX_STYLE_ATLAS_DELTA_L4_IMPEDANCETEXTADDITIONALCHARSPACING_INCH
                 Is_Changed = ProcessPropertyValueChange_Scrubber_Generic_(Get_CurrentScrubbed_TextBox_NewProperty_Value_Floating(CurrentValue), MinValue, MaxValue)
 
 
