@@ -69,8 +69,8 @@ Partial Public NotInheritable Class frmCouponProperties
         ' value actually used. An empty box counts as non-numeric and gets the default too. The
         ' defaults are given in inches, X -1.5 and Y 0, and passed through
         ' Convert_Default_Inch_To_CurrentUnits.
-        If IsNumeric(txtStyle1_ImpedanceTextOffsetX.Text) = False Then txtStyle1_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(-1.5).ToString
-        If IsNumeric(txtStyle1_ImpedanceTextOffsetY.Text) = False Then txtStyle1_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(0).ToString
+        If IsNumeric(txtStyle1_ImpedanceTextOffsetX.Text) = False Then txtStyle1_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1_IMPEDANCETEXTOFFSETX_INCH).ToString
+        If IsNumeric(txtStyle1_ImpedanceTextOffsetY.Text) = False Then txtStyle1_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1_IMPEDANCETEXTOFFSETY_INCH).ToString
 
         ' This must stay after the two checks above, because moving it earlier would convert the
         ' unrepaired text.
@@ -103,8 +103,8 @@ Partial Public NotInheritable Class frmCouponProperties
         _CEngineRef.STYLE1M_ImpedanceTextAdditionalCharSpacing = txtStyle1M_ImpedanceTextAdditionalCharSpacing.Text
 
         ' Same repair as Style 1, with the same -1.5 and 0 inch defaults.
-        If IsNumeric(txtStyle1M_ImpedanceTextOffsetX.Text) = False Then txtStyle1M_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(-1.5).ToString
-        If IsNumeric(txtStyle1M_ImpedanceTextOffsetY.Text) = False Then txtStyle1M_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(0).ToString
+        If IsNumeric(txtStyle1M_ImpedanceTextOffsetX.Text) = False Then txtStyle1M_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1M_IMPEDANCETEXTOFFSETX_INCH).ToString
+        If IsNumeric(txtStyle1M_ImpedanceTextOffsetY.Text) = False Then txtStyle1M_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1M_IMPEDANCETEXTOFFSETY_INCH).ToString
 
         _CEngineRef.STYLE1M_ImpedanceTextOffset = New PointF(txtStyle1M_ImpedanceTextOffsetX.Text, txtStyle1M_ImpedanceTextOffsetY.Text)
 
@@ -197,8 +197,8 @@ Partial Public NotInheritable Class frmCouponProperties
         _CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing = txtStyle_SMA2_ImpedanceTextAdditionalCharSpacing.Text
 
         ' SMA2's default X is -1.1 inch rather than the -1.5 used by Style 1 and 1M.
-        If IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetX.Text) = False Then txtStyle_SMA2_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(-1.1).ToString
-        If IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetY.Text) = False Then txtStyle_SMA2_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(0).ToString
+        If IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetX.Text) = False Then txtStyle_SMA2_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE_SMA2_IMPEDANCETEXTOFFSETX_INCH).ToString
+        If IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetY.Text) = False Then txtStyle_SMA2_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE_SMA2_IMPEDANCETEXTOFFSETY_INCH).ToString
 
         _CEngineRef.STYLE_SMA2_ImpedanceTextOffset = New PointF(txtStyle_SMA2_ImpedanceTextOffsetX.Text, txtStyle_SMA2_ImpedanceTextOffsetY.Text)
 

@@ -99,9 +99,9 @@ Partial Public NotInheritable Class frmCouponProperties
         ' A non-numeric X offset is replaced with the default of -1.5 inch, converted to the
         ' engine's current units, and written back into the box. The user then sees the value that
         ' was used, and the CSng on the next line gets numeric text.
-        If Not IsNumeric(txtStyle1_ImpedanceTextOffsetX.Text) Then txtStyle1_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(-1.5F).ToString
+        If Not IsNumeric(txtStyle1_ImpedanceTextOffsetX.Text) Then txtStyle1_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1_IMPEDANCETEXTOFFSETX_INCH).ToString
         ' The Y default is 0 inch, so whatever the current units, the box is reset to zero.
-        If Not IsNumeric(txtStyle1_ImpedanceTextOffsetY.Text) Then txtStyle1_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(0F).ToString
+        If Not IsNumeric(txtStyle1_ImpedanceTextOffsetY.Text) Then txtStyle1_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1_IMPEDANCETEXTOFFSETY_INCH).ToString
         ' Both offset boxes hold numeric text by now, so this PointF cannot fail the way the other
         ' CSng calls can.
         _CEngineRef.STYLE1_ImpedanceTextOffset = New PointF(CSng(Me.txtStyle1_ImpedanceTextOffsetX.Text), CSng(Me.txtStyle1_ImpedanceTextOffsetY.Text))
@@ -139,8 +139,8 @@ Partial Public NotInheritable Class frmCouponProperties
 
         ' Same fallback as style 1: -1.5 inch in X, converted to current units and put back into
         ' the box so the screen shows the value used.
-        If Not IsNumeric(txtStyle1M_ImpedanceTextOffsetX.Text) Then txtStyle1M_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(-1.5F).ToString
-        If Not IsNumeric(txtStyle1M_ImpedanceTextOffsetY.Text) Then txtStyle1M_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(0F).ToString
+        If Not IsNumeric(txtStyle1M_ImpedanceTextOffsetX.Text) Then txtStyle1M_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1M_IMPEDANCETEXTOFFSETX_INCH).ToString
+        If Not IsNumeric(txtStyle1M_ImpedanceTextOffsetY.Text) Then txtStyle1M_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE1M_IMPEDANCETEXTOFFSETY_INCH).ToString
         ' The X and Y text were just made numeric, so this conversion does not throw on bad input.
         _CEngineRef.STYLE1M_ImpedanceTextOffset = New PointF(CSng(Me.txtStyle1M_ImpedanceTextOffsetX.Text), CSng(Me.txtStyle1M_ImpedanceTextOffsetY.Text))
 
@@ -260,8 +260,8 @@ Partial Public NotInheritable Class frmCouponProperties
 
         ' SMA2 falls back to -1.1 inch in X, not the -1.5 the style 1 variants use. Keep each
         ' default with its own style.
-        If Not IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetX.Text) Then txtStyle_SMA2_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(-1.1F).ToString
-        If Not IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetY.Text) Then txtStyle_SMA2_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(0F).ToString
+        If Not IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetX.Text) Then txtStyle_SMA2_ImpedanceTextOffsetX.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE_SMA2_IMPEDANCETEXTOFFSETX_INCH).ToString
+        If Not IsNumeric(txtStyle_SMA2_ImpedanceTextOffsetY.Text) Then txtStyle_SMA2_ImpedanceTextOffsetY.Text = _CEngineRef.Convert_Default_Inch_To_CurrentUnits(_sngDEFAULT_STYLE_SMA2_IMPEDANCETEXTOFFSETY_INCH).ToString
         _CEngineRef.STYLE_SMA2_ImpedanceTextOffset = New PointF(CSng(Me.txtStyle_SMA2_ImpedanceTextOffsetX.Text), CSng(Me.txtStyle_SMA2_ImpedanceTextOffsetY.Text))
         ' Same rule as the other styles: the check boxes are copied only when the user is not
         ' scrubbing.
