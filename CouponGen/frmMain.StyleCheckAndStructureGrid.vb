@@ -31,17 +31,17 @@ Partial Public Class frmMain
         ' Each structure prints up to six (text, colour) lines: ID, name, two signal-layer lines
         ' and two reference-plane lines. Lines with empty text are skipped when printing, so an
         ' unused slot must keep an empty string.
-        Dim tup0 As (String, Color) = ("", Color.Black)
-        Dim tup1 As (String, Color) = ("", Color.Black)
-        Dim tup2 As (String, Color) = ("", Color.Black)
-        Dim tup3 As (String, Color) = ("", Color.Black)
-        Dim tup4 As (String, Color) = ("", Color.Black)
-        Dim tup5 As (String, Color) = ("", Color.Black)
+        Dim sStructureIdDetails As (String, Color) = ("", Color.Black)
+        Dim sStructureNameDetails As (String, Color) = ("", Color.Black)
+        Dim sSignalLayerDetails As (String, Color) = ("", Color.Black)
+        Dim sSignalLayerDetails2 As (String, Color) = ("", Color.Black)
+        Dim sRefPlaneLayerDetails1 As (String, Color) = ("", Color.Black)
+        Dim sRefPlaneLayerDetails2 As (String, Color) = ("", Color.Black)
 
         ' Orange marks a reference plane of the right layer type that lies outside the layers of
         ' influence, so it stands apart from the red wrong-type errors. It still makes the
         ' structure invalid.
-        Dim clrMozzarella As Color = Color.FromArgb(209, 96, 4)
+        Dim clrOutOfScope As Color = Color.FromArgb(209, 96, 4)
 
         Initialise_validation_structures_report_dialog_form()
 
@@ -52,12 +52,12 @@ Partial Public Class frmMain
             If loc_Structure.ToBeGenerated = True Then
                 ' The last four lines are cleared for every structure; otherwise a structure with
                 ' one signal layer or fewer planes would print the previous structure's lines.
-                ' tup0 and tup1 need no reset because their text and colour are always reassigned
-                ' below.
-                tup2 = ("", Color.Black)
-                tup3 = ("", Color.Black)
-                tup4 = ("", Color.Black)
-                tup5 = ("", Color.Black)
+                ' sStructureIdDetails and sStructureNameDetails need no reset because their text and
+                ' colour are always reassigned below.
+                sSignalLayerDetails = ("", Color.Black)
+                sSignalLayerDetails2 = ("", Color.Black)
+                sRefPlaneLayerDetails1 = ("", Color.Black)
+                sRefPlaneLayerDetails2 = ("", Color.Black)
 
                 ' 2 means both reference planes are set and 1 means only one of them is set. 0
                 ' means groundless and is reported as valid with no plane checks.
@@ -87,12 +87,12 @@ Partial Public Class frmMain
                 Dim sStructureDetails As List(Of (String, Color))
 
                 ' DESC
-                tup0.Item1 = String.Format("{0} : {1}", _locStringResource.GetString("STR_STRUCTURE_ID"), loc_Structure.Structure_ID.ToString)
-                tup1.Item1 = String.Format("{0}", loc_Structure.Structure_Name.ToString)
+                sStructureIdDetails.Item1 = String.Format("{0} : {1}", _locStringResource.GetString("STR_STRUCTURE_ID"), loc_Structure.Structure_ID.ToString)
+                sStructureNameDetails.Item1 = String.Format("{0}", loc_Structure.Structure_Name.ToString)
 
                 ' SIGNAL LAYER(S)
                 If blnIsBroadsideCoupled = False Then
-                    tup2.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_SIG_LAYER"), loc_Structure.SignalLayer1.ToString)
+                    sSignalLayerDetails.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_SIG_LAYER"), loc_Structure.SignalLayer1.ToString)
 
                     ' Coplanar waveguide rules depend on the style. Style 1 needs a signal layer
                     ' or a mixed layer processed as signal. Styles 2 and 3 need a mixed layer
@@ -100,58 +100,58 @@ Partial Public Class frmMain
                     If CStructuresMain.IsTypeAnyCoplanarWaveguide(loc_Structure.Structure_MainType) = True Then
                         If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1 Then
                             If _CEngineRef.IsSignalLayer(loc_Structure.SignalLayer1) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsSignal(loc_Structure.SignalLayer1) = False Then
-                                tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_WAVEGUIDES_ON_STYLE1"))
-                                tup2.Item2 = Color.Red
+                                sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_WAVEGUIDES_ON_STYLE1"))
+                                sSignalLayerDetails.Item2 = Color.Red
                                 blnIsValidForStyle = False
                             Else
-                                tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                                tup2.Item2 = Color.Green
+                                sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                                sSignalLayerDetails.Item2 = Color.Green
                             End If
                         ElseIf _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE2 OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE3 Then
                             ' Styles 2 and 3: a waveguide is accepted when its layer is a mixed layer processed as plane (ground fill)
                             If _CEngineRef.IsMixedLayerProcessedAsPlane(loc_Structure.SignalLayer1) Then
-                                tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                                tup2.Item2 = Color.Green
+                                sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                                sSignalLayerDetails.Item2 = Color.Green
                             Else
-                                tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_WAVEGUIDES_ON_STYLE2_3"))
-                                tup2.Item2 = Color.Red
+                                sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_WAVEGUIDES_ON_STYLE2_3"))
+                                sSignalLayerDetails.Item2 = Color.Red
                                 blnIsValidForStyle = False
                             End If
                         Else
-                            tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_SUPPORTED_FOR_THIS_STYLE"))
-                            tup2.Item2 = Color.Red
+                            sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_SUPPORTED_FOR_THIS_STYLE"))
+                            sSignalLayerDetails.Item2 = Color.Red
                             blnIsValidForStyle = False
                         End If 'Current style used check..
                     Else
                         If _CEngineRef.IsSignalLayer(loc_Structure.SignalLayer1) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsSignal(loc_Structure.SignalLayer1) = False Then
-                            tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_SIGNAL_LAYER"))
-                            tup2.Item2 = Color.Red
+                            sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_SIGNAL_LAYER"))
+                            sSignalLayerDetails.Item2 = Color.Red
                             blnIsValidForStyle = False
                         Else
-                            tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                            tup2.Item2 = Color.Green
+                            sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                            sSignalLayerDetails.Item2 = Color.Green
                         End If
                     End If ' COMPLANAR
                 ElseIf blnIsBroadsideCoupled = True AndAlso intPlaneConfigurationID = 2 Then
                     'report broadside layer 1
-                    tup2.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_1ST_SIG_LAYER"), loc_Structure.SignalLayer1.ToString)
+                    sSignalLayerDetails.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_1ST_SIG_LAYER"), loc_Structure.SignalLayer1.ToString)
                     If _CEngineRef.IsSignalLayer(loc_Structure.SignalLayer1) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsSignal(loc_Structure.SignalLayer1) = False Then
-                        tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_SIGNAL_LAYER"))
-                        tup2.Item2 = Color.Red
+                        sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_SIGNAL_LAYER"))
+                        sSignalLayerDetails.Item2 = Color.Red
                         blnIsValidForStyle = False
                     Else
-                        tup2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                        tup2.Item2 = Color.Green
+                        sSignalLayerDetails.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                        sSignalLayerDetails.Item2 = Color.Green
                     End If
 
-                    tup3.Item1 = String.Format("{0} : {1} :", _locStringResource.GetString("STR_STRUCTURE_2ND_SIG_LAYER"), loc_Structure.SignalLayer2.ToString)
+                    sSignalLayerDetails2.Item1 = String.Format("{0} : {1} :", _locStringResource.GetString("STR_STRUCTURE_2ND_SIG_LAYER"), loc_Structure.SignalLayer2.ToString)
                     If _CEngineRef.IsSignalLayer(loc_Structure.SignalLayer2) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsSignal(loc_Structure.SignalLayer2) = False Then
-                        tup3.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_SIGNAL_LAYER"))
-                        tup3.Item2 = Color.Red
+                        sSignalLayerDetails2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_SIGNAL_LAYER"))
+                        sSignalLayerDetails2.Item2 = Color.Red
                         blnIsValidForStyle = False
                     Else
-                        tup3.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                        tup3.Item2 = Color.Green
+                        sSignalLayerDetails2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                        sSignalLayerDetails2.Item2 = Color.Green
                     End If
                 End If 'Is Broadside?
 
@@ -163,26 +163,26 @@ Partial Public Class frmMain
                 ' REF LAYERS
                 ' NO Plane Layers.. groundless
                 If intPlaneConfigurationID = 0 Then
-                    tup4.Item1 = String.Format("{0} : {1}", _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), _locStringResource.GetString("STR_STRUCTURE_NO_PLANES_GROUNDLESS"))
-                    tup4.Item2 = Color.Green
+                    sRefPlaneLayerDetails1.Item1 = String.Format("{0} : {1}", _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), _locStringResource.GetString("STR_STRUCTURE_NO_PLANES_GROUNDLESS"))
+                    sRefPlaneLayerDetails1.Item2 = Color.Green
 
                 ElseIf intPlaneConfigurationID = 1 Then
                     'One single plane ref layer above or below signal layer
                     Dim intSingleRefPlane As Integer = If(loc_Structure.RefPlaneLayerUpper > 0, loc_Structure.RefPlaneLayerUpper, loc_Structure.RefPlaneLayerLower)
-                    tup4.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), intSingleRefPlane.ToString)
+                    sRefPlaneLayerDetails1.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_REF_PLANE"), intSingleRefPlane.ToString)
 
                     If _CEngineRef.IsPlaneLayer(intSingleRefPlane) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsPlane(intSingleRefPlane) = False Then
-                        tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
-                        tup4.Item2 = Color.Red
+                        sRefPlaneLayerDetails1.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
+                        sRefPlaneLayerDetails1.Item2 = Color.Red
                         blnIsValidForStyle = False
                     Else
 
                         If listSearchLayers.Contains(intSingleRefPlane) Then
-                            tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                            tup4.Item2 = Color.Green
+                            sRefPlaneLayerDetails1.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                            sRefPlaneLayerDetails1.Item2 = Color.Green
                         Else
-                            tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_OUT_OF_SCOPE"))
-                            tup4.Item2 = clrMozzarella
+                            sRefPlaneLayerDetails1.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_OUT_OF_SCOPE"))
+                            sRefPlaneLayerDetails1.Item2 = clrOutOfScope
                             blnIsValidForStyle = False
                         End If
                     End If
@@ -190,34 +190,34 @@ Partial Public Class frmMain
                 ElseIf intPlaneConfigurationID = 2 Then
                     'Two Plane Layers Ref STRUCTURE
                     'report ref plane layer 1
-                    tup4.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_1ST_REF_PLANE"), loc_Structure.RefPlaneLayerUpper.ToString)
+                    sRefPlaneLayerDetails1.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_1ST_REF_PLANE"), loc_Structure.RefPlaneLayerUpper.ToString)
                     If _CEngineRef.IsPlaneLayer(loc_Structure.RefPlaneLayerUpper) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsPlane(loc_Structure.RefPlaneLayerUpper) = False Then
-                        tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
-                        tup4.Item2 = Color.Red
+                        sRefPlaneLayerDetails1.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
+                        sRefPlaneLayerDetails1.Item2 = Color.Red
                         blnIsValidForStyle = False
                     Else
                         If listSearchLayers.Contains(loc_Structure.RefPlaneLayerUpper) Then
-                            tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                            tup4.Item2 = Color.Green
+                            sRefPlaneLayerDetails1.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                            sRefPlaneLayerDetails1.Item2 = Color.Green
                         Else
-                            tup4.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_OUT_OF_SCOPE"))
-                            tup4.Item2 = clrMozzarella
+                            sRefPlaneLayerDetails1.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_OUT_OF_SCOPE"))
+                            sRefPlaneLayerDetails1.Item2 = clrOutOfScope
                             blnIsValidForStyle = False
                         End If
                     End If
 
-                    tup5.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_2ND_REF_PLANE"), loc_Structure.RefPlaneLayerLower.ToString)
+                    sRefPlaneLayerDetails2.Item1 = String.Format("{0} : {1} : ", _locStringResource.GetString("STR_STRUCTURE_2ND_REF_PLANE"), loc_Structure.RefPlaneLayerLower.ToString)
                     If _CEngineRef.IsPlaneLayer(loc_Structure.RefPlaneLayerLower) = False AndAlso _CEngineRef.IsMixedLayerProcessedAsPlane(loc_Structure.RefPlaneLayerLower) = False Then
-                        tup5.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
-                        tup5.Item2 = Color.Red
+                        sRefPlaneLayerDetails2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER"))
+                        sRefPlaneLayerDetails2.Item2 = Color.Red
                         blnIsValidForStyle = False
                     Else
                         If listSearchLayers.Contains(loc_Structure.RefPlaneLayerLower) Then
-                            tup5.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
-                            tup5.Item2 = Color.Green
+                            sRefPlaneLayerDetails2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_VALID_OK"))
+                            sRefPlaneLayerDetails2.Item2 = Color.Green
                         Else
-                            tup5.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_OUT_OF_SCOPE"))
-                            tup5.Item2 = clrMozzarella
+                            sRefPlaneLayerDetails2.Item1 &= String.Format("{0}", _locStringResource.GetString("STR_STRUCTURE_NOT_VALID_REFERENCE_LAYER_OUT_OF_SCOPE"))
+                            sRefPlaneLayerDetails2.Item2 = clrOutOfScope
                             blnIsValidForStyle = False
                         End If
                     End If
@@ -226,10 +226,10 @@ Partial Public Class frmMain
                 ' The mark is inserted at index 0, so the ID line starts with the tick or cross.
                 If blnIsValidForStyle Then
                     ' DESCRIPTION
-                    tup0.Item1 = tup0.Item1.Insert(0, "✔︎")
+                    sStructureIdDetails.Item1 = sStructureIdDetails.Item1.Insert(0, "✔︎")
                 Else
                     'DESCRIPTION
-                    tup0.Item1 = tup0.Item1.Insert(0, "✖︎")
+                    sStructureIdDetails.Item1 = sStructureIdDetails.Item1.Insert(0, "✖︎")
                     ' A single invalid structure turns the whole report and the return value to
                     ' failed. This flag is never set back to True.
                     blnReportAllOK = False
@@ -238,22 +238,22 @@ Partial Public Class frmMain
                 ' Colors for validity
                 If blnIsValidForStyle Then
                     ' DESCRIPTION
-                    tup0.Item2 = Color.Green
-                    tup1.Item2 = Color.Green
+                    sStructureIdDetails.Item2 = Color.Green
+                    sStructureNameDetails.Item2 = Color.Green
                 Else
                     ' DESCRIPTION
-                    tup0.Item2 = Color.Red
-                    tup1.Item2 = Color.Red
+                    sStructureIdDetails.Item2 = Color.Red
+                    sStructureNameDetails.Item2 = Color.Red
                 End If
 
                 sStructureDetails = New List(Of (String, Color))
                 ' DESC
-                sStructureDetails.Add(tup0)
-                sStructureDetails.Add(tup1)
-                sStructureDetails.Add(tup2) 'sSignalLayerDetails
-                sStructureDetails.Add(tup3) 'sSignalLayerDetails2
-                sStructureDetails.Add(tup4) 'sRefPlaneLayerDetails1
-                sStructureDetails.Add(tup5) 'sRefPlaneLayerDetails2
+                sStructureDetails.Add(sStructureIdDetails)
+                sStructureDetails.Add(sStructureNameDetails)
+                sStructureDetails.Add(sSignalLayerDetails)
+                sStructureDetails.Add(sSignalLayerDetails2)
+                sStructureDetails.Add(sRefPlaneLayerDetails1)
+                sStructureDetails.Add(sRefPlaneLayerDetails2)
 
                 For Each stup In sStructureDetails
                     If stup.Item1 <> "" Then
@@ -380,8 +380,8 @@ Partial Public Class frmMain
     Private Sub EditSelectedStructure_CITs_Test_Data()
         Dim intRow As Integer = Me.dgvStructures.SelectedRows(0).Index
         Dim intStructureID As Integer = CInt(Me.dgvStructures.Rows(intRow).Cells(3).Value)
-        Dim iCited As CStructure = _impedanceStructures.GetUsedStructureObject_By_StructureID(intStructureID) 'current structure data
-        Dim frm As New frmCITS_TestEditPerStructure(iCited)
+        Dim objStructure As CStructure = _impedanceStructures.GetUsedStructureObject_By_StructureID(intStructureID) 'current structure data
+        Dim frm As New frmCITS_TestEditPerStructure(objStructure)
         frm.ShowDialog()
         ' The data is flagged as changed however the editor was closed.
         _CEngineRef.DataHasChanged = True
