@@ -113,15 +113,15 @@ Partial Public Class frmMain
                 Dim StructureObject_Below As CStructure = _impedanceStructures.StructuresUsedList.Item(IndexOneBelow)
 
                 Dim IndexOnSelected_StructureID As Integer = StructureObject_Move.Structure_ID
-                Dim IndexOnAbove_StructureID As Integer = StructureObject_Below.Structure_ID
+                Dim IndexOneBelow_StructureID As Integer = StructureObject_Below.Structure_ID
 
                 _impedanceStructures.StructuresUsedList.Item(IndexTobeMoved) = StructureObject_Below
                 _impedanceStructures.StructuresUsedList.Item(IndexOneBelow) = StructureObject_Move
 
-                ' The swap keeps IDs with positions here too. IndexOnAbove_StructureID holds the
+                ' The swap keeps IDs with positions here too. IndexOneBelow_StructureID holds the
                 ' ID of the structure below, which now passes to the slot one lower.
                 _impedanceStructures.StructuresUsedList(IndexTobeMoved).Structure_ID = IndexOnSelected_StructureID
-                _impedanceStructures.StructuresUsedList(IndexOneBelow).Structure_ID = IndexOnAbove_StructureID
+                _impedanceStructures.StructuresUsedList(IndexOneBelow).Structure_ID = IndexOneBelow_StructureID
 
                 ' Passes the grid row one below the starting row, where the moved structure now
                 ' sits.
@@ -152,13 +152,13 @@ Partial Public Class frmMain
 
         If selectedStructure IsNot Nothing Then
 
-            Dim frmTest As New frmEditImpedanceStructure_Params(Me, _CEngineRef, selectedStructure, _CEngineRef.CurrentLayerOnView) _
+            Dim frmEditParams As New frmEditImpedanceStructure_Params(Me, _CEngineRef, selectedStructure, _CEngineRef.CurrentLayerOnView) _
                 With {
                     .TopMost = False,
                     .StartPosition = FormStartPosition.CenterParent
                 }
 
-            frmTest.ShowDialog()
+            frmEditParams.ShowDialog()
 
         End If
 
