@@ -553,22 +553,22 @@ Partial Public Class frmMain
         arrStructuresOnLayer = _impedanceStructures.GetStructuresOnLayer(_intCurrentSelectedStackLayer)
         If arrStructuresOnLayer.Count > 0 Then
 
-            Dim strDeleteWithoutWarning As String
+            Dim strDisplayDeleteWarning As String
             ' Any value other than TRUE or FALSE, in any case, falls back to showing the warning.
-            strDeleteWithoutWarning = _regApplicationSettings.GetAppSettingValue("Display_Structure_Delete_Warning_On_Layer_Delete")
+            strDisplayDeleteWarning = _regApplicationSettings.GetAppSettingValue("Display_Structure_Delete_Warning_On_Layer_Delete")
 
-            strDeleteWithoutWarning = strDeleteWithoutWarning.ToUpper
+            strDisplayDeleteWarning = strDisplayDeleteWarning.ToUpper
 
-            Dim blnDeleteWithoutWarning As Boolean
-            blnDeleteWithoutWarning = True
+            Dim blnDisplayDeleteWarning As Boolean
+            blnDisplayDeleteWarning = True
 
-            If strDeleteWithoutWarning = "FALSE" OrElse strDeleteWithoutWarning = "TRUE" Then
-                blnDeleteWithoutWarning = CBool(strDeleteWithoutWarning)
+            If strDisplayDeleteWarning = "FALSE" OrElse strDisplayDeleteWarning = "TRUE" Then
+                blnDisplayDeleteWarning = CBool(strDisplayDeleteWarning)
             End If
 
             ' True here means the confirmation dialog is shown. False deletes the structures
             ' without asking.
-            If blnDeleteWithoutWarning = True Then
+            If blnDisplayDeleteWarning = True Then
                 Dim mCustMsgBox As frmMsgBoxCheck
                 Dim dResults As DialogResult
                 mCustMsgBox = New frmMsgBoxCheck(_locStringResource.GetString("STR_STACK_DELETING_LAYER_WILL_DELETE_STRUCTURES"), frmMsgBoxCheck.eMESSAGE_TYPE.STRUCTURES_WILL_BE_DELETED_ON_LAYER_DELETE)
@@ -642,9 +642,9 @@ Partial Public Class frmMain
             If e.RowIndex >= 0 Then
                 ' Cell 0 holds the layer number, or an empty string for prepreg rows. A Nothing
                 ' value here would throw.
-                Dim cV As String = dgvStack.Rows(e.RowIndex).Cells(0).Value.ToString
-                If String.IsNullOrEmpty(cV) = False Then
-                    Dim iLayerNumber As Integer = CInt(cV)
+                Dim strLayerNumber As String = dgvStack.Rows(e.RowIndex).Cells(0).Value.ToString
+                If String.IsNullOrEmpty(strLayerNumber) = False Then
+                    Dim iLayerNumber As Integer = CInt(strLayerNumber)
                     Dim eCurrentLayerType As CConstants.eLAYERTYPE = _CEngineRef.StackupRef.GetLayerType_ByNumber(iLayerNumber)
                     If e.ColumnIndex = 1 Then
                         Select Case eCurrentLayerType
