@@ -80,9 +80,9 @@ Partial Public Class frmMain
         dgvStack.RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.DisableResizing '- forces the required size set above
 
 
-        Dim styleLeft As DataGridViewCellStyle = New DataGridViewCellStyle
+        Dim styleRight As DataGridViewCellStyle = New DataGridViewCellStyle
         Dim styleCentre As DataGridViewCellStyle = New DataGridViewCellStyle
-        styleLeft.Alignment = DataGridViewContentAlignment.MiddleRight
+        styleRight.Alignment = DataGridViewContentAlignment.MiddleRight
         styleCentre.Alignment = DataGridViewContentAlignment.MiddleCenter
 
         Dim columnLayer As DataGridViewTextBoxColumn = New DataGridViewTextBoxColumn
@@ -93,7 +93,7 @@ Partial Public Class frmMain
         columnLayer.Name = "Layer"
         columnLayer.SortMode = DataGridViewColumnSortMode.NotSortable
         columnLayer.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
-        columnLayer.DefaultCellStyle = styleLeft 'If you set to null value - it will take on the Columns Defaut style, else will use your value
+        columnLayer.DefaultCellStyle = styleRight 'If you set to null value - it will take on the Columns Defaut style, else will use your value
         dgvStack.Columns.Add(columnLayer)
 
         columnType.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
@@ -134,7 +134,7 @@ Partial Public Class frmMain
         Dim intCount As Integer
         Dim rowL As DataGridViewRow
         Dim rowSpacer As DataGridViewRow
-        Dim intRowIndex As Integer
+        Dim intLayerNumber As Integer
 
 
         ' Runs first because CreateCells copies the grid's current columns, and the cell indexes
@@ -150,9 +150,9 @@ Partial Public Class frmMain
 
                 ' Column 0 shows the layer's own LayerNumber rather than the loop index, and
                 ' HighlightLayerInStackGrid matches on this value.
-                intRowIndex = _stackUpData.LayersList.Item(intCount).LayerNumber
+                intLayerNumber = _stackUpData.LayersList.Item(intCount).LayerNumber
 
-                .Cells.Item(0).Value = intRowIndex
+                .Cells.Item(0).Value = intLayerNumber
 
                 If _stackUpData.LayersList.Item(intCount).LayerType = eLAYERTYPE.SIGNAL Then
                     ' Each layer row gets its own blank 150 x 14 bitmap. The 16-pixel row height
@@ -433,14 +433,14 @@ Partial Public Class frmMain
     ''' the selection to the clicked cell.
     ''' </summary>
     Private Sub dgvStructures_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles dgvStructures.MouseDoubleClick
-        Dim intCount As Integer
+        Dim intRow As Integer
 
         Select Case e.Button
             Case MouseButtons.Left
                 If dgvStructures.RowCount = 0 Then
                 ElseIf dgvStructures.SelectedRows.Count > 0 Then
-                    intCount = dgvStructures.SelectedRows.Item(0).Index
-                    If IsNumeric(dgvStructures.Rows(intCount).Cells(0).Value) = True Then
+                    intRow = dgvStructures.SelectedRows.Item(0).Index
+                    If IsNumeric(dgvStructures.Rows(intRow).Cells(0).Value) = True Then
 
                         EditSelectedStructureParams()
                         Exit Sub
