@@ -336,12 +336,12 @@ Partial Public Class frmMain
         LayerNum = 0
 
 
-        Dim ft As StackLayerData.CConstants.eLAYERTYPE
+        Dim LayerType As StackLayerData.CConstants.eLAYERTYPE
 
         Dim FoundMixedLayer As Boolean
         Dim FoundInvertTextSetting As Boolean
 
-        Dim mdlp As StackLayerData.CConstants.eMixedLayerProcessing
+        Dim MixedProcessing As StackLayerData.CConstants.eMixedLayerProcessing
 
         FoundMixedLayer = False
         FoundInvertTextSetting = False
@@ -377,9 +377,9 @@ Partial Public Class frmMain
                     '' LAYERS_SECTION
                     '' LAYER
                     Case "LAYER"
-                        ' Starts a new layer; mdlp and the found flags are not reset here.
+                        ' Starts a new layer; MixedProcessing and the found flags are not reset here.
                         LayerNum = 0
-                        ft = StackLayerData.CConstants.eLAYERTYPE.layerNotDefined
+                        LayerType = StackLayerData.CConstants.eLAYERTYPE.layerNotDefined
 
                     Case "LAYER_NUMBER"
                         xmlReader.Read()
@@ -388,30 +388,30 @@ Partial Public Class frmMain
                     Case "LAYER_TYPE"
                         '' technically should be before the width is read
                         xmlReader.Read()
-                        ' Matching ignores case. Unknown text leaves ft at the layerNotDefined set
-                        ' at LAYER, so that layer is never added.
+                        ' Matching ignores case. Unknown text leaves LayerType at the layerNotDefined
+                        ' set at LAYER, so that layer is never added.
                         Select Case xmlReader.ReadContentAsString().ToUpper
                             Case "SIGNAL"
-                                ft = StackLayerData.CConstants.eLAYERTYPE.SIGNAL
+                                LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL
                             Case "PLANE"
-                                ft = StackLayerData.CConstants.eLAYERTYPE.PLANE
+                                LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE
                             Case "MIXED"
-                                ft = StackLayerData.CConstants.eLAYERTYPE.MIXED
+                                LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED
                         End Select
 
 
                         '' layer processing variable only for MIXED layer type
                     Case "LAYER_MIXED_PROCESSING_MODE"
                         xmlReader.Read()
-                        ' Unknown text leaves mdlp unchanged, but the mixed layer flag is still
-                        ' set below.
+                        ' Unknown text leaves MixedProcessing unchanged, but the mixed layer flag is
+                        ' still set below.
                         Select Case xmlReader.ReadContentAsString().ToUpper
                             Case "NONE"
-                                mdlp = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer
+                                MixedProcessing = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer
                             Case "SIGNAL_PROC"
-                                mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal
+                                MixedProcessing = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal
                             Case "PLANE_PROC"
-                                mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsPlane
+                                MixedProcessing = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsPlane
                         End Select
 
                         '' flag as true
@@ -430,7 +430,7 @@ Partial Public Class frmMain
                 If (FileVersion < MConstants._COUPON_FILE_VERSION_V5_8) Then FoundInvertTextSetting = True
 
                 '' when reaches each ending Node where a value is present determine if it is time to add the layer 
-                If ((LayerNum > 0) AndAlso (ft <> StackLayerData.CConstants.eLAYERTYPE.layerNotDefined)) Then
+                If ((LayerNum > 0) AndAlso (LayerType <> StackLayerData.CConstants.eLAYERTYPE.layerNotDefined)) Then
 
                     '' must have read the layer mixed layer and invert text setting before adding the layer
                     If FoundMixedLayer Then
@@ -440,27 +440,27 @@ Partial Public Class frmMain
                             ''** add the layer. Layers will be added by the layer number used.
                             ''** The number added will either be the signal OR the Ground depending on type
                             ''  NONE, SIGNAL_PROC, PLANE_PROC
-                            If ft = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
+                            If LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                                 ' A mixed layer saved with no processing mode is loaded as signal,
                                 ' and the flag records that the file held such data so the user
                                 ' can be reminded.
-                                If mdlp = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer Then
+                                If MixedProcessing = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer Then
                                     '' assign to signal
                                     _blnOldMixedLayerDataInFile = True
-                                    mdlp = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal
+                                    MixedProcessing = StackLayerData.CConstants.eMixedLayerProcessing.ProcessAsSignal
                                 End If
                             End If
 
                             ' InvertTextSetting keeps its last read value across layers; in a file
                             ' with no INVERT_TEXT element it stays False for every layer.
-                            _stackUpData.LayersList.Add(New StackLayerData.CLayer(LayerNum, ft, mdlp, InvertTextSetting))
+                            _stackUpData.LayersList.Add(New StackLayerData.CLayer(LayerNum, LayerType, MixedProcessing, InvertTextSetting))
 
                             ''' set back to false so cannot read a second duplicate mixed layer info
                             FoundMixedLayer = False
                             FoundInvertTextSetting = False
 
                             '' reset PLANE PROC
-                            mdlp = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer
+                            MixedProcessing = StackLayerData.CConstants.eMixedLayerProcessing.NotMixedLayer
 
                         End If
                     End If
