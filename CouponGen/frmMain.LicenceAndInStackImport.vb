@@ -520,8 +520,8 @@ Partial Public Class frmMain
         Dim strTraceLayer As String = ""
         Dim intElecLayerNumber As Integer = 0
 
-        Dim dblZo As Single
-        Dim dblDOUBLEVALUE As Single
+        Dim sngZo As Single
+        Dim sngDOUBLEVALUE As Single
         Dim strNAME As String
 
         While xmlreader.Read
@@ -539,44 +539,44 @@ Partial Public Class frmMain
                     D1 = 0.0
                     T1 = 0.0
                     O1 = 0.0
-                    dblZo = 0.0
+                    sngZo = 0.0
 
                     strModelName = xmlreader.GetAttribute("MODEL_NAME")        'This is the Structure name
                     strTraceLayer = xmlreader.GetAttribute("TRACE_LAYER")
                     ' The calculated impedance from the file becomes the structure's
                     ' TargetImpedance. CSng parses it using the current culture's decimal
                     ' separator.
-                    dblZo = CSng(xmlreader.GetAttribute("CALCULATED_IMPEDANCE"))
+                    sngZo = CSng(xmlreader.GetAttribute("CALCULATED_IMPEDANCE"))
                     'CHANGE the layer number as determined by the layername found in the TEW file
                     intElecLayerNumber = LookupInstack_ElectricalLayer(strTraceLayer)
 
                 ElseIf xmlreader.Name = "IMPEDANCE_CONSTRAINT_PARAMETER" Then
                     strNAME = xmlreader.GetAttribute("NAME")
                     ' DOUBLE_VALUE is parsed the same way, with the current culture.
-                    dblDOUBLEVALUE = CSng(xmlreader.GetAttribute("DOUBLE_VALUE"))
+                    sngDOUBLEVALUE = CSng(xmlreader.GetAttribute("DOUBLE_VALUE"))
 
                     'TTP#1310 -- read in values on a letter by letter basis
 
                     Select Case strNAME
                         'case.. the LATEBOUND "W1        LINE WIDTH" 
                         Case "W1"
-                            W1 = CSng(dblDOUBLEVALUE)
+                            W1 = CSng(sngDOUBLEVALUE)
                         Case "W2"
-                            W2 = CSng(dblDOUBLEVALUE)
+                            W2 = CSng(sngDOUBLEVALUE)
                         Case "S1"                       'this is the single edge separation, TTP#1133
-                            S1 = CSng(dblDOUBLEVALUE)
+                            S1 = CSng(sngDOUBLEVALUE)
 
                         Case "G1"
-                            G1 = CSng(dblDOUBLEVALUE)
+                            G1 = CSng(sngDOUBLEVALUE)
                         Case "G2"
-                            G2 = CSng(dblDOUBLEVALUE)
+                            G2 = CSng(sngDOUBLEVALUE)
                         Case "D1"                       'dielectric thickness of current layer
-                            D1 = CSng(dblDOUBLEVALUE)
+                            D1 = CSng(sngDOUBLEVALUE)
                         Case "T1"
-                            T1 = CSng(dblDOUBLEVALUE)
+                            T1 = CSng(sngDOUBLEVALUE)
 
                         Case "O1"                       'offset from center
-                            O1 = CSng(dblDOUBLEVALUE)
+                            O1 = CSng(sngDOUBLEVALUE)
 
                     End Select
                 End If
@@ -634,7 +634,7 @@ Partial Public Class frmMain
                             objStructure.SignalLayer1 = intElecLayerNumber
                             objStructure.SignalLayer2 = intElecLayerNumber
                             objStructure.Structure_MainType = _impedanceStructures.GetStructureGroupByNumber(intStructureNumber)
-                            objStructure.TargetImpedance = CSng(dblZo)
+                            objStructure.TargetImpedance = CSng(sngZo)
                             objStructure.Structure_W1 = W1
                             objStructure.Structure_W2 = W2
                             objStructure.Structure_S1 = S1
@@ -668,7 +668,7 @@ Partial Public Class frmMain
                         objStructure.Structure_MainType = _impedanceStructures.GetStructureGroupByNumber(intStructureNumber)
                         ' As in the corrected-name branch, the calculated impedance is stored as
                         ' the target.
-                        objStructure.TargetImpedance = CSng(dblZo)        'This is actually the primary impedance reading taken from the file. Save it..
+                        objStructure.TargetImpedance = CSng(sngZo)        'This is actually the primary impedance reading taken from the file. Save it..
                         objStructure.Structure_W1 = W1
                         objStructure.Structure_W2 = W2
                         objStructure.Structure_S1 = S1
