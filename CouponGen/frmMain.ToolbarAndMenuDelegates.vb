@@ -241,10 +241,10 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub DisplayLossMessage(blnForceOn As Boolean)
         'Check for Values Set by User -> No Need for Message IF Set for Energy Completely - per user
-        Dim sx As String
-        sx = _regApplicationSettings.GetAppSettingValue("Display_Loss_Coupons_Message")
+        Dim strDisplayLossMessage As String
+        strDisplayLossMessage = _regApplicationSettings.GetAppSettingValue("Display_Loss_Coupons_Message")
         ' Upper-casing lets "false", "False" and "FALSE" all match the test below.
-        sx = sx.ToUpper
+        strDisplayLossMessage = strDisplayLossMessage.ToUpper
 
         ' Defaults to showing the message. A missing, empty or unrecognised setting value leaves
         ' this True.
@@ -252,9 +252,9 @@ Partial Public Class frmMain
 
         ' CBool is only given the two literal strings it can convert. Any other text would make
         ' CBool throw, so this guard also keeps the default in that case.
-        If sx = "FALSE" OrElse sx = "TRUE" Then
+        If strDisplayLossMessage = "FALSE" OrElse strDisplayLossMessage = "TRUE" Then
 
-            blnMsgValue = CBool(sx)
+            blnMsgValue = CBool(strDisplayLossMessage)
 
         End If
 
