@@ -61,7 +61,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function ReadCouponFile_Header_Section(ByRef xmlReader As XmlTextReader) As structCOUPONFILE_HEADER_DATA
 
-        Dim FilePartVersion As New structCOUPONFILE_HEADER_DATA
+        Dim HeaderData As New structCOUPONFILE_HEADER_DATA
 
         'Reading input file header
         Do While xmlReader.Read
@@ -72,15 +72,15 @@ Partial Public Class frmMain
                         ' Move from the element onto its text node before reading the content.
                         xmlReader.Read()
                         ' Throws if the text is not a valid version string.
-                        FilePartVersion.File_Version = New System.Version(xmlReader.ReadContentAsString)
+                        HeaderData.File_Version = New System.Version(xmlReader.ReadContentAsString)
 
                     Case "APP_VERSION"
                         xmlReader.Read()
-                        FilePartVersion.CGen_Version = New Version(xmlReader.ReadContentAsString)
+                        HeaderData.CGen_Version = New Version(xmlReader.ReadContentAsString)
 
                     Case "UNITS"
                         xmlReader.Read()
-                        FilePartVersion.File_Units = xmlReader.ReadContentAsString
+                        HeaderData.File_Units = xmlReader.ReadContentAsString
 
                     Case "STYLE_GENERATED"
                         xmlReader.Read()
@@ -89,35 +89,35 @@ Partial Public Class frmMain
                         ' Style_Used at its default value.
                         Select Case style_UsedText
                             Case "NONE"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.NONE
+                                HeaderData.Style_Used = eCOUPONSTYLE.NONE
                             Case "STYLE1"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE1
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE1
                             Case "STYLE1M"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE1M
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE1M
                             Case "STYLE2"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE2
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE2
                             Case "STYLE3"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE3
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE3
                             Case "STYLE4"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE4
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE4
                             Case "STYLE_SMA_1"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_SMA_1
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_SMA_1
                             Case "STYLE_SMA_2"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_SMA_2
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_SMA_2
                             Case "STYLE_RIE"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_RIE
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_RIE
                             Case "STYLE_INGUN"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_INGUN
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_INGUN
                             Case "STYLE_ATLAS_GGB_SET2DIL_REV3", "STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                             Case "STYLE_ATLAS_SPP"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_SPP
                             Case "STYLE_ATLAS_DELTA_L", "STYLE_ATLAS_DELTA_L3"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L
                             Case "STYLE_ATLAS_DELTA_L4", "STYLE_ATLAS_DELTA_L4_BETA"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4
                             Case "STYLE_ATLAS_DELTA_L4_FINAL"
-                                FilePartVersion.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
+                                HeaderData.Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL
 
                         End Select
                 End Select
@@ -127,7 +127,7 @@ Partial Public Class frmMain
 
         Loop
 
-        Return FilePartVersion
+        Return HeaderData
 
     End Function
 
