@@ -299,156 +299,156 @@ Partial Public Class frmMain
     ''' because the alpha byte sets the sign bit; opaque white is stored as -1.
     ''' </summary>
     Private Sub LoadApplicationSetting_Colors()
-        Dim strtemp As String = ""
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Coupon_View_Backgound")
-        If String.IsNullOrEmpty(strtemp) Then
+        Dim strColorArgb As String = ""
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Coupon_View_Backgound")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Coupon_View_Backgound", _clrDEFAULT_COLOR_COUPON_VIEW_BACKGROUND.ToArgb.ToString())
             _CEngineRef.Color_DrawSurfaceBackground = _clrDEFAULT_COLOR_COUPON_VIEW_BACKGROUND
         Else
             ' CInt on stored text that is not a number throws, and the load stops before the
             ' remaining colours are set.
-            _CEngineRef.Color_DrawSurfaceBackground = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_DrawSurfaceBackground = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Data_Box_Background")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Data_Box_Background")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Data_Box_Background", _clrDEFAULT_COLOR_DATABOX_BACKGROUND.ToArgb.ToString())
             _CEngineRef.Color_DataBox_Background = _clrDEFAULT_COLOR_DATABOX_BACKGROUND
         Else
-            _CEngineRef.Color_DataBox_Background = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_DataBox_Background = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Line")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Line")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Ruler_Line", _clrDEFAULT_COLOR_RULER_LINE.ToArgb.ToString())
             _CEngineRef.Color_Ruler_Line = _clrDEFAULT_COLOR_RULER_LINE
         Else
-            _CEngineRef.Color_Ruler_Line = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Ruler_Line = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_1")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_1")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Ruler_Point_1", _clrDEFAULT_COLOR_RULER_POINT_1.ToArgb.ToString())
             _CEngineRef.Color_Ruler_Point1 = _clrDEFAULT_COLOR_RULER_POINT_1
         Else
-            _CEngineRef.Color_Ruler_Point1 = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Ruler_Point1 = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_2")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Ruler_Point_2")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Ruler_Point_2", _clrDEFAULT_COLOR_RULER_POINT_2.ToArgb.ToString())
             _CEngineRef.Color_Ruler_Point2 = _clrDEFAULT_COLOR_RULER_POINT_2
         Else
-            _CEngineRef.Color_Ruler_Point2 = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Ruler_Point2 = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Position_Coordinate_Text")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Position_Coordinate_Text")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Position_Coordinate_Text", _clrDEFAULT_COLOR_POSITION_COORDINATE_TEXT.ToArgb.ToString())
             _CEngineRef.Color_Position_Coordinate_Text = _clrDEFAULT_COLOR_POSITION_COORDINATE_TEXT
         Else
-            _CEngineRef.Color_Position_Coordinate_Text = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Position_Coordinate_Text = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Structure_Highlight")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Structure_Highlight")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Structure_Highlight", _clrDEFAULT_COLOR_STRUCTURE_HIGHLIGHT.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Structure_Highlight = _clrDEFAULT_COLOR_STRUCTURE_HIGHLIGHT
         Else
-            _CEngineRef.Color_Coupon_Structure_Highlight = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Structure_Highlight = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Copper")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Copper")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Copper", _clrDEFAULT_COLOR_COPPER.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Copper = _clrDEFAULT_COLOR_COPPER
         Else
-            _CEngineRef.Color_Coupon_Copper = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Copper = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground1")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground1")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground1", _clrDEFAULT_COLOR_COPPER_GROUND1.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Copper_Ground1 = _clrDEFAULT_COLOR_COPPER_GROUND1
         Else
-            _CEngineRef.Color_Coupon_Copper_Ground1 = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Copper_Ground1 = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground2")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground2")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground2", _clrDEFAULT_COLOR_COPPER_GROUND2.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Copper_Ground2 = _clrDEFAULT_COLOR_COPPER_GROUND2
         Else
-            _CEngineRef.Color_Coupon_Copper_Ground2 = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Copper_Ground2 = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground3")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Copper_Ground3")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Copper_Ground3", _clrDEFAULT_COLOR_COPPER_GROUND3.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Copper_Ground3 = _clrDEFAULT_COLOR_COPPER_GROUND3
         Else
-            _CEngineRef.Color_Coupon_Copper_Ground3 = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Copper_Ground3 = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Copper_Thieving")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Copper_Thieving")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Copper_Thieving", _clrDEFAULT_COLOR_COPPER_THIEVING.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Copper_Thieving = _clrDEFAULT_COLOR_COPPER_THIEVING
         Else
-            _CEngineRef.Color_Coupon_Copper_Thieving = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Copper_Thieving = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Ident")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Ident")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Ident", _clrDEFAULT_COLOR_IDENT.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Ident = _clrDEFAULT_COLOR_IDENT
         Else
-            _CEngineRef.Color_Coupon_Ident = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Ident = Color.FromArgb(CInt(strColorArgb))
         End If
 
-        strtemp = _regApplicationSettings.GetAppSettingValue("Color_Hole")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Color_Hole")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Color_Hole", _clrDEFAULT_COLOR_HOLE.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Hole = _clrDEFAULT_COLOR_HOLE
         Else
-            _CEngineRef.Color_Coupon_Hole = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Hole = Color.FromArgb(CInt(strColorArgb))
         End If
 
         ' Keep these key strings exactly as written, even where they differ from the property
         ' names. Changing one makes the stored value unreachable, and the default is written again
         ' on the next start.
-        strtemp = _regApplicationSettings.GetAppSettingValue("Anti_Pad")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Anti_Pad")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Anti_Pad", _clrDEFAULT_COLOR_ANTIPAD.ToArgb.ToString())
             _CEngineRef.Color_Coupon_AntiPad_AntiTrace = _clrDEFAULT_COLOR_ANTIPAD
         Else
-            _CEngineRef.Color_Coupon_AntiPad_AntiTrace = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_AntiPad_AntiTrace = Color.FromArgb(CInt(strColorArgb))
         End If
 
         ' This key contains a space. Any code that writes this colour must use the identical
         ' string or it writes to a separate entry.
-        strtemp = _regApplicationSettings.GetAppSettingValue("Coupon Outline")
-        If String.IsNullOrEmpty(strtemp) Then
+        strColorArgb = _regApplicationSettings.GetAppSettingValue("Coupon Outline")
+        If String.IsNullOrEmpty(strColorArgb) Then
             'Write Default
             _regApplicationSettings.SetAppSettingValue("Coupon Outline", _clrDEFAULT_COLOR_COUPON_OUTLINE.ToArgb.ToString())
             _CEngineRef.Color_Coupon_Outline = _clrDEFAULT_COLOR_COUPON_OUTLINE
         Else
-            _CEngineRef.Color_Coupon_Outline = Color.FromArgb(CInt(strtemp))
+            _CEngineRef.Color_Coupon_Outline = Color.FromArgb(CInt(strColorArgb))
         End If
 
         ' These two percentages go to the engine unchanged, unlike the copper thieving opacity,
