@@ -174,13 +174,13 @@ Partial Public Class frmMain
                     If _stackUpData.LayersList.Item(intCount).MixedLayerProcessing = CConstants.eMixedLayerProcessing.ProcessAsSignal Then
                         ' For these two coupon style values both Split and Plane show the same " *
                         ' " suffix, so the label does not tell the two apart.
-                        If _CEngineRef.Current_Coupon_Style_Used = 11 OrElse _CEngineRef.Current_Coupon_Style_Used = 232 Then ' put a * for these two coupon styles as a place holder for now
+                        If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then ' put a * for these two coupon styles as a place holder for now
                             .Cells.Item(2).Value = _locStringResource.GetString("STR_MIXED") & " * "
                         Else
                             .Cells.Item(2).Value = _locStringResource.GetString("STR_MIXED") & " (S)"
                         End If
                     ElseIf _stackUpData.LayersList.Item(intCount).MixedLayerProcessing = CConstants.eMixedLayerProcessing.ProcessAsPlane Then
-                        If _CEngineRef.Current_Coupon_Style_Used = 11 OrElse _CEngineRef.Current_Coupon_Style_Used = 232 Then ' put a * for these two coupon styles as a place holder for now
+                        If _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE1M OrElse _CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L4_FINAL Then ' put a * for these two coupon styles as a place holder for now
                             .Cells.Item(2).Value = _locStringResource.GetString("STR_MIXED") & " * "
                         Else
                             .Cells.Item(2).Value = _locStringResource.GetString("STR_MIXED") & " (P)"

@@ -422,7 +422,7 @@ Partial Public Class frmMain
         Dim strCopperType As String
         Dim eMixedProcessing As eMixedLayerProcessing
 
-        eLayerType = CType(0, eLAYERTYPE)
+        eLayerType = eLAYERTYPE.layerNotDefined
 
         While xmlreader.Read
             If xmlreader.NodeType <> System.Xml.XmlNodeType.EndElement Then

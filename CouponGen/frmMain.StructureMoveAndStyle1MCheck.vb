@@ -246,9 +246,9 @@ Partial Public Class frmMain
 
                 Dim blnIsCoupledPair As Boolean = False
 
-                ' Only type 500 can count as a coupled pair, and only when both signal layers are
-                ' above 0. For other types SignalLayer2 is ignored here.
-                If selectedStructure.Structure_MainType = 500 Then
+                ' Only BroadsideCoupled can count as a coupled pair, and only when both signal layers
+                ' are above 0. For other types SignalLayer2 is ignored here.
+                If selectedStructure.Structure_MainType = eSTRUCTURE_MAINTYPE.BroadsideCoupled Then
                     If selectedStructure.SignalLayer1 > 0 AndAlso selectedStructure.SignalLayer2 > 0 Then
                         blnIsCoupledPair = True
                     ElseIf selectedStructure.SignalLayer1 > 0 AndAlso selectedStructure.SignalLayer2 = 0 Then
@@ -395,12 +395,12 @@ Partial Public Class frmMain
                     refPlaneLayerLower.Item1 = String.Format("{0} : {1} : ",
                                                _locStringResource.GetString("STR_STRUCTURE_2ND_REF_PLANE"), selectedStructure.RefPlaneLayerLower.ToString)
 
-                    ' Type 500 needs the lower plane to have a higher layer number than the second
-                    ' signal layer before its kind and scope are checked. If SignalLayer2 is 0,
+                    ' BroadsideCoupled needs the lower plane to have a higher layer number than the
+                    ' second signal layer before its kind and scope are checked. If SignalLayer2 is 0,
                     ' any positive lower plane passes that test. Other types check only that the
                     ' lower plane is a plane or mixed layer; the influence list is not consulted
                     ' for them.
-                    If selectedStructure.Structure_MainType = 500 Then
+                    If selectedStructure.Structure_MainType = eSTRUCTURE_MAINTYPE.BroadsideCoupled Then
 
                         If selectedStructure.RefPlaneLayerLower > selectedStructure.SignalLayer2 Then
 
