@@ -24,7 +24,7 @@ Partial Public Class frmMain
         ' shows the passing title and the flash timer is stopped before returning True.
         If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _impedanceStructures.ToBeGeneratedCount() = 0 Then
             Initialise_validation_structures_report_dialog_form()
-            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E).ToString & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
+            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
             _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
             StopFlashTimer()
             Return True
@@ -129,9 +129,9 @@ Partial Public Class frmMain
                     ' U+2714 is a check mark and U+2716 is a cross. The following U+FE0E asks for
                     ' text rather than emoji presentation, so the glyph can take the selection
                     ' colour.
-                    Report_ID_Line.Item1 = Report_ID_Line.Item1.Insert(0, Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E).ToString)
+                    Report_ID_Line.Item1 = Report_ID_Line.Item1.Insert(0, Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E))
                 Else
-                    Report_ID_Line.Item1 = Report_ID_Line.Item1.Insert(0, Convert.ToChar(&H2716) & Convert.ToChar(&HFE0E).ToString)
+                    Report_ID_Line.Item1 = Report_ID_Line.Item1.Insert(0, Convert.ToChar(&H2716) & Convert.ToChar(&HFE0E))
                     ' One failing structure fails the whole run, but the loop carries on so every
                     ' structure still gets reported.
                     blnOkToContinue = False
@@ -194,11 +194,11 @@ Partial Public Class frmMain
         ' The title and the flash timer follow the overall result, so a later passing run stops a
         ' flash that an earlier failure started.
         If blnOkToContinue = True Then ' not the most efficient way to do it, but easier to follow
-            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E).ToString & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
+            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
             _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
             StopFlashTimer()
         Else
-            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2716) & Convert.ToChar(&HFE0E).ToString & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_NOT_OK")
+            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2716) & Convert.ToChar(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_NOT_OK")
             _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Red
             StartFlashTimer()
         End If

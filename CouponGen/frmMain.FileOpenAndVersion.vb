@@ -240,21 +240,19 @@ Partial Public Class frmMain
         ' Fall back to the application folder when no directory is stored or the stored one no
         ' longer exists.
         If localDirectory = "" Then
-            _dlgOpenFile.InitialDirectory = Application.StartupPath.ToString
+            _dlgOpenFile.InitialDirectory = Application.StartupPath
         ElseIf Directory.Exists(localDirectory) Then
             _dlgOpenFile.InitialDirectory = localDirectory
         Else
-            _dlgOpenFile.InitialDirectory = Application.StartupPath.ToString
+            _dlgOpenFile.InitialDirectory = Application.StartupPath
         End If
         _dlgOpenFile.FileName = ""
 
         ' Stores the folder the dialog opens in, before the user picks anything and whether or not
         ' a file is chosen.
-        Save_RecentlyUsedOpen_Save_Directory_Setting(_dlgOpenFile.InitialDirectory.ToString)
+        Save_RecentlyUsedOpen_Save_Directory_Setting(_dlgOpenFile.InitialDirectory)
 
-        Dim dlgResult As DialogResult = _dlgOpenFile.ShowDialog()
-
-        Return dlgResult
+        Return _dlgOpenFile.ShowDialog()
 
     End Function
     Public Function Read_RecentlyUsed_Open_Save_Directory_Setting() As String
@@ -264,7 +262,7 @@ Partial Public Class frmMain
         If String.IsNullOrEmpty(localPathText) Then
             localPathText = ""
             ' save in registry
-            _regApplicationSettings.SetAppSettingValue("Recent_Used_Open_Save_Dir", localPathText.ToString)
+            _regApplicationSettings.SetAppSettingValue("Recent_Used_Open_Save_Dir", localPathText)
         End If
         Return localPathText
 

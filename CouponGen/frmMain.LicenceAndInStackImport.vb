@@ -560,23 +560,23 @@ Partial Public Class frmMain
                     Select Case strNAME
                         'case.. the LATEBOUND "W1        LINE WIDTH" 
                         Case "W1"
-                            W1 = CSng(sngDOUBLEVALUE)
+                            W1 = sngDOUBLEVALUE
                         Case "W2"
-                            W2 = CSng(sngDOUBLEVALUE)
+                            W2 = sngDOUBLEVALUE
                         Case "S1"                       'this is the single edge separation, TTP#1133
-                            S1 = CSng(sngDOUBLEVALUE)
+                            S1 = sngDOUBLEVALUE
 
                         Case "G1"
-                            G1 = CSng(sngDOUBLEVALUE)
+                            G1 = sngDOUBLEVALUE
                         Case "G2"
-                            G2 = CSng(sngDOUBLEVALUE)
+                            G2 = sngDOUBLEVALUE
                         Case "D1"                       'dielectric thickness of current layer
-                            D1 = CSng(sngDOUBLEVALUE)
+                            D1 = sngDOUBLEVALUE
                         Case "T1"
-                            T1 = CSng(sngDOUBLEVALUE)
+                            T1 = sngDOUBLEVALUE
 
                         Case "O1"                       'offset from center
-                            O1 = CSng(sngDOUBLEVALUE)
+                            O1 = sngDOUBLEVALUE
 
                     End Select
                 End If
@@ -634,7 +634,7 @@ Partial Public Class frmMain
                             objStructure.SignalLayer1 = intElecLayerNumber
                             objStructure.SignalLayer2 = intElecLayerNumber
                             objStructure.Structure_MainType = _impedanceStructures.GetStructureGroupByNumber(intStructureNumber)
-                            objStructure.TargetImpedance = CSng(sngZo)
+                            objStructure.TargetImpedance = sngZo
                             objStructure.Structure_W1 = W1
                             objStructure.Structure_W2 = W2
                             objStructure.Structure_S1 = S1
@@ -668,7 +668,7 @@ Partial Public Class frmMain
                         objStructure.Structure_MainType = _impedanceStructures.GetStructureGroupByNumber(intStructureNumber)
                         ' As in the corrected-name branch, the calculated impedance is stored as
                         ' the target.
-                        objStructure.TargetImpedance = CSng(sngZo)        'This is actually the primary impedance reading taken from the file. Save it..
+                        objStructure.TargetImpedance = sngZo        'This is actually the primary impedance reading taken from the file. Save it..
                         objStructure.Structure_W1 = W1
                         objStructure.Structure_W2 = W2
                         objStructure.Structure_S1 = S1

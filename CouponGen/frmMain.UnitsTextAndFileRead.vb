@@ -90,7 +90,7 @@ Partial Public Class frmMain
     Private Sub ToolStripTextBox_UserCouponText_TextChanged(sender As Object, e As EventArgs) Handles ToolStripTextBox_UserCouponText.TextChanged
         _graphicsSurface.UserIsEditingCouponText(True)
         ToolStripButton_FinishedUserTextEditing.Enabled = True
-        _CEngineRef.UserCouponText = ToolStripTextBox_UserCouponText.Text.ToString()
+        _CEngineRef.UserCouponText = ToolStripTextBox_UserCouponText.Text
     End Sub
 
     Private Sub ToolStripButton_FinishedUserTextEditing_Click(sender As Object, e As EventArgs) Handles ToolStripButton_FinishedUserTextEditing.Click
@@ -98,7 +98,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub CommitUserText()
-        _CEngineRef.UserCouponText = ToolStripTextBox_UserCouponText.Text.ToString()
+        _CEngineRef.UserCouponText = ToolStripTextBox_UserCouponText.Text
         ToolStripTextBox_UserCouponText.BackColor = SystemColors.Window
         ToolStripButton_FinishedUserTextEditing.Enabled = False
         _graphicsSurface.UserIsEditingCouponText(False)
