@@ -1,12 +1,6 @@
 Option Explicit On
 Option Strict On
-Imports CouponEngine.MConstants_CONVERSION
-Imports CouponEngine.MConstants_DRAWING
 Imports CouponEngine.MConstants_MISC
-Imports CouponEngine.MConstants_UNITS
-Imports CouponEngine.TUnits
-Imports CouponEngine.MConstants_FILES
-Imports MathConstants.MConstants_MATH
 Imports StringTools
 Imports ApplicationSettings.MConstants
 

@@ -1,5 +1,4 @@
 Imports System.Security.Permissions
-Imports ControlledImpedanceStructures.CConstants_ImpedanceStructures
 Imports CouponEngine
 Imports CouponEngine.MConstants_MISC
 Imports System.IO

@@ -1,16 +1,8 @@
 Imports CouponGen.MConstants
 Imports CouponEngine
-Imports CouponGen.DatabaseZones
-Imports CouponGen.Telerik_Wrappers
-Imports CouponGen.CustomExtensions
-Imports MyStringTools
 Imports System.Xml.XPath
 Imports System.Text
 Imports System.Security.Policy
-Imports CouponGen.Reports
-Imports CouponGen.MExportFilesPackage_Main
-Imports CouponGen.frmGenericEditor_Floats
-Imports CouponGen.PadTypeEnum
 Imports System.ComponentModel
 Imports System.Drawing.Printing
 Imports StackLayerData

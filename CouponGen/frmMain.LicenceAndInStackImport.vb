@@ -3,8 +3,6 @@ Option Strict On
 Option Infer Off
 
 Imports ControlledImpedanceStructures
-Imports ControlledImpedanceStructures.CImpedanceStructures
-Imports CouponEngine.CEngine
 Imports CouponEngine.MConstants_MISC
 Imports StackLayerData
 Imports StackLayerData.CConstants

@@ -4,21 +4,16 @@ Option Strict On
 Imports System.Drawing.Drawing2D
 Imports System.Runtime.CompilerServices
 Imports ApplicationSettings
-Imports CouponEngine.CouponStyles
-Imports CouponGen.ProgressBarManager
 Imports ControlledImpedanceStructures
 Imports CouponEngine.MConstants_MISC
 Imports StackLayerData
-Imports ControlledImpedanceStructures.CStructureSetup
 Imports StringTools
 Imports CouponEngine
-Imports ControlledImpedanceStructures.CoordTools
 Imports StackLayerData.CConstants
 
 
 Imports SI_ImageControl_DLL
 
-Imports StackLayerData.LayerTools
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

@@ -6,24 +6,16 @@ Imports System.Resources
 Imports System.Drawing.Printing
 
 Imports CouponEngine
-Imports CouponEngine.CCouponEnterprise
 Imports CouponEngine.CCouponEngine
-Imports CouponEngine.CCouponMember
 Imports CouponEngine.MConstants_MISC
-Imports CouponEngine.MConstants_API
-Imports CouponEngine.CCouponRegistry
-Imports CouponEngine.CCouponRegistry.CCouponTypeAndStyles
-Imports CouponEngine.CCouponStackUpRegistry
 
 Imports ControlledImpedanceStructures
 
 Imports StackLayerData
-Imports StackLayerData.CStackLayerData
 
 Imports ApplicationSettings
 
 Imports Metrics.CUnits
-Imports Metrics.CRounding
 Imports StringTools
 Imports System.ComponentModel
 Partial Public Class frmMain
