@@ -3,7 +3,7 @@ Imports CouponEngine
 Imports StackLayerData
 
 ''' <summary>
-''' Handlers of menu, toolbar and grid events that had none.
+''' Handlers of menu, toolbar and grid events.
 ''' </summary>
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
