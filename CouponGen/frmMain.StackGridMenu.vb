@@ -71,7 +71,7 @@ Partial Public Class frmMain
             Dim arrStructures As ArrayList
             Dim strMessage As String
             Dim messageBox As CustomMessageBox
-            Dim I As Integer
+            Dim mSelectedRowIndex As Integer
 
             blnStructuresOnLayer = False
             ' These are the structures the warning below refers to. If the user confirms, they
@@ -99,10 +99,10 @@ Partial Public Class frmMain
 
             ' The row index is read before LoadStackInDataGrid rebuilds the rows, then the same
             ' row is reselected so the selection stays on this layer.
-            I = dgvStack.SelectedRows(0).Index
+            mSelectedRowIndex = dgvStack.SelectedRows(0).Index
 
             LoadStackInDataGrid()
-            dgvStack.Rows(I).Selected = True
+            dgvStack.Rows(mSelectedRowIndex).Selected = True
 
             _CEngineRef.DataHasChanged = True
             ReGenerate()
@@ -128,7 +128,7 @@ Partial Public Class frmMain
             Dim arrStructures As ArrayList
             Dim strMessage As String
             Dim messageBox As CustomMessageBox
-            Dim I As Integer
+            Dim mSelectedRowIndex As Integer
 
             blnStructuresOnLayer = False
             arrStructures = _impedanceStructures.GetStructuresOnLayer(_intCurrentSelectedStackLayer)
@@ -150,10 +150,10 @@ Partial Public Class frmMain
                 _stackUpData.ChangeLayerType(_intCurrentSelectedStackLayer, eTargetLayerType, CConstants.eMixedLayerProcessing.NotMixedLayer)
             End If
 
-            I = dgvStack.SelectedRows(0).Index
+            mSelectedRowIndex = dgvStack.SelectedRows(0).Index
 
             LoadStackInDataGrid()
-            dgvStack.Rows(I).Selected = True
+            dgvStack.Rows(mSelectedRowIndex).Selected = True
             _CEngineRef.DataHasChanged = True
             ReGenerate()
             CheckAndReportForValidReferencePlanesForAllStructures_All_Other_Styles(False)
@@ -189,7 +189,7 @@ Partial Public Class frmMain
             Dim arrStructures As ArrayList
             Dim strMessage As String
             Dim messageBox As CustomMessageBox
-            Dim I As Integer
+            Dim mSelectedRowIndex As Integer
 
             blnStructuresOnLayer = False
             arrStructures = _impedanceStructures.GetStructuresOnLayer(_intCurrentSelectedStackLayer)
@@ -209,10 +209,10 @@ Partial Public Class frmMain
                 _stackUpData.ChangeLayerType(_intCurrentSelectedStackLayer, eTargetLayerType, peTargetMixedMode)
             End If
 
-            I = dgvStack.SelectedRows(0).Index
+            mSelectedRowIndex = dgvStack.SelectedRows(0).Index
 
             LoadStackInDataGrid()
-            dgvStack.Rows(I).Selected = True
+            dgvStack.Rows(mSelectedRowIndex).Selected = True
             _CEngineRef.DataHasChanged = True
             ReGenerate()
             CheckAndReportForValidReferencePlanesForAllStructures_All_Other_Styles(False)
