@@ -768,14 +768,14 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub CheckEnglishLanguageAvailable()
         'Verifies that the DLL for the specified language exists and is correct application version
-        Dim securitypermission1 As New SecurityPermission(SecurityPermissionFlag.UnmanagedCode)
+        Dim aPermission As New SecurityPermission(SecurityPermissionFlag.UnmanagedCode)
         ' Demand throws a SecurityException when the calling code lacks unmanaged-code permission,
         ' before any file is read.
-        securitypermission1.Demand()
+        aPermission.Demand()
 
-        Dim file1 As New FileInfo(ENGLISH_FOLDERPATH & COUPONGEN_RESOURCE_FILENAME)
-        If file1.Exists Then
-            Dim fileversion As FileVersionInfo = FileVersionInfo.GetVersionInfo(file1.ToString)
+        Dim aFileInfo As New FileInfo(ENGLISH_FOLDERPATH & COUPONGEN_RESOURCE_FILENAME)
+        If aFileInfo.Exists Then
+            Dim fileversion As FileVersionInfo = FileVersionInfo.GetVersionInfo(aFileInfo.ToString)
             CSplashProcessor.Status = "EN Language DLL Version: " & CStr(fileversion.FileMajorPart) & "." & CStr(fileversion.FileMinorPart)
             ' Each language check adds a 100 ms pause to startup.
             System.Threading.Thread.Sleep(100)
@@ -794,14 +794,14 @@ Partial Public Class frmMain
 
     Private Sub CheckGermanLanguageAvailable()
         'Verifies that the DLL for the specified language exists and is correct application version
-        Dim securitypermission1 As New SecurityPermission(SecurityPermissionFlag.UnmanagedCode)
+        Dim aPermission As New SecurityPermission(SecurityPermissionFlag.UnmanagedCode)
         ' Same permission demand as the English check, with the same exception when it fails.
-        securitypermission1.Demand()
+        aPermission.Demand()
 
-        Dim file1 As New FileInfo(GERMAN_FOLDERPATH & COUPONGEN_RESOURCE_FILENAME)
+        Dim aFileInfo As New FileInfo(GERMAN_FOLDERPATH & COUPONGEN_RESOURCE_FILENAME)
 
-        If file1.Exists Then
-            Dim fileversion As FileVersionInfo = FileVersionInfo.GetVersionInfo(file1.ToString)
+        If aFileInfo.Exists Then
+            Dim fileversion As FileVersionInfo = FileVersionInfo.GetVersionInfo(aFileInfo.ToString)
             CSplashProcessor.Status = "DE Language DLL Version: " & CStr(fileversion.FileMajorPart) & "." & CStr(fileversion.FileMinorPart)
             System.Threading.Thread.Sleep(100)
 
