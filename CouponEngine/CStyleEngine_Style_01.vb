@@ -50,8 +50,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             Dim i As Integer
 
             Dim Conversion_Factor As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
-            Dim PointCounter As Integer
             Dim Signal_ID_Counter As Integer
+            Dim Ground_ID_Counter As Integer
             Dim sID_First_To_Be_Generated As Integer = -1
             Dim bln_Is_First_Structure As Boolean = False
             Dim ppntCurrentStructureOffset As PointF
@@ -83,8 +83,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 CEngineRef.Probe.Generate_Differential_ProbeFootprint_Style1()
             End If
 
-            PointCounter = 1
             Signal_ID_Counter = 1
+            Ground_ID_Counter = 1
 
             sID_First_To_Be_Generated = -1
             bln_Is_First_Structure = False
@@ -99,8 +99,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             '================================ FIRST ROUND OF TRANSITION STRUCTURES ===================================
 
 
-            PointCounter = 1
             Signal_ID_Counter = 1
+            Ground_ID_Counter = 1
 
             For i = 0 To CEngineRef.ImpStructuresRef.StructuresUsedList.Count - 1
 
@@ -136,47 +136,47 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                         If (CStructuresMain.IsTypeOnlyRegularSingleEnded(pEnum_CurrentStructMainType).Item1 = True) Then
 
-                            Generate_SingleEndedStructure(PointCounter, Signal_ID_Counter, i, ppntCurrentStructureOffset, myLayer, bln_Is_First_Structure)
+                            Generate_SingleEndedStructure(Signal_ID_Counter, Ground_ID_Counter, i, ppntCurrentStructureOffset, myLayer, bln_Is_First_Structure)
 
-                            ' Counters advance once per layer, so every layer gets its own pad and
-                            ' signal IDs. Single-ended structures use ID and ID+1 for the near and
+                            ' Counters advance once per layer, so every layer gets its own signal and
+                            ' ground pad IDs. Single-ended structures use ID and ID+1 for the near and
                             ' far ends.
-                            PointCounter = PointCounter + 2
                             Signal_ID_Counter = Signal_ID_Counter + 2
+                            Ground_ID_Counter = Ground_ID_Counter + 2
 
                         ElseIf (CStructuresMain.IsTypeOnlySingleEndedCoplanarStrips(pEnum_CurrentStructMainType).Item1 = True) Then
 
-                            Generate_SingleEndedCoplanarStripsStructure(PointCounter, Signal_ID_Counter, i, ppntCurrentStructureOffset, myLayer, bln_Is_First_Structure)
+                            Generate_SingleEndedCoplanarStripsStructure(Signal_ID_Counter, Ground_ID_Counter, i, ppntCurrentStructureOffset, myLayer, bln_Is_First_Structure)
 
-                            PointCounter = PointCounter + 2
                             Signal_ID_Counter = Signal_ID_Counter + 2
+                            Ground_ID_Counter = Ground_ID_Counter + 2
 
                         ElseIf (CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(pEnum_CurrentStructMainType).Item1 = True) Then
 
-                            Generate_SingleEndedCoplanarWaveguideStructure(PointCounter, Signal_ID_Counter, i, ppntCurrentStructureOffset, myLayer, bln_Is_First_Structure)
+                            Generate_SingleEndedCoplanarWaveguideStructure(Signal_ID_Counter, Ground_ID_Counter, i, ppntCurrentStructureOffset, myLayer, bln_Is_First_Structure)
 
 
-                            PointCounter = PointCounter + 2
                             Signal_ID_Counter = Signal_ID_Counter + 2
+                            Ground_ID_Counter = Ground_ID_Counter + 2
 
                         ElseIf (CStructuresMain.IsTypeOnlyRegularDifferential(pEnum_CurrentStructMainType).Item1 = True) Then
                             ' If the probe is neither quad nor triple pin, nothing is generated on
                             ' this layer and the counters stay unchanged.
                             If (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.QUAD_PIN) Then
 
-                                Generate_DifferentialStructure_4_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_DifferentialStructure_4_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
                                 Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 4
 
                             ElseIf (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.TRIPLE_PIN) Then
 
-                                Generate_DifferentialStructure_3_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_DifferentialStructure_3_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                ' Three-pin structures still advance the point counter by 4 but
-                                ' the signal ID counter only by 2.
-                                PointCounter = PointCounter + 4
-                                Signal_ID_Counter = Signal_ID_Counter + 2
+                                ' Three-pin structures still advance the signal ID counter by 4 but
+                                ' the ground ID counter only by 2.
+                                Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 2
 
                             End If
 
@@ -184,17 +184,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                             If (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.QUAD_PIN) Then
 
-                                Generate_DifferentialCoplanarStripsStructure_4_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_DifferentialCoplanarStripsStructure_4_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
                                 Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 4
 
                             ElseIf (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.TRIPLE_PIN) Then
 
-                                Generate_DifferentialCoplanarStripsStructure_3_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_DifferentialCoplanarStripsStructure_3_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
-                                Signal_ID_Counter = Signal_ID_Counter + 2
+                                Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 2
 
                             End If
 
@@ -202,17 +202,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                             If (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.QUAD_PIN) Then
 
-                                Generate_DifferentialCoplanarWaveguideStructure_4_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_DifferentialCoplanarWaveguideStructure_4_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
                                 Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 4
 
                             ElseIf (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.TRIPLE_PIN) Then
 
-                                Generate_DifferentialCoplanarWaveguideStructure_3_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_DifferentialCoplanarWaveguideStructure_3_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
-                                Signal_ID_Counter = Signal_ID_Counter + 2
+                                Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 2
 
                             End If
 
@@ -220,17 +220,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                             If (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.QUAD_PIN) Then
 
-                                Generate_BroadsideStructure_4_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_BroadsideStructure_4_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
                                 Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 4
 
                             ElseIf (Is3Or4Pin_Diff_Probe() = ePROBE_DIFF_PINS.TRIPLE_PIN) Then
 
-                                Generate_BroadsideStructure_3_Pin(PointCounter, Signal_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
+                                Generate_BroadsideStructure_3_Pin(Signal_ID_Counter, Ground_ID_Counter, i, myLayer, ppntCurrentStructureOffset, bln_Is_First_Structure)
 
-                                PointCounter = PointCounter + 4
-                                Signal_ID_Counter = Signal_ID_Counter + 2
+                                Signal_ID_Counter = Signal_ID_Counter + 4
+                                Ground_ID_Counter = Ground_ID_Counter + 2
 
                             End If
 
@@ -381,12 +381,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
 
         Dim Conversion_Factor As Single
-        Dim sngXCur As Single = 0.0F
+        Dim sngStructureLeftExtent_X As Single = 0.0F
 
         Dim pintLayerID As Integer
         Dim LoopCounter As Integer
 
-        Dim pLAST_Layer As StackLayerData.CLayer
+        Dim pFIRST_Layer As StackLayerData.CLayer
         Dim FREQ As Single
         Dim PRB_SIG_LAYER_ID As Integer
 
@@ -394,8 +394,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim pintProbeGroundCount As Integer
         Dim pintProbeSignalCount As Integer
 
-        Dim pprobeFootprint_SignalPad_Pos As PointF
         Dim pprobeFootprint_GroundPad_Pos As PointF
+        Dim pprobeFootprint_GroundPad_Offset As PointF
 
         Dim pszSignalPad As SizeF
 
@@ -410,8 +410,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         Dim pintParentStructureID As Integer
 
-        ' This is the first entry of LayersList, not the last. Holes are keyed to it below.
-        pLAST_Layer = _CEngineRef.StackupRef.LayersList(0)
+        ' Holes are keyed to the first entry of LayersList below.
+        pFIRST_Layer = _CEngineRef.StackupRef.LayersList(0)
         Conversion_Factor = _CEngineRef.GetCurrentUnitsConversionFactor()
 
         'Get the pad data for the signal and ground pad
@@ -428,13 +428,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         ' This is the ground pad offset relative to the signal pad, taken from footprint element 1
         ' and scaled into coupon units.
-        pprobeFootprint_GroundPad_Pos = New PointF(CEngineRef.Probe.ProbeFootPrintArray_SingleEnded(1).Position.X * Conversion_Factor,
+        pprobeFootprint_GroundPad_Offset = New PointF(CEngineRef.Probe.ProbeFootPrintArray_SingleEnded(1).Position.X * Conversion_Factor,
                                                    CEngineRef.Probe.ProbeFootPrintArray_SingleEnded(1).Position.Y * Conversion_Factor)
 
         ' This point is where the first ground pad and its hole go: the near signal pad plus the
         ' footprint offset.
-        pprobeFootprint_SignalPad_Pos = New PointF(ppntSignalPadPosition.X + pprobeFootprint_GroundPad_Pos.X,
-                                                   ppntSignalPadPosition.Y + pprobeFootprint_GroundPad_Pos.Y)
+        pprobeFootprint_GroundPad_Pos = New PointF(ppntSignalPadPosition.X + pprobeFootprint_GroundPad_Offset.X,
+                                                   ppntSignalPadPosition.Y + pprobeFootprint_GroundPad_Offset.Y)
 
         ''''''''' GENERATE PADS ''''''''''
 
@@ -461,18 +461,18 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim phole_loc As PointF = New PointF(ppntSignalPadPosition.X,
                                              ppntSignalPadPosition.Y)
 
-        Dim phole_loc_2 As PointF = New PointF(pprobeFootprint_SignalPad_Pos.X,
-                                               pprobeFootprint_SignalPad_Pos.Y)
+        Dim phole_loc_2 As PointF = New PointF(pprobeFootprint_GroundPad_Pos.X,
+                                               pprobeFootprint_GroundPad_Pos.Y)
 
         ' The far signal pad sits one trace length to the right at the same Y. The trace runs
         ' between the two signal pads.
-        Dim ppntProbeFootprintSignalPadOffset As PointF = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength,
+        Dim ppntFarSignalPadPosition As PointF = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength,
                                                                      ppntSignalPadPosition.Y)
 
         ' Math.Abs on X always puts the far ground pad to the right of the far signal pad. Y keeps
         ' its sign, so it sits on the same side as the near ground pad.
-        Dim ppntProbeFootprintSignalPadOffset_2 As PointF = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength + Math.Abs(pprobeFootprint_GroundPad_Pos.X),
-                                                                     ppntSignalPadPosition.Y + pprobeFootprint_GroundPad_Pos.Y)
+        Dim ppntFarGroundPadPosition As PointF = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength + Math.Abs(pprobeFootprint_GroundPad_Offset.X),
+                                                                     ppntSignalPadPosition.Y + pprobeFootprint_GroundPad_Offset.Y)
 
 
         'save the extents of the structures placed on the coupon
@@ -480,13 +480,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             _sngStructuresRightExtent = phole_loc_2.X
         End If
 
-        If (ppntProbeFootprintSignalPadOffset_2.X >= _sngStructuresRightExtent) Then
-            _sngStructuresRightExtent = ppntProbeFootprintSignalPadOffset_2.X
+        If (ppntFarGroundPadPosition.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = ppntFarGroundPadPosition.X
         End If
 
         ' This is the left edge of the first ground pad, passed on to the text generators.
         ' Example: pad X 10, pad size 2 gives 9.
-        sngXCur = phole_loc_2.X - (CEngineRef.STYLE1_Ground_Pad_Size / 2)
+        sngStructureLeftExtent_X = phole_loc_2.X - (CEngineRef.STYLE1_Ground_Pad_Size / 2)
 
         '================================================================================================================
         'ADD SIGNAL ANTI TRACES / ANTI PADS (REFERENCE PLANES)
@@ -501,7 +501,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                    pintLayerID)
 
             'Opposite end of trace, add a black circle too
-            CEngineRef.Add_AntiPad(ppntProbeFootprintSignalPadOffset,
+            CEngineRef.Add_AntiPad(ppntFarSignalPadPosition,
                                    MConstants_MISC.eSHAPE.ROUND,
                                    pintSignalID + 1,
                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size,
@@ -532,7 +532,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                pintLayerID)
 
         pGroundPad = New CCouponPad_Ground(pintGroundID,
-                                           pprobeFootprint_SignalPad_Pos,
+                                           pprobeFootprint_GroundPad_Pos,
                                            MConstants_MISC.eSHAPE.SQUARE,
                                            MConstants_MISC.ePADTYPE.GROUND,
                                            New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size),
@@ -545,7 +545,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' Generate calls this method once per layer, so holes are added only on the first entry of
         ' LayersList. Otherwise each hole would be duplicated per layer. The hole spans StartLayer
         ' to EndLayer from the drill data.
-        If (pintLayerID = pLAST_Layer.LayerNumber) Then
+        If (pintLayerID = pFIRST_Layer.LayerNumber) Then
 
             CEngineRef.AddHole(phole_loc,
                                CEngineRef.STYLE1_Via_Hole_Size,
@@ -553,7 +553,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                pstructHoleLayers.EndLayer,
                                eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(pprobeFootprint_SignalPad_Pos,
+            CEngineRef.AddHole(pprobeFootprint_GroundPad_Pos,
                                CEngineRef.STYLE1_Via_Hole_Size,
                                pstructHoleLayers.StartLayer,
                                pstructHoleLayers.EndLayer,
@@ -567,7 +567,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             If ((pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL) OrElse (CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) = True)) Then
                 CEngineRef.AddTrace(CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID,
                                     phole_loc,
-                                    ppntProbeFootprintSignalPadOffset,
+                                    ppntFarSignalPadPosition,
                                     pSignalTraceWidth,
                                     pintLayerID,
                                     MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
@@ -578,13 +578,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         CEngineRef.AddPad_Signal(pintParentStructureID,
                                pintSignalID + 1,
-                               ppntProbeFootprintSignalPadOffset,
+                               ppntFarSignalPadPosition,
                                MConstants_MISC.eSHAPE.ROUND,
                                CEngineRef.STYLE1_Signal_Pad_Size,
                                pintLayerID)
 
         pGroundPad_2 = New CCouponPad_Ground(pintGroundID + 1,
-                                           ppntProbeFootprintSignalPadOffset_2,
+                                           ppntFarGroundPadPosition,
                                            MConstants_MISC.eSHAPE.SQUARE,
                                            MConstants_MISC.ePADTYPE.GROUND,
                                            New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size),
@@ -592,15 +592,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         CEngineRef.AddPad_Ground(pGroundPad_2)
 
-        If (pintLayerID = pLAST_Layer.LayerNumber) Then
+        If (pintLayerID = pFIRST_Layer.LayerNumber) Then
 
-            CEngineRef.AddHole(ppntProbeFootprintSignalPadOffset,
+            CEngineRef.AddHole(ppntFarSignalPadPosition,
                                CEngineRef.STYLE1_Via_Hole_Size,
                                pstructHoleLayers.StartLayer,
                                pstructHoleLayers.EndLayer,
                                eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(ppntProbeFootprintSignalPadOffset_2,
+            CEngineRef.AddHole(ppntFarGroundPadPosition,
                                CEngineRef.STYLE1_Via_Hole_Size,
                                pstructHoleLayers.StartLayer,
                                pstructHoleLayers.EndLayer,
@@ -610,37 +610,37 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         'add impedance text
         If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso pintLayerID = CEngineRef.StackupRef.FirstLayerNumber Then
             ' Impedance text goes on the first layer only when upper-surface text is enabled.
-            Dim tempstring As String = GenerateImpedanceString(pintStructureIndex,
+            Dim strImpedanceString As String = GenerateImpedanceString(pintStructureIndex,
                                                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, 0)
-            Dim width As Single
+            Dim sngTextRightExtent As Single
 
-            width = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), tempstring, pintParentStructureID, sngXCur, pintLayerID)
+            sngTextRightExtent = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceString, pintParentStructureID, sngStructureLeftExtent_X, pintLayerID)
 
             'add in an arrow - add the total string width to the x point
             Dim arrow As String = "->"
             ' The arrow starts at the X returned by the text generator, so it follows the end of
             ' the string.
-            GenerateGerberStringLines_ArrowSymbol(New PointF(width, ppntSignalPadPosition.Y), arrow, pintParentStructureID, sngXCur, pintLayerID)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), arrow, pintParentStructureID, sngStructureLeftExtent_X, pintLayerID)
         End If
 
         If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso pintLayerID = CEngineRef.StackupRef.LastLayerNumber Then
 
 
-            Dim tempstring As String = GenerateImpedanceString(pintStructureIndex,
+            Dim strImpedanceString As String = GenerateImpedanceString(pintStructureIndex,
                                                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, 0)
 
             ' The bottom layer uses the reversed line generator. The arrow is placed the same way
             ' as on the top layer.
-            Dim width As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), tempstring, pintParentStructureID, sngXCur)
+            Dim sngTextRightExtent As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceString, pintParentStructureID, sngStructureLeftExtent_X)
 
             'add in an arrow - add the total string width to the x point
             Dim arrow As String = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(width, ppntSignalPadPosition.Y), arrow, pintParentStructureID, sngXCur, pintLayerID)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), arrow, pintParentStructureID, sngStructureLeftExtent_X, pintLayerID)
         End If
 
         ' When inner-layer text is enabled, this is called for every layer this method is run for.
         If (CEngineRef.STYLE1_ShowImpedanceTextOnInnerLayers = True) Then
-            GenerateText_ImpedanceStrings_InnerLayer(pintLayerID, pintStructureIndex, ppntSignalPadPosition, pintParentStructureID, sngXCur)
+            GenerateText_ImpedanceStrings_InnerLayer(pintLayerID, pintStructureIndex, ppntSignalPadPosition, pintParentStructureID, sngStructureLeftExtent_X)
         End If
 
         ' Generate reads this after the layer loop as the next structure's start Y. Every layer
