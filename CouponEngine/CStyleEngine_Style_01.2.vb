@@ -104,22 +104,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim ppntLayer1_Probe_Pin1_XY As New PointF(ppntSignalPadPosition.X + ppntProbe_Node1_XY_Adjusted.X,
                                                    ppntSignalPadPosition.Y + ppntProbe_Node1_XY_Adjusted.Y)
 
-        'Calculate length of structure
-        Dim sngSingleStrucuture_Length As Single
-        ' D1 is applied across the trace in Y, not along it. Each coplanar strip centre sits W1/2
-        ' + D1 + G1/2 from the signal centre line, so D1 is the spacing between the inner strip
-        ' edge and the near edge of a coplanar strip.
-        sngSingleStrucuture_Length = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
+        'Get the gap between the inner strip and the coplanar ground strips
+        Dim sngSingle_GroundStripGap As Single
+        ' Each coplanar strip centre sits W1/2 + D1 + G1/2 from the signal centre line, so D1 is
+        ' the spacing between the inner strip edge and the near edge of a coplanar strip.
+        sngSingle_GroundStripGap = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
 
         'Calculate internal strip width
         Dim sngSingle_InnerStripWidth As Single
         sngSingle_InnerStripWidth = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
 
-        'Get the gap size between two trace center strips
-        Dim sngSingle_StripGap As Single
+        'Get the width of the coplanar ground strips
+        Dim sngSingle_GroundStripWidth As Single
         ' G1 is used as the width of both coplanar ground strips. It is also the value compared
         ' against the coplanar hole size to choose the via layout.
-        sngSingle_StripGap = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_G1
+        sngSingle_GroundStripWidth = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_G1
 
         'Get top/first layer number
         Dim pintFirstLayerNumber As Integer
@@ -270,13 +269,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' joined back with stubs and landing pads. Otherwise the vias sit directly on the strip
         ' ends. Example: a hole size of 0.012 gives a threshold of 0.018, so a G1 of 0.015 takes
         ' the offset layout. The same test is repeated below, and both places must stay in step.
-        If (sngSingle_StripGap < (CEngineRef.STYLE1_CoplanarGroundHoleSize * 1.5)) Then
+        If (sngSingle_GroundStripWidth < (CEngineRef.STYLE1_CoplanarGroundHoleSize * 1.5)) Then
             'Print Left Stip GND Pad Trace section
             'Add coplanar ground pads to the layer
             If _blnCoplanarGroundPadPosition_Alternator = False Then
                 'This time set the Coplanar pad position to default (left side)
                 ppntCoplanarGroundPad_Trace1_Pos_PadHOne = New PointF((ppntSignal_Pad1_Pos.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth / 2.0F)
 
                 ' The strip ends are inset from each signal pad edge by twice the coplanar pad
                 ' size. Example: pad 1 X = 1.0, signal pad size = 0.06, coplanar pad size = 0.02
@@ -284,29 +283,29 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 ' STYLE1_TraceLength is under the signal pad size plus four coplanar pad sizes,
                 ' PadHOne ends up to the right of PadHTwo.
                 ppntCoplanarGroundPad_Trace1_Pos_PadHTwo = New PointF((ppntSignal_Pad2_Pos.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth / 2.0F)
 
                 ppntCoplanarGroundPad_Trace2_Pos_PadHOne = New PointF((ppntSignal_Pad1_Pos.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingleStrucuture_Length - sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingle_GroundStripGap - sngSingle_GroundStripWidth / 2.0F)
 
                 ppntCoplanarGroundPad_Trace2_Pos_PadHTwo = New PointF((ppntSignal_Pad2_Pos.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingleStrucuture_Length - sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingle_GroundStripGap - sngSingle_GroundStripWidth / 2.0F)
             Else
                 'This time set the Coplanar pad position to alternate side from default (right side)
                 ppntCoplanarGroundPad_Trace1_Pos_PadHOne = New PointF((ppntSignal_Pad1_Pos.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 4))), _
-                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth / 2.0F)
 
                 ' With the alternator set, the inset grows to four coplanar pad sizes, so the
                 ' strips are shorter by four pad sizes in total. The alternator is only consulted
                 ' in the narrow-gap layout.
                 ppntCoplanarGroundPad_Trace1_Pos_PadHTwo = New PointF((ppntSignal_Pad2_Pos.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 4))), _
-                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth / 2.0F)
 
                 ppntCoplanarGroundPad_Trace2_Pos_PadHOne = New PointF((ppntSignal_Pad1_Pos.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 4))), _
-                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingleStrucuture_Length - sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingle_GroundStripGap - sngSingle_GroundStripWidth / 2.0F)
 
                 ppntCoplanarGroundPad_Trace2_Pos_PadHTwo = New PointF((ppntSignal_Pad2_Pos.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 4))), _
-                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingleStrucuture_Length - sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingle_GroundStripGap - sngSingle_GroundStripWidth / 2.0F)
             End If
 
             'Setup trace 1 and 2 final location set by through location + Padsize 
@@ -331,16 +330,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             'Print Left Stip GND Pad Trace section
             'Add coplanar ground pads to the layer
             ppntCoplanarGroundPad_Trace1_Pos_PadHOne = New PointF((ppntSignal_Pad1_Pos.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth / 2.0F)
 
             ppntCoplanarGroundPad_Trace1_Pos_PadHTwo = New PointF((ppntSignal_Pad2_Pos.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y + sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth / 2.0F)
 
             ppntCoplanarGroundPad_Trace2_Pos_PadHOne = New PointF((ppntSignal_Pad1_Pos.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingleStrucuture_Length - sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingle_GroundStripGap - sngSingle_GroundStripWidth / 2.0F)
 
             ppntCoplanarGroundPad_Trace2_Pos_PadHTwo = New PointF((ppntSignal_Pad2_Pos.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2.0F + (CEngineRef.STYLE1_CoplanarGroundPadSize * 2))), _
-                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingleStrucuture_Length - sngSingle_StripGap / 2.0F)
+                                                           ppntSignal_Pad1_Pos.Y - sngSingle_InnerStripWidth / 2.0F - sngSingle_GroundStripGap - sngSingle_GroundStripWidth / 2.0F)
 
             'Setup trace 1 and 2 final location set by through location + Padsize 
             ppntCoplanarGroundPad_Trace3_Pos_PadHOne = New PointF((ppntCoplanarGroundPad_Trace1_Pos_PadHOne.X), _
@@ -375,11 +374,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 '   If NOT modeling a trace, then SIGPADPLANES are treated as plane feature on a non-plane layer and
                 '      covered by a solder mask and are not used in generating traces
                 CEngineRef.AddTrace(pintSingle_Structure_Net_ID, ppntCoplanarGroundPad_Trace1_Pos_PadHOne, ppntCoplanarGroundPad_Trace1_Pos_PadHTwo, _
-                                    sngSingle_StripGap, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+                                    sngSingle_GroundStripWidth, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
                 ' Strip width is G1. With the squared trace type, the strip runs from PadHOne to
                 ' PadHTwo at the mirrored Y.
                 CEngineRef.AddTrace(pintSingle_Structure_Net_ID, ppntCoplanarGroundPad_Trace2_Pos_PadHOne, ppntCoplanarGroundPad_Trace2_Pos_PadHTwo, _
-                                    sngSingle_StripGap, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+                                    sngSingle_GroundStripWidth, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
 
                 'Then, drill a thru plane and form a via
                 CEngineRef.AddHole(ppntCoplanarGroundPad_Trace3_Pos_PadHOne, CEngineRef.STYLE1_CoplanarGroundHoleSize,
@@ -395,7 +394,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                     udtHoleStartEndLayer.StartLayer, udtHoleStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
 
                 'Check if trace wgs width is smaller than gap in the strips or ground pads
-                If (sngSingle_StripGap < (CEngineRef.STYLE1_CoplanarGroundHoleSize * 1.5)) Then
+                If (sngSingle_GroundStripWidth < (CEngineRef.STYLE1_CoplanarGroundHoleSize * 1.5)) Then
                     'add ground pads to the bottom of the strips
                     CEngineRef.AddPad_CoplanarGroundPad(pintSingle_Structure_Net_ID, ppntCoplanarGroundPad_Trace3_Pos_PadHOne,
                                                         CEngineRef.STYLE1_CoplanarGroundPadSize, pintThisLayerNum)
@@ -411,24 +410,24 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                                         CEngineRef.STYLE1_CoplanarGroundPadSize, pintThisLayerNum)
 
                     'add ground traces between the coplanar ground pads en the strips
-                    Dim pLine5P1 As New PointF(ppntCoplanarGroundPad_Trace1_Pos_PadHOne.X - (sngSingle_StripGap / 2.0F), ppntCoplanarGroundPad_Trace1_Pos_PadHOne.Y)
+                    Dim pLine5P1 As New PointF(ppntCoplanarGroundPad_Trace1_Pos_PadHOne.X - (sngSingle_GroundStripWidth / 2.0F), ppntCoplanarGroundPad_Trace1_Pos_PadHOne.Y)
                     Dim pLine5P2 As PointF = ppntCoplanarGroundPad_Trace3_Pos_PadHOne
-                    Dim pLine6P1 As New PointF(ppntCoplanarGroundPad_Trace1_Pos_PadHTwo.X + (sngSingle_StripGap / 2.0F), ppntCoplanarGroundPad_Trace1_Pos_PadHTwo.Y)
+                    Dim pLine6P1 As New PointF(ppntCoplanarGroundPad_Trace1_Pos_PadHTwo.X + (sngSingle_GroundStripWidth / 2.0F), ppntCoplanarGroundPad_Trace1_Pos_PadHTwo.Y)
                     Dim pLine6P2 As PointF = ppntCoplanarGroundPad_Trace3_Pos_PadHTwo
 
-                    Dim pLine7P1 As New PointF(ppntCoplanarGroundPad_Trace2_Pos_PadHOne.X - (sngSingle_StripGap / 2.0F), ppntCoplanarGroundPad_Trace2_Pos_PadHOne.Y)
+                    Dim pLine7P1 As New PointF(ppntCoplanarGroundPad_Trace2_Pos_PadHOne.X - (sngSingle_GroundStripWidth / 2.0F), ppntCoplanarGroundPad_Trace2_Pos_PadHOne.Y)
                     Dim pLine7P2 As PointF = ppntCoplanarGroundPad_Trace4_Pos_PadHOne
-                    Dim pLine8P1 As New PointF(ppntCoplanarGroundPad_Trace2_Pos_PadHTwo.X + (sngSingle_StripGap / 2.0F), ppntCoplanarGroundPad_Trace2_Pos_PadHTwo.Y)
+                    Dim pLine8P1 As New PointF(ppntCoplanarGroundPad_Trace2_Pos_PadHTwo.X + (sngSingle_GroundStripWidth / 2.0F), ppntCoplanarGroundPad_Trace2_Pos_PadHTwo.Y)
                     Dim pLine8P2 As PointF = ppntCoplanarGroundPad_Trace4_Pos_PadHTwo
 
                     'Parameters Adjusted
-                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine5P1, pLine5P2, sngSingle_StripGap, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
+                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine5P1, pLine5P2, sngSingle_GroundStripWidth, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
                     ' The stubs use the rounded type and the same G1 width as the strips.
-                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine6P1, pLine6P2, sngSingle_StripGap, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
+                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine6P1, pLine6P2, sngSingle_GroundStripWidth, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
 
                     'Parameters Adjusted
-                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine7P1, pLine7P2, sngSingle_StripGap, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
-                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine8P1, pLine8P2, sngSingle_StripGap, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
+                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine7P1, pLine7P2, sngSingle_GroundStripWidth, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
+                    CEngineRef.AddTrace(pintSingle_Structure_Net_ID, pLine8P1, pLine8P2, sngSingle_GroundStripWidth, pintThisLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_ROUNDED)
 
                 End If
             End If
@@ -523,7 +522,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' strip (W1/2 + D1 + G1). Example: W1 = 0.01, D1 = 0.005, G1 = 0.02 gives 0.005 + 0.005 +
         ' 0.02 = 0.03. The diagonally offset vias and pads of the narrow-gap layout reach one
         ' coplanar pad size beyond this.
-        sngCurrentStructureYExtent = (sngSingle_InnerStripWidth / 2.0F + sngSingleStrucuture_Length + sngSingle_StripGap)
+        sngCurrentStructureYExtent = (sngSingle_InnerStripWidth / 2.0F + sngSingle_GroundStripGap + sngSingle_GroundStripWidth)
 
         ' This is a plain assignment, not a maximum, so the last call wins. It is based on the
         ' local shifted pad Y, which already includes the first-structure or between-structure
