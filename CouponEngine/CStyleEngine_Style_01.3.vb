@@ -36,8 +36,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             ppntSignalPadPosition.Y += Me.CEngineRef.STYLE1_SpaceBetweenStructures
         End If
 
-        Dim tmpStartEndLayer As MConstants_MISC.structHOLELAYER_DATA = Me.Get_DrillHole_StartEnd_Layer()
-        Dim intSignalLayer1 As Integer = pLayer.LayerNumber
+        Dim structHoleLayers As MConstants_MISC.structHOLELAYER_DATA = Me.Get_DrillHole_StartEnd_Layer()
+        Dim intLayerNum As Integer = pLayer.LayerNumber
 
         ' Probe Footprint 
         Dim pntProbeGround_OffsetFromSignal As New PointF( _
@@ -52,7 +52,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim sngWeaveguideWidth As Single = Me.CEngineRef.STYLE1_CoplanarWaveguideWidth
 
         ' The first stackup entry is taken as the top layer. Holes are only added on its pass.
-        Dim intTopSignalLayer As Int32 = Me._CEngineRef.StackupRef.LayersList(0).LayerNumber
+        Dim intTopLayer As Int32 = Me._CEngineRef.StackupRef.LayersList(0).LayerNumber
 
         'Check if the waveguide is smaller than the Via/Ground hole
         'This will cause a problem generating the inner plane and the crc/hole clearance
@@ -62,7 +62,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim intStructureID As Int32
         'If Layer1 = Structure Signal Layer than the structure ID is positive on that layer - Set it negative for the opposite layer
         'This is used later for NetList output
-        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayer1 Then
+        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNum Then
             intStructureID = Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         Else
             ' Structure_ID 5 becomes -1005 on layers other than the structure's own signal layer.
@@ -107,46 +107,46 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse Me.CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             ' On plane or plane-like layers, copper is cleared around both signal pads with a
             ' diameter of pad size + addition, for example 0.06 + 0.02 = 0.08.
-            Me.CEngineRef.Add_AntiPad(pntSignalPad_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID, Me.CEngineRef.STYLE1_Signal_Pad_Size + (Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size), intSignalLayer1)
+            Me.CEngineRef.Add_AntiPad(pntSignalPad_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID, Me.CEngineRef.STYLE1_Signal_Pad_Size + (Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size), intLayerNum)
 
-            Me.CEngineRef.Add_AntiPad(pntSignalPad_End_Position, MConstants_MISC.eSHAPE.ROUND, (pintSignalID + 1), Me.CEngineRef.STYLE1_Signal_Pad_Size + (Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size), intSignalLayer1)
+            Me.CEngineRef.Add_AntiPad(pntSignalPad_End_Position, MConstants_MISC.eSHAPE.ROUND, (pintSignalID + 1), Me.CEngineRef.STYLE1_Signal_Pad_Size + (Me.CEngineRef.STYLE1_Anti_Pad_Addition_Size), intLayerNum)
         End If
 
         'Center
-        Me.CEngineRef.AddPad_Signal(intStructureID, pintSignalID, pntSignalPad_Position, eSHAPE.ROUND, Me.CEngineRef.STYLE1_Signal_Pad_Size, intSignalLayer1)
+        Me.CEngineRef.AddPad_Signal(intStructureID, pintSignalID, pntSignalPad_Position, eSHAPE.ROUND, Me.CEngineRef.STYLE1_Signal_Pad_Size, intLayerNum)
         ' Ground pads are square and signal pads are round.
-        Dim objGround1 As New CCouponPad_Ground(pintGroundID, pntGroundPad_Start_Position, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1_Ground_Pad_Size, Me.CEngineRef.STYLE1_Ground_Pad_Size), intSignalLayer1)
+        Dim objGround1 As New CCouponPad_Ground(pintGroundID, pntGroundPad_Start_Position, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1_Ground_Pad_Size, Me.CEngineRef.STYLE1_Ground_Pad_Size), intLayerNum)
         Me.CEngineRef.AddPad_Ground(objGround1)
 
         ' These holes span StartLayer to EndLayer, so they are added only on the top layer pass.
         ' Adding them on other layer passes would place duplicate drills at the same points.
-        If intSignalLayer1 = intTopSignalLayer Then
+        If intLayerNum = intTopLayer Then
 
-            Me.CEngineRef.AddHole(pntSignalPad_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
-            Me.CEngineRef.AddHole(pntGroundPad_Start_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            Me.CEngineRef.AddHole(pntSignalPad_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            Me.CEngineRef.AddHole(pntGroundPad_Start_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
         End If
 
         ' Trace or plane layer - check for exclusion layer
         '-------------------------------------------------
-        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayer1 Then
+        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNum Then
             ' The measured trace exists only on the structure's own signal layer. Here
             ' intStructureID equals Structure_ID, so passing the raw ID matches the label.
             If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
                 Me.CEngineRef.AddTrace(Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID, pntSignalPad_Position, _
-                                      pntSignalPad_End_Position, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+                                      pntSignalPad_End_Position, sngW1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
         End If
 
-        Me.CEngineRef.AddPad_Signal(intStructureID, (pintSignalID + 1), pntSignalPad_End_Position, eSHAPE.ROUND, Me.CEngineRef.STYLE1_Signal_Pad_Size, intSignalLayer1)
-        Dim objGround2 As New CCouponPad_Ground((pintGroundID + 1), pntGroundPad_End_Position, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1_Ground_Pad_Size, Me.CEngineRef.STYLE1_Ground_Pad_Size), intSignalLayer1)
+        Me.CEngineRef.AddPad_Signal(intStructureID, (pintSignalID + 1), pntSignalPad_End_Position, eSHAPE.ROUND, Me.CEngineRef.STYLE1_Signal_Pad_Size, intLayerNum)
+        Dim objGround2 As New CCouponPad_Ground((pintGroundID + 1), pntGroundPad_End_Position, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1_Ground_Pad_Size, Me.CEngineRef.STYLE1_Ground_Pad_Size), intLayerNum)
         Me.CEngineRef.AddPad_Ground(objGround2)
 
         ' Check to add a hole
         '--------------------
-        If intSignalLayer1 = intTopSignalLayer Then
+        If intLayerNum = intTopLayer Then
 
-            Me.CEngineRef.AddHole(pntSignalPad_End_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
-            Me.CEngineRef.AddHole(pntGroundPad_End_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            Me.CEngineRef.AddHole(pntSignalPad_End_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            Me.CEngineRef.AddHole(pntGroundPad_End_Position, Me.CEngineRef.STYLE1_Via_Hole_Size, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
         End If
 
 
@@ -210,37 +210,37 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         ' Trace or plane layer - check for exclusion layer
         '-------------------------------------------------
-        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayer1 Then
+        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNum Then
             If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
                 ' Both strips use the waveguide width and the squared strip trace type, one on
                 ' each side of the trace.
-                Me.CEngineRef.AddTrace(intStructureID, pntCop_GroundStart_1_Position, pntCop_GroundEnd_1_Position, sngWeaveguideWidth, intSignalLayer1, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
-                Me.CEngineRef.AddTrace(intStructureID, pntCop_GroundStart_2_Position, pntCop_GroundEnd_2_Position, sngWeaveguideWidth, intSignalLayer1, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+                Me.CEngineRef.AddTrace(intStructureID, pntCop_GroundStart_1_Position, pntCop_GroundEnd_1_Position, sngWeaveguideWidth, intLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+                Me.CEngineRef.AddTrace(intStructureID, pntCop_GroundStart_2_Position, pntCop_GroundEnd_2_Position, sngWeaveguideWidth, intLayerNum, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
 
                 ' Unlike the probe pad holes, these vias are added on the structure's own layer
                 ' pass, whichever layer that is. They still span the full drill start and end
                 ' layers.
-                Me.CEngineRef.AddHole(pntCop_GroundHole_1_Start, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
-                Me.CEngineRef.AddHole(pntCop_GroundHole_1_End, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
-                Me.CEngineRef.AddHole(pntCop_GroundHole_2_Start, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
-                Me.CEngineRef.AddHole(pntCop_GroundHole_2_End, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, tmpStartEndLayer.StartLayer, tmpStartEndLayer.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+                Me.CEngineRef.AddHole(pntCop_GroundHole_1_Start, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+                Me.CEngineRef.AddHole(pntCop_GroundHole_1_End, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+                Me.CEngineRef.AddHole(pntCop_GroundHole_2_Start, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+                Me.CEngineRef.AddHole(pntCop_GroundHole_2_End, Me.CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayers.StartLayer, structHoleLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             End If
         End If
 
         ' On every other signal or signal-like layer, pads are placed at the same via points so
         ' each via lands on copper there. They carry the negative ID.
-        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 <> intSignalLayer1 Then
-            If (Me._CEngineRef.IsSignalLayer(intSignalLayer1)) OrElse (Me.CEngineRef.IsMixedLayerProcessedAsSignal(intSignalLayer1)) Then
-                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_1_Start, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intSignalLayer1)
-                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_1_End, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intSignalLayer1)
-                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_2_Start, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intSignalLayer1)
-                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_2_End, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intSignalLayer1)
+        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 <> intLayerNum Then
+            If (Me._CEngineRef.IsSignalLayer(intLayerNum)) OrElse (Me.CEngineRef.IsMixedLayerProcessedAsSignal(intLayerNum)) Then
+                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_1_Start, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNum)
+                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_1_End, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNum)
+                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_2_Start, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNum)
+                Me.CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntCop_GroundHole_2_End, Me.CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNum)
             End If
         End If
 
         'Add the structure Impedance Text to the TOP layer if option is set
         '--------------------------------------------------------------------------------------------------------
-        If Me.CEngineRef.AllText_On_UpperSurfaceLayer_On AndAlso intSignalLayer1 = Me.CEngineRef.StackupRef.FirstLayerNumber Then
+        If Me.CEngineRef.AllText_On_UpperSurfaceLayer_On AndAlso intLayerNum = Me.CEngineRef.StackupRef.FirstLayerNumber Then
             'GenerateGerberStringLines and pass a string with pad/text size
             '---------------------------------------------------------------
             Dim sngTextNextStartPosition As Single
@@ -251,17 +251,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             ' Returns the X after the last character, so the arrow starts right after the text.
             ' sngGroundPad_X_Position is the left edge of the start ground pad.
-            sngTextNextStartPosition = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValue, intStructureID, sngGroundPad_X_Position, intSignalLayer1)
+            sngTextNextStartPosition = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValue, intStructureID, sngGroundPad_X_Position, intLayerNum)
 
-            Dim strTempArrowString As String = "->"
+            Dim strArrow As String = "->"
 
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextNextStartPosition, ppntSignalPadPosition.Y), strTempArrowString, intStructureID, sngGroundPad_X_Position, intSignalLayer1)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextNextStartPosition, ppntSignalPadPosition.Y), strArrow, intStructureID, sngGroundPad_X_Position, intLayerNum)
 
         End If
 
         'Add the structure Impedance Text to the BOTTOM layer in mirror X coordinates
         '--------------------------------------------------------------------------------------------------------
-        If Me.CEngineRef.AllText_On_LowerSurfaceLayer_On AndAlso intSignalLayer1 = Me.CEngineRef.StackupRef.LastLayerNumber Then
+        If Me.CEngineRef.AllText_On_LowerSurfaceLayer_On AndAlso intLayerNum = Me.CEngineRef.StackupRef.LastLayerNumber Then
             'GenerateGerberStringLines and pass a string with pad/text size
             '---------------------------------------------------------------
             Dim sngTextNextStartPosition As Single
@@ -272,16 +272,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             'On the bottom layer, reverse the string pads and polarity
             sngTextNextStartPosition = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValue, intStructureID, sngGroundPad_X_Position)
-            Dim strTempArrowString As String = "->"
+            Dim strArrow As String = "->"
 
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextNextStartPosition, ppntSignalPadPosition.Y), strTempArrowString, intStructureID, sngGroundPad_X_Position, intSignalLayer1)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextNextStartPosition, ppntSignalPadPosition.Y), strArrow, intStructureID, sngGroundPad_X_Position, intLayerNum)
 
         End If
 
         ' Inner layer text is handled per layer pass, independent of the surface text options
         ' above.
         If Me.CEngineRef.STYLE1_ShowImpedanceTextOnInnerLayers = True Then
-            GenerateText_ImpedanceStrings_InnerLayer(intSignalLayer1, pintStructureIndex, _
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNum, pintStructureIndex, _
                                                      ppntSignalPadPosition, intStructureID, sngGroundPad_X_Position)
         End If
 
