@@ -35,7 +35,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                                      ByVal pLayer As CLayer, ByVal ppntSignalPadPosition As PointF, _
                                                      ByVal pblnIsFirstStructure As Boolean)
 
-        Dim sngImpedanceTextOffset As Single = 0.0R
+        Dim sngStructureLeftExtent_X As Single = 0.0R
 
 
         '!------------------------------------------------------------------------------------
@@ -50,30 +50,30 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim intLayerNumber As Integer
         Dim intTopLayerNumber As Integer
 
-        Dim Pad1_SignalP As CCouponPad_Ground
-        Dim Pad2_SignalN As CCouponPad_Ground
+        Dim Pad1_Ground As CCouponPad_Ground
+        Dim Pad2_Ground As CCouponPad_Ground
 
-        Dim sngTempY As Single
-        Dim sngZoneX As Single
+        Dim sngJogLength As Single
+        Dim sngJogEndX As Single
 
         Dim sngCenterY As Single
-        Dim sngZoneY1, sngZoneY2 As Single
-        Dim sngLengthX As Single
-        Dim sngLengthY As Single
-        Dim pntPing1 As PointF
-        Dim pntPad1 As PointF
-        Dim pntPad1Stub As PointF
-        Dim pntPad2 As PointF
+        Dim sngUpperTraceY, sngLowerTraceY As Single
+        Dim sngTraceCentreSpacing As Single
+        Dim sngSignalPadPitch As Single
+        Dim pntUpperSeg1Start As PointF
+        Dim pntUpperSeg1End As PointF
+        Dim pntLowerSeg1End As PointF
+        Dim pntUpperSeg2Start As PointF
 
-        Dim pntPad2Stub As PointF
-        Dim pntPad3 As PointF
-        Dim pntPad3Stub As PointF
-        Dim pntPad4 As PointF
-        Dim pntPad4Stub As PointF
-        Dim pntPad5 As PointF
+        Dim pntLowerSeg2Start As PointF
+        Dim pntUpperSeg3Start As PointF
+        Dim pntLowerSeg3Start As PointF
+        Dim pntUpperSeg3End As PointF
+        Dim pntLowerSeg3End As PointF
+        Dim pntLowerSeg1Start As PointF
 
-        Dim pntNegativePad2 As PointF
-        Dim pntNegativePad3 As PointF
+        Dim pntUpperSeg2End As PointF
+        Dim pntLowerSeg2End As PointF
 
         Dim pntViaPad1 As PointF
         Dim pntViaPad2 As PointF
@@ -113,7 +113,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         intLayerNumber = pLayer.LayerNumber
 
         '! VERTICAL DISTANCE BETWEEN THE TWO SIGNAL PINS
-        sngLengthY = (CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversionFactor) - (CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversionFactor)
+        sngSignalPadPitch = (CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversionFactor) - (CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversionFactor)
 
         '! FIRST LAYER OF THE STACKUP (DRILL HOLES)
         intTopLayerNumber = _CEngineRef.StackupRef.LayersList(0).LayerNumber
@@ -121,20 +121,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '!------------------------------------------------------------------------
         '! VIA REF
         '!------------------------------------------------------------------------
-        Dim intViaRef As Integer
+        Dim intStructID As Integer
         If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
-            intViaRef = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+            intStructID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         Else
             ' Layers other than the structure's SignalLayer1 get a negative reference. A
             ' Structure_ID of 5 gives -1005, and any non-negative ID maps to -1000 or below, apart
             ' from the real IDs.
-            intViaRef = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+            intStructID = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         End If
 
         '! SIGNAL TRACE REF COORDS
-        sngCenterY = ppntSignalPadPosition.Y + (sngLengthY / 2)
+        sngCenterY = ppntSignalPadPosition.Y + (sngSignalPadPitch / 2)
         ' This sum is the center-to-center gap between the upper and lower runs.
-        sngLengthX = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + _
+        sngTraceCentreSpacing = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + _
                      CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
         '!------------------------------------------------------------------------
@@ -147,7 +147,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         pntPad2N = New PointF(ppntSignalPadPosition.X + pntPadOffsetP.X, ppntSignalPadPosition.Y + pntPadOffsetP.Y)
 
         '! PIN 3 (P):  SIGNAL PAD
-        pntPad3P = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngLengthY)
+        pntPad3P = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
         '! PIN 4 (N): ADJUSTED DUMMY PAD
         pntPad4N = New PointF(ppntSignalPadPosition.X + pntPadOffsetN.X, ppntSignalPadPosition.Y + pntPadOffsetN.Y)
@@ -169,30 +169,30 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '!-------------------------------------------------------------------------------------------------------------
 
         '! PIN 1: 50Ohm SMAPIN = SIGNAL
-        CEngineRef.AddPad_Signal(intViaRef, pintSignalID, pntPad1P, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructID, pintSignalID, pntPad1P, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
 
         '! PIN 2: VERT VIA BARREL PAD (DUMMY)
-        Pad1_SignalP = New CCouponPad_Ground(pintGroundID, pntPad2N, _
+        Pad1_Ground = New CCouponPad_Ground(pintGroundID, pntPad2N, _
                                              MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, _
                                              New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
 
         ' Ground pads are added on every layer, whatever its type.
-        CEngineRef.AddPad_Ground(Pad1_SignalP)
+        CEngineRef.AddPad_Ground(Pad1_Ground)
 
         '! PIN 3: 50Ohm SMAPIN = SIGNAL
-        CEngineRef.AddPad_Signal(intViaRef, pintSignalID + 2, pntPad3P, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructID, pintSignalID + 2, pntPad3P, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         '! PIN 4: VERT VIA BARREL PAD (DUMMY)
-        Pad2_SignalN = New CCouponPad_Ground(pintGroundID + 2, pntPad4N, _
+        Pad2_Ground = New CCouponPad_Ground(pintGroundID + 2, pntPad4N, _
                                              MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, _
                                              New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
 
         '! LAYER SENSITVE PADS
-        CEngineRef.AddPad_Ground(Pad2_SignalN)
+        CEngineRef.AddPad_Ground(Pad2_Ground)
 
         '! IMPEDANCE TEXT OFFSET
-        sngImpedanceTextOffset = (ppntSignalPadPosition.X + pntPadOffsetP.X) - (CEngineRef.STYLE1_Ground_Pad_Size / 2)
+        sngStructureLeftExtent_X = (ppntSignalPadPosition.X + pntPadOffsetP.X) - (CEngineRef.STYLE1_Ground_Pad_Size / 2)
 
 
         '! ADD HOLE TO SIGNAL PAD LOCATION
@@ -208,33 +208,34 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '!-------------------------------------------------------------------------------------------------------------
         '! ROUTING COORD POINTS
         '!-------------------------------------------------------------------------------------------------------------
-        sngZoneY1 = sngCenterY - (sngLengthX / 2)
-        sngZoneY2 = sngCenterY + (sngLengthX / 2)
+        sngUpperTraceY = sngCenterY - (sngTraceCentreSpacing / 2)
+        sngLowerTraceY = sngCenterY + (sngTraceCentreSpacing / 2)
 
-        sngTempY = sngZoneY1 - ppntSignalPadPosition.Y
+        sngJogLength = sngUpperTraceY - ppntSignalPadPosition.Y
         ' The bend offset is used for both X and Y, so each end segment runs at 45 degrees.
-        ' Example: pad at (0,0), sngLengthY 10 and sngLengthX 2 give a center of 5, zone rows 4
-        ' and 6, sngTempY 4 and a bend point of (4,4). The lower run bends from (0,10) to (4,6).
-        sngZoneX = ppntSignalPadPosition.X + sngTempY
+        ' Example: pad at (0,0), sngSignalPadPitch 10 and sngTraceCentreSpacing 2 give a center
+        ' of 5, trace rows 4 and 6, sngJogLength 4 and a bend point of (4,4). The lower run bends
+        ' from (0,10) to (4,6).
+        sngJogEndX = ppntSignalPadPosition.X + sngJogLength
 
-        ' Each segment starts where the previous one ends: pntPad2 copies pntPad1, and pntPad3
-        ' copies pntNegativePad2.
-        pntPing1 = pntPad1P
-        pntPad1 = New PointF(sngZoneX, sngZoneY1)
-        pntPad2 = New PointF(pntPad1.X, pntPad1.Y)
-        ' Subtracting sngTempY here and adding it back at pntPad4 puts the far end exactly
-        ' STYLE1_TraceLength right of the pins. The straight run has non-negative length only
-        ' while STYLE1_TraceLength is at least twice sngTempY.
-        pntNegativePad2 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngTempY, sngZoneY1)
-        pntPad3 = New PointF(pntNegativePad2.X, pntNegativePad2.Y)
-        pntPad4 = New PointF(pntPad3.X + sngTempY, ppntSignalPadPosition.Y)
+        ' Each segment starts where the previous one ends: pntUpperSeg2Start copies
+        ' pntUpperSeg1End, and pntUpperSeg3Start copies pntUpperSeg2End.
+        pntUpperSeg1Start = pntPad1P
+        pntUpperSeg1End = New PointF(sngJogEndX, sngUpperTraceY)
+        pntUpperSeg2Start = New PointF(pntUpperSeg1End.X, pntUpperSeg1End.Y)
+        ' Subtracting sngJogLength here and adding it back at pntUpperSeg3End puts the far end
+        ' exactly STYLE1_TraceLength right of the pins. The straight run has non-negative length
+        ' only while STYLE1_TraceLength is at least twice sngJogLength.
+        pntUpperSeg2End = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngJogLength, sngUpperTraceY)
+        pntUpperSeg3Start = New PointF(pntUpperSeg2End.X, pntUpperSeg2End.Y)
+        pntUpperSeg3End = New PointF(pntUpperSeg3Start.X + sngJogLength, ppntSignalPadPosition.Y)
 
-        pntPad5 = pntPad3P
-        pntPad1Stub = New PointF(sngZoneX, sngZoneY2)
-        pntPad2Stub = New PointF(pntPad1Stub.X, pntPad1Stub.Y)
-        pntNegativePad3 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngTempY, sngZoneY2)
-        pntPad3Stub = New PointF(pntNegativePad3.X, pntNegativePad3.Y)
-        pntPad4Stub = New PointF(pntPad3Stub.X + sngTempY, ppntSignalPadPosition.Y + sngLengthY)
+        pntLowerSeg1Start = pntPad3P
+        pntLowerSeg1End = New PointF(sngJogEndX, sngLowerTraceY)
+        pntLowerSeg2Start = New PointF(pntLowerSeg1End.X, pntLowerSeg1End.Y)
+        pntLowerSeg2End = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngJogLength, sngLowerTraceY)
+        pntLowerSeg3Start = New PointF(pntLowerSeg2End.X, pntLowerSeg2End.Y)
+        pntLowerSeg3End = New PointF(pntLowerSeg3Start.X + sngJogLength, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
         '!-------------------------------------------------------------------------------------------------------------
         '! MICROSTRIP TRACES
@@ -249,42 +250,42 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                 '!UPPER TRACES #1/3
                 CEngineRef.AddTrace(intStructureID, _
-                                    pntPing1, pntPad1, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
+                                    pntUpperSeg1Start, pntUpperSeg1End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
                                     intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 '!UPPER TRACES #2/3
                 CEngineRef.AddTrace(intStructureID, _
-                                    pntPad2, pntNegativePad2, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
+                                    pntUpperSeg2Start, pntUpperSeg2End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
                                     intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 '!UPPER TRACES #3/3
                 CEngineRef.AddTrace(intStructureID, _
-                                    pntPad3, pntPad4, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
+                                    pntUpperSeg3Start, pntUpperSeg3End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
                                     intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 '!LOWER TRACES #1/3
                 CEngineRef.AddTrace(intStructureID, _
-                                    pntPad5, pntPad1Stub, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
+                                    pntLowerSeg1Start, pntLowerSeg1End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
                                     intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 '!LOWER TRACES #2/3
                 CEngineRef.AddTrace(intStructureID, _
-                                    pntPad2Stub, pntNegativePad3, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
+                                    pntLowerSeg2Start, pntLowerSeg2End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
                                     intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 '!LOWER TRACES #3/3
                 CEngineRef.AddTrace(intStructureID, _
-                                    pntPad3Stub, pntPad4Stub, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
+                                    pntLowerSeg3Start, pntLowerSeg3End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
                                     intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
         End If
 
-        pntViaPad1 = New PointF(pntPad4.X, pntPad4.Y)
+        pntViaPad1 = New PointF(pntUpperSeg3End.X, pntUpperSeg3End.Y)
         ' Abs on the X offsets keeps the far-end ground pads to the right of their signal pads,
         ' whatever sign the footprint X has.
-        pntViaPad2 = New PointF(pntPad4.X + System.Math.Abs(pntPadOffsetP.X), ppntSignalPadPosition.Y + pntPadOffsetP.Y)
-        pntViaPad3 = New PointF(pntPad4Stub.X, pntPad4Stub.Y)
-        pntViaPad4 = New PointF(pntPad4Stub.X + System.Math.Abs(pntPadOffsetN.X), ppntSignalPadPosition.Y + pntPadOffsetN.Y)
+        pntViaPad2 = New PointF(pntUpperSeg3End.X + System.Math.Abs(pntPadOffsetP.X), ppntSignalPadPosition.Y + pntPadOffsetP.Y)
+        pntViaPad3 = New PointF(pntLowerSeg3End.X, pntLowerSeg3End.Y)
+        pntViaPad4 = New PointF(pntLowerSeg3End.X + System.Math.Abs(pntPadOffsetN.X), ppntSignalPadPosition.Y + pntPadOffsetN.Y)
 
         '!-------------------------------------------------------------------------------------------------------------
         '! SIGNAL VIAS (2 CORNERS)
@@ -301,7 +302,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         '! UPPER RIGHT SIGNAL PAD
-        CEngineRef.AddPad_Signal(intViaRef, _
+        CEngineRef.AddPad_Signal(intStructID, _
                                  pintSignalID + 1, pntViaPad1, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         '! UPPER RIGHT GROUND PAD
@@ -314,7 +315,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '! LOWER SMA SIGNAL PIN - 
         '!-------------------------------------------------------------------------------------------------------------
         '! DIRECT BACKSIDE CONNECTION TO 50 OHM SMA CONNECTOR PIN
-        CEngineRef.AddPad_Signal(intViaRef, pintSignalID + 3, pntViaPad3, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructID, pintSignalID + 3, pntViaPad3, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         '! LOWER RIGHT GROUND PAD
         Pad4_Ground = New CCouponPad_Ground(pintGroundID + 3, pntViaPad4, _
@@ -353,15 +354,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                         Nothing)
 
             '! IMPEDANCE TEXT DISPLAY
-            Dim sngStartPointY As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                                                     sSignalLayerImpedance, intViaRef, sngImpedanceTextOffset, intLayerNumber)
+            Dim sngTextRightExtent As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
+                                                                     sSignalLayerImpedance, intStructID, sngStructureLeftExtent_X, intLayerNumber)
 
             '! ARROW IMPEDANCE TEXT POINTING UP
             Dim sArrow As String = "->"
             ' The value returned by the text generator is passed as the X coordinate of the arrow,
             ' so the arrow follows the text.
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStartPointY, ppntSignalPadPosition.Y), _
-                                                  sArrow, intViaRef, sngImpedanceTextOffset, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), _
+                                                  sArrow, intStructID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         ' The last layer takes reversed text, and that generator is given no layer number.
@@ -374,20 +375,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                         Nothing)
 
             '! REVERSED IMPEDANCE TEXT DISPLAY
-            Dim sngStartPointY As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                                                      sSignalLayerImpedance, intViaRef, sngImpedanceTextOffset)
+            Dim sngTextRightExtent As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
+                                                                      sSignalLayerImpedance, intStructID, sngStructureLeftExtent_X)
 
             '! ARROW IMPEDANCE TEXT POINTING UP
             Dim sArrow As String = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStartPointY, ppntSignalPadPosition.Y), _
-                                                  sArrow, intViaRef, sngImpedanceTextOffset, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), _
+                                                  sArrow, intStructID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         '!-------------------------------------------------------------------------------------------------------------
         '! OPTIONAL GENERATION OF TEXT - SHOW IMPEDANCE STRINGS ON INNERLAYERS
         '!-------------------------------------------------------------------------------------------------------------
         If CEngineRef.STYLE1_ShowImpedanceTextOnInnerLayers Then
-            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intViaRef, sngImpedanceTextOffset)
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intStructID, sngStructureLeftExtent_X)
         End If
 
         ' Only pin 4's center Y is recorded, not the lower far-end pads.
