@@ -20,7 +20,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                                      ByVal ppntSignalPadPosition As PointF,
                                                      ByVal pblnIsFirstStructure As Boolean)
 
-        Dim sngSignalPadXPosition As Single = 0.0#
+        Dim sngStructureLeftExtent_X As Single = 0.0#
         Dim sngUnitsFactor As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
 
         'set up differential structures. The Y coordinate will be added to the previous structure to ensure
@@ -40,7 +40,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         ' Index 2 is pin 3, the ground pin. Its offset positions the ground pads relative to the
         ' left pad pair.
-        Dim pntPadCenter As PointF = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngUnitsFactor,
+        Dim pntGroundPadOffset As PointF = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngUnitsFactor,
                                                 CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngUnitsFactor)
 
         'Probe MUST have reference designators on the pins and the negative one must be one. NOTE ALSO the position of pins 1 and 2 in the array as below.
@@ -57,7 +57,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim pntPin2Pad As PointF = New PointF(ppntSignalPadPosition.X + pnt2Pad.X,
                                               ppntSignalPadPosition.Y + pnt2Pad.Y)
 
-        Dim intSignalLayerNumber As Integer = player.LayerNumber
+        Dim intLayerNumber As Integer = player.LayerNumber
 
         ' Pitch between the two signal pads, in spec units. For example, pin 1 at Y 0 and pin 2 at
         ' Y 1.5 with a factor of 25.4 gives 38.1.
@@ -69,19 +69,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' On a layer other than the structure's SignalLayer1, pads get -1000 minus the structure
         ' ID, so ID 7 becomes -1007. This keeps them apart from pads that belong to the
         ' structure's own layer.
-        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayerNumber Then
+        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
             intCurrentStructureID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         Else
             intCurrentStructureID = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         End If
 
         ' Midpoint between the two signal pads. The two tracks are centred on it.
-        Dim sngSignalPadYPosition As Single = ppntSignalPadPosition.Y + sngDifferentialPairVerticalSeparationDistance / 2.0#
+        Dim sngStructureCenterY As Single = ppntSignalPadPosition.Y + sngDifferentialPairVerticalSeparationDistance / 2.0#
 
         'now do the structure traces themselves
-        Dim sngTrackTraceWidth As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1 'PASSED
+        Dim sngTrackCentreSpacing As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1 'PASSED
 
-        Dim pntPin1OriginSignalPad = New PointF(ppntSignalPadPosition.X + pntPadCenter.X, ppntSignalPadPosition.Y + pntPadCenter.Y)
+        Dim pntGroundPad_1 = New PointF(ppntSignalPadPosition.X + pntGroundPadOffset.X, ppntSignalPadPosition.Y + pntGroundPadOffset.Y)
 
         Dim pntStartTrackCorner As PointF = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
 
@@ -94,12 +94,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             CEngineRef.Add_AntiPad(pntStartTrackCorner,
                                    MConstants_MISC.eSHAPE.ROUND,
                                    pintSignalID,
-                                   CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
+                                   CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
             CEngineRef.Add_AntiPad(pntStartTrack_2,
                                     MConstants_MISC.eSHAPE.ROUND,
                                     pintSignalID + 2,
-                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
+                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
         End If
 
@@ -107,30 +107,30 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         'Grounds...
         Dim objGroundPad_1 As New CCouponPad_Ground(pintGroundID,
-                                             pntPin1OriginSignalPad,
+                                             pntGroundPad_1,
                                              MConstants_MISC.eSHAPE.SQUARE,
                                              MConstants_MISC.ePADTYPE.GROUND,
-                                             New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intSignalLayerNumber)
+                                             New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
 
         CEngineRef.AddPad_Ground(objGroundPad_1)
 
         CEngineRef.AddPad_Signal(intCurrentStructureID,
                                  pintSignalID, pntStartTrackCorner,
                                  MConstants_MISC.eSHAPE.ROUND,
-                                 CEngineRef.STYLE1_Signal_Pad_Size, intSignalLayerNumber)
+                                 CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         CEngineRef.AddPad_Signal(intCurrentStructureID,
                                  pintSignalID + 2, pntStartTrack_2,
                                  MConstants_MISC.eSHAPE.ROUND,
-                                 CEngineRef.STYLE1_Signal_Pad_Size, intSignalLayerNumber)
+                                 CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         ' Left edge of the first ground pad. It is the reference the label routines below are
         ' aligned against.
-        sngSignalPadXPosition = pntPin1OriginSignalPad.X - CEngineRef.STYLE1_Ground_Pad_Size / 2.0#
+        sngStructureLeftExtent_X = pntGroundPad_1.X - CEngineRef.STYLE1_Ground_Pad_Size / 2.0#
 
         'Hole (if on outer)...
-        If intSignalLayerNumber = intLayer_1_OuterLayerNumber Then
-            CEngineRef.AddHole(pntPin1OriginSignalPad,
+        If intLayerNumber = intLayer_1_OuterLayerNumber Then
+            CEngineRef.AddHole(pntGroundPad_1,
                                 CEngineRef.STYLE1_Via_Hole_Size,
                                 structHoleLayers.StartLayer,
                                 structHoleLayers.EndLayer,
@@ -150,8 +150,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         'Track/trace start and end points...
-        Dim sngFirstTrackYPosition As Single = sngSignalPadYPosition - sngTrackTraceWidth / 2.0#
-        Dim sngSecondTrackYPosition As Single = sngSignalPadYPosition + sngTrackTraceWidth / 2.0#
+        Dim sngFirstTrackYPosition As Single = sngStructureCenterY - sngTrackCentreSpacing / 2.0#
+        Dim sngSecondTrackYPosition As Single = sngStructureCenterY + sngTrackCentreSpacing / 2.0#
 
         ' Vertical drop from the pad to the track, equal to half the pad pitch minus half the
         ' track pitch. For example, a pad pitch of 40 and a track pitch of 12 give 20 - 6 = 14. If
@@ -181,7 +181,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         'Output the traces...
         If player.LayerType = CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(player.LayerNumber) Then
 
-            If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intSignalLayerNumber Then
+            If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
                 Dim intStructureID As Integer
 
                 ' Traces carry the real structure ID, never the -1000 form used for pads.
@@ -191,49 +191,49 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                     pntStartTrace_1,
                                     pntExitTrace_1,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
-                                     intSignalLayerNumber,
+                                     intLayerNumber,
                                     MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 CEngineRef.AddTrace(intStructureID,
                                     pntEnd_ExitTrace_1,
                                     pntBottomHorizontal_Trace_1,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
-                                    intSignalLayerNumber,
+                                    intLayerNumber,
                                     MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 CEngineRef.AddTrace(intStructureID,
                                     pntEnd_BottomHorizontal_Trace_1,
                                     pntExitTrace_2,
                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
-                                   intSignalLayerNumber,
+                                   intLayerNumber,
                                    MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 CEngineRef.AddTrace(intStructureID,
                                     pntStartTrace_2,
                                     pntExitTrace_3,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
-                                      intSignalLayerNumber,
+                                      intLayerNumber,
                                       MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 CEngineRef.AddTrace(intStructureID,
                                     pntEnd_ExitTrace_3,
                                     pntBottomHorizontal_Trace_2,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
-                                     intSignalLayerNumber,
+                                     intLayerNumber,
                                     MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                 CEngineRef.AddTrace(intStructureID,
                                     pntEnd_BottomHorizontal_Trace_2,
                                     pntExitTrace_4,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
-                                    intSignalLayerNumber,
+                                    intLayerNumber,
                                     MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
 
         End If
 
         'Grounds - outer via exit...
-        Dim pntPin2_PadCenter As PointF = New PointF(pntExitTrace_2.X + System.Math.Abs(pntPadCenter.X), ppntSignalPadPosition.Y + pntPadCenter.Y)
+        Dim pntGroundPad_2 As PointF = New PointF(pntExitTrace_2.X + System.Math.Abs(pntGroundPadOffset.X), ppntSignalPadPosition.Y + pntGroundPadOffset.Y)
 
         Dim pntPin1Origin_ExitVia As PointF = New PointF(pntExitTrace_2.X, pntExitTrace_2.Y)
         Dim pntPin2Origin_ExitVia As PointF = New PointF(pntExitTrace_4.X, pntExitTrace_4.Y)
@@ -245,21 +245,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             CEngineRef.Add_AntiPad(pntPin1Origin_ExitVia,
                                     MConstants_MISC.eSHAPE.ROUND,
                                     pintSignalID + 1,
-                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
+                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
             CEngineRef.Add_AntiPad(pntPin2Origin_ExitVia,
                                     MConstants_MISC.eSHAPE.ROUND,
                                     pintSignalID + 3,
-                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intSignalLayerNumber)
+                                    CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
         End If
 
         Dim objGroundPad_2 As New CCouponPad_Ground(pintGroundID + 1,
-                                                pntPin2_PadCenter,
+                                                pntGroundPad_2,
                                                 MConstants_MISC.eSHAPE.SQUARE,
                                                 MConstants_MISC.ePADTYPE.GROUND,
                                                 New SizeF(CEngineRef.STYLE1_Ground_Pad_Size,
-                                                CEngineRef.STYLE1_Ground_Pad_Size), intSignalLayerNumber)
+                                                CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
 
         CEngineRef.AddPad_Ground(objGroundPad_2)
 
@@ -267,17 +267,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                                  pintSignalID + 1,
                                  pntPin1Origin_ExitVia,
                                  MConstants_MISC.eSHAPE.ROUND,
-                                 CEngineRef.STYLE1_Signal_Pad_Size, intSignalLayerNumber)
+                                 CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         CEngineRef.AddPad_Signal(intCurrentStructureID,
                                  pintSignalID + 3,
                                  pntPin2Origin_ExitVia,
                                  MConstants_MISC.eSHAPE.ROUND,
-                                 CEngineRef.STYLE1_Signal_Pad_Size, intSignalLayerNumber)
+                                 CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         'Hole (if on outer)...
-        If intSignalLayerNumber = intLayer_1_OuterLayerNumber Then
-            CEngineRef.AddHole(pntPin2_PadCenter,
+        If intLayerNumber = intLayer_1_OuterLayerNumber Then
+            CEngineRef.AddHole(pntGroundPad_2,
                                 CEngineRef.STYLE1_Via_Hole_Size,
                                 structHoleLayers.StartLayer,
                                 structHoleLayers.EndLayer,
@@ -297,8 +297,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         'Always to the right of ALL structures! MAX extent in fact!
-        If pntPin1OriginSignalPad.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntPin1OriginSignalPad.X
-        If pntPin2_PadCenter.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntPin2_PadCenter.X
+        If pntGroundPad_1.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntGroundPad_1.X
+        If pntGroundPad_2.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntGroundPad_2.X
 
         'The pin3 is just another normal ground bus. Pins 1 and 2 are the differential pair.
 
@@ -306,7 +306,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             ' The label goes on the first stackup layer only, and is left-justified from the near
             ' pad position.
-            If intSignalLayerNumber = CEngineRef.StackupRef.FirstLayerNumber Then
+            If intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber Then
 
                 Dim sngImpXPosOrigin As Single = ppntSignalPadPosition.X
                 Dim sngImpYPos As Single = ppntSignalPadPosition.Y
@@ -320,7 +320,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 sngMaxXExten = GenerateGerberStringLines(New PointF(sngImpXPosOrigin, ppntSignalPadPosition.Y),
                                                          strImpedanceString,
                                                          intCurrentStructureID,
-                                                        sngSignalPadXPosition, intSignalLayerNumber)
+                                                        sngStructureLeftExtent_X, intLayerNumber)
 
 
                 ' The arrow starts at the X extent returned by the text routine, so it follows
@@ -330,7 +330,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 GenerateGerberStringLines_ArrowSymbol(New PointF(sngMaxXExten, ppntSignalPadPosition.Y),
                                                             strArrowSymbol,
                                                             intCurrentStructureID,
-                                                           sngSignalPadXPosition, intSignalLayerNumber)
+                                                           sngStructureLeftExtent_X, intLayerNumber)
 
             End If
 
@@ -340,7 +340,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             ' The bottom-layer label is drawn reversed because that layer is viewed from the other
             ' side.
-            If intSignalLayerNumber = CEngineRef.StackupRef.LastLayerNumber Then
+            If intLayerNumber = CEngineRef.StackupRef.LastLayerNumber Then
 
                 Dim sngImpXPosOrigin As Single = ppntSignalPadPosition.X
                 Dim sngImpYPos As Single = ppntSignalPadPosition.Y
@@ -355,7 +355,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 sngMaxXExtent = GenerateGerberStringLines_Reversed(New PointF(sngImpXPosOrigin, ppntSignalPadPosition.Y),
                                                                    strImpedanceString,
                                                                    intCurrentStructureID,
-                                                                   sngSignalPadXPosition)
+                                                                   sngStructureLeftExtent_X)
 
                 Dim strArrowSymbol As String = "->"
 
@@ -363,7 +363,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 GenerateGerberStringLines_ArrowSymbol(New PointF(sngMaxXExtent, ppntSignalPadPosition.Y),
                                                             strArrowSymbol,
                                                             intCurrentStructureID,
-                                                            sngSignalPadXPosition, intSignalLayerNumber)
+                                                            sngStructureLeftExtent_X, intLayerNumber)
 
             End If
 
@@ -371,10 +371,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         ' This flag is checked independently of the two surface-layer flags above.
         If CEngineRef.STYLE1_ShowImpedanceTextOnInnerLayers Then
-            GenerateText_ImpedanceStrings_InnerLayer(intSignalLayerNumber, pintStructureIndex, ppntSignalPadPosition, intCurrentStructureID, sngSignalPadXPosition)
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intCurrentStructureID, sngStructureLeftExtent_X)
         End If
 
-        ' Records pin 2's footprint Y offset in spec units for later layout steps.
+        ' Records pin 2's Y position, from which Generate places the next structure.
         _sngLastStructureYExtent = pntPin2Pad.Y
 
     End Sub
