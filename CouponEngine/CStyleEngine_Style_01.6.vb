@@ -32,21 +32,18 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
     Private Sub Generate_DifferentialCoplanarStripsStructure_4_Pin(ByVal pintSignalID As Integer, ByVal pintGroundID As Integer, ByVal pintStructureIndex As Integer, ByVal pLayer As CLayer, _
                                                             ByVal ppntSignalPadPosition As PointF, ByVal pblnIsFirstStructure As Boolean)
 
-        Dim sngStructureRotation As Single = 0
-        ' These locals hold structure fields under other names: CG_Right is W1, the trace width,
-        ' CG_Left is D1 and CG_Top is S1. The EE_ values set below map the same fields
-        ' differently.
-        Dim sng3CP_CG_Right As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
-        Dim sng3CP_CG_Left As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
-        Dim sng3CP_CG_Top As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+        Dim sngStructureLeftExtent_X As Single = 0
+        Dim sngW1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
+        Dim sngD1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
+        Dim sngS1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
         ' Only probe footprint positions are multiplied by this factor. Structure dimensions and
         ' STYLE1 sizes are used as they are.
         Dim sngUnitsScaleFactor As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
         Dim sngCoplanarGoundWidth As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_G1
-        Dim sng3CP_EE_Left As Single
-        Dim sng3CP_EE_Top As Single
-        Dim sng3CP_EE_Right As Single
-        Dim sng3CP_EE_Bottom As Single
+        Dim sngEE_S1 As Single
+        Dim sngEE_D1 As Single
+        Dim sngEE_W1 As Single
+        Dim sngSignalPadPitch As Single
         Dim intOuterTraceID As Integer
         Dim intLayerNumber As Integer
         Dim intFirstLayerInStackupNumber As Integer
@@ -61,7 +58,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim CP_Pad3_DiffWizard As PointF
         Dim CP_Pad4_DiffWizard As PointF
         Dim sngStructureCenter_Y As Single
-        Dim sngStructure_Height As Single
+        Dim sngTraceCentreSpacing As Single
         Dim sngTopTraceY As Single
         Dim sngBottomTraceY As Single
         Dim sngTraceOffset As Single
@@ -127,12 +124,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         'Set structure declaration values
         'Outer Edge Extents
-        sng3CP_EE_Left = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
-        sng3CP_EE_Top = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
-        sng3CP_EE_Right = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
-        ' EE_Bottom is the scaled Y distance from footprint entry 0 to entry 1. It sets the pitch
+        sngEE_S1 = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+        sngEE_D1 = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
+        sngEE_W1 = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
+        ' This is the scaled Y distance from footprint entry 0 to entry 1. It sets the pitch
         ' between the near signal pads 1 and 3.
-        sng3CP_EE_Bottom = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsScaleFactor - CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsScaleFactor
+        sngSignalPadPitch = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsScaleFactor - CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsScaleFactor
 
         'Set structure layer and net declarations
         intLayerNumber = pLayer.LayerNumber
@@ -147,21 +144,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         'Center of the structure and distance between the two trace centers
-        sngStructureCenter_Y = ppntSignalPadPosition.Y + sng3CP_EE_Bottom / 2
-        sngStructure_Height = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+        sngStructureCenter_Y = ppntSignalPadPosition.Y + sngSignalPadPitch / 2
+        sngTraceCentreSpacing = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
         'CP these absolute coordinates are used to set the pad pitch using the signal pad position (sign + trace is ref point)
         CP_Pad1_DiffWizard = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
         ' The ground pad beside pad 1 takes the offset of footprint entry 2, and the one beside
-        ' pad 3 takes the offset of entry 3. Pad 3 itself keeps pad 1's X and lies EE_Bottom
+        ' pad 3 takes the offset of entry 3. Pad 3 itself keeps pad 1's X and lies sngSignalPadPitch
         ' further along Y.
         CP_Pad2_DiffWizard = New PointF(ppntSignalPadPosition.X + ptPad3_DiffWizard.X, ppntSignalPadPosition.Y + ptPad3_DiffWizard.Y)
-        CP_Pad3_DiffWizard = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sng3CP_EE_Bottom)
+        CP_Pad3_DiffWizard = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
         CP_Pad4_DiffWizard = New PointF(ppntSignalPadPosition.X + ptPad4_DiffWizard.X, ppntSignalPadPosition.Y + ptPad4_DiffWizard.Y)
 
         ' This is the X of the left edge of the square ground pad beside pad 1. It is the value
         ' passed to the text routines below.
-        sngStructureRotation = CP_Pad2_DiffWizard.X - CEngineRef.STYLE1_Ground_Pad_Size / 2
+        sngStructureLeftExtent_X = CP_Pad2_DiffWizard.X - CEngineRef.STYLE1_Ground_Pad_Size / 2
 
         '
         'FIRST step is to create pair of pads (top(+) and bottom(-))
@@ -197,8 +194,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '==================================================================================================
         'Calculate the points of the two differential traces
         '==================================================================================================
-        sngTopTraceY = sngStructureCenter_Y - sngStructure_Height / 2
-        sngBottomTraceY = sngStructureCenter_Y + sngStructure_Height / 2
+        sngTopTraceY = sngStructureCenter_Y - sngTraceCentreSpacing / 2
+        sngBottomTraceY = sngStructureCenter_Y + sngTraceCentreSpacing / 2
         ' The offset is both the X and the Y run of the jog from each pad to its trace, so the jog
         ' is at 45 degrees. With a pad pitch of 1.0 and W1+S1 of 0.5, the top trace sits 0.25 from
         ' pad 1 in Y and starts 0.25 past it in X. If the pitch is smaller than W1+S1, the offset
@@ -222,7 +219,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ptPad3Trace_Pt3 = New PointF(ptPad3Trace_Pt2.X, ptPad3Trace_Pt2.Y)
         ptPad3Trace_Pt4 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngTraceOffset, sngBottomTraceY)
         ptPad3Trace_Pt5 = New PointF(ptPad3Trace_Pt4.X, ptPad3Trace_Pt4.Y)
-        ptPad3Trace_Pt6 = New PointF(ptPad3Trace_Pt5.X + sngTraceOffset, ppntSignalPadPosition.Y + sng3CP_EE_Bottom)
+        ptPad3Trace_Pt6 = New PointF(ptPad3Trace_Pt5.X + sngTraceOffset, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
         'The traces are generated on the signal layer, or on a mixed layer that is processed as a signal layer
         If pLayer.LayerType = CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
@@ -289,29 +286,29 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 ' from the parallel section by half a signal pad plus two coplanar ground pad
                 ' sizes here, and four in the other branch.
                 ptCoplanarGroundHolePosition1 = New PointF(ptPad3Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                             ptPad3Trace_Pt3.Y + sng3CP_CG_Right / 2 + sng3CP_CG_Left + sngCoplanarGoundWidth / 2)
+                                                             ptPad3Trace_Pt3.Y + sngW1 / 2 + sngD1 + sngCoplanarGoundWidth / 2)
 
                 ptCoplanarGroundHolePosition2 = New PointF(ptPad3Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                             ptPad3Trace_Pt4.Y + sng3CP_CG_Right / 2 + sng3CP_CG_Left + sngCoplanarGoundWidth / 2)
+                                                             ptPad3Trace_Pt4.Y + sngW1 / 2 + sngD1 + sngCoplanarGoundWidth / 2)
 
                 ptCoplanarGroundHolePosition3 = New PointF(ptPad1Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                             ptPad1Trace_Pt3.Y - sng3CP_CG_Right / 2 - sng3CP_CG_Left - sngCoplanarGoundWidth / 2)
+                                                             ptPad1Trace_Pt3.Y - sngW1 / 2 - sngD1 - sngCoplanarGoundWidth / 2)
 
                 ptCoplanarGroundHolePosition4 = New PointF(ptPad1Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                             ptPad1Trace_Pt4.Y - sng3CP_CG_Right / 2 - sng3CP_CG_Left - sngCoplanarGoundWidth / 2)
+                                                             ptPad1Trace_Pt4.Y - sngW1 / 2 - sngD1 - sngCoplanarGoundWidth / 2)
             Else
 
                 ptCoplanarGroundHolePosition1 = New PointF(ptPad3Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                             ptPad3Trace_Pt3.Y + sng3CP_CG_Right / 2 + sng3CP_CG_Left + sngCoplanarGoundWidth / 2)
+                                                             ptPad3Trace_Pt3.Y + sngW1 / 2 + sngD1 + sngCoplanarGoundWidth / 2)
 
                 ptCoplanarGroundHolePosition2 = New PointF(ptPad3Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                             ptPad3Trace_Pt4.Y + sng3CP_CG_Right / 2 + sng3CP_CG_Left + sngCoplanarGoundWidth / 2)
+                                                             ptPad3Trace_Pt4.Y + sngW1 / 2 + sngD1 + sngCoplanarGoundWidth / 2)
 
                 ptCoplanarGroundHolePosition3 = New PointF(ptPad1Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                             ptPad1Trace_Pt3.Y - sng3CP_CG_Right / 2 - sng3CP_CG_Left - sngCoplanarGoundWidth / 2)
+                                                             ptPad1Trace_Pt3.Y - sngW1 / 2 - sngD1 - sngCoplanarGoundWidth / 2)
 
                 ptCoplanarGroundHolePosition4 = New PointF(ptPad1Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                             ptPad1Trace_Pt4.Y - sng3CP_CG_Right / 2 - sng3CP_CG_Left - sngCoplanarGoundWidth / 2)
+                                                             ptPad1Trace_Pt4.Y - sngW1 / 2 - sngD1 - sngCoplanarGoundWidth / 2)
             End If
             'Ground holes are offset from the ends of the coplanar ground strips
             ptCoplanarGroundHoleTop = New PointF(ptCoplanarGroundHolePosition1.X - CEngineRef.STYLE1_CoplanarGroundPadSize, ptCoplanarGroundHolePosition1.Y + CEngineRef.STYLE1_CoplanarGroundPadSize)
@@ -319,10 +316,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             ptCoplanarGroundHolePositionTop = New PointF(ptCoplanarGroundHolePosition3.X - CEngineRef.STYLE1_CoplanarGroundPadSize, ptCoplanarGroundHolePosition3.Y - CEngineRef.STYLE1_CoplanarGroundPadSize)
             ptCoplanarGroundHolePositionBottom = New PointF(ptCoplanarGroundHolePosition4.X + CEngineRef.STYLE1_CoplanarGroundPadSize, ptCoplanarGroundHolePosition4.Y - CEngineRef.STYLE1_CoplanarGroundPadSize)
         Else
-            ptCoplanarGroundHolePosition1 = New PointF(ptPad3Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad3Trace_Pt3.Y + sng3CP_CG_Right / 2 + sng3CP_CG_Left + sngCoplanarGoundWidth / 2)
-            ptCoplanarGroundHolePosition2 = New PointF(ptPad3Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad3Trace_Pt4.Y + sng3CP_CG_Right / 2 + sng3CP_CG_Left + sngCoplanarGoundWidth / 2)
-            ptCoplanarGroundHolePosition3 = New PointF(ptPad1Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad1Trace_Pt3.Y - sng3CP_CG_Right / 2 - sng3CP_CG_Left - sngCoplanarGoundWidth / 2)
-            ptCoplanarGroundHolePosition4 = New PointF(ptPad1Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad1Trace_Pt4.Y - sng3CP_CG_Right / 2 - sng3CP_CG_Left - sngCoplanarGoundWidth / 2)
+            ptCoplanarGroundHolePosition1 = New PointF(ptPad3Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad3Trace_Pt3.Y + sngW1 / 2 + sngD1 + sngCoplanarGoundWidth / 2)
+            ptCoplanarGroundHolePosition2 = New PointF(ptPad3Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad3Trace_Pt4.Y + sngW1 / 2 + sngD1 + sngCoplanarGoundWidth / 2)
+            ptCoplanarGroundHolePosition3 = New PointF(ptPad1Trace_Pt3.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad1Trace_Pt3.Y - sngW1 / 2 - sngD1 - sngCoplanarGoundWidth / 2)
+            ptCoplanarGroundHolePosition4 = New PointF(ptPad1Trace_Pt4.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), ptPad1Trace_Pt4.Y - sngW1 / 2 - sngD1 - sngCoplanarGoundWidth / 2)
             'Ground holes are placed in the coplanar ground strips, wide enough to hold them
             ptCoplanarGroundHolePosition1.X = ptCoplanarGroundHolePosition1.X + sngCoplanarGoundWidth / 2
             ptCoplanarGroundHolePosition2.X = ptCoplanarGroundHolePosition2.X - sngCoplanarGoundWidth / 2
@@ -411,11 +408,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             Dim sngEndOfTextLine As Single
             ' The returned X marks where the text ends, and the arrow symbol starts there at the
             ' same Y.
-            sngEndOfTextLine = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intNetNumber, sngStructureRotation, intLayerNumber)
+            sngEndOfTextLine = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intNetNumber, sngStructureLeftExtent_X, intLayerNumber)
             'Generate base of arrow 
             Dim strImpedanceConnectingSymbol As String
             strImpedanceConnectingSymbol = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngEndOfTextLine, ppntSignalPadPosition.Y), strImpedanceConnectingSymbol, intNetNumber, sngStructureRotation, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngEndOfTextLine, ppntSignalPadPosition.Y), strImpedanceConnectingSymbol, intNetNumber, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         'IMPEDANCE STRINGS LOWER
@@ -426,18 +423,18 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             Dim sngEndOfTextLine As Single
             ' The lower surface text uses the reversed routine, and its end X again anchors the
             ' arrow.
-            sngEndOfTextLine = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intNetNumber, sngStructureRotation)
+            sngEndOfTextLine = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intNetNumber, sngStructureLeftExtent_X)
             'Generate base of arrow 
             Dim strImpedanceConnectingSymbol As String
             strImpedanceConnectingSymbol = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngEndOfTextLine, ppntSignalPadPosition.Y), strImpedanceConnectingSymbol, intNetNumber, sngStructureRotation, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngEndOfTextLine, ppntSignalPadPosition.Y), strImpedanceConnectingSymbol, intNetNumber, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         'Generate impedance text on the inner layers
         If CEngineRef.STYLE1_ShowImpedanceTextOnInnerLayers Then
             ' Inner layer text is decided by the style flag alone. The surface text above also
             ' depends on the layer being the first or last in the stackup.
-            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intNetNumber, sngStructureRotation)
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intNetNumber, sngStructureLeftExtent_X)
         End If
 
         'Set sngLast structure Y extent value for all structures
@@ -447,7 +444,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' This is the outer edge of the lower coplanar strip: centre + (W1+S1)/2 + W1/2 + D1 +
         ' G1/2 + G1/2, which reduces to S1/2 + W1 + D1 + G1. With S1 0.3, W1 0.2, D1 0.15 and G1
         ' 0.3, the edge is 0.8 from the centre.
-        sngDiffStructureBottomYExtent = sngStructureCenter_Y + sng3CP_EE_Left / 2 + sng3CP_EE_Right + sng3CP_EE_Top + sngCoplanarGoundWidth
+        sngDiffStructureBottomYExtent = sngStructureCenter_Y + sngEE_S1 / 2 + sngEE_W1 + sngEE_D1 + sngCoplanarGoundWidth
         Dim sngStructureYExtent As Single = 0
 
         ' The larger of the probe footprint reach and the strip edge becomes the extent. The field
