@@ -25,8 +25,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
 
         Dim sngTrackWidth As Single
-        Dim sngTrackLength As Single
-        Dim sngCoplanarGap As Single
+        Dim sngStripGap As Single
+        Dim sngPairGap As Single
         Dim sngCoplanarWidth As Single
 
         Dim sngConversionFactor As Single
@@ -42,7 +42,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim intStartLayer As Integer
         Dim intLayerNum As Integer
 
-        Dim sngGroundHoleOffset_X As Single
+        Dim sngStructureLeftExtent_X As Single
 
         Dim CGroundPad_1 As CCouponPad_Ground
         Dim CGroundPad_2 As CCouponPad_Ground
@@ -53,8 +53,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             '*************************************************************************
             sngTrackWidth = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
 
-            sngTrackLength = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
-            sngCoplanarGap = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+            sngStripGap = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
+            sngPairGap = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
             ' Footprint positions are scaled by this factor. Structure dimensions W1, S1, D1
             ' and G1 are used as they come.
@@ -81,13 +81,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             '***************************************************************
 
             With Get_DrillHole_StartEnd_Layer()
-                Dim ptGroundHolePos1 As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngConversionFactor, _
+                Dim ptSignalPinOffset1 As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngConversionFactor, _
                                                     CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConversionFactor)
 
-                Dim ptGroundHolePos2 As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngConversionFactor, _
+                Dim ptSignalPinOffset2 As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngConversionFactor, _
                                                     CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConversionFactor)
 
-                Dim ptGroundHolePos3 As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngConversionFactor, _
+                Dim ptGroundPinOffset As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngConversionFactor, _
                                                     CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngConversionFactor)
 
                 Dim sngStructn_S1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
@@ -95,7 +95,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 Dim sngStructn_W1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
 
                 'ProbePoint2 is positioned along the Y-Axis
-                Dim sngGminusS As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConversionFactor - _
+                Dim sngSignalPadPitch As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConversionFactor - _
                                            CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConversionFactor
 
                 '***************************************************************
@@ -116,24 +116,24 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                 '*******************************************************************
                 'Signal Pad centerline
-                Dim sngTraceYCenter As Single = ppntSignalPadPosition.Y + sngGminusS / 2
+                Dim sngTraceYCenter As Single = ppntSignalPadPosition.Y + sngSignalPadPitch / 2
                 ' The trace centerline sits midway between the two signal pads, which are
-                ' sngGminusS apart. Footprint points 0 and 1 at Y 0 and 40 (factor 1) put it
+                ' sngSignalPadPitch apart. Footprint points 0 and 1 at Y 0 and 40 (factor 1) put it
                 ' 20 below the first pad.
-                Dim sngTotalConductiveTraceWidth_1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + _
+                Dim sngTraceCentreSpacing As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + _
                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
                 'UPDATE ProbePoint Positions
                 '--------------------------------------------------------------------------
-                ptProbePoint_3 = New PointF(ppntSignalPadPosition.X + ptGroundHolePos3.X, ppntSignalPadPosition.Y + ptGroundHolePos3.Y)
+                ptProbePoint_3 = New PointF(ppntSignalPadPosition.X + ptGroundPinOffset.X, ppntSignalPadPosition.Y + ptGroundPinOffset.Y)
 
                 ptProbePoint_1 = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
 
-                ptProbePoint_2 = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGminusS)
+                ptProbePoint_2 = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
                 'Calculate the starting X-Position for 2 R/Ps
                 '**************************************************************************************************
-                sngGroundHoleOffset_X = ptProbePoint_3.X - CEngineRef.STYLE1_Ground_Pad_Size / 2
+                sngStructureLeftExtent_X = ptProbePoint_3.X - CEngineRef.STYLE1_Ground_Pad_Size / 2
                 '**************************************************************************************************
 
                 If pLayer.LayerType = eLAYERTYPE.PLANE OrElse _
@@ -200,8 +200,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 ' The two trace centerlines sit W1 + S1 apart, one on each side of the
                 ' pad-pair centerline, so the facing copper edges are exactly S1 apart. W1 = 5
                 ' and S1 = 7 put the centerlines 6 above and 6 below sngTraceYCenter.
-                sngYMinus = sngTraceYCenter - sngTotalConductiveTraceWidth_1 / 2
-                sngYPlus = sngTraceYCenter + sngTotalConductiveTraceWidth_1 / 2
+                sngYMinus = sngTraceYCenter - sngTraceCentreSpacing / 2
+                sngYPlus = sngTraceYCenter + sngTraceCentreSpacing / 2
                 ' The horizontal jog equals the vertical drop from pad to trace, so each
                 ' fan-out segment runs at 45 degrees. With pads 40 apart and W1 + S1 = 12 the
                 ' offset is 20 - 6 = 14. If the pads are closer together than W1 + S1, the
@@ -226,7 +226,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 ptXL_C_Plus_Next = New PointF(ptXL_C_Plus.X, ptXL_C_Plus.Y)
                 ptXR_C_Plus = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngTraceXOffset, sngYPlus)
                 ptXR_C_Plus_Next = New PointF(ptXR_C_Plus.X, ptXR_C_Plus.Y)
-                ptXR_WG_Plus = New PointF(ptXR_C_Plus_Next.X + sngTraceXOffset, ppntSignalPadPosition.Y + sngGminusS)
+                ptXR_WG_Plus = New PointF(ptXR_C_Plus_Next.X + sngTraceXOffset, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
                 If pLayer.LayerType = eLAYERTYPE.SIGNAL OrElse _
                    CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
@@ -280,31 +280,31 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                 'Add the Second Ground Pad
                 '-----------------------------------------------------------------------
-                Dim ptGPad_Part7 As PointF
+                Dim ptGndPad_Pos_2 As PointF
                 ' Abs keeps the second ground pad to the right of the right-hand pads, at the
                 ' same Y as the first ground pad. If the footprint X offset is negative, this
                 ' mirrors the first pad's distance from the left-hand pads.
-                ptGPad_Part7 = New PointF(ptXR_WG_Minus.X + Abs(ptGroundHolePos3.X), _
-                                                            ppntSignalPadPosition.Y + ptGroundHolePos3.Y)
+                ptGndPad_Pos_2 = New PointF(ptXR_WG_Minus.X + Abs(ptGroundPinOffset.X), _
+                                                            ppntSignalPadPosition.Y + ptGroundPinOffset.Y)
 
-                Dim ptGndPad_TopRightPos_2 As PointF
-                ptGndPad_TopRightPos_2 = New PointF(ptXR_WG_Minus.X, ptXR_WG_Minus.Y)
+                Dim ptSigPad_TopRightPos As PointF
+                ptSigPad_TopRightPos = New PointF(ptXR_WG_Minus.X, ptXR_WG_Minus.Y)
 
-                Dim ptGndPad_BottomRightPos_2 As PointF
-                ptGndPad_BottomRightPos_2 = New PointF(ptXR_WG_Plus.X, ptXR_WG_Plus.Y)
+                Dim ptSigPad_BottomRightPos As PointF
+                ptSigPad_BottomRightPos = New PointF(ptXR_WG_Plus.X, ptXR_WG_Plus.Y)
 
                 If pLayer.LayerType = eLAYERTYPE.PLANE OrElse _
                     CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
 
                     ' The far-end anti-pads reuse IDs +1 and +3, matching the signal pads
                     ' placed at the same points below.
-                    CEngineRef.Add_AntiPad(ptGndPad_TopRightPos_2, eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
+                    CEngineRef.Add_AntiPad(ptSigPad_TopRightPos, eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
 
-                    CEngineRef.Add_AntiPad(ptGndPad_BottomRightPos_2, eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
+                    CEngineRef.Add_AntiPad(ptSigPad_BottomRightPos, eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
                 End If
 
                 CGroundPad_2 = New CCouponPad_Ground(pintGroundID + 1, _
-                                                           ptGPad_Part7, _
+                                                           ptGndPad_Pos_2, _
                                                            eSHAPE.SQUARE, _
                                                            ePADTYPE.GROUND, _
                                                            New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, _
@@ -313,15 +313,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
                 CEngineRef.AddPad_Ground(CGroundPad_2)
 
-                CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 1, ptGndPad_TopRightPos_2, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNum)
+                CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 1, ptSigPad_TopRightPos, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNum)
 
-                CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 3, ptGndPad_BottomRightPos_2, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNum)
+                CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 3, ptSigPad_BottomRightPos, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNum)
 
                 If intLayerNum = intStartLayer Then
                     'Be sure that a Via Hole is added with the Pad
-                    CEngineRef.AddHole(ptGPad_Part7, CEngineRef.STYLE1_Via_Hole_Size, .StartLayer, .EndLayer, eHOLE_TYPE.NORMAL)
-                    CEngineRef.AddHole(ptGndPad_TopRightPos_2, CEngineRef.STYLE1_Via_Hole_Size, .StartLayer, .EndLayer, eHOLE_TYPE.NORMAL)
-                    CEngineRef.AddHole(ptGndPad_BottomRightPos_2, CEngineRef.STYLE1_Via_Hole_Size, .StartLayer, .EndLayer, eHOLE_TYPE.NORMAL)
+                    CEngineRef.AddHole(ptGndPad_Pos_2, CEngineRef.STYLE1_Via_Hole_Size, .StartLayer, .EndLayer, eHOLE_TYPE.NORMAL)
+                    CEngineRef.AddHole(ptSigPad_TopRightPos, CEngineRef.STYLE1_Via_Hole_Size, .StartLayer, .EndLayer, eHOLE_TYPE.NORMAL)
+                    CEngineRef.AddHole(ptSigPad_BottomRightPos, CEngineRef.STYLE1_Via_Hole_Size, .StartLayer, .EndLayer, eHOLE_TYPE.NORMAL)
                 End If
 
                 'Add CoPlanar Ground Strip Pads here ...
@@ -351,28 +351,28 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                         ' is D1 from the trace edge. W1 = 5, D1 = 6 and G1 = 10 give 2.5 + 6 +
                         ' 5 = 13.5.
                         ptCoplanarGroundPadPos_1 = New PointF(ptXL_C_Plus_Next.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                              ptXL_C_Plus_Next.Y + sngTrackWidth / 2 + sngTrackLength + sngCoplanarWidth / 2)
+                                                              ptXL_C_Plus_Next.Y + sngTrackWidth / 2 + sngStripGap + sngCoplanarWidth / 2)
 
                         ptCoplanarGroundPadPos_2 = New PointF(ptXR_C_Plus.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                                ptXR_C_Plus.Y + sngTrackWidth / 2 + sngTrackLength + sngCoplanarWidth / 2)
+                                                                ptXR_C_Plus.Y + sngTrackWidth / 2 + sngStripGap + sngCoplanarWidth / 2)
 
                         ptCoplanarGroundPadPos_3 = New PointF(ptXL_C_Minus_Next.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                                ptXL_C_Minus_Next.Y - sngTrackWidth / 2 - sngTrackLength - sngCoplanarWidth / 2)
+                                                                ptXL_C_Minus_Next.Y - sngTrackWidth / 2 - sngStripGap - sngCoplanarWidth / 2)
 
                         ptCoplanarGroundPadPos_4 = New PointF(ptXR_C_Minus.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 2), _
-                                                                ptXR_C_Minus.Y - sngTrackWidth / 2 - sngTrackLength - sngCoplanarWidth / 2)
+                                                                ptXR_C_Minus.Y - sngTrackWidth / 2 - sngStripGap - sngCoplanarWidth / 2)
                     Else
                         ptCoplanarGroundPadPos_1 = New PointF(ptXL_C_Plus_Next.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                              ptXL_C_Plus_Next.Y + sngTrackWidth / 2 + sngTrackLength + sngCoplanarWidth / 2)
+                                                              ptXL_C_Plus_Next.Y + sngTrackWidth / 2 + sngStripGap + sngCoplanarWidth / 2)
 
                         ptCoplanarGroundPadPos_2 = New PointF(ptXR_C_Plus.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                                ptXR_C_Plus.Y + sngTrackWidth / 2 + sngTrackLength + sngCoplanarWidth / 2)
+                                                                ptXR_C_Plus.Y + sngTrackWidth / 2 + sngStripGap + sngCoplanarWidth / 2)
 
                         ptCoplanarGroundPadPos_3 = New PointF(ptXL_C_Minus_Next.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                                ptXL_C_Minus_Next.Y - sngTrackWidth / 2 - sngTrackLength - sngCoplanarWidth / 2)
+                                                                ptXL_C_Minus_Next.Y - sngTrackWidth / 2 - sngStripGap - sngCoplanarWidth / 2)
 
                         ptCoplanarGroundPadPos_4 = New PointF(ptXR_C_Minus.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize * 4), _
-                                                                ptXR_C_Minus.Y - sngTrackWidth / 2 - sngTrackLength - sngCoplanarWidth / 2)
+                                                                ptXR_C_Minus.Y - sngTrackWidth / 2 - sngStripGap - sngCoplanarWidth / 2)
 
 
                     End If
@@ -397,16 +397,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                     ' trace corners, and the lines below add G1 / 2 more. Pad sizes 60 and 30
                     ' with G1 = 40 give 30 + 15 + 20 = 65.
                     ptCoplanarGroundPadPos_1 = New PointF(ptXL_C_Plus_Next.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), _
-                                                          ptXL_C_Plus_Next.Y + sngTrackWidth / 2 + sngTrackLength + sngCoplanarWidth / 2)
+                                                          ptXL_C_Plus_Next.Y + sngTrackWidth / 2 + sngStripGap + sngCoplanarWidth / 2)
 
                     ptCoplanarGroundPadPos_2 = New PointF(ptXR_C_Plus.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), _
-                                                            ptXR_C_Plus.Y + sngTrackWidth / 2 + sngTrackLength + sngCoplanarWidth / 2)
+                                                            ptXR_C_Plus.Y + sngTrackWidth / 2 + sngStripGap + sngCoplanarWidth / 2)
 
                     ptCoplanarGroundPadPos_3 = New PointF(ptXL_C_Minus_Next.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), _
-                                                            ptXL_C_Minus_Next.Y - sngTrackWidth / 2 - sngTrackLength - sngCoplanarWidth / 2)
+                                                            ptXL_C_Minus_Next.Y - sngTrackWidth / 2 - sngStripGap - sngCoplanarWidth / 2)
 
                     ptCoplanarGroundPadPos_4 = New PointF(ptXR_C_Minus.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), _
-                                                            ptXR_C_Minus.Y - sngTrackWidth / 2 - sngTrackLength - sngCoplanarWidth / 2)
+                                                            ptXR_C_Minus.Y - sngTrackWidth / 2 - sngStripGap - sngCoplanarWidth / 2)
 
                     ptCoplanarGroundPadPos_1.X = ptCoplanarGroundPadPos_1.X + sngCoplanarWidth / 2
                     ptCoplanarGroundPadPos_2.X = ptCoplanarGroundPadPos_2.X - sngCoplanarWidth / 2
@@ -519,30 +519,30 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                     _sngStructuresRightExtent = ptProbePoint_3.X
                 End If
 
-                If ptGPad_Part7.X >= _sngStructuresRightExtent Then
-                    _sngStructuresRightExtent = ptGPad_Part7.X
+                If ptGndPad_Pos_2.X >= _sngStructuresRightExtent Then
+                    _sngStructuresRightExtent = ptGndPad_Pos_2.X
                 End If
 
 
                 If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerNum = CEngineRef.StackupRef.FirstLayerNumber Then
                     'Add Text String for Single-Ended Trace Impedance Value
                     '**********************************************************************************
-                    Dim intImpMeasType As Integer
+                    Dim intSignal2_Broadside As Integer
                     Dim sngXPosition As Single
 
-                    intImpMeasType = 0
+                    intSignal2_Broadside = 0
 
-                    Dim strImpedance_Value_Text As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, intImpMeasType)
+                    Dim strImpedance_Value_Text As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, intSignal2_Broadside)
 
                     ' The returned X is where the text ends, and the arrow is drawn from there
                     ' at the same Y.
                     sngXPosition = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
                                                              strImpedance_Value_Text, _
                                                              intStructureID, _
-                                                             sngGroundHoleOffset_X, intLayerNum)
+                                                             sngStructureLeftExtent_X, intLayerNum)
 
                     Dim strArrowVal As String = "->"
-                    GenerateGerberStringLines_ArrowSymbol(New PointF(sngXPosition, ppntSignalPadPosition.Y), strArrowVal, intStructureID, sngGroundHoleOffset_X, intLayerNum)
+                    GenerateGerberStringLines_ArrowSymbol(New PointF(sngXPosition, ppntSignalPadPosition.Y), strArrowVal, intStructureID, sngStructureLeftExtent_X, intLayerNum)
 
 
                 End If
@@ -552,38 +552,38 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerNum = CEngineRef.StackupRef.LastLayerNumber Then
                     'Add Text String for Single-Ended Trace Impedance Value
                     '**********************************************************************************
-                    Dim intImpMeasType As Integer
+                    Dim intSignal2_Broadside As Integer
                     Dim sngXPosition As Single
 
-                    intImpMeasType = 0
-                    Dim stTempStr As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, intImpMeasType)
+                    intSignal2_Broadside = 0
+                    Dim strImpedance_Value_Text As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, intSignal2_Broadside)
 
                     sngXPosition = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                                                                stTempStr, intStructureID, sngGroundHoleOffset_X)
+                                                                                strImpedance_Value_Text, intStructureID, sngStructureLeftExtent_X)
 
                     Dim strArrowVal As String = "->"
-                    GenerateGerberStringLines_ArrowSymbol(New PointF(sngXPosition, ppntSignalPadPosition.Y), strArrowVal, intStructureID, sngGroundHoleOffset_X, intLayerNum)
+                    GenerateGerberStringLines_ArrowSymbol(New PointF(sngXPosition, ppntSignalPadPosition.Y), strArrowVal, intStructureID, sngStructureLeftExtent_X, intLayerNum)
 
                 End If
 
                 ' Inner-layer text depends on its own settings, independent of the surface
                 ' text switches. The called routine checks IsInnerLayer itself.
                 If CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers = True Then
-                    GenerateText_ImpedanceStrings_InnerLayer(intLayerNum, pintStructureIndex, ppntSignalPadPosition, intStructureID, sngGroundHoleOffset_X)
+                    GenerateText_ImpedanceStrings_InnerLayer(intLayerNum, pintStructureIndex, ppntSignalPadPosition, intStructureID, sngStructureLeftExtent_X)
                 End If
 
 
-                Dim sngTempYExtent As Single
+                Dim sngStructureYExtent As Single
                 ' This is the outer edge of the strip on the plus side: the trace center, plus
                 ' half of S1, then W1, D1 and the full strip width. S1 = 7, W1 = 5, D1 = 6 and
                 ' G1 = 10 give the trace center + 24.5. The offset hole pads of the
                 ' narrow-strip case are not included.
-                sngTempYExtent = sngTraceYCenter + sngStructn_S1 / 2 + sngStructn_W1 + sngStructn_D1 + sngCoplanarWidth
+                sngStructureYExtent = sngTraceYCenter + sngStructn_S1 / 2 + sngStructn_W1 + sngStructn_D1 + sngCoplanarWidth
 
 
                 ' The value is overwritten, not maximized, so it holds the extent of the
                 ' structure from the most recent call.
-                _sngLastStructureYExtent = sngTempYExtent
+                _sngLastStructureYExtent = sngStructureYExtent
 
             End With
         End With
@@ -615,14 +615,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         If blnDrawText = True Then
-            Dim intImpMeasType As Integer
+            Dim intSignal2_Broadside As Integer
             Dim sngXPosition As Single
 
-            intImpMeasType = 0
-            Dim stTempStr As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, intImpMeasType)
+            intSignal2_Broadside = 0
+            Dim strImpedance_Value_Text As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, intSignal2_Broadside)
 
             sngXPosition = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                                     stTempStr, StructureID, sngStructureLeftExtent_X, intLayerNum)
+                                                     strImpedance_Value_Text, StructureID, sngStructureLeftExtent_X, intLayerNum)
 
             Dim strArrowVal As String = "->"
             GenerateGerberStringLines_ArrowSymbol(New PointF(sngXPosition, ppntSignalPadPosition.Y), strArrowVal, StructureID, sngStructureLeftExtent_X, intLayerNum)
