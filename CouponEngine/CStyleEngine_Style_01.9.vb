@@ -22,13 +22,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         Dim sngStartLayerYTop As Single
         Dim sngCopLeftGroundPadXLeft As Single
-        Dim sngEndLayerYTop As Single
+        Dim sngStructureCenterY As Single
 
         Dim sngCopLeftGroundPadXCenter As Single
 
         Dim sngUnitsConversion As Single
 
-        Dim sngCPUW As Single
+        Dim sngCoplanarWGwidth As Single
         Dim sngCPUS As Single
         Dim sngCPUL As Single
 
@@ -36,7 +36,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim sngStructure_W1 As Single
         Dim sngStructure_D1 As Single
         Dim sngStructure_S1 As Single
-        Dim sngTotalCoupon_W1 As Single
+        Dim sngTraceCentreSpacing As Single
 
         Dim sngGroundPad1_YLength As Single
 
@@ -46,7 +46,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         sngUnitsConversion = _CEngineRef.GetCurrentUnitsConversionFactor() 'METRIC_or_ENGLISH_Units_Conversion
 
-        sngCPUW = CEngineRef.STYLE1_CoplanarWaveguideWidth
+        sngCoplanarWGwidth = CEngineRef.STYLE1_CoplanarWaveguideWidth
 
         sngGroundPad1_YLength = Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversion / 2 'Use 1/2 of the Y-length for the first pin 
 
@@ -66,15 +66,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         '  Re-orient everything so the rotation for quads is fixed
 
-        Dim pntPosition_Probe_GROUND_One As PointF
-        Dim pntPosition_Probe_SIGNAL As PointF
-        Dim pntPosition_Probe_GROUND_Two As PointF
+        Dim pntPosition_Probe_SIGNAL_One As PointF
+        Dim pntPosition_Probe_SIGNAL_Two As PointF
+        Dim pntPosition_Probe_GROUND As PointF
 
-        pntPosition_Probe_GROUND_One = New PointF(Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngUnitsConversion, _
+        pntPosition_Probe_SIGNAL_One = New PointF(Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngUnitsConversion, _
                                                                                 Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversion)
-        pntPosition_Probe_SIGNAL = New PointF(Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngUnitsConversion, _
+        pntPosition_Probe_SIGNAL_Two = New PointF(Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngUnitsConversion, _
                                                                                 Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversion)
-        pntPosition_Probe_GROUND_Two = New PointF(Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngUnitsConversion, _
+        pntPosition_Probe_GROUND = New PointF(Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngUnitsConversion, _
                                                                                 Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngUnitsConversion)
 
 
@@ -82,7 +82,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim sngLastStructure_D1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
         Dim sngLastStructure_W1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
 
-        'Spacing in Y between the probe's signal pin and its first ground pin
+        'Spacing in Y between the probe's two signal pins
         Dim sngSignalPinPitchY As Single = Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversion - Me.CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversion
 
         Dim intLayerNumber As Integer = pLayer.LayerNumber
@@ -100,28 +100,27 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         ' This is the Y midpoint between the two left signal pads, since the second pad sits one
         ' pitch below the first.
-        sngEndLayerYTop = ppntSignalPadPosition.Y + sngSignalPinPitchY / 2
+        sngStructureCenterY = ppntSignalPadPosition.Y + sngSignalPinPitchY / 2
         ' W1+S1 is the center-to-center spacing of the two traces, so each trace sits half of it
         ' either side of the pad midpoint. For example, W1 0.1 and S1 0.2 put the traces 0.15
         ' above and below.
-        sngTotalCoupon_W1 = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+        sngTraceCentreSpacing = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
         ' The flag is only ever set here, never cleared, so once one structure trips it, it stays
         ' True for all later calls. The threshold is 1.5 times the hole size: a 0.3 hole trips it
         ' for any width under 0.45.
-        If sngCPUW < (CEngineRef.STYLE1_CoplanarGroundHoleSize) * 1.5 Then _blnCopWaveguideSmallerThanHole = True
+        If sngCoplanarWGwidth < (CEngineRef.STYLE1_CoplanarGroundHoleSize) * 1.5 Then _blnCopWaveguideSmallerThanHole = True
 
         Dim pntProbeConnectorFinger_3_Pin_GroundPadPosition As PointF
-        pntProbeConnectorFinger_3_Pin_GroundPadPosition = New PointF(ppntSignalPadPosition.X + pntPosition_Probe_GROUND_Two.X, ppntSignalPadPosition.Y + pntPosition_Probe_GROUND_Two.Y)
+        pntProbeConnectorFinger_3_Pin_GroundPadPosition = New PointF(ppntSignalPadPosition.X + pntPosition_Probe_GROUND.X, ppntSignalPadPosition.Y + pntPosition_Probe_GROUND.Y)
 
 
-        Dim pntAPT_FP_Test_GND As PointF 'All Pad Types (APT) Footprint APT_FP (Footprint) 
-        Dim pntAPT_FP_Test_SIG As PointF
+        Dim pntSignalPad_UpperLeft As PointF
+        Dim pntSignalPad_LowerLeft As PointF
 
-        ' Despite its name, this point is the upper signal pad of the pair, at the signal pad
-        ' position itself.
-        pntAPT_FP_Test_GND = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        pntAPT_FP_Test_SIG = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPinPitchY)
+        ' The upper signal pad of the pair sits at the signal pad position itself.
+        pntSignalPad_UpperLeft = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
+        pntSignalPad_LowerLeft = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPinPitchY)
 
         sngCopLeftGroundPadXLeft = pntProbeConnectorFinger_3_Pin_GroundPadPosition.X - CEngineRef.STYLE1_Ground_Pad_Size / 2
 
@@ -130,8 +129,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' square and enlarged beyond the signal pad by the addition size.
         If pLayer.LayerType = eLAYERTYPE.PLANE OrElse Me.CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
 
-            CEngineRef.Add_AntiPad(pntAPT_FP_Test_GND, eSHAPE.SQUARE, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
-            CEngineRef.Add_AntiPad(pntAPT_FP_Test_SIG, eSHAPE.SQUARE, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntSignalPad_UpperLeft, eSHAPE.SQUARE, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntSignalPad_LowerLeft, eSHAPE.SQUARE, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
         End If
 
@@ -142,8 +141,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         CEngineRef.AddPad_Ground(objCoupPad_Ground)
 
 
-        CEngineRef.AddPad_Signal(intStructureID, pintSignalID, pntAPT_FP_Test_GND, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
-        CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 2, pntAPT_FP_Test_SIG, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructureID, pintSignalID, pntSignalPad_UpperLeft, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 2, pntSignalPad_LowerLeft, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
 
         ' Each drill spans StartLayer to EndLayer, so it is emitted only while the first layer is
@@ -151,8 +150,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If intLayerNumber = intFirstLayerNumber Then
 
             CEngineRef.AddHole(pntProbeConnectorFinger_3_Pin_GroundPadPosition, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntAPT_FP_Test_GND, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntAPT_FP_Test_SIG, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntSignalPad_UpperLeft, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntSignalPad_LowerLeft, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
 
         End If
 
@@ -181,8 +180,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim pntVAngleTraceRight2 As PointF
 
 
-        sngTraceTop = sngEndLayerYTop - sngTotalCoupon_W1 / 2
-        sngTraceBottom = sngEndLayerYTop + sngTotalCoupon_W1 / 2
+        sngTraceTop = sngStructureCenterY - sngTraceCentreSpacing / 2
+        sngTraceBottom = sngStructureCenterY + sngTraceCentreSpacing / 2
 
         ' The upper pad's vertical drop to its trace row is reused as the horizontal run, so each
         ' leg of the pair is a 45-degree jog. For example, with a pitch of 0.8 and W1+S1 of 0.3,
@@ -193,7 +192,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         sngTraceXRightAngleLeft = ppntSignalPadPosition.X + sngTraceXDimension
 
 
-        pntTopDiffPair_START_LEFT_UPPER = pntAPT_FP_Test_GND
+        pntTopDiffPair_START_LEFT_UPPER = pntSignalPad_UpperLeft
         pntTopDiffPair_END_LEFT_UPPER = New PointF(sngTraceXRightAngleLeft, sngTraceTop)
 
 
@@ -210,7 +209,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         pntVAngleTraceRight1 = New PointF(pntTopDiffPair_END_RIGHT_UPPER.X + sngTraceXDimension, ppntSignalPadPosition.Y)
 
 
-        pntTopDiffPair_START_LEFT_LOWER = pntAPT_FP_Test_SIG
+        pntTopDiffPair_START_LEFT_LOWER = pntSignalPad_LowerLeft
 
         pntTopDiffPair_END_LEFT_LOWER = New PointF(sngTraceXRightAngleLeft, sngTraceBottom)
 
@@ -228,26 +227,26 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             ' Structure_ID.
             If _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
 
-                Dim i As Integer = _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+                Dim intTraceStructureID As Integer = _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
 
                 '*******Upper trace of the pair*************
-                CEngineRef.AddTrace(i, pntTopDiffPair_START_LEFT_UPPER, pntTopDiffPair_END_LEFT_UPPER, _
+                CEngineRef.AddTrace(intTraceStructureID, pntTopDiffPair_START_LEFT_UPPER, pntTopDiffPair_END_LEFT_UPPER, _
                                                     _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-                CEngineRef.AddTrace(i, pntVAngleTraceLeft1, pntTopDiffPair_START_RIGHT_UPPER, _
+                CEngineRef.AddTrace(intTraceStructureID, pntVAngleTraceLeft1, pntTopDiffPair_START_RIGHT_UPPER, _
                                                     _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-                CEngineRef.AddTrace(i, pntTopDiffPair_END_RIGHT_UPPER, pntVAngleTraceRight1, _
+                CEngineRef.AddTrace(intTraceStructureID, pntTopDiffPair_END_RIGHT_UPPER, pntVAngleTraceRight1, _
                                                     _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
                 '*******Lower trace of the pair*************
-                CEngineRef.AddTrace(i, pntTopDiffPair_START_LEFT_LOWER, pntTopDiffPair_END_LEFT_LOWER, _
+                CEngineRef.AddTrace(intTraceStructureID, pntTopDiffPair_START_LEFT_LOWER, pntTopDiffPair_END_LEFT_LOWER, _
                                                     _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-                CEngineRef.AddTrace(i, pntVAngleTraceLeft2, pntTopDiffPair_START_RIGHT_LOWER, _
+                CEngineRef.AddTrace(intTraceStructureID, pntVAngleTraceLeft2, pntTopDiffPair_START_RIGHT_LOWER, _
                                                     _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-                CEngineRef.AddTrace(i, pntTopDiffPair_END_RIGHT_LOWER, pntVAngleTraceRight2, _
+                CEngineRef.AddTrace(intTraceStructureID, pntTopDiffPair_END_RIGHT_LOWER, pntVAngleTraceRight2, _
                                                      _CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             End If
@@ -257,80 +256,80 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         'Add SMALL square GROUND pad to the RIGHT of the diff-pair end of waveguide
 
-        Dim pntAdditionalPadPositionToBeMirroredToLowerRight_V As PointF
+        Dim pntGroundPad_RightPosition As PointF
         ' The right ground pad uses the absolute probe X offset, so it always lies right of the
         ' right signal pads. The left ground pad uses the signed offset instead, and both use the
         ' same Y.
-        pntAdditionalPadPositionToBeMirroredToLowerRight_V = New PointF(pntVAngleTraceRight1.X + Math.Abs(pntPosition_Probe_GROUND_Two.X), ppntSignalPadPosition.Y + pntPosition_Probe_GROUND_Two.Y)
+        pntGroundPad_RightPosition = New PointF(pntVAngleTraceRight1.X + Math.Abs(pntPosition_Probe_GROUND.X), ppntSignalPadPosition.Y + pntPosition_Probe_GROUND.Y)
 
-        Dim pntAPT_FP_Test_GND2 As PointF
-        Dim pntAPT_FP_Test_SIG3 As PointF
+        Dim pntSignalPad_UpperRight As PointF
+        Dim pntSignalPad_LowerRight As PointF
 
 
-        pntAPT_FP_Test_GND2 = New PointF(pntVAngleTraceRight1.X, pntVAngleTraceRight1.Y)
-        pntAPT_FP_Test_SIG3 = New PointF(pntVAngleTraceRight2.X, pntVAngleTraceRight2.Y)
+        pntSignalPad_UpperRight = New PointF(pntVAngleTraceRight1.X, pntVAngleTraceRight1.Y)
+        pntSignalPad_LowerRight = New PointF(pntVAngleTraceRight2.X, pntVAngleTraceRight2.Y)
 
 
         If pLayer.LayerType = eLAYERTYPE.PLANE OrElse Me.CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then 'Only want these APs on InnerPlane Layers
 
-            CEngineRef.Add_AntiPad(pntAPT_FP_Test_GND2, eSHAPE.SQUARE, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
-            CEngineRef.Add_AntiPad(pntAPT_FP_Test_SIG3, eSHAPE.SQUARE, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntSignalPad_UpperRight, eSHAPE.SQUARE, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntSignalPad_LowerRight, eSHAPE.SQUARE, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
 
         End If
 
 
         sizeGround = New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size)
 
-        objCoupPad_Ground = New CCouponPad_Ground(pintGroundID + 1, pntAdditionalPadPositionToBeMirroredToLowerRight_V, eSHAPE.SQUARE, ePADTYPE.GROUND, sizeGround, intLayerNumber)
+        objCoupPad_Ground = New CCouponPad_Ground(pintGroundID + 1, pntGroundPad_RightPosition, eSHAPE.SQUARE, ePADTYPE.GROUND, sizeGround, intLayerNumber)
         CEngineRef.AddPad_Ground(objCoupPad_Ground)
 
 
-        CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 1, pntAPT_FP_Test_GND2, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
-        CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 3, pntAPT_FP_Test_SIG3, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 1, pntSignalPad_UpperRight, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 3, pntSignalPad_LowerRight, eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
 
         If intLayerNumber = intFirstLayerNumber Then
 
-            CEngineRef.AddHole(pntAdditionalPadPositionToBeMirroredToLowerRight_V, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntAPT_FP_Test_GND2, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntAPT_FP_Test_SIG3, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntGroundPad_RightPosition, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntSignalPad_UpperRight, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(pntSignalPad_LowerRight, CEngineRef.STYLE1_Via_Hole_Size, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
 
         End If
 
 
         'NEW SIGNAL PROBE PAD POSITIONS 
 
-        Dim pntSmallTestPadPositionTL As PointF 'TL = TOP LEFT
-        Dim pntSmallTestPadPositionBL As PointF
-        Dim pntSmallTestPadPositionTR As PointF
-        Dim pntSmallTestPadPositionBR As PointF
+        Dim pntLowerStripStart As PointF
+        Dim pntLowerStripEnd As PointF
+        Dim pntUpperStripStart As PointF
+        Dim pntUpperStripEnd As PointF
 
-        Dim pntTraceEndPointTL As Object = New PointF
-        Dim pntTraceEndPointBL As Object = New PointF
-        Dim pntTraceEndPointTR As Object = New PointF
-        Dim pntTraceEndPointBR As Object = New PointF
+        Dim pntLowerStripStartHole As Object = New PointF
+        Dim pntLowerStripEndHole As Object = New PointF
+        Dim pntUpperStripStartHole As Object = New PointF
+        Dim pntUpperStripEndHole As Object = New PointF
 
         ' Each strip is offset from its trace center by half the trace width, plus gap D1, plus
-        ' half the strip width. For example, 0.05 + 0.15 + 0.25 = 0.45. TL and BL follow the outer
-        ' side of the lower trace, and TR and BR follow the upper trace. In X, the ends start half
+        ' half the strip width. For example, 0.05 + 0.15 + 0.25 = 0.45. The lower strip follows the
+        ' outer side of the lower trace, and the upper strip the upper trace. In X, the ends start half
         ' a signal pad plus half a coplanar ground pad in from the jog corners.
-        pntSmallTestPadPositionTL = New PointF(pntVAngleTraceLeft2.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntVAngleTraceLeft2.Y + sngStructure_W1 / 2 + sngStructure_D1 + sngCPUW / 2)
-        pntSmallTestPadPositionBL = New PointF(pntTopDiffPair_START_RIGHT_LOWER.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntTopDiffPair_START_RIGHT_LOWER.Y + sngStructure_W1 / 2 + sngStructure_D1 + sngCPUW / 2)
-        pntSmallTestPadPositionTR = New PointF(pntVAngleTraceLeft1.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntVAngleTraceLeft1.Y - sngStructure_W1 / 2 - sngStructure_D1 - sngCPUW / 2)
-        pntSmallTestPadPositionBR = New PointF(pntTopDiffPair_START_RIGHT_UPPER.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntTopDiffPair_START_RIGHT_UPPER.Y - sngStructure_W1 / 2 - sngStructure_D1 - sngCPUW / 2)
+        pntLowerStripStart = New PointF(pntVAngleTraceLeft2.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntVAngleTraceLeft2.Y + sngStructure_W1 / 2 + sngStructure_D1 + sngCoplanarWGwidth / 2)
+        pntLowerStripEnd = New PointF(pntTopDiffPair_START_RIGHT_LOWER.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntTopDiffPair_START_RIGHT_LOWER.Y + sngStructure_W1 / 2 + sngStructure_D1 + sngCoplanarWGwidth / 2)
+        pntUpperStripStart = New PointF(pntVAngleTraceLeft1.X + (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntVAngleTraceLeft1.Y - sngStructure_W1 / 2 - sngStructure_D1 - sngCoplanarWGwidth / 2)
+        pntUpperStripEnd = New PointF(pntTopDiffPair_START_RIGHT_UPPER.X - (CEngineRef.STYLE1_Signal_Pad_Size / 2 + CEngineRef.STYLE1_CoplanarGroundPadSize / 2), pntTopDiffPair_START_RIGHT_UPPER.Y - sngStructure_W1 / 2 - sngStructure_D1 - sngCoplanarWGwidth / 2)
 
 
 
         ' The strip ends are pulled a further half strip width inward, and the holes and coplanar
         ' ground pads below are placed at these adjusted ends.
-        pntSmallTestPadPositionTL.X = pntSmallTestPadPositionTL.X + sngCPUW / 2
-        pntSmallTestPadPositionBL.X = pntSmallTestPadPositionBL.X - sngCPUW / 2
-        pntSmallTestPadPositionTR.X = pntSmallTestPadPositionTR.X + sngCPUW / 2
-        pntSmallTestPadPositionBR.X = pntSmallTestPadPositionBR.X - sngCPUW / 2
+        pntLowerStripStart.X = pntLowerStripStart.X + sngCoplanarWGwidth / 2
+        pntLowerStripEnd.X = pntLowerStripEnd.X - sngCoplanarWGwidth / 2
+        pntUpperStripStart.X = pntUpperStripStart.X + sngCoplanarWGwidth / 2
+        pntUpperStripEnd.X = pntUpperStripEnd.X - sngCoplanarWGwidth / 2
 
-        pntTraceEndPointTL = New PointF(pntSmallTestPadPositionTL.X, pntSmallTestPadPositionTL.Y)
-        pntTraceEndPointBL = New PointF(pntSmallTestPadPositionBL.X, pntSmallTestPadPositionBL.Y)
-        pntTraceEndPointTR = New PointF(pntSmallTestPadPositionTR.X, pntSmallTestPadPositionTR.Y)
-        pntTraceEndPointBR = New PointF(pntSmallTestPadPositionBR.X, pntSmallTestPadPositionBR.Y)
+        pntLowerStripStartHole = New PointF(pntLowerStripStart.X, pntLowerStripStart.Y)
+        pntLowerStripEndHole = New PointF(pntLowerStripEnd.X, pntLowerStripEnd.Y)
+        pntUpperStripStartHole = New PointF(pntUpperStripStart.X, pntUpperStripStart.Y)
+        pntUpperStripEndHole = New PointF(pntUpperStripEnd.X, pntUpperStripEnd.Y)
 
 
         ' Strips and their ground holes are drawn only on the structure's own signal layer, so
@@ -339,13 +338,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             If pLayer.LayerType = eLAYERTYPE.SIGNAL OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(pLayer.LayerNumber) Then
 
-                CEngineRef.AddTrace(intStructureID, pntSmallTestPadPositionTL, pntSmallTestPadPositionBL, sngCPUW, intLayerNumber, eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
-                CEngineRef.AddTrace(intStructureID, pntSmallTestPadPositionTR, pntSmallTestPadPositionBR, sngCPUW, intLayerNumber, eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+                CEngineRef.AddTrace(intStructureID, pntLowerStripStart, pntLowerStripEnd, sngCoplanarWGwidth, intLayerNumber, eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
+                CEngineRef.AddTrace(intStructureID, pntUpperStripStart, pntUpperStripEnd, sngCoplanarWGwidth, intLayerNumber, eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
 
-                CEngineRef.AddHole(pntTraceEndPointTL, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-                CEngineRef.AddHole(pntTraceEndPointBL, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-                CEngineRef.AddHole(pntTraceEndPointTR, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
-                CEngineRef.AddHole(pntTraceEndPointBR, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+                CEngineRef.AddHole(pntLowerStripStartHole, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+                CEngineRef.AddHole(pntLowerStripEndHole, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+                CEngineRef.AddHole(pntUpperStripStartHole, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
+                CEngineRef.AddHole(pntUpperStripEndHole, CEngineRef.STYLE1_CoplanarGroundHoleSize, structHoleLayerDATA.StartLayer, structHoleLayerDATA.EndLayer, eHOLE_TYPE.NORMAL)
 
 
             End If
@@ -359,10 +358,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             If _CEngineRef.IsSignalLayer(intLayerNumber) OrElse Me.CEngineRef.IsMixedLayerProcessedAsSignal(intLayerNumber) Then
 
-                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntTraceEndPointTL, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
-                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntTraceEndPointBL, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
-                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntTraceEndPointTR, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
-                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntTraceEndPointBR, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
+                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntLowerStripStartHole, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
+                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntLowerStripEndHole, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
+                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntUpperStripStartHole, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
+                CEngineRef.AddPad_CoplanarGroundPad(intStructureID, pntUpperStripEndHole, CEngineRef.STYLE1_CoplanarGroundPadSize, intLayerNumber)
 
 
             End If
@@ -376,7 +375,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If pntProbeConnectorFinger_3_Pin_GroundPadPosition.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntProbeConnectorFinger_3_Pin_GroundPadPosition.X
 
         ' The right-end ground pad is the farthest right, so it normally decides the extent.
-        If pntAdditionalPadPositionToBeMirroredToLowerRight_V.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntAdditionalPadPositionToBeMirroredToLowerRight_V.X
+        If pntGroundPad_RightPosition.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntGroundPad_RightPosition.X
 
 
         If CEngineRef.AllText_On_UpperSurfaceLayer_On AndAlso intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber Then
@@ -421,7 +420,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' reaches the lower trace's outer edge, then gap D1 and the full strip width are added.
         ' For example, 10.4 + 0.1 + 0.1 + 0.15 + 0.5 = 11.25. The field is overwritten, not
         ' maximized, so the structure generated last sets it.
-        sngStructureYExtent = sngEndLayerYTop + sngLastStructure_S1 / 2 + sngLastStructure_W1 + sngLastStructure_D1 + sngCPUW
+        sngStructureYExtent = sngStructureCenterY + sngLastStructure_S1 / 2 + sngLastStructure_W1 + sngLastStructure_D1 + sngCoplanarWGwidth
         _sngLastStructureYExtent = sngStructureYExtent
 
     End Sub
