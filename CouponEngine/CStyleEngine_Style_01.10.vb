@@ -22,11 +22,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         ' Pad IDs use four consecutive offsets from each base ID: +0 is pin 1, +2 is pin 1 dyff,
         ' +1 is pin 2 and +3 is pin 2 dyff. Callers must leave all four free for both pintSignalID
         ' and pintGroundID.
-        Dim objSignalPad As CCouponPad_Ground
-        Dim objGroundPad As CCouponPad_Ground
-        Dim objSignalPad_Pin2 As CCouponPad_Ground
+        Dim objGroundPad_Pin1 As CCouponPad_Ground
+        Dim objGroundPad_Pin1Dyff As CCouponPad_Ground
         Dim objGroundPad_Pin2 As CCouponPad_Ground
-        Dim sngThermalReliefStartX As Single = 0.0!
+        Dim objGroundPad_Pin2Dyff As CCouponPad_Ground
+        Dim sngStructureLeftExtent_X As Single = 0.0!
 
 
         ' Probe footprint positions are scaled by this factor, but the STYLE1 sizes and spacings
@@ -63,13 +63,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '------------------------------------------------------------------------------------------------------          
         'CREATE NORMAL BROADSIDE STRUCTURES - 4 PROBE PADS
         '------------------------------------------------------------------------------------------------------    
-        Dim intFileID_Layer_Number As Integer = pLayer.LayerNumber
-        Dim eFileID_LayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType
+        Dim intLayerNumber As Integer = pLayer.LayerNumber
+        Dim eLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType
 
 
         Dim intCircuitID As Integer
 
-        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intFileID_Layer_Number Then
+        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
             intCircuitID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         Else
             ' Layers other than SignalLayer1 get a negative circuit ID, -1000 minus the structure
@@ -79,15 +79,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         'DEFINES THE ROUTE HEIGHT BETWEEN THE 4 PROBE PAD POINTS
-        Dim sngTraceLineHeight As Single = (CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitConversionFactor) - (CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitConversionFactor)
+        Dim sngSignalPadPitch As Single = (CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitConversionFactor) - (CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitConversionFactor)
 
         ' This is the Y midway between the two pad rows, and the traces are centered on it.
-        Dim snpTraceLineHeight As Single = ppntSignalPadPosition.Y + (sngTraceLineHeight / 2)
+        Dim sngStructureCenterY As Single = ppntSignalPadPosition.Y + (sngSignalPadPitch / 2)
 
 
         'STRUCTURE AIR GAP DISTANCE IS GOING TO BE SMALLER AT THE DEFINED LEFT PAD LOCATION.
         'NEED TO DEFINE INCREASED STRUCTURE AIR GAP SEPERATION
-        Dim zz As Single = System.Math.Abs(0 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2) + System.Math.Abs(0 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2)
+        Dim sngTraceSeparation As Single = System.Math.Abs(0 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2) + System.Math.Abs(0 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2)
 
         ' Only plane layers get anti pads, cleared larger than the signal pad by
         ' STYLE1_Anti_Pad_Addition_Size. They must share the signal pad IDs so each clearance
@@ -95,26 +95,26 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             'CREATE ANTI PADS - LAYER NEGATIVE
             'PIN 1
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intFileID_Layer_Number)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
             'PIN 1 dyff
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngTraceLineHeight), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intFileID_Layer_Number)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
         End If
 
         'CREATE SIGNAL PADS
         'PIN 1
-        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intFileID_Layer_Number)
+        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
         'GROUND PADS
-        objSignalPad = New CCouponPad_Ground(pintGroundID, New PointF(ppntSignalPadPosition.X + pntPin1Offset.X, ppntSignalPadPosition.Y + pntPin1Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intFileID_Layer_Number)
-        CEngineRef.AddPad_Ground(objSignalPad)
+        objGroundPad_Pin1 = New CCouponPad_Ground(pintGroundID, New PointF(ppntSignalPadPosition.X + pntPin1Offset.X, ppntSignalPadPosition.Y + pntPin1Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(objGroundPad_Pin1)
 
         'PIN 1 dyff
-        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 2, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngTraceLineHeight), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intFileID_Layer_Number)
+        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 2, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
         'GROUND PADS - MPAD
-        objGroundPad = New CCouponPad_Ground(pintGroundID + 2, New PointF(ppntSignalPadPosition.X + pntPin2Offset.X, ppntSignalPadPosition.Y + pntPin2Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intFileID_Layer_Number)
-        CEngineRef.AddPad_Ground(objGroundPad)
+        objGroundPad_Pin1Dyff = New CCouponPad_Ground(pintGroundID + 2, New PointF(ppntSignalPadPosition.X + pntPin2Offset.X, ppntSignalPadPosition.Y + pntPin2Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(objGroundPad_Pin1Dyff)
         ' This is the left edge of the pin 1 ground pad, which the text routines receive as their
         ' start X.
-        sngThermalReliefStartX = ppntSignalPadPosition.X + pntPin1Offset.X - (CEngineRef.STYLE1_Ground_Pad_Size / 2)
+        sngStructureLeftExtent_X = ppntSignalPadPosition.X + pntPin1Offset.X - (CEngineRef.STYLE1_Ground_Pad_Size / 2)
         '--------------------------------------------------------------------------------------------------------
         'ADD SIGNAL PAD VIA HOLES - FROM GROUND PAD TO CONNTECTING SURFACE LAYER
         'THERMAL RELIEFS WILL ADD ZERO OHM CONNECTION
@@ -122,12 +122,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         '--------------------------------------------------------------------------------------------------------
 
         'ADD PTH SIGNAL VIAS - top layer to bottom layer
-        If intFileID_Layer_Number = intPTHEndLayerTop Then
+        If intLayerNumber = intPTHEndLayerTop Then
             ' Holes are added only while building the first stackup layer. Each hole already spans
             ' StartLayer to EndLayer, so adding them on every layer would duplicate the drills.
             CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + pntPin1Offset.X, ppntSignalPadPosition.Y + pntPin1Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngTraceLineHeight), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + pntPin2Offset.X, ppntSignalPadPosition.Y + pntPin2Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
         End If
 
@@ -139,52 +139,52 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         'OFFSET SIGNAL POINTS JUST IN CASE SIGNAL PADS ARE AN AUTOROUTE POINT
         'NOTE - MUST HAVE SAME TRACE WIDTH TO SIGNAL PADS ELSE AUTOROUTER WILL TRIM THE TRACE
         'SIGNAL 1
-        Dim sngTrace5_Y As Single = snpTraceLineHeight - zz / 2
-        Dim sngTrace6_Y As Single = snpTraceLineHeight + zz / 2
+        Dim sngUpperTraceY As Single = sngStructureCenterY - sngTraceSeparation / 2
+        Dim sngLowerTraceY As Single = sngStructureCenterY + sngTraceSeparation / 2
 
         ' The skew equals the vertical drop from the pad row to the trace row, so each end jog
         ' runs at 45 degrees. For example, a row spacing of 0.10 and an O1 of 0.02 give a skew of
         ' 0.05 - 0.01 = 0.04, so the trace goes from (X, Y) to (X + 0.04, Y + 0.04).
-        Dim sngTraceXLengthSkew As Single = sngTrace5_Y - ppntSignalPadPosition.Y
+        Dim sngJogLength As Single = sngUpperTraceY - ppntSignalPadPosition.Y
 
-        Dim sngTraceX As Single = ppntSignalPadPosition.X + sngTraceXLengthSkew
+        Dim sngJogEndX As Single = ppntSignalPadPosition.X + sngJogLength
 
-        Dim pntTrace1a As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        Dim pntTrace2a As New PointF(sngTraceX, sngTrace5_Y)
+        Dim pntUpperSeg1Start As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
+        Dim pntUpperSeg1End As New PointF(sngJogEndX, sngUpperTraceY)
         ' Each segment gets its own endpoint copy, with the same coordinates, so consecutive
         ' segments meet exactly.
-        Dim pntTrace2b As New PointF(pntTrace2a.X, pntTrace2a.Y)
+        Dim pntUpperSeg2Start As New PointF(pntUpperSeg1End.X, pntUpperSeg1End.Y)
         ' The straight run stops one skew short of X + STYLE1_TraceLength, and the closing jog
         ' adds the skew back. So the pin 2 pads always land exactly STYLE1_TraceLength to the
         ' right of the pin 1 pads.
-        Dim pntTrace3a As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngTraceXLengthSkew, sngTrace5_Y)
-        Dim pntTrace3b As New PointF(pntTrace3a.X, pntTrace3a.Y)
-        Dim pntTrace4a As New PointF(pntTrace3b.X + sngTraceXLengthSkew, ppntSignalPadPosition.Y)
+        Dim pntUpperSeg2End As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngJogLength, sngUpperTraceY)
+        Dim pntUpperSeg3Start As New PointF(pntUpperSeg2End.X, pntUpperSeg2End.Y)
+        Dim pntUpperSeg3End As New PointF(pntUpperSeg3Start.X + sngJogLength, ppntSignalPadPosition.Y)
 
-        ' The second row jogs upward by the same skew, because sngTrace6_Y - (Y + height) =
-        ' -(height / 2 - zz / 2). Both traces therefore converge toward the midpoint
+        ' The second row jogs upward by the same skew, because sngLowerTraceY - (Y + pitch) =
+        ' -(pitch / 2 - separation / 2). Both traces therefore converge toward the midpoint
         ' symmetrically.
-        Dim pntTrace1 As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngTraceLineHeight)
-        Dim pntTrace2 As New PointF(sngTraceX, sngTrace6_Y)
-        Dim pntTrace2b2 As New PointF(pntTrace2.X, pntTrace2.Y)
-        Dim pntTrace3 As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngTraceXLengthSkew, sngTrace6_Y)
-        Dim pntTrace3b2 As New PointF(pntTrace3.X, pntTrace3.Y)
-        Dim pntTrace4 As New PointF(pntTrace3b2.X + sngTraceXLengthSkew, ppntSignalPadPosition.Y + sngTraceLineHeight)
+        Dim pntLowerSeg1Start As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
+        Dim pntLowerSeg1End As New PointF(sngJogEndX, sngLowerTraceY)
+        Dim pntLowerSeg2Start As New PointF(pntLowerSeg1End.X, pntLowerSeg1End.Y)
+        Dim pntLowerSeg2End As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1_TraceLength - sngJogLength, sngLowerTraceY)
+        Dim pntLowerSeg3Start As New PointF(pntLowerSeg2End.X, pntLowerSeg2End.Y)
+        Dim pntLowerSeg3End As New PointF(pntLowerSeg3Start.X + sngJogLength, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
         'ADD ROUTE TRACES FOR 3-4 PIN COUPON STRUCTURE
-        If intFileID_Layer_Number = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 Then
+        If intLayerNumber = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 Then
             'Create Top Trace Lines 
-            If eFileID_LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eFileID_LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
-                CEngineRef.AddTrace(intCircuitID, pntTrace1, pntTrace2, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intFileID_Layer_Number, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-                CEngineRef.AddTrace(intCircuitID, pntTrace2b2, pntTrace3, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intFileID_Layer_Number, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-                CEngineRef.AddTrace(intCircuitID, pntTrace3b2, pntTrace4, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intFileID_Layer_Number, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
+                CEngineRef.AddTrace(intCircuitID, pntLowerSeg1Start, pntLowerSeg1End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+                CEngineRef.AddTrace(intCircuitID, pntLowerSeg2Start, pntLowerSeg2End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+                CEngineRef.AddTrace(intCircuitID, pntLowerSeg3Start, pntLowerSeg3End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
-        ElseIf intFileID_Layer_Number = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer2 Then
+        ElseIf intLayerNumber = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer2 Then
             'Create Bottom Trace Lines 
-            If eFileID_LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eFileID_LayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
-                CEngineRef.AddTrace(intCircuitID, pntTrace1a, pntTrace2a, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intFileID_Layer_Number, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-                CEngineRef.AddTrace(intCircuitID, pntTrace2b, pntTrace3a, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intFileID_Layer_Number, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-                CEngineRef.AddTrace(intCircuitID, pntTrace3b, pntTrace4a, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intFileID_Layer_Number, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
+                CEngineRef.AddTrace(intCircuitID, pntUpperSeg1Start, pntUpperSeg1End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+                CEngineRef.AddTrace(intCircuitID, pntUpperSeg2Start, pntUpperSeg2End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+                CEngineRef.AddTrace(intCircuitID, pntUpperSeg3Start, pntUpperSeg3End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
         End If
 
@@ -192,34 +192,34 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         'SET NEGATIVE TO LAYER IF LAYER IS OF TYPE GROUND/POWER ELSE SET POSTIVE        
         If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
             'PIN2 side
-            CEngineRef.Add_AntiPad(New PointF(pntTrace4a.X, pntTrace4a.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intFileID_Layer_Number)
+            CEngineRef.Add_AntiPad(New PointF(pntUpperSeg3End.X, pntUpperSeg3End.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
             'PIN2 dyff side
-            CEngineRef.Add_AntiPad(New PointF(pntTrace4.X, pntTrace4.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intFileID_Layer_Number)
+            CEngineRef.Add_AntiPad(New PointF(pntLowerSeg3End.X, pntLowerSeg3End.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
         End If
 
         'SIGNAL PADS
         'PIN 2
-        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 1, New PointF(pntTrace4a.X, pntTrace4a.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intFileID_Layer_Number)
+        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 1, New PointF(pntUpperSeg3End.X, pntUpperSeg3End.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
         'PIN 2 GROUND PAD
-        objSignalPad_Pin2 = New CCouponPad_Ground(pintGroundID + 1, New PointF(pntTrace4a.X + Math.Abs(pntPin1Offset.X), ppntSignalPadPosition.Y + pntPin1Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intFileID_Layer_Number)
-        CEngineRef.AddPad_Ground(objSignalPad_Pin2)
-        'PIN 2 dyff side
-        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 3, New PointF(pntTrace4.X, pntTrace4.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intFileID_Layer_Number)
-        'PIN 2 dyff side GROUND PAD
-        objGroundPad_Pin2 = New CCouponPad_Ground(pintGroundID + 3, New PointF(pntTrace4.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + pntPin2Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intFileID_Layer_Number)
+        objGroundPad_Pin2 = New CCouponPad_Ground(pintGroundID + 1, New PointF(pntUpperSeg3End.X + Math.Abs(pntPin1Offset.X), ppntSignalPadPosition.Y + pntPin1Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(objGroundPad_Pin2)
+        'PIN 2 dyff side
+        CEngineRef.AddPad_Signal(intCircuitID, pintSignalID + 3, New PointF(pntLowerSeg3End.X, pntLowerSeg3End.Y), MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1_Signal_Pad_Size, intLayerNumber)
+        'PIN 2 dyff side GROUND PAD
+        objGroundPad_Pin2Dyff = New CCouponPad_Ground(pintGroundID + 3, New PointF(pntLowerSeg3End.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + pntPin2Offset.Y), MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1_Ground_Pad_Size, CEngineRef.STYLE1_Ground_Pad_Size), intLayerNumber)
+        CEngineRef.AddPad_Ground(objGroundPad_Pin2Dyff)
 
         'ADD VIAS
         'ADD PTH SIGNAL VIAS - top layer to bottom layer
-        If intFileID_Layer_Number = intPTHEndLayerTop Then
+        If intLayerNumber = intPTHEndLayerTop Then
             'Pin 2
-            CEngineRef.AddHole(New PointF(pntTrace4a.X, pntTrace4a.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntUpperSeg3End.X, pntUpperSeg3End.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             'Pin 2 ground
-            CEngineRef.AddHole(New PointF(pntTrace4a.X + Math.Abs(pntPin1Offset.X), ppntSignalPadPosition.Y + pntPin1Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntUpperSeg3End.X + Math.Abs(pntPin1Offset.X), ppntSignalPadPosition.Y + pntPin1Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             'Pin 2 dyff
-            CEngineRef.AddHole(New PointF(pntTrace4.X, pntTrace4.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntLowerSeg3End.X, pntLowerSeg3End.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
             'Pin 2 dyff ground
-            CEngineRef.AddHole(New PointF(pntTrace4.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + pntPin2Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntLowerSeg3End.X + Math.Abs(pntPin2Offset.X), ppntSignalPadPosition.Y + pntPin2Offset.Y), CEngineRef.STYLE1_Via_Hole_Size, structHoleInfo.StartLayer, structHoleInfo.EndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
         End If
 
         ' Both signal layers of the pair go into the impedance string, whichever layer is being
@@ -234,14 +234,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             If pLayer.LayerNumber = CEngineRef.StackupRef.FirstLayerNumber Then
                 'ADD IMPEDANCE STRING TO THE END OF THE DIFFERENTIAL STRUCTURE
                 Dim strImpedance As String = GenerateImpedanceString(pintStructureIndex, intTopSignalLayer, intBottomSignalLayer)
-                Dim sngLastTextYPosition As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intCircuitID, sngThermalReliefStartX, intFileID_Layer_Number)
+                Dim sngTextRightExtent As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intCircuitID, sngStructureLeftExtent_X, intLayerNumber)
 
                 'ADD IN ARROW POINTER TO POINT THE DIFFERENTIAL STRUCTURE
                 'DIRECTION OF WORDS IS REVERSED IN COUPON LIST
                 Dim strArrowString As String = "->"
                 ' The value returned by the text routine is used as the arrow's X coordinate, so
                 ' the arrow follows directly after the impedance text.
-                GenerateGerberStringLines_ArrowSymbol(New PointF(sngLastTextYPosition, ppntSignalPadPosition.Y), strArrowString, intCircuitID, sngThermalReliefStartX, pLayer.LayerNumber)
+                GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), strArrowString, intCircuitID, sngStructureLeftExtent_X, pLayer.LayerNumber)
             End If
         End If
 
@@ -253,12 +253,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
                 'ADD IMPEDANCE STRING TO THE START OF THE DIFFERENTIAL STRUCTURE
                 'DIRECTION OF WORDS IS REVERSED IN COUPON LIST
                 Dim strImpedance As String = GenerateImpedanceString(pintStructureIndex, intTopSignalLayer, intBottomSignalLayer)
-                Dim sngLastTextYPosition As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intCircuitID, sngThermalReliefStartX)
+                Dim sngTextRightExtent As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedance, intCircuitID, sngStructureLeftExtent_X)
 
                 'ADD IN ARROW POINTER TO POINT THE DIFFERENTIAL STRUCTURE
                 'DIRECTION OF WORDS IS REVERSED IN COUPON LIST
                 Dim strArrowString As String = "->"
-                GenerateGerberStringLines_ArrowSymbol(New PointF(sngLastTextYPosition, ppntSignalPadPosition.Y), strArrowString, intCircuitID, sngThermalReliefStartX, pLayer.LayerNumber)
+                GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), strArrowString, intCircuitID, sngStructureLeftExtent_X, pLayer.LayerNumber)
             End If
         End If
 
@@ -267,14 +267,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         If CEngineRef.STYLE1_ShowImpedanceTextOnInnerLayers Then
             'ADD IMPEDANCE STRING TO THE START OF THE DIFFERENTIAL STRUCTURE
             'DIRECTION OF WORDS IS REVERSED IN COUPON LIST
-            GenerateText_ImpedanceStrings_InnerLayer(intFileID_Layer_Number, pintStructureIndex, ppntSignalPadPosition, intCircuitID, sngThermalReliefStartX)
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intCircuitID, sngStructureLeftExtent_X)
         End If
 
         'MOVE REFERENCE POINT OF COUPON DOWN TO BOTTOM OF STRUCTURE
         Dim sngLastPadHeight As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(3).Position.Y
         ' This records the center, not the edge, of the pin 1 dyff ground pad as the structure's Y
         ' extent.
-        _sngLastStructureYExtent = objGroundPad.PadCenterPoint.Y
+        _sngLastStructureYExtent = objGroundPad_Pin1Dyff.PadCenterPoint.Y
 
     End Sub
 
