@@ -166,26 +166,26 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                     ' 50, the top is 350.
                     Dim sngTopBoundary As Single = Me._sngLastStructureYExtent + Me.CEngineRef.STYLE1M_FirstStructureOffset.Y
                     'I wanted to use tuples for some compactness.
-                    Dim t1 As (PointF, PointF) = (New PointF(0, sngTopBoundary), New PointF(0, sngBottomBoundary))
-                    Dim t2 As (PointF, PointF) = (New PointF(0, sngBottomBoundary), New PointF(sngRightBoundary, sngBottomBoundary))
-                    Dim t3 As (PointF, PointF) = (New PointF(sngRightBoundary, sngBottomBoundary), New PointF(sngRightBoundary, sngTopBoundary))
-                    Dim t4 As (PointF, PointF) = (New PointF(sngRightBoundary, sngTopBoundary), New PointF(0, sngTopBoundary))
-                    Generate_Coupon_Outline_alt(t1, t2, t3, t4)
+                    Dim tLeftEdge As (PointF, PointF) = (New PointF(0, sngTopBoundary), New PointF(0, sngBottomBoundary))
+                    Dim tBottomEdge As (PointF, PointF) = (New PointF(0, sngBottomBoundary), New PointF(sngRightBoundary, sngBottomBoundary))
+                    Dim tRightEdge As (PointF, PointF) = (New PointF(sngRightBoundary, sngBottomBoundary), New PointF(sngRightBoundary, sngTopBoundary))
+                    Dim tTopEdge As (PointF, PointF) = (New PointF(sngRightBoundary, sngTopBoundary), New PointF(0, sngTopBoundary))
+                    Generate_Coupon_Outline_alt(tLeftEdge, tBottomEdge, tRightEdge, tTopEdge)
 
                     Dim sngCouponWidth As Single = sngRightBoundary - sngLeftBoundary
                     Dim sngCouponHeight As Single = sngTopBoundary - sngBottomBoundary
                     Dim pntCoupon_start As New PointF(sngLeftBoundary, sngBottomBoundary)
-                    Dim t As (pntCouponBoundaryOrigin As PointF, sngCouponWidth As Single, sngCouponHeight As Single) = (pntCoupon_start, sngCouponWidth, sngCouponHeight)
+                    Dim tCouponBoundary As (pntCouponBoundaryOrigin As PointF, sngCouponWidth As Single, sngCouponHeight As Single) = (pntCoupon_start, sngCouponWidth, sngCouponHeight)
                     ' Generate does not clear this list, so entries from earlier runs stay in it.
-                    Me._tCoupon_boundary_list.Add(t)
-                    Generate_Solid_Plane_Layers(t, intStructureIndex)
+                    Me._tCoupon_boundary_list.Add(tCouponBoundary)
+                    Generate_Solid_Plane_Layers(tCouponBoundary, intStructureIndex)
 
                     'Add user defined text for all the layers; must come before the next layer because the white background is offset for inverted text.
-                    Dim pntTextSizeF As SizeF = Me.CEngineRef.GetGerberStringSize_UserDefinedText()
+                    Dim szText As SizeF = Me.CEngineRef.GetGerberStringSize_UserDefinedText()
                     ' The text is centred on the coupon: with a width of 1000 and a text width of
                     ' 200, it starts at X 400 on the top boundary.
                     Dim pntTextBottomLeft As PointF = New PointF(Me.CEngineRef.CouponSize.Width / 2, sngTopBoundary)
-                    pntTextBottomLeft.X -= (pntTextSizeF.Width / 2) 'Now I need to adjust for the centering of the text.
+                    pntTextBottomLeft.X -= (szText.Width / 2) 'Now I need to adjust for the centering of the text.
 
                     If Me.CEngineRef.AllText_On_UpperSurfaceLayer_On = True Then
                         Me.CEngineRef.Generate_User_Defined_Text_Top_Layer(pntTextBottomLeft, intStructureIndex)
@@ -268,11 +268,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim intRefPlaneLayerUpper As Integer = CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructIndex).RefPlaneLayerUpper
         Dim intRefPlaneLayerLower As Integer = CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructIndex).RefPlaneLayerLower
 
-        ' Despite its name, this is the plane's thickness across the coupon: the height minus one
+        ' This is the plane's thickness across the coupon: the height minus one
         ' cutback at each side. The plane is drawn as a thick line on the coupon's horizontal
         ' centre line. With a height of 400 and a cutback of 20, it is 360 thick and centred 200
         ' above the coupon's bottom.
-        Dim sngWidthReduction As Single = (coupon_boundary.sngCouponHeight - (CEngineRef.PowerPlane_Edge_Cutback * 2))
+        Dim sngPlaneHeight As Single = (coupon_boundary.sngCouponHeight - (CEngineRef.PowerPlane_Edge_Cutback * 2))
 
         For Each oLayer As StackLayerData.CLayer In CEngineRef.StackupRef.LayersList
             If oLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE Then
@@ -282,14 +282,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                 Dim PointB As New PointF(coupon_boundary.sngCouponWidth - (CEngineRef.PowerPlane_Edge_Cutback * 2), coupon_boundary.pntCouponBoundaryOrigin.Y + coupon_boundary.sngCouponHeight / 2)
                 ' This always equals PointB.X.
                 Dim PointARightX As Single = PointA.X + (PointB.X - PointA.X)
-                CEngineRef.AddPlane(PointA, PointB, sngWidthReduction, PointARightX, oLayer.LayerNumber)
+                CEngineRef.AddPlane(PointA, PointB, sngPlaneHeight, PointARightX, oLayer.LayerNumber)
             Else 'Else if it's a signal or ref-plane layer.
                 If Me.CEngineRef.IsMixedlayer(oLayer.LayerNumber) = True Then
                     If Me._CEngineRef.LayerIsStructureRefPlane(oLayer.LayerNumber, pintStructIndex) OrElse (ControlledImpedanceStructures.CStructuresMain.IsTypeAnyCoplanarWaveguide(eMainStructType) AndAlso Me._CEngineRef.LayerIsStructureSignalLayer(oLayer.LayerNumber, pintStructIndex)) Then
                         Dim PointA As New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, coupon_boundary.pntCouponBoundaryOrigin.Y + coupon_boundary.sngCouponHeight / 2)
                         Dim PointB As New PointF(coupon_boundary.sngCouponWidth - (CEngineRef.PowerPlane_Edge_Cutback * 2), coupon_boundary.pntCouponBoundaryOrigin.Y + coupon_boundary.sngCouponHeight / 2)
                         Dim PointARightX As Single = PointA.X + (PointB.X - PointA.X)
-                        CEngineRef.AddPlane(PointA, PointB, sngWidthReduction, PointARightX, oLayer.LayerNumber)
+                        CEngineRef.AddPlane(PointA, PointB, sngPlaneHeight, PointARightX, oLayer.LayerNumber)
                     End If
                 End If
             End If
@@ -301,7 +301,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'Is the current structure the first one?
         For intStructureIndex As Integer = 0 To Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Count - 1 Step 1
             If Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(intStructureIndex).ToBeGenerated = True Then
-                Dim intStructureName As Integer = Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(intStructureIndex).Structure_ID
+                Dim intStructureID As Integer = Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(intStructureIndex).Structure_ID
             End If
         Next
 
@@ -313,7 +313,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sng_Ground_Pad_Start As Single = 0
         Dim intTopSurfaceLayer As Integer = Me._CEngineRef.StackupRef.LayersList(0).LayerNumber
         Dim eLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType
-        Dim intLayerIndex As Integer = pLayer.LayerNumber
+        Dim intLayerNumber As Integer = pLayer.LayerNumber
 
         'Displace the  signal pad position by the second pad's y-position; leaving the x-value as-is.
         'This places the signal pad closer to its' corresponding ground pads.
@@ -328,13 +328,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'Check if the way the end point and start point through vias. 
         Dim udtDrillHole_StartEnd_Layer As MConstants_MISC.structHOLELAYER_DATA = Me.Get_DrillHole_StartEnd_Layer()
 
-        Dim intStructureName As Integer
+        Dim intStructureID As Integer
         ' On the structure's first signal layer the name is the structure ID. On every other layer
         ' it is shifted to -1000 minus the ID, so ID 7 becomes -1007.
-        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).SignalLayer1 = intLayerIndex Then
-            intStructureName = Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID
+        If Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).SignalLayer1 = intLayerNumber Then
+            intStructureID = Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID
         Else
-            intStructureName = -1000 - Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID
+            intStructureID = -1000 - Me.CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID
         End If
 
         Dim pntStartPoint_Left As PointF = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y) 'The bottom-left signal pad center.
@@ -354,76 +354,76 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         sng_Ground_Pad_Start = pntStartPoint_Right.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
 
         'Add the pins and holes.
-        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso Me.CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
-            Me.CEngineRef.Add_AntiPad(pntStartPoint_Left, eSHAPE.ROUND, pintSignalID, Me.CEngineRef.STYLE1M_Signal_Pad_Size + Me.CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerIndex)
-            Me.CEngineRef.Add_AntiPad(pntEndPoint_Left, eSHAPE.ROUND, pintSignalID + 1, Me.CEngineRef.STYLE1M_Signal_Pad_Size + Me.CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerIndex)
+        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso Me.CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
+            Me.CEngineRef.Add_AntiPad(pntStartPoint_Left, eSHAPE.ROUND, pintSignalID, Me.CEngineRef.STYLE1M_Signal_Pad_Size + Me.CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
+            Me.CEngineRef.Add_AntiPad(pntEndPoint_Left, eSHAPE.ROUND, pintSignalID + 1, Me.CEngineRef.STYLE1M_Signal_Pad_Size + Me.CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
         End If
 
-        Dim pntSignalPadSizeF As SizeF = New SizeF(Me.CEngineRef.STYLE1M_Signal_Pad_Size, Me.CEngineRef.STYLE1M_Signal_Pad_Size)
+        Dim szSignalPad As SizeF = New SizeF(Me.CEngineRef.STYLE1M_Signal_Pad_Size, Me.CEngineRef.STYLE1M_Signal_Pad_Size)
 
         'Add the signal pad to the coupon structure list.
-        Dim oCouponSigPad As New CCouponPad_Signal(intStructureName, pintSignalID, pntStartPoint_Left, eSHAPE.ROUND, ePADTYPE.SIGNAL, pntSignalPadSizeF, intLayerIndex)
+        Dim oCouponSigPad As New CCouponPad_Signal(intStructureID, pintSignalID, pntStartPoint_Left, eSHAPE.ROUND, ePADTYPE.SIGNAL, szSignalPad, intLayerNumber)
 
-        Me.CEngineRef.AddPad_Signal(intStructureName, pintSignalID, pntStartPoint_Left, eSHAPE.ROUND, Me.CEngineRef.STYLE1M_Signal_Pad_Size, intLayerIndex)
+        Me.CEngineRef.AddPad_Signal(intStructureID, pintSignalID, pntStartPoint_Left, eSHAPE.ROUND, Me.CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         'Add the grounded pads to the coupon structure list.
-        Dim oCoupon_GroundPad1 As New CCouponPad_Ground(pintGroundID, pntStartPoint_Right, eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1M_Ground_Pad_Size, Me.CEngineRef.STYLE1M_Ground_Pad_Size), intLayerIndex)
+        Dim oCoupon_GroundPad1 As New CCouponPad_Ground(pintGroundID, pntStartPoint_Right, eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1M_Ground_Pad_Size, Me.CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         Me.CEngineRef.AddPad_Ground(oCoupon_GroundPad1)
 
         ' Holes are added only while processing the top surface layer. This gives each pad
         ' position one drill hole spanning the drill start and end layers, rather than one per
         ' layer.
-        If intLayerIndex = intTopSurfaceLayer Then
+        If intLayerNumber = intTopSurfaceLayer Then
             Me.CEngineRef.AddHole(pntStartPoint_Left, Me.CEngineRef.STYLE1M_Via_Hole_Size, udtDrillHole_StartEnd_Layer.StartLayer, udtDrillHole_StartEnd_Layer.EndLayer, eHOLE_TYPE.NORMAL)
             Me.CEngineRef.AddHole(pntStartPoint_Right, Me.CEngineRef.STYLE1M_Via_Hole_Size, udtDrillHole_StartEnd_Layer.StartLayer, udtDrillHole_StartEnd_Layer.EndLayer, eHOLE_TYPE.NORMAL)
         End If
 
         ' The trace is drawn only on the structure's own signal layer, and only if that layer is a
         ' signal or mixed layer. Pads still go on every layer.
-        If Me.CEngineRef.LayerIsStructureSignalLayer(intLayerIndex, pintStructureIndex) = True Then
+        If Me.CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
             'Add traces if there are any.
             If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
-                Me.CEngineRef.AddTrace(intStructureName, pntStartPoint_Left, pntEndPoint_Left, sngStructureWidth, intLayerIndex, eTRACETYPE.STRUCTURE_TRACK)
+                Me.CEngineRef.AddTrace(intStructureID, pntStartPoint_Left, pntEndPoint_Left, sngStructureWidth, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
             End If
         End If
 
         'Add the signal pad to the coupon structure list.
-        Me.CEngineRef.AddPad_Signal(intStructureName, pintSignalID + 1, pntEndPoint_Left, eSHAPE.ROUND, Me.CEngineRef.STYLE1M_Signal_Pad_Size, intLayerIndex)
+        Me.CEngineRef.AddPad_Signal(intStructureID, pintSignalID + 1, pntEndPoint_Left, eSHAPE.ROUND, Me.CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         'Add the ground pad to the coupon structure list.
-        Dim oCoupon_GroundPad2 As New CCouponPad_Ground(pintGroundID + 1, pntEndPoint_Right, eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1M_Ground_Pad_Size, Me.CEngineRef.STYLE1M_Ground_Pad_Size), intLayerIndex)
+        Dim oCoupon_GroundPad2 As New CCouponPad_Ground(pintGroundID + 1, pntEndPoint_Right, eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(Me.CEngineRef.STYLE1M_Ground_Pad_Size, Me.CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         Me.CEngineRef.AddPad_Ground(oCoupon_GroundPad2)
 
-        If intLayerIndex = intTopSurfaceLayer Then
+        If intLayerNumber = intTopSurfaceLayer Then
             Me.CEngineRef.AddHole(pntEndPoint_Left, Me.CEngineRef.STYLE1M_Via_Hole_Size, udtDrillHole_StartEnd_Layer.StartLayer, udtDrillHole_StartEnd_Layer.EndLayer, eHOLE_TYPE.NORMAL)
             Me.CEngineRef.AddHole(pntEndPoint_Right, Me.CEngineRef.STYLE1M_Via_Hole_Size, udtDrillHole_StartEnd_Layer.StartLayer, udtDrillHole_StartEnd_Layer.EndLayer, eHOLE_TYPE.NORMAL)
         End If
 
-        If Me.CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerIndex = Me.CEngineRef.StackupRef.FirstLayerNumber Then
+        If Me.CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerNumber = Me.CEngineRef.StackupRef.FirstLayerNumber Then
             'Add impedance text if there are any.
             Dim strImpedanceString As String = Me.GenerateImpedanceString(pintStructureIndex, Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, 0) 'intLayer = the first signal layer.
-            Dim sngNewRightExtent As Single = Me.GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceString, intStructureName, sng_Ground_Pad_Start, intLayerIndex)
+            Dim sngNewRightExtent As Single = Me.GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceString, intStructureID, sng_Ground_Pad_Start, intLayerNumber)
 
             'Add the arrow-symbol
             Dim strArrowString As String = "->"
             ' The arrow starts at the right extent returned by the text generation, so it follows
             ' directly after the text.
-            Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sngNewRightExtent, ppntSignalPadPosition.Y), strArrowString, intStructureName, sng_Ground_Pad_Start, intLayerIndex)
+            Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sngNewRightExtent, ppntSignalPadPosition.Y), strArrowString, intStructureID, sng_Ground_Pad_Start, intLayerNumber)
         End If
 
         ' The bottom surface uses the reversed text generator, which takes no layer argument.
-        If Me.CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerIndex = Me.CEngineRef.StackupRef.LastLayerNumber Then
+        If Me.CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerNumber = Me.CEngineRef.StackupRef.LastLayerNumber Then
             'Add impedance text if there are any.
             Dim strImpedanceString As String = Me.GenerateImpedanceString(pintStructureIndex, Me.CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, 0) 'intLayer = the first signal layer.
-            Dim sngNewRightExtent As Single = Me.GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceString, intStructureName, sng_Ground_Pad_Start)
+            Dim sngNewRightExtent As Single = Me.GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceString, intStructureID, sng_Ground_Pad_Start)
 
             'Add the arrow-symbol
             Dim strArrowString As String = "->"
-            Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sngNewRightExtent, ppntSignalPadPosition.Y), strArrowString, intStructureName, sng_Ground_Pad_Start, intLayerIndex)
+            Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sngNewRightExtent, ppntSignalPadPosition.Y), strArrowString, intStructureID, sng_Ground_Pad_Start, intLayerNumber)
         End If
 
         If Me.CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers = True Then
-            Me.GenerateText_ImpedanceStrings_InnerLayer(intLayerIndex, pintStructureIndex, ppntSignalPadPosition, intStructureName, sng_Ground_Pad_Start)
+            Me.GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intStructureID, sng_Ground_Pad_Start)
         End If
 
         ' Only for this probe footprint, the extent goes past the ground pad by twice the
