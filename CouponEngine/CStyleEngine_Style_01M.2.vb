@@ -12,7 +12,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
     ''' </summary>
     Private Sub Generate_SingleEndedCoplanarStripsStructure(pintSignalID As Integer, pintGroundID As Integer, pintStructureIndex As Integer, ppntSignalPadPosition As PointF, pLayer As StackLayerData.CLayer)
         'Description: Draw a single place holder.
-        Dim sngPadGroundRightPosition As Single = 0 'Hold the center of right ground pad for the annular ring calculations.
+        Dim sngStructureLeftExtent_X As Single = 0 'Hold the left edge of the first ground pad for the impedance text.
         ' Only the probe footprint positions are multiplied by this factor; the STYLE1M sizes and
         ' the structure dimensions are used as they are.
         Dim unitsConversionFactor As Single = _CEngineRef.GetCurrentUnitsConversionFactor() 'This is needed to convert visio units.
@@ -26,7 +26,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
 
         'Local layer information variables.
-        Dim intLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType 'Hold the layer type.
+        Dim eLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType 'Hold the layer type.
         Dim intLayerNumber As Integer = pLayer.LayerNumber 'Hold the layer number.
 
         'Local offset probe position coordinates offset by the probe foot print array so that the probe is located near the origin.
@@ -34,7 +34,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                          CEngineRef.Probe.ProbeFootPrintArray_SingleEnded(1).Position.Y * unitsConversionFactor)
 
         'Local parameters to the program owned by the structure that need to be retrieved for the local pad definitions.
-        Dim pntLargestSignal_Pad_P3P4_Position As New PointF(ppntSignalPadPosition.X + pntProbeOffset.X, ppntSignalPadPosition.Y + pntProbeOffset.Y)
+        Dim pntGround_Pad_Position As New PointF(ppntSignalPadPosition.X + pntProbeOffset.X, ppntSignalPadPosition.Y + pntProbeOffset.Y)
         ' As used below, W1 is the trace width, D1 the gap from the trace edge to a coplanar
         ' strip, and G1 the strip width.
         Dim sngStructure_D1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_D1
@@ -58,13 +58,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Local pad locations.
         Dim pntFirst_Trace_Start_Position As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        Dim pntFirst_Ground_Position As New PointF(pntLargestSignal_Pad_P3P4_Position.X, pntLargestSignal_Pad_P3P4_Position.Y)
+        Dim pntFirst_Ground_Position As New PointF(pntGround_Pad_Position.X, pntGround_Pad_Position.Y)
         Dim pntSecond_Trace_Start_Position As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength, ppntSignalPadPosition.Y)
         ' The first ground uses the signed probe X offset, but this one uses its absolute value.
         ' With an offset of -1.5, pad X 0 and trace length 20, the grounds sit at -1.5 and 21.5,
         ' one outside each signal pad.
         Dim pntSecond_Ground_Position As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength + Math.Abs(pntProbeOffset.X), _
-                                                     pntLargestSignal_Pad_P3P4_Position.Y)
+                                                     pntGround_Pad_Position.Y)
 
         'Keep track of the furthest right structure used to draw so the border can be drawn around the image.
         If pntFirst_Ground_Position.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntFirst_Ground_Position.X 'Store the new extent.
@@ -88,7 +88,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Antipad addition must be done here because it adds an additional layer and messes up the layer count.
         'Only add the anti-pad for the reference plane layers.
-        If intLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
+        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
             'Add the anti-pad for both hole locations.
             CEngineRef.Add_AntiPad(pntFirst_Trace_Start_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID, _
                                    (CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
@@ -102,9 +102,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         CEngineRef.AddPad_Signal(intStructureID, pintSignalID, pntFirst_Trace_Start_Position, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
         objDrillPadGround05 = New CCouponPad_Ground(pintGroundID, pntFirst_Ground_Position, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(objDrillPadGround05)
-        ' This is the left edge of the first ground pad, not a centre. For example, ground X 5
+        ' This is the left edge of the first ground pad. For example, ground X 5
         ' with pad size 2 gives 4. Only the impedance text uses it.
-        sngPadGroundRightPosition = pntFirst_Ground_Position.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
+        sngStructureLeftExtent_X = pntFirst_Ground_Position.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
 
 
         'Add the drill hole to the signal pad.
@@ -116,7 +116,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Make sure that a trace that is a structure connection is not added as it is added as a contiguous trace of the structure not a single ended connection.
         If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
-            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 ' This trace always uses the unmodified Structure_ID, even on a layer where
                 ' intStructureID was made negative.
                 CEngineRef.AddTrace(CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID, pntFirst_Trace_Start_Position, pntSecond_Trace_Start_Position, sngStructure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
@@ -190,7 +190,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Make sure that a trace that is a structure connection is not added as it is added as a contiguous trace of the structure not a single ended connection.
         If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
-            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 'Draw the left coplanar structure pads and the right strip.
                 CEngineRef.AddTrace(intStructureID, pntCoplanarPad01_Position, pntCoplanarPad02_Position, sngStructure_G1, intLayerNumber, MConstants_MISC.eTRACETYPE.COPLANAR_STRIP_WG_SQUARED)
 
@@ -272,8 +272,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             Dim strImpedanceValues As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).SignalLayer1, 0)
             ' The returned X is where the arrow symbol starts, so the arrow follows the end of the
             ' text.
-            Dim sngStringLengthTop As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngPadGroundRightPosition, intLayerNumber)
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStringLengthTop, ppntSignalPadPosition.Y), "->", intStructureID, sngPadGroundRightPosition, intLayerNumber)
+            Dim sngTextRightExtentTop As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngStructureLeftExtent_X, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtentTop, ppntSignalPadPosition.Y), "->", intStructureID, sngStructureLeftExtent_X, intLayerNumber)
 
         End If
 
@@ -284,8 +284,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             Dim strImpedanceValues As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).SignalLayer1, 0)
             ' Unlike the top-surface call, this one is not given the layer number; the arrow call
             ' that follows still is.
-            Dim sngStringLengthBottom As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngPadGroundRightPosition)
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStringLengthBottom, ppntSignalPadPosition.Y), "->", intStructureID, sngPadGroundRightPosition, intLayerNumber)
+            Dim sngTextRightExtentBottom As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngStructureLeftExtent_X)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtentBottom, ppntSignalPadPosition.Y), "->", intStructureID, sngStructureLeftExtent_X, intLayerNumber)
 
         End If
 
@@ -309,7 +309,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
     ''' </summary>
     Private Sub Generate_SingleEndedCoplanarWaveguideStructure(pintSignalID As Integer, pintGroundID As Integer, pintStructureIndex As Integer, ppntSignalPadPosition As PointF, pLayer As StackLayerData.CLayer)
         'Description: Draw a single place holder.
-        Dim sngPadGroundRightPosition As Single = 0 'Hold the center of right ground pad for the annular ring calculations.
+        Dim sngStructureLeftExtent_X As Single = 0 'Hold the left edge of the first ground pad for the impedance text.
         Dim unitsConversionFactor As Single = _CEngineRef.GetCurrentUnitsConversionFactor() 'This is needed to convert visio units.
 
 
@@ -321,7 +321,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
 
         'Local layer information variables.
-        Dim intLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType 'Hold the layer type.
+        Dim eLayerType As StackLayerData.CConstants.eLAYERTYPE = pLayer.LayerType 'Hold the layer type.
         Dim intLayerNumber As Integer = pLayer.LayerNumber 'Hold the layer number.
 
         'Local offset probe position coordinates offset by the probe foot print array so that the probe is located near the origin.
@@ -329,7 +329,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                          CEngineRef.Probe.ProbeFootPrintArray_SingleEnded(1).Position.Y * unitsConversionFactor)
 
         'Local parameters to the program owned by the structure that need to be retrieved for the local pad definitions.
-        Dim pntLargestSignal_Pad_P3P4_Position As New PointF(ppntSignalPadPosition.X + pntProbeOffset.X, ppntSignalPadPosition.Y + pntProbeOffset.Y)
+        Dim pntGround_Pad_Position As New PointF(ppntSignalPadPosition.X + pntProbeOffset.X, ppntSignalPadPosition.Y + pntProbeOffset.Y)
         Dim sngStructure_D1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_D1
         Dim sngStructure_W1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_W1
         Dim intStackupFirstLayerNumber As Integer = _CEngineRef.StackupRef.LayersList(0).LayerNumber
@@ -347,10 +347,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Local pad locations.
         Dim pntFirst_Trace_Start_Position As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        Dim pntFirst_Ground_Position As New PointF(pntLargestSignal_Pad_P3P4_Position.X, pntLargestSignal_Pad_P3P4_Position.Y)
+        Dim pntFirst_Ground_Position As New PointF(pntGround_Pad_Position.X, pntGround_Pad_Position.Y)
         Dim pntSecond_Trace_Start_Position As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength, ppntSignalPadPosition.Y)
         Dim pntSecond_Ground_Position As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength + Math.Abs(pntProbeOffset.X), _
-                                                     pntLargestSignal_Pad_P3P4_Position.Y)
+                                                     pntGround_Pad_Position.Y)
 
 
         'Keep track of the furthest right structure used to draw so the border can be drawn around the image.
@@ -360,7 +360,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Draw the structure first so that the annular ring information can be used to add the signal and ground pads.
         'Set the ground pad x offset for the measurement lines.
-        sngPadGroundRightPosition = pntFirst_Ground_Position.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
+        sngStructureLeftExtent_X = pntFirst_Ground_Position.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
 
         'Draw the top structure.
         Dim objDrillPadGround01 As CCouponPad_Ground
@@ -370,7 +370,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Antipad addition must be done here because it adds an additional layer and messes up the layer count.
         'Only add the anti-pad for the reference plane layers.
-        If intLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso (CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) OrElse CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex))) Then
+        If eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse (eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED AndAlso (CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) OrElse CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex))) Then
             'Add the anti-pad for both hole locations.
             CEngineRef.Add_AntiPad(pntFirst_Trace_Start_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID, _
                                    (CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
@@ -401,7 +401,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'Make sure an anti-trace is not added when the layer is not a signal layer connected to the structuered being drawn.  This is usually
         'a reference plane of a signal layer.
         If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) = True Then
-            If intLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse intLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 'Trace and antitrace are added here because it is the first point of contact between single ended and structure.
                 CEngineRef.AddTrace(CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).Structure_ID, pntFirst_Trace_Start_Position, pntSecond_Trace_Start_Position, sngStructure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
                 ' The clearance width is W1 + 2 * D1, so D1 is kept clear on each side of the
@@ -430,15 +430,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'Add the first layer impedance text to the upper surface layer.
         If CEngineRef.AllText_On_UpperSurfaceLayer_On AndAlso intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber Then
             Dim strImpedanceValues As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).SignalLayer1, 0)
-            Dim sngStringLengthTop As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngPadGroundRightPosition, intLayerNumber)
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStringLengthTop, ppntSignalPadPosition.Y), "->", intStructureID, sngPadGroundRightPosition, intLayerNumber)
+            Dim sngTextRightExtentTop As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngStructureLeftExtent_X, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtentTop, ppntSignalPadPosition.Y), "->", intStructureID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         'Add the last layer impedance text to the lower surface layer.
         If CEngineRef.AllText_On_LowerSurfaceLayer_On AndAlso intLayerNumber = CEngineRef.StackupRef.LastLayerNumber Then
             Dim strImpedanceValues As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList.Item(pintStructureIndex).SignalLayer1, 0)
-            Dim sngStringLengthBottom As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngPadGroundRightPosition)
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStringLengthBottom, ppntSignalPadPosition.Y), "->", intStructureID, sngPadGroundRightPosition, intLayerNumber)
+            Dim sngTextRightExtentBottom As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), strImpedanceValues, intStructureID, sngStructureLeftExtent_X)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtentBottom, ppntSignalPadPosition.Y), "->", intStructureID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
 
@@ -446,7 +446,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         If CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers Then
             ' This is called for every layer whenever the option is on. Which layers get text is
             ' left to the helper, and only the waveguide style calls it.
-            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intStructureID, sngPadGroundRightPosition)
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intStructureID, sngStructureLeftExtent_X)
         End If
 
 
