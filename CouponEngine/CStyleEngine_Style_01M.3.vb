@@ -21,7 +21,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                  ByVal pLayer As StackLayerData.CLayer,
                                                  ByVal ppntSignalPadPosition As PointF)
 
-        Dim sngStructuresRightExtent As Single = 0.0F
+        Dim sngStructureLeftExtent_X As Single = 0.0F
 
         ' Footprint positions are in file units and are scaled by this factor before use.
         Dim sngConvert As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
@@ -33,11 +33,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim structHoleLayerData As MConstants_MISC.structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
 
         '*** Get the relative position of the pad based on the footprint file.
-        Dim pntSignalPad1_RelativePosition As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngConvert,
+        Dim pntGroundPad1_RelativePosition As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngConvert,
                                                        CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngConvert)
 
         '*** Get the relative position of the pad based on the footprint file.
-        Dim pntSignalPad2_RelativePosition As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(3).Position.X * sngConvert,
+        Dim pntGroundPad2_RelativePosition As New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(3).Position.X * sngConvert,
                                                        CEngineRef.Probe.ProbeFootPrintArray_Differential(3).Position.Y * sngConvert)
 
         ' ppntSignalPadPosition was shifted down by |footprint(2).Y| above. PointF is a structure
@@ -47,12 +47,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim intLayerNumber As Integer = pLayer.LayerNumber
         ' Vertical distance between the two near signal pads. Example: footprint Y values 0 and 40
         ' at factor 1 put pad 3 40 units below pad 1 and the trace centre 20 units below pad 1.
-        Dim sngRelativeOffset As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert -
+        Dim sngSignalPadPitch As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert -
                                         CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConvert
 
         ' Holes are added only on the layer whose number equals the first entry of LayersList, so
         ' each plated hole reaches the drill data once rather than once per layer.
-        Dim intLastLayerNumber As Integer = _CEngineRef.StackupRef.LayersList(0).LayerNumber
+        Dim intFirstLayerNumber As Integer = _CEngineRef.StackupRef.LayersList(0).LayerNumber
 
         ' On the structure's SignalLayer1 the pads carry Structure_ID itself. On every other layer
         ' they carry -1000 - Structure_ID, so ID 7 becomes -1007, and for any non-negative ID this
@@ -67,23 +67,23 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         End If
 
         '*** Center y of signal trace.
-        Dim sngCenterY As Single = ppntSignalPadPosition.Y + sngRelativeOffset / 2
+        Dim sngCenterY As Single = ppntSignalPadPosition.Y + sngSignalPadPitch / 2
 
         ' The two tracks sit at centre Y plus and minus half this sum, so their centre-to-centre
         ' pitch is W1 + S1 and the copper gap between them is S1. Example: W1 = 5 and S1 = 7 put
         ' the tracks at centre Y ± 6, leaving an edge gap of 12 - 5 = 7.
-        Dim sngTotalStructureWidth As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(
+        Dim sngTraceCentreSpacing As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(
                 pintStructureIndex).Structure_W1 +
                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
         '*** Get the position of the pads.
         Dim pntPad1CenterPosition As New PointF(ppntSignalPadPosition.X,
                                                     ppntSignalPadPosition.Y)
-        Dim pntPad2CenterPosition As New PointF(ppntSignalPadPosition.X + pntSignalPad1_RelativePosition.X,
-                                                    ppntSignalPadPosition.Y + pntSignalPad1_RelativePosition.Y)
-        Dim pntPad3CenterPosition As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngRelativeOffset)
-        Dim pntPad4CenterPosition As New PointF(ppntSignalPadPosition.X + pntSignalPad2_RelativePosition.X,
-                                                    ppntSignalPadPosition.Y + pntSignalPad2_RelativePosition.Y)
+        Dim pntPad2CenterPosition As New PointF(ppntSignalPadPosition.X + pntGroundPad1_RelativePosition.X,
+                                                    ppntSignalPadPosition.Y + pntGroundPad1_RelativePosition.Y)
+        Dim pntPad3CenterPosition As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
+        Dim pntPad4CenterPosition As New PointF(ppntSignalPadPosition.X + pntGroundPad2_RelativePosition.X,
+                                                    ppntSignalPadPosition.Y + pntGroundPad2_RelativePosition.Y)
 
         '*** Output signal pads
         '*** If this is a reference plane then put an anti-pad.
@@ -125,13 +125,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                            CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(GroundPad2)
 
-        ' This local extent is the left edge of the near top ground pad when its relative X is
-        ' positive. It is only handed to the text generators and is separate from the
-        ' _sngStructuresRightExtent field.
-        sngStructuresRightExtent = ppntSignalPadPosition.X + pntSignalPad1_RelativePosition.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2.0F
+        ' This is the left edge of the near top ground pad when its relative X is positive. It is
+        ' only handed to the text generators.
+        sngStructureLeftExtent_X = ppntSignalPadPosition.X + pntGroundPad1_RelativePosition.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2.0F
 
-        '*** Add the holes to the drill file IF this is the last layer because these are plated-thru holes.
-        If (intLayerNumber = intLastLayerNumber) Then
+        '*** Add the holes to the drill file IF this is the first layer because these are plated-thru holes.
+        If (intLayerNumber = intFirstLayerNumber) Then
             ' All eight holes share one via size and the start and end layers from
             ' Get_DrillHole_StartEnd_Layer.
             CEngineRef.AddHole(pntPad1CenterPosition, CEngineRef.STYLE1M_Via_Hole_Size,
@@ -151,19 +150,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         '*** Add the trace
         '*** This is the top of the rectangular STRUCTURE.
 
-        Dim sngTraceStart_Y As Single = sngCenterY - sngTotalStructureWidth / 2.0F
-        Dim sngTraceEnd_Y As Single = sngCenterY + sngTotalStructureWidth / 2.0F
+        Dim sngTraceStart_Y As Single = sngCenterY - sngTraceCentreSpacing / 2.0F
+        Dim sngTraceEnd_Y As Single = sngCenterY + sngTraceCentreSpacing / 2.0F
         Dim sngSlantedTraceHeight As Single = sngTraceStart_Y - ppntSignalPadPosition.Y
         ' The width is pad X plus the height, so each end segment runs as far across as it drops,
         ' a 45 degree slant. Example: pad at (100, 50), offset 40 and W1 + S1 = 12 give centre Y
         ' 70, start Y 64, end Y 76 and height 14. The upper slant then runs from (100, 50) to
         ' (114, 64), and the lower one from (100, 90) to (114, 76). The height stays positive only
         ' while W1 + S1 is less than the pad offset.
-        Dim sngSlantedTraceWidth As Single = ppntSignalPadPosition.X + sngSlantedTraceHeight
+        Dim sngSlantEnd_X As Single = ppntSignalPadPosition.X + sngSlantedTraceHeight
 
         '*** Line 1 start of the TRACE
         Dim pntTrace1_Line1_Start As PointF = pntPad1CenterPosition,
-            pntTrace1_Line1_End As New PointF(sngSlantedTraceWidth,
+            pntTrace1_Line1_End As New PointF(sngSlantEnd_X,
                                                 sngTraceStart_Y)
 
         '*** Trace 2 start and end
@@ -180,7 +179,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         '*** Trace 4 start and end
         Dim pntTrace4_Line1_Start As PointF = pntPad3CenterPosition,
-            pntTrace4_Line1_End As New PointF(sngSlantedTraceWidth,
+            pntTrace4_Line1_End As New PointF(sngSlantEnd_X,
                                                 sngTraceEnd_Y)
 
         '*** Trace 5 start and end
@@ -192,7 +191,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         '*** Trace 6 start and end
         Dim pntTrace6_Line1_Start As New PointF(pntTrace5_Line1_End.X, pntTrace5_Line1_End.Y),
             pntTrace6_Line1_End As New PointF(pntTrace5_Line1_End.X + sngSlantedTraceHeight,
-                                                ppntSignalPadPosition.Y + sngRelativeOffset)
+                                                ppntSignalPadPosition.Y + sngSignalPadPitch)
 
         ' The straight segments stop one slant height short of pad X + TraceLength, so the closing
         ' slants land exactly there. With TraceLength 500 and the numbers above, trace 2 ends at X
@@ -203,34 +202,34 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             (eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse
              eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED)) Then
             ' The tracks are tagged with the raw Structure_ID, not intStructure_ID.
-            Dim intLocalSignalLayer As Integer = Me.CEngineRef.ImpStructuresRef.StructuresUsedList(
+            Dim intTraceStructureID As Integer = Me.CEngineRef.ImpStructuresRef.StructuresUsedList(
                                                 pintStructureIndex).Structure_ID
-            CEngineRef.AddTrace(intLocalSignalLayer,
+            CEngineRef.AddTrace(intTraceStructureID,
                                 pntTrace1_Line1_Start,
                                 pntTrace1_Line1_End,
                                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                 intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-            CEngineRef.AddTrace(intLocalSignalLayer,
+            CEngineRef.AddTrace(intTraceStructureID,
                                 pntTrace2_Line1_Start,
                                 pntTrace2_Line1_End,
                                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                 intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-            CEngineRef.AddTrace(intLocalSignalLayer,
+            CEngineRef.AddTrace(intTraceStructureID,
                                 pntTrace3_Line1_Start,
                                 pntTrace3_Line1_End,
                                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                 intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-            CEngineRef.AddTrace(intLocalSignalLayer,
+            CEngineRef.AddTrace(intTraceStructureID,
                                 pntTrace4_Line1_Start,
                                 pntTrace4_Line1_End,
                                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                 intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-            CEngineRef.AddTrace(intLocalSignalLayer,
+            CEngineRef.AddTrace(intTraceStructureID,
                                 pntTrace5_Line1_Start,
                                 pntTrace5_Line1_End,
                                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                 intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
-            CEngineRef.AddTrace(intLocalSignalLayer,
+            CEngineRef.AddTrace(intTraceStructureID,
                                 pntTrace6_Line1_Start,
                                 pntTrace6_Line1_End,
                                 CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
@@ -238,16 +237,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         End If
 
         '*** Output the GROUND launches traces
-        Dim pntTrace7_Line1_Start As New PointF(pntTrace3_Line1_End.X, pntTrace3_Line1_End.Y),
-            pntTrace7_Line1_End As New PointF(pntTrace3_Line1_End.X + Abs(pntSignalPad1_RelativePosition.X),
-                                                ppntSignalPadPosition.Y + pntSignalPad1_RelativePosition.Y)
+        Dim pntFarSignalPad1_Position As New PointF(pntTrace3_Line1_End.X, pntTrace3_Line1_End.Y),
+            pntFarGroundPad1_Position As New PointF(pntTrace3_Line1_End.X + Abs(pntGroundPad1_RelativePosition.X),
+                                                ppntSignalPadPosition.Y + pntGroundPad1_RelativePosition.Y)
 
-        ' The points of traces 7 and 8 are never passed to AddTrace. They only place the far
-        ' signal pads at the slant ends (pad X + TraceLength) and the far ground pads |relative X|
-        ' further right.
-        Dim pntTrace8_Line1_Start As New PointF(pntTrace6_Line1_End.X, pntTrace6_Line1_End.Y),
-            pntTrace8_Line1_End As New PointF(pntTrace6_Line1_End.X + Abs(pntSignalPad2_RelativePosition.X),
-                                                ppntSignalPadPosition.Y + pntSignalPad2_RelativePosition.Y)
+        ' The far signal pads sit at the slant ends (pad X + TraceLength) and the far ground pads
+        ' |relative X| further right.
+        Dim pntFarSignalPad2_Position As New PointF(pntTrace6_Line1_End.X, pntTrace6_Line1_End.Y),
+            pntFarGroundPad2_Position As New PointF(pntTrace6_Line1_End.X + Abs(pntGroundPad2_RelativePosition.X),
+                                                ppntSignalPadPosition.Y + pntGroundPad2_RelativePosition.Y)
 
         '*** If this is a reference plane then put an anti-pad.
         If (eLayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
@@ -256,50 +254,50 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
             ' The same precedence applies as for the near anti-pads; these clear the far signal
             ' pads +1 and +3.
-            CEngineRef.Add_AntiPad(pntTrace7_Line1_Start, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1,
+            CEngineRef.Add_AntiPad(pntFarSignalPad1_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1,
                                    CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size,
                                    intLayerNumber)
-            CEngineRef.Add_AntiPad(pntTrace8_Line1_Start, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3,
+            CEngineRef.Add_AntiPad(pntFarSignalPad2_Position, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3,
                                    CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size,
                                    intLayerNumber)
 
         End If
 
-        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 1, pntTrace7_Line1_Start,
+        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 1, pntFarSignalPad1_Position,
                                  MConstants_MISC.eSHAPE.ROUND,
                                  CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         '*** Add a ground pad (always square for now....)
-        Dim GroundPad3 As New CCouponPad_Ground(pintGroundID + 1, pntTrace7_Line1_End, MConstants_MISC.eSHAPE.SQUARE,
+        Dim GroundPad3 As New CCouponPad_Ground(pintGroundID + 1, pntFarGroundPad1_Position, MConstants_MISC.eSHAPE.SQUARE,
                                                 MConstants_MISC.ePADTYPE.GROUND,
                                                 New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size,
                                                            CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(GroundPad3)
 
 
-        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 3, pntTrace8_Line1_Start,
+        CEngineRef.AddPad_Signal(intStructure_ID, pintSignalID + 3, pntFarSignalPad2_Position,
                                  MConstants_MISC.eSHAPE.ROUND,
                                  CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         '*** Add a ground pad (always square for now....)
-        Dim GroundPad4 As New CCouponPad_Ground(pintGroundID + 3, pntTrace8_Line1_End, MConstants_MISC.eSHAPE.SQUARE,
+        Dim GroundPad4 As New CCouponPad_Ground(pintGroundID + 3, pntFarGroundPad2_Position, MConstants_MISC.eSHAPE.SQUARE,
                                                 MConstants_MISC.ePADTYPE.GROUND,
                                                 New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size,
                                                            CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(GroundPad4)
 
         '*** Add the holes to the drill file.
-        If (intLayerNumber = intLastLayerNumber) Then
-            CEngineRef.AddHole(pntTrace7_Line1_Start, CEngineRef.STYLE1M_Via_Hole_Size,
+        If (intLayerNumber = intFirstLayerNumber) Then
+            CEngineRef.AddHole(pntFarSignalPad1_Position, CEngineRef.STYLE1M_Via_Hole_Size,
                                structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
                                MConstants_MISC.eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntTrace7_Line1_End, CEngineRef.STYLE1M_Via_Hole_Size,
+            CEngineRef.AddHole(pntFarGroundPad1_Position, CEngineRef.STYLE1M_Via_Hole_Size,
                                structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
                                MConstants_MISC.eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntTrace8_Line1_Start, CEngineRef.STYLE1M_Via_Hole_Size,
+            CEngineRef.AddHole(pntFarSignalPad2_Position, CEngineRef.STYLE1M_Via_Hole_Size,
                                structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
                                MConstants_MISC.eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(pntTrace8_Line1_End, CEngineRef.STYLE1M_Via_Hole_Size,
+            CEngineRef.AddHole(pntFarGroundPad2_Position, CEngineRef.STYLE1M_Via_Hole_Size,
                                structHoleLayerData.StartLayer, structHoleLayerData.EndLayer,
                                MConstants_MISC.eHOLE_TYPE.NORMAL)
         End If
@@ -311,14 +309,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             ' edges.
             _sngStructuresRightExtent = pntPad2CenterPosition.X
         End If
-        If (pntTrace7_Line1_End.X >= _sngStructuresRightExtent) Then
-            _sngStructuresRightExtent = pntTrace7_Line1_End.X
+        If (pntFarGroundPad1_Position.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntFarGroundPad1_Position.X
         End If
         If (pntPad4CenterPosition.X >= _sngStructuresRightExtent) Then
             _sngStructuresRightExtent = pntPad4CenterPosition.X
         End If
-        If (pntTrace8_Line1_End.X >= _sngStructuresRightExtent) Then
-            _sngStructuresRightExtent = pntTrace8_Line1_End.X
+        If (pntFarGroundPad2_Position.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntFarGroundPad2_Position.X
         End If
 
         '*** Add the impedance text and structure name for this structure.
@@ -334,14 +332,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             Dim sngImpedanceString_X As Single = GenerateGerberStringLines(
                     New PointF(ppntSignalPadPosition.X,
                                 ppntSignalPadPosition.Y), strImpedanceString,
-                    intStructure_ID, sngStructuresRightExtent, intLayerNumber)
+                    intStructure_ID, sngStructureLeftExtent_X, intLayerNumber)
 
             Dim strArrowString As String = "->"
             ' The arrow starts at the X returned by the string generator, so it follows the end of
             ' the impedance text.
             GenerateGerberStringLines_ArrowSymbol(New PointF(sngImpedanceString_X,
                                                                ppntSignalPadPosition.Y), strArrowString,
-                                      intStructure_ID, sngStructuresRightExtent, intLayerNumber)
+                                      intStructure_ID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         '*** Add the impedance text and structure name for this structure.
@@ -358,12 +356,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                                                                ppntSignalPadPosition.Y),
                                                                                     strImpedanceString,
                                                                                     intStructure_ID,
-                                                                                    sngStructuresRightExtent)
+                                                                                    sngStructureLeftExtent_X)
 
             Dim strArrowString As String = "->"
             GenerateGerberStringLines_ArrowSymbol(New PointF(sngImpedanceString_X,
                                                              ppntSignalPadPosition.Y), strArrowString,
-                                                  intStructure_ID, sngStructuresRightExtent, intLayerNumber)
+                                                  intStructure_ID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         '*** Add an impedance strings on all the ground layers
@@ -372,7 +370,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                      pintStructureIndex,
                                                      ppntSignalPadPosition,
                                                      intStructure_ID,
-                                                     sngStructuresRightExtent)
+                                                     sngStructureLeftExtent_X)
         End If
 
 
@@ -406,9 +404,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' The same straight run as Generate_DifferentialStructure_4_Pin lays its traces 2 and 5 on.
         Dim sngConvert As Single = _CEngineRef.GetCurrentUnitsConversionFactor()
         Dim sngPadY As Single = ppntSignalPadPosition.Y + Abs(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngConvert)
-        Dim sngRelativeOffset As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert -
+        Dim sngSignalPadPitch As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert -
                                           CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConvert
-        Dim sngCenterY As Single = sngPadY + sngRelativeOffset / 2
+        Dim sngCenterY As Single = sngPadY + sngSignalPadPitch / 2
         Dim sngHalfPairWidth As Single = (objStructure.Structure_W1 + objStructure.Structure_S1) / 2.0F
         Dim sngSlantedTraceHeight As Single = sngCenterY - sngHalfPairWidth - sngPadY
         Dim sngRunStart_X As Single = ppntSignalPadPosition.X + sngSlantedTraceHeight
