@@ -33,16 +33,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' ground pad and two round signal pads, placed TraceLength apart. It adds plane
         ' antipads where the layer needs them, drill holes on the first listed layer only, and
         ' the paired traces on signal layers. It also updates the two extent fields.
-        Dim intLayerIndex As Integer
+        Dim intLayerNumber As Integer
         Dim intStructureID As Integer
         Dim sngSignalPadCenterLine As Single
 
-        Dim sngTraceWidth As Single
+        Dim sngTraceCentreSpacing As Single
         Dim sngTopTraceY1 As Single
         Dim sngTopTraceY2 As Single
-        Dim sngTopTraceLength As Single
-        Dim sngTopTraceX As Single
-        Dim sngApertureSize As Single
+        Dim sngJogLength As Single
+        Dim sngJogEndX As Single
+        Dim sngSignalPadPitch As Single
 
         ' Store the Pad objects
         Dim objGroundPad As CCouponPad_Ground
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim intHoleStartLayer As Integer
 
 
-        Dim sngDrillHoleOffsetX As Single = 0
+        Dim sngStructureLeftExtent_X As Single = 0
         ' Track the left edge of the first ground pad, used to place the structure text
 
         Dim sngConvert As Single
@@ -117,12 +117,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim LayerType As CConstants.eLAYERTYPE = pLayer.LayerType
 
         'get the LayerIndex
-        intLayerIndex = pLayer.LayerNumber
+        intLayerNumber = pLayer.LayerNumber
 
         ' Signed pitch between the two signal pins, in current units. Pin 0 at Y 0 and pin 1
         ' at Y 0.1 give 0.1, so the signal pads sit at Y and Y + 0.1 and the pad center line
         ' at Y + 0.05. A negative value puts signal pad 2 at a smaller Y than signal pad 1.
-        sngApertureSize = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert - CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConvert
+        sngSignalPadPitch = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngConvert - CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngConvert
 
 
         ' just always set the drill hole layer as 1 to n without exception.
@@ -131,7 +131,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         ' STRUCTURE ID: Substract Structure ID for reference plane layers to differentiate them from the circuits stretching thru layers
         ' That will be used to reidentify the reference plane instance ID later
-        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerIndex Then
+        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
             intStructureID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         Else
             ' Layers other than SignalLayer1 tag their pads and labels with -1000 minus the
@@ -141,10 +141,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         End If
 
         ' Define signal pad Y center line y - center offset to align all pads in the 3 pads structure for all layer types
-        sngSignalPadCenterLine = ppntSignalPadPosition.Y + sngApertureSize / 2
+        sngSignalPadCenterLine = ppntSignalPadPosition.Y + sngSignalPadPitch / 2
 
-        ' define the signal pad Trace Width
-        sngTraceWidth = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
+        ' define the centre spacing of the two traces
+        sngTraceCentreSpacing = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
         ' -----------------------------------------------------------------------------------
         ' Generate the 3 pad structures for the signal layers, the reference plane, 
@@ -155,21 +155,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' get the ground pad center
         pnt_1_PadCenter = New PointF(ppntSignalPadPosition.X + pnt_1_PadCenter_Rel.X, ppntSignalPadPosition.Y + pnt_1_PadCenter_Rel.Y)
 
-        ' signal pad centers: aligned on the signal pad position, separated by the aperture size
+        ' signal pad centers: aligned on the signal pad position, separated by the pad pitch
         pnt_2_PadCenter = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        pnt_3_PadCenter = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngApertureSize)
+        pnt_3_PadCenter = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
         ' IMPORTANT: Acording to the COUPON_DRAWING_STANDARD.doc document Rev 1.3
         ' Specification only draw plane anti pads of plane is referenced/adjacent
         ' to plane layer
-        If LayerType = CConstants.eLAYERTYPE.PLANE OrElse (LayerType = CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
+        If LayerType = CConstants.eLAYERTYPE.PLANE OrElse (LayerType = CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
 
             ' Add Anti - Pads
             CEngineRef.Add_AntiPad(pnt_2_PadCenter, _
                                       1, _
                                           pintSignalID, _
                 CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
-                                             intLayerIndex)
+                                             intLayerNumber)
 
             ' Signal IDs are interleaved: the first pin set uses pintSignalID and +2, the
             ' second uses +1 and +3, so four consecutive signal IDs are consumed. The ground
@@ -178,7 +178,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                       1, _
                                           pintSignalID + 2, _
                 CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
-                                             intLayerIndex)
+                                             intLayerNumber)
 
         End If
 
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                             MConstants_MISC.ePADTYPE.GROUND, _
                                                                           New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, _
                                                                                                                 CEngineRef.STYLE1M_Ground_Pad_Size), _
-                                                                                                  intLayerIndex)
+                                                                                                  intLayerNumber)
 
         ' The ground pad is added on every layer this routine runs for; only the antipads
         ' depend on layer type.
@@ -202,7 +202,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                             pnt_2_PadCenter, _
                                                 MConstants_MISC.eSHAPE.ROUND, _
                                                     CEngineRef.STYLE1M_Signal_Pad_Size, _
-                                                        intLayerIndex)
+                                                        intLayerNumber)
 
 
         ' Add Signal Pad 2
@@ -211,14 +211,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                             pnt_3_PadCenter, _
                                                 MConstants_MISC.eSHAPE.ROUND, _
                                                     CEngineRef.STYLE1M_Signal_Pad_Size, _
-                                                        intLayerIndex)
+                                                        intLayerNumber)
 
         ' Left edge of the first ground pad
-        sngDrillHoleOffsetX = ppntSignalPadPosition.X + pnt_1_PadCenter_Rel.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
+        sngStructureLeftExtent_X = ppntSignalPadPosition.X + pnt_1_PadCenter_Rel.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2
 
         ' Add Drill Holes on the hole start layer only
         ' REFPLANE: Draw Plane Drill hole "Add a Drill Hole to connect planes"
-        If intLayerIndex = intHoleStartLayer Then
+        If intLayerNumber = intHoleStartLayer Then
 
 
             ' Drill Hole 1
@@ -252,20 +252,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         '           Define the signal pad 1 + signal pad 2 trace anchor points
 
         ' Define the trace Y limits around the signal pad center line
-        sngTopTraceY1 = sngSignalPadCenterLine - If(sngApertureSize < 0, -1, 1) * sngTraceWidth / 2
+        sngTopTraceY1 = sngSignalPadCenterLine - If(sngSignalPadPitch < 0, -1, 1) * sngTraceCentreSpacing / 2
         ' Y1 and Y2 are trace centerlines set (W1 + S1)/2 either side of the pad center line,
         ' so the edge-to-edge gap between the pair is exactly S1. For W1 = 0.005 and S1 =
         ' 0.007 the centerlines sit 0.012 apart and the gap is 0.007.
-        sngTopTraceY2 = sngSignalPadCenterLine + If(sngApertureSize < 0, -1, 1) * sngTraceWidth / 2
+        sngTopTraceY2 = sngSignalPadCenterLine + If(sngSignalPadPitch < 0, -1, 1) * sngTraceCentreSpacing / 2
 
         ' Reused as both the X run and the Y drop of each fan-in jog, so the jogs run at 45
-        ' degrees. It equals the aperture's magnitude/2 minus (W1 + S1)/2. With an aperture of 0.1 and W1 + S1
-        ' of 0.012 it is 0.044, so trace 1 runs from the pad at (X, Y) to (X + 0.044, Y +
+        ' degrees. It equals the pitch's magnitude/2 minus (W1 + S1)/2. With a pitch of 0.1 and W1
+        ' + S1 of 0.012 it is 0.044, so trace 1 runs from the pad at (X, Y) to (X + 0.044, Y +
         ' 0.044).
-        sngTopTraceLength = If(sngApertureSize < 0, ppntSignalPadPosition.Y - sngTopTraceY1, sngTopTraceY1 - ppntSignalPadPosition.Y)
+        sngJogLength = If(sngSignalPadPitch < 0, ppntSignalPadPosition.Y - sngTopTraceY1, sngTopTraceY1 - ppntSignalPadPosition.Y)
         ' reuse the same value
 
-        sngTopTraceX = ppntSignalPadPosition.X + sngTopTraceLength
+        sngJogEndX = ppntSignalPadPosition.X + sngJogLength
 
         ' trace signal pad #1
         pntTopTraceAnchor1 = pnt_2_PadCenter
@@ -273,11 +273,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' Each segment is a separate AddTrace, and the copy in anchor 3 makes segment two
         ' start where segment one ends. Anchors 1 to 6 form trace 1 and anchors 7 to 12 form
         ' trace 2.
-        pntTopTraceAnchor2 = New PointF(sngTopTraceX, sngTopTraceY1)
+        pntTopTraceAnchor2 = New PointF(sngJogEndX, sngTopTraceY1)
         pntTopTraceAnchor3 = New PointF(pntTopTraceAnchor2.X, pntTopTraceAnchor2.Y)
 
         ' d) Second segment=Pads Separation - trace length , "TopTrace Length"
-        pntTopTraceAnchor4 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngTopTraceLength, sngTopTraceY1)
+        pntTopTraceAnchor4 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength, sngTopTraceY1)
         ' Anchor 4 stops one jog length short of X + TraceLength and anchor 6 adds the jog
         ' back, so the second pin set's signal pads land exactly TraceLength to the right of
         ' the first. The straight run is TraceLength minus twice the jog length: with
@@ -285,28 +285,28 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         pntTopTraceAnchor5 = New PointF(pntTopTraceAnchor4.X, pntTopTraceAnchor4.Y)
 
         ' end of trace #1: first signal pad of the second pin set
-        pntTopTraceAnchor6 = New PointF(pntTopTraceAnchor5.X + sngTopTraceLength, ppntSignalPadPosition.Y)
+        pntTopTraceAnchor6 = New PointF(pntTopTraceAnchor5.X + sngJogLength, ppntSignalPadPosition.Y)
 
         ' Trace#2
         ' trace signal pad #2
         pntTopTraceAnchor7 = pnt_3_PadCenter
         ' d) Second segment=Pads Separation - trace length , "TopTrace Length"
 
-        pntTopTraceAnchor8 = New PointF(sngTopTraceX, sngTopTraceY2)
+        pntTopTraceAnchor8 = New PointF(sngJogEndX, sngTopTraceY2)
         ' Mirror of trace 1 about the pad center line: the jog rises from signal pad 2 at Y +
-        ' aperture to Y2, again at 45 degrees.
+        ' pitch to Y2, again at 45 degrees.
         pntTopTraceAnchor9 = New PointF(pntTopTraceAnchor8.X, pntTopTraceAnchor8.Y)
-        pntTopTraceAnchor10 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngTopTraceLength, sngTopTraceY2)
+        pntTopTraceAnchor10 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength, sngTopTraceY2)
         pntTopTraceAnchor11 = New PointF(pntTopTraceAnchor10.X, pntTopTraceAnchor10.Y)
 
         ' end of trace #2: second signal pad of the second pin set
-        pntTopTraceAnchor12 = New PointF(pntTopTraceAnchor11.X + sngTopTraceLength, ppntSignalPadPosition.Y + sngApertureSize)
+        pntTopTraceAnchor12 = New PointF(pntTopTraceAnchor11.X + sngJogLength, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
 
         ' ------------------------------
         ' Draw the traces:
         ' ------------------------------
-        If CEngineRef.LayerIsStructureSignalLayer(intLayerIndex, pintStructureIndex) Then
+        If CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex) Then
             ' do not drawn circuit on reference plane
             Select Case LayerType
 
@@ -323,21 +323,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                             pntTopTraceAnchor1, _
                                                 pntTopTraceAnchor2, _
                                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
-                                                        intLayerIndex, _
+                                                        intLayerNumber, _
                                                             MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                     CEngineRef.AddTrace(intTraceStructureID, _
                                            pntTopTraceAnchor3, _
                                                pntTopTraceAnchor4, _
                                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
-                                                       intLayerIndex, _
+                                                       intLayerNumber, _
                                                            MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                     CEngineRef.AddTrace(intTraceStructureID, _
                                             pntTopTraceAnchor5, _
                                                 pntTopTraceAnchor6, _
                                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
-                                                        intLayerIndex, _
+                                                        intLayerNumber, _
                                                             MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                     ' trace # 2
@@ -345,21 +345,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                            pntTopTraceAnchor7, _
                                                pntTopTraceAnchor8, _
                                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
-                                                       intLayerIndex, _
+                                                       intLayerNumber, _
                                                            MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                     CEngineRef.AddTrace(intTraceStructureID, _
                                            pntTopTraceAnchor9, _
                                                pntTopTraceAnchor10, _
                                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
-                                                       intLayerIndex, _
+                                                       intLayerNumber, _
                                                            MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                     CEngineRef.AddTrace(intTraceStructureID, _
                                            pntTopTraceAnchor11, _
                                                pntTopTraceAnchor12, _
                                                    CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, _
-                                                       intLayerIndex, _
+                                                       intLayerNumber, _
                                                            MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             End Select
@@ -389,21 +389,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         ' Same antipad rule as the first pin set: plane layers always get them, and mixed
         ' signal/plane layers get them only when they are this structure's reference plane.
-        If LayerType = CConstants.eLAYERTYPE.PLANE OrElse (LayerType = CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerIndex, pintStructureIndex)) Then
+        If LayerType = CConstants.eLAYERTYPE.PLANE OrElse (LayerType = CConstants.eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) Then
 
             ' Antipads for the signal pads
             CEngineRef.Add_AntiPad(ptnPin2_Pad2_Center, _
                                       1, _
                                           pintSignalID + 1, _
                                               CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
-                                                  intLayerIndex)
+                                                  intLayerNumber)
 
             ' Each antipad uses the same signal ID as the signal pad it surrounds.
             CEngineRef.Add_AntiPad(ptnPin2_Pad3_Center, _
                                   1, _
                                       pintSignalID + 3, _
                                           CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
-                                              intLayerIndex)
+                                              intLayerNumber)
 
         End If
 
@@ -415,7 +415,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                             MConstants_MISC.ePADTYPE.GROUND, _
                                                                           New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, _
                                                                                                                 CEngineRef.STYLE1M_Ground_Pad_Size), _
-                                                                                                  intLayerIndex)
+                                                                                                  intLayerNumber)
 
         CEngineRef.AddPad_Ground(objGroundPad_2)
 
@@ -426,7 +426,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                             ptnPin2_Pad2_Center, _
                                                 MConstants_MISC.eSHAPE.ROUND, _
                                                     CEngineRef.STYLE1M_Signal_Pad_Size, _
-                                                        intLayerIndex)
+                                                        intLayerNumber)
 
 
         ' Add Signal Pad 2
@@ -435,12 +435,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                             ptnPin2_Pad3_Center, _
                                                 MConstants_MISC.eSHAPE.ROUND, _
                                                     CEngineRef.STYLE1M_Signal_Pad_Size, _
-                                                        intLayerIndex)
+                                                        intLayerNumber)
 
 
         ' Add Drill Holes on the hole start layer only
         ' REFPLANE: Draw Plane Drill hole "Add a Drill Hole to connect planes"
-        If intLayerIndex = intHoleStartLayer Then
+        If intLayerNumber = intHoleStartLayer Then
 
 
             ' Drill Hole 1
@@ -480,7 +480,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' ------------------------------
         ' Add TraceLabels:  Upper Layer
         ' ------------------------------
-        If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerIndex = CEngineRef.StackupRef.FirstLayerNumber() Then
+        If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber() Then
 
             ' Write the Impedance value on the structure on the first layer
             Dim strText As String
@@ -489,31 +489,31 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             strText = GenerateImpedanceString(pintStructureIndex, _
                                                   CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, _
                                                       0)
-            Dim sngText_TotalWidth As Single
+            Dim sngTextRightExtent As Single
 
             ' Upper Surface Structure Top Label
-            sngText_TotalWidth = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
+            sngTextRightExtent = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
                                                                strText, _
                                                                    intStructureID, _
-                                                                       sngDrillHoleOffsetX, _
-                                                                           intLayerIndex)
+                                                                       sngStructureLeftExtent_X, _
+                                                                           intLayerNumber)
             ' Create and add the arrow string
 
             Dim strArrowString As String
             strArrowString = "->"
-            ' The returned text width is used directly as the arrow's X position.
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngText_TotalWidth, ppntSignalPadPosition.Y), _
+            ' The returned text end X is used directly as the arrow's X position.
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), _
                                                       strArrowString, _
                                                           intStructureID, _
-                                                              sngDrillHoleOffsetX, _
-                                                                  intLayerIndex)
+                                                              sngStructureLeftExtent_X, _
+                                                                  intLayerNumber)
 
         End If
 
         ' ------------------------------
         ' Add TraceLabels:  Bottom Layer
         ' ------------------------------
-        If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerIndex = CEngineRef.StackupRef.LastLayerNumber() Then
+        If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerNumber = CEngineRef.StackupRef.LastLayerNumber() Then
 
             ' Write the Impedance value on the structure on the last layer
             Dim strText As String
@@ -522,23 +522,23 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             strText = GenerateImpedanceString(pintStructureIndex, _
                                                   CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, _
                                                       0)
-            Dim sngText_TotalWidth As Single
+            Dim sngTextRightExtent As Single
 
             ' The bottom label uses the reversed text writer, which, unlike the upper call,
-            ' takes no layer index.
-            sngText_TotalWidth = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
+            ' takes no layer number.
+            sngTextRightExtent = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
                                                                         strText, _
                                                                             intStructureID, _
-                                                                                sngDrillHoleOffsetX)
+                                                                                sngStructureLeftExtent_X)
 
             ' Create and add the arrow string
             Dim strArrowString As String
             strArrowString = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngText_TotalWidth, ppntSignalPadPosition.Y), _
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), _
                                                       strArrowString, _
                                                           intStructureID, _
-                                                              sngDrillHoleOffsetX, _
-                                                                  intLayerIndex)
+                                                              sngStructureLeftExtent_X, _
+                                                                  intLayerNumber)
 
         End If
 
@@ -546,9 +546,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' generate the text on the inner layers
         If CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers = True Then
             ' Text
-            GenerateText_ImpedanceStrings_InnerLayer(intLayerIndex, pintStructureIndex, ppntSignalPadPosition, _
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, _
                                                            intStructureID, _
-                                                               sngDrillHoleOffsetX)
+                                                               sngStructureLeftExtent_X)
 
         End If
 
