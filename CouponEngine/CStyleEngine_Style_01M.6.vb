@@ -37,46 +37,46 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sngStructure_W1 As Single
         Dim sngStructure_D2 As Single
         Dim intID As Integer                   'Structure ID number
-        Dim intSignalLayerID As Integer
+        Dim intTraceStructureID As Integer
         Dim sngUnitsFactor As Single
         Dim sngStructure_G1 As Single
-        Dim sngNewY As Single
-        Dim pntBottomPadPosition_S1 As PointF
-        Dim pntBottomPadPosition_S2 As PointF
-        Dim pntBottomPadPosition_S3 As PointF
+        Dim sngStructureCenterY As Single
+        Dim pntSignalPadOffset_S1 As PointF
+        Dim pntSignalPadOffset_S2 As PointF
+        Dim pntGroundPadOffset As PointF
         Dim structHoleLayerData As MConstants_MISC.structHOLELAYER_DATA
         Dim sngLength_S1 As Single
         Dim sngHalfLength_S1 As Single
         Dim pntTracePosition_S1 As PointF
         Dim pntTracePosition_S2 As PointF
         Dim sngStartX As Single
-        Dim sngTraceLength As Single               'Trace length
+        Dim sngTraceCentreSpacing As Single               'W1 + S1
         Dim sngStructure_TopPad_G1Offset As Single
-        Dim sngHalf_SignalPadSpacing_Edge_S1 As Single
+        Dim sngStructureLeftExtent_X As Single
         Dim pntStartTraceEndPosition_Vertex_S1_Inside As PointF
         Dim pntStartTraceEndPosition_Vertex_S1 As PointF
         Dim pntStartTraceEndPosition_S1_Inside As PointF
-        Dim pntStartTraceEndPosition_S1 As PointF
+        Dim pntSignalPadPosition_S1 As PointF
         Dim pntEndTraceEndPosition_Vertex_S1_Inside As PointF
-        Dim pntEndTraceEndPosition_S1 As PointF
+        Dim pntSignalPadPosition_S2 As PointF
 
         Dim pntStartTraceEndPosition_Vertex_S2_Inside As PointF
         Dim pntStartTraceEndPosition_Vertex_S2 As PointF
         Dim pntStartTraceEndPosition_S2_Inside As PointF
         Dim pntEndTraceEndPosition_Vertex_S2_Inside As PointF
 
-        Dim sngTempY_S1 As Single
-        Dim sngTempXOffset_S1 As Single
-        Dim sngTempY_S2 As Single
+        Dim sngTraceY_S1 As Single
+        Dim sngJogLength As Single
+        Dim sngTraceY_S2 As Single
 
         Dim pntActualCenterPosition_S1 As PointF
         Dim pntActualCenterPosition_S2 As PointF
 
-        Dim pntStartTraceEndPosition_Vertex_S3 As PointF
+        Dim pntGroundPadPosition_Near As PointF
 
-        Dim pntStartTraceEndPosition_Vertex_S3_Inside As PointF
-        Dim pntEndTraceEndPosition_Vertex_S3_Inside As PointF
-        Dim pntEndTraceEndPosition_S3_Inside As PointF
+        Dim pntGroundPadPosition_Far As PointF
+        Dim pntFarSignalPadPosition_S1 As PointF
+        Dim pntFarSignalPadPosition_S2 As PointF
 
         Dim eCurrentLayerType As StackLayerData.CConstants.eLAYERTYPE
         Dim intLayerNumber As Integer
@@ -95,7 +95,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sngSecondStructureTraceWidthMaxSize As Single
         '**********************************************************************
 
-        sngHalf_SignalPadSpacing_Edge_S1 = 0
+        sngStructureLeftExtent_X = 0
 
 
         sngStructure_W1 = CEngineRef.ImpStructuresRef.StructuresUsedList _
@@ -123,14 +123,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' One drill span serves every hole in this structure, including the coplanar ground holes.
         structHoleLayerData = Get_DrillHole_StartEnd_Layer()
 
-        pntBottomPadPosition_S1 = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngUnitsFactor,
+        pntSignalPadOffset_S1 = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngUnitsFactor,
                                            CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsFactor)
 
-        pntBottomPadPosition_S2 = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngUnitsFactor,
+        pntSignalPadOffset_S2 = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngUnitsFactor,
                                            CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsFactor)
         ' Pin 2 is the footprint's ground pin; its offset from the signal base point places both
         ' ground pads.
-        pntBottomPadPosition_S3 = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngUnitsFactor,
+        pntGroundPadOffset = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.X * sngUnitsFactor,
                                            CEngineRef.Probe.ProbeFootPrintArray_Differential(2).Position.Y * sngUnitsFactor)
 
         sngLength_S1 = CEngineRef.ImpStructuresRef.StructuresUsedList _
@@ -167,29 +167,29 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Moves Trace to middle of G1 spacing. This matches the way we process the signal pads, which count to
         'center of gaps. In this case vertically, not horizontally
-        sngNewY = sngStructure_TopPad_G1Offset + (sngPad_CenterToCenter / 2.0F)
+        sngStructureCenterY = sngStructure_TopPad_G1Offset + (sngPad_CenterToCenter / 2.0F)
 
 
-        'Length data
-        sngTraceLength = (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 +
+        'Centre spacing of the two traces
+        sngTraceCentreSpacing = (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 +
                           CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1)
 
         'Define ground pad position
-        pntStartTraceEndPosition_Vertex_S3 = New PointF(ppntSignalPadPosition.X +
-                                         pntBottomPadPosition_S3.X,
+        pntGroundPadPosition_Near = New PointF(ppntSignalPadPosition.X +
+                                         pntGroundPadOffset.X,
                                          ppntSignalPadPosition.Y +
-                                         pntBottomPadPosition_S3.Y)
+                                         pntGroundPadOffset.Y)
 
-        pntStartTraceEndPosition_S1 = New PointF(ppntSignalPadPosition.X,
+        pntSignalPadPosition_S1 = New PointF(ppntSignalPadPosition.X,
                                          ppntSignalPadPosition.Y)
 
-        pntEndTraceEndPosition_S1 = New PointF(ppntSignalPadPosition.X,
+        pntSignalPadPosition_S2 = New PointF(ppntSignalPadPosition.X,
                                        ppntSignalPadPosition.Y +
                                        sngPad_CenterToCenter)
 
         ' Ground pad center X less half its size, the low-X edge of the square ground pad added
         ' below. Only the text routines use this value.
-        sngHalf_SignalPadSpacing_Edge_S1 = pntStartTraceEndPosition_Vertex_S3.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2.0F
+        sngStructureLeftExtent_X = pntGroundPadPosition_Near.X - CEngineRef.STYLE1M_Ground_Pad_Size / 2.0F
 
         '*******************************************************************************
         'Generate ground pad down at top of breakout area
@@ -204,12 +204,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             'Note that these antipads also apply to other layers besides power or gnd because for Mixed type layers
             'these anti-pads also apply to reference plane layers
 
-            CEngineRef.Add_AntiPad(pntStartTraceEndPosition_S1, 1, pintSignalID,
+            CEngineRef.Add_AntiPad(pntSignalPadPosition_S1, 1, pintSignalID,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
             'Top Structure (Upper Structure)
-            CEngineRef.Add_AntiPad(pntEndTraceEndPosition_S1, 1, pintSignalID + 2,
+            CEngineRef.Add_AntiPad(pntSignalPadPosition_S2, 1, pintSignalID + 2,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
@@ -217,7 +217,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Add Ground pad
         Dim PadGroundA As New CCouponPad_Ground(pintGroundID,
-                                    pntStartTraceEndPosition_Vertex_S3,
+                                    pntGroundPadPosition_Near,
                                     MConstants_MISC.eSHAPE.SQUARE,
                                     MConstants_MISC.ePADTYPE.GROUND,
                                     New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size),
@@ -230,12 +230,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Add Signal pad
         'Bottom Structure Pad
-        CEngineRef.AddPad_Signal(intID, pintSignalID, pntStartTraceEndPosition_S1,
+        CEngineRef.AddPad_Signal(intID, pintSignalID, pntSignalPadPosition_S1,
                                             MConstants_MISC.eSHAPE.ROUND, _
                                             CEngineRef.STYLE1M_Signal_Pad_Size, _
                                             intLayerNumber)
         'Top Structure Pad
-        CEngineRef.AddPad_Signal(intID, pintSignalID + 2, pntEndTraceEndPosition_S1,
+        CEngineRef.AddPad_Signal(intID, pintSignalID + 2, pntSignalPadPosition_S2,
                                         MConstants_MISC.eSHAPE.ROUND, _
                                         CEngineRef.STYLE1M_Signal_Pad_Size, _
                                         intLayerNumber)
@@ -244,19 +244,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         If intLayerNumber = intFirstLayerNumber Then
 
             'Ground Hole
-            CEngineRef.AddHole(pntStartTraceEndPosition_Vertex_S3,
+            CEngineRef.AddHole(pntGroundPadPosition_Near,
              CEngineRef.STYLE1M_Via_Hole_Size,
              structHoleLayerData.StartLayer,
              structHoleLayerData.EndLayer,
              MConstants_MISC.eHOLE_TYPE.NORMAL)
             'Signal Holes
-            CEngineRef.AddHole(pntStartTraceEndPosition_S1,
+            CEngineRef.AddHole(pntSignalPadPosition_S1,
             CEngineRef.STYLE1M_Via_Hole_Size,
             structHoleLayerData.StartLayer,
             structHoleLayerData.EndLayer,
             MConstants_MISC.eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(pntEndTraceEndPosition_S1,
+            CEngineRef.AddHole(pntSignalPadPosition_S2,
             CEngineRef.STYLE1M_Via_Hole_Size,
             structHoleLayerData.StartLayer,
             structHoleLayerData.EndLayer,
@@ -272,55 +272,55 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
         'Moves Trace to middle of G1 spacing. This matches the way we process the signal pads, which count to
         'center of gaps. In this case vertically, not horizontally
-        sngTempY_S1 = sngNewY - sngTraceLength / 2.0F
-        ' The two trace centerlines sit W1 + S1 apart, symmetric about sngNewY, the midpoint
+        sngTraceY_S1 = sngStructureCenterY - sngTraceCentreSpacing / 2.0F
+        ' The two trace centerlines sit W1 + S1 apart, symmetric about the centre Y, the midpoint
         ' between the two near pads. This leaves exactly S1 of clear gap between the traces.
         ' Example: W1 0.005 and S1 0.006 put the centerlines 0.011 apart with 0.006 between the
         ' copper edges.
-        sngTempY_S2 = sngNewY + sngTraceLength / 2.0F
+        sngTraceY_S2 = sngStructureCenterY + sngTraceCentreSpacing / 2.0F
         ' The Y drop from the near pad to the S1 trace row is reused as the X run, so the jog
-        ' leaves the pad at 45 degrees. Example: pitch 0.040, W1 + S1 0.011 gives sngNewY = pad Y
-        ' + 0.020, row Y = pad Y + 0.0145, offset 0.0145. If W1 + S1 exceeds the pad pitch the
+        ' leaves the pad at 45 degrees. Example: pitch 0.040, W1 + S1 0.011 gives the centre Y = pad
+        ' Y + 0.020, row Y = pad Y + 0.0145, offset 0.0145. If W1 + S1 exceeds the pad pitch the
         ' offset goes negative and the jog runs back in X.
-        sngTempXOffset_S1 = sngTempY_S1 - ppntSignalPadPosition.Y
-        sngStartX = ppntSignalPadPosition.X + sngTempXOffset_S1
+        sngJogLength = sngTraceY_S1 - ppntSignalPadPosition.Y
+        sngStartX = ppntSignalPadPosition.X + sngJogLength
 
         'Give trace vertices for S1 structure a new alias
-        pntStartTraceEndPosition_S1_Inside = pntStartTraceEndPosition_S1
-        pntStartTraceEndPosition_Vertex_S1_Inside = New PointF(sngStartX, sngTempY_S1)
+        pntStartTraceEndPosition_S1_Inside = pntSignalPadPosition_S1
+        pntStartTraceEndPosition_Vertex_S1_Inside = New PointF(sngStartX, sngTraceY_S1)
         pntTracePosition_S1 = New PointF(pntStartTraceEndPosition_Vertex_S1_Inside.X,
                                          pntStartTraceEndPosition_Vertex_S1_Inside.Y)
 
         ' The straight run stops the offset short of STYLE1M_TraceLength. The return jog adds the
         ' offset back, so the far pad lands exactly STYLE1M_TraceLength to the right of the near
         ' pad.
-        pntActualCenterPosition_S1 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngTempXOffset_S1,
-                                         sngTempY_S1)
+        pntActualCenterPosition_S1 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength,
+                                         sngTraceY_S1)
         pntEndTraceEndPosition_Vertex_S1_Inside = New PointF(pntActualCenterPosition_S1.X,
                                                              pntActualCenterPosition_S1.Y)
 
         ' Far S1 pad: back on the near pad's Y, STYLE1M_TraceLength further along in X.
         pntStartTraceEndPosition_Vertex_S1 = New PointF(pntEndTraceEndPosition_Vertex_S1_Inside.X +
-                                                        sngTempXOffset_S1,
+                                                        sngJogLength,
                                                         ppntSignalPadPosition.Y)
 
         'Give trace vertices for S2 structure a new alias
-        pntStartTraceEndPosition_S2_Inside = pntEndTraceEndPosition_S1
-        ' S2 reuses the S1 offset. Pads and trace rows are both symmetric about sngNewY, so the
-        ' drop from the upper pad to the S2 row equals the same offset and this jog is also 45
+        pntStartTraceEndPosition_S2_Inside = pntSignalPadPosition_S2
+        ' S2 reuses the S1 offset. Pads and trace rows are both symmetric about the centre Y, so
+        ' the drop from the upper pad to the S2 row equals the same offset and this jog is also 45
         ' degrees.
-        pntStartTraceEndPosition_Vertex_S2_Inside = New PointF(sngStartX, sngTempY_S2)
+        pntStartTraceEndPosition_Vertex_S2_Inside = New PointF(sngStartX, sngTraceY_S2)
         pntTracePosition_S2 = New PointF(pntStartTraceEndPosition_Vertex_S2_Inside.X,
                                          pntStartTraceEndPosition_Vertex_S2_Inside.Y)
 
-        pntActualCenterPosition_S2 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngTempXOffset_S1,
-                                 sngTempY_S2)
+        pntActualCenterPosition_S2 = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength,
+                                 sngTraceY_S2)
         pntEndTraceEndPosition_Vertex_S2_Inside = New PointF(pntActualCenterPosition_S2.X,
                                                              pntActualCenterPosition_S2.Y)
 
         ' Far S2 pad: one pad pitch above the far S1 pad, mirroring the near pair.
         pntStartTraceEndPosition_Vertex_S2 = New PointF(pntEndTraceEndPosition_Vertex_S2_Inside.X +
-                                                sngTempXOffset_S1,
+                                                sngJogLength,
                                                 ppntSignalPadPosition.Y +
                                                 sngPad_CenterToCenter)
 
@@ -333,11 +333,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                     Case StackLayerData.CConstants.eLAYERTYPE.SIGNAL,
                  StackLayerData.CConstants.eLAYERTYPE.MIXED
 
-                        intSignalLayerID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+                        intTraceStructureID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
 
                         'Add traces for three vertices
                         'S1
-                        CEngineRef.AddTrace(intSignalLayerID, pntStartTraceEndPosition_S1_Inside,
+                        CEngineRef.AddTrace(intTraceStructureID, pntStartTraceEndPosition_S1_Inside,
                             pntStartTraceEndPosition_Vertex_S1_Inside,
                             CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                             intLayerNumber,
@@ -345,32 +345,32 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
                         ' Each line is three segments sharing end points: near pad to jog end, the
                         ' straight parallel run, and jog start back to the far pad.
-                        CEngineRef.AddTrace(intSignalLayerID, pntTracePosition_S1,
+                        CEngineRef.AddTrace(intTraceStructureID, pntTracePosition_S1,
                                     pntActualCenterPosition_S1,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                     intLayerNumber,
                                      MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-                        CEngineRef.AddTrace(intSignalLayerID, pntEndTraceEndPosition_Vertex_S1_Inside,
+                        CEngineRef.AddTrace(intTraceStructureID, pntEndTraceEndPosition_Vertex_S1_Inside,
                             pntStartTraceEndPosition_Vertex_S1,
                             CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                             intLayerNumber,
                              MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
                         'S2
-                        CEngineRef.AddTrace(intSignalLayerID, pntStartTraceEndPosition_S2_Inside,
+                        CEngineRef.AddTrace(intTraceStructureID, pntStartTraceEndPosition_S2_Inside,
                         pntStartTraceEndPosition_Vertex_S2_Inside,
                         CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                         intLayerNumber,
                          MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-                        CEngineRef.AddTrace(intSignalLayerID, pntTracePosition_S2,
+                        CEngineRef.AddTrace(intTraceStructureID, pntTracePosition_S2,
                                     pntActualCenterPosition_S2,
                                     CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                                     intLayerNumber,
                                      MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-                        CEngineRef.AddTrace(intSignalLayerID, pntEndTraceEndPosition_Vertex_S2_Inside,
+                        CEngineRef.AddTrace(intTraceStructureID, pntEndTraceEndPosition_Vertex_S2_Inside,
                             pntStartTraceEndPosition_Vertex_S2,
                             CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1,
                             intLayerNumber,
@@ -381,13 +381,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         End Select
 
         'Account for pin adjust. BGA type structures can have pin adjust because of their coplanar pads
-        pntStartTraceEndPosition_Vertex_S3_Inside = New PointF(pntStartTraceEndPosition_Vertex_S1.X + Math.Abs(pntBottomPadPosition_S3.X),
-                                                            ppntSignalPadPosition.Y + pntBottomPadPosition_S3.Y)
+        pntGroundPadPosition_Far = New PointF(pntStartTraceEndPosition_Vertex_S1.X + Math.Abs(pntGroundPadOffset.X),
+                                                            ppntSignalPadPosition.Y + pntGroundPadOffset.Y)
 
         'Give trace vertices for S3 structure a new alias
-        pntEndTraceEndPosition_Vertex_S3_Inside = New PointF(pntStartTraceEndPosition_Vertex_S1.X,
+        pntFarSignalPadPosition_S1 = New PointF(pntStartTraceEndPosition_Vertex_S1.X,
                                                              pntStartTraceEndPosition_Vertex_S1.Y)
-        pntEndTraceEndPosition_S3_Inside = New PointF(pntStartTraceEndPosition_Vertex_S2.X,
+        pntFarSignalPadPosition_S2 = New PointF(pntStartTraceEndPosition_Vertex_S2.X,
                                                       pntStartTraceEndPosition_Vertex_S2.Y)
 
         ' AndAlso binds tighter than OrElse, so this test, like the matching one for the near
@@ -403,12 +403,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             'Note that these antipads also apply to other layers besides power or gnd because for Mixed type layers
             'these anti-pads also apply to reference plane layers
 
-            CEngineRef.Add_AntiPad(pntEndTraceEndPosition_Vertex_S3_Inside, 1, pintSignalID + 1,
+            CEngineRef.Add_AntiPad(pntFarSignalPadPosition_S1, 1, pintSignalID + 1,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
             'Top Structure (Upper Structure)
-            CEngineRef.Add_AntiPad(pntEndTraceEndPosition_S3_Inside, 1, pintSignalID + 3,
+            CEngineRef.Add_AntiPad(pntFarSignalPadPosition_S2, 1, pintSignalID + 3,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
@@ -419,7 +419,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         '*******************************************************************************
 
         Dim PadGroundB As New CCouponPad_Ground(pintGroundID + 1,
-                                    pntStartTraceEndPosition_Vertex_S3_Inside,
+                                    pntGroundPadPosition_Far,
                                     MConstants_MISC.eSHAPE.SQUARE,
                                     MConstants_MISC.ePADTYPE.GROUND,
                                     New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size),
@@ -431,12 +431,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         CEngineRef.AddPad_Ground(PadGroundB)
 
         'Bottom Structure Pad
-        CEngineRef.AddPad_Signal(intID, pintSignalID + 1, pntEndTraceEndPosition_Vertex_S3_Inside,
+        CEngineRef.AddPad_Signal(intID, pintSignalID + 1, pntFarSignalPadPosition_S1,
                                             MConstants_MISC.eSHAPE.ROUND, _
                                             CEngineRef.STYLE1M_Signal_Pad_Size, _
                                             intLayerNumber)
         'Top Structure Pad
-        CEngineRef.AddPad_Signal(intID, pintSignalID + 3, pntEndTraceEndPosition_S3_Inside,
+        CEngineRef.AddPad_Signal(intID, pintSignalID + 3, pntFarSignalPadPosition_S2,
                                         MConstants_MISC.eSHAPE.ROUND, _
                                         CEngineRef.STYLE1M_Signal_Pad_Size, _
                                         intLayerNumber)
@@ -446,19 +446,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
             ' Holes are added only on the first stack layer. Each hole carries its own start and
             ' end layer, so adding it on every layer pass would duplicate it.
-            CEngineRef.AddHole(pntStartTraceEndPosition_Vertex_S3_Inside,
+            CEngineRef.AddHole(pntGroundPadPosition_Far,
              CEngineRef.STYLE1M_Via_Hole_Size,
              structHoleLayerData.StartLayer,
              structHoleLayerData.EndLayer,
              MConstants_MISC.eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(pntEndTraceEndPosition_Vertex_S3_Inside,
+            CEngineRef.AddHole(pntFarSignalPadPosition_S1,
             CEngineRef.STYLE1M_Via_Hole_Size,
             structHoleLayerData.StartLayer,
             structHoleLayerData.EndLayer,
             MConstants_MISC.eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(pntEndTraceEndPosition_S3_Inside,
+            CEngineRef.AddHole(pntFarSignalPadPosition_S2,
             CEngineRef.STYLE1M_Via_Hole_Size,
             structHoleLayerData.StartLayer,
             structHoleLayerData.EndLayer,
@@ -722,51 +722,51 @@ CheckForTopTextGeneration:
 
         ' Running maximum of both ground pad center X values across calls, never reset here. It
         ' compares pad centers, not pad edges.
-        If pntStartTraceEndPosition_Vertex_S3.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntStartTraceEndPosition_Vertex_S3.X
-        If pntStartTraceEndPosition_Vertex_S3_Inside.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntStartTraceEndPosition_Vertex_S3_Inside.X
+        If pntGroundPadPosition_Near.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntGroundPadPosition_Near.X
+        If pntGroundPadPosition_Far.X >= _sngStructuresRightExtent Then _sngStructuresRightExtent = pntGroundPadPosition_Far.X
 
         ' Top text is written only on the first layer and only when the option is on. The arrow
         ' follows the label.
         If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber() Then
 
-            Dim strA As String
-            strA = GenerateImpedanceString(pintStructureIndex,
+            Dim strImpedanceText As String
+            strImpedanceText = GenerateImpedanceString(pintStructureIndex,
                                            CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, 0)
 
-            Dim sgnWidth As Single
+            Dim sngTextRightExtent As Single
 
             ' The returned value is used directly as the arrow's X coordinate.
-            sgnWidth = GenerateGerberStringLines(
+            sngTextRightExtent = GenerateGerberStringLines(
                     New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y),
-                      strA, intID, sngHalf_SignalPadSpacing_Edge_S1, intLayerNumber)
+                      strImpedanceText, intID, sngStructureLeftExtent_X, intLayerNumber)
 
-            Dim strB As String = "->"
+            Dim strArrow As String = "->"
             GenerateGerberStringLines_ArrowSymbol(
-                   New PointF(sgnWidth, ppntSignalPadPosition.Y),
-                     strB, intID, sngHalf_SignalPadSpacing_Edge_S1, intLayerNumber)
+                   New PointF(sngTextRightExtent, ppntSignalPadPosition.Y),
+                     strArrow, intID, sngStructureLeftExtent_X, intLayerNumber)
 
         End If
 
         If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerNumber = CEngineRef.StackupRef.LastLayerNumber() Then
-            Dim strC As String
-            strC = GenerateImpedanceString(pintStructureIndex,
+            Dim strImpedanceText As String
+            strImpedanceText = GenerateImpedanceString(pintStructureIndex,
                                            CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1, 0)
-            Dim sgnWidth2 As Single
+            Dim sngTextRightExtent As Single
             ' The lower surface uses the reversed text routine, and its returned value again
             ' becomes the arrow's X.
-            sgnWidth2 = GenerateGerberStringLines_Reversed(
+            sngTextRightExtent = GenerateGerberStringLines_Reversed(
                     New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y),
-                      strC, intID, sngHalf_SignalPadSpacing_Edge_S1)
+                      strImpedanceText, intID, sngStructureLeftExtent_X)
 
-            Dim strD As String = "->"
+            Dim strArrow As String = "->"
             GenerateGerberStringLines_ArrowSymbol(
-                           New PointF(sgnWidth2, ppntSignalPadPosition.Y),
-                             strD, intID, sngHalf_SignalPadSpacing_Edge_S1, intLayerNumber)
+                           New PointF(sngTextRightExtent, ppntSignalPadPosition.Y),
+                             strArrow, intID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         ' Overwritten on every call with the near ground pad Y, so it holds the last structure's
         ' value, not a maximum.
-        _sngLastStructureYExtent = pntStartTraceEndPosition_Vertex_S3.Y
+        _sngLastStructureYExtent = pntGroundPadPosition_Near.Y
 
     End Sub
 
