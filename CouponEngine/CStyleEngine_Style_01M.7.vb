@@ -15,9 +15,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                                             ByVal pintStructureIndex As Integer, ByVal pLayer As CLayer, ByVal ppntSignalPadPosition As PointF)
         'Generates 2 differential transmission lines.
 
-        Dim sngImpedanceTraceTextAngle As Single = 0
+        Dim sngStructureLeftExtent_X As Single = 0
         Dim sngTraceWidth As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1
-        Dim sngStructure_DielectricThickness As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
+        Dim sngTraceClearance As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_D1
         Dim sngSignalTraceIsolation As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
         Dim sngUnitConversionFactor As Single = _CEngineRef.GetCurrentUnitsConversionFactor
         Dim sngPinPitch As Single = CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitConversionFactor / 2
@@ -55,21 +55,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         End If
 
         Dim sngProbeSpacing As Single = sngProbeFootPrintDeltaY
-        Dim sngDielectricToSignalLayerDistance As Single = (sngProbeSpacing / 2)
+        Dim sngHalfProbeSpacing As Single = (sngProbeSpacing / 2)
         ' Midpoint between the two signal pads, which is the centre line of the pair. Example: pad
         ' Y 10 and spacing 2 give 11.
-        Dim sngStructureYExtent As Single = ppntSignalPadPosition.Y + sngDielectricToSignalLayerDistance
+        Dim sngStructureCenterY As Single = ppntSignalPadPosition.Y + sngHalfProbeSpacing
         Dim sngTraceCenterSpacing As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_S1
 
         ' The ground pad is offset from pin 2 by the probe's ground-pin position, so it follows
         ' the probe footprint rather than the trace geometry.
-        Dim pntSignalPadPosition_Pin3 As PointF = New PointF(ppntSignalPadPosition.X + pntProbeFootPrint_GND.X, ppntSignalPadPosition.Y + pntProbeFootPrint_GND.Y)
+        Dim pntGroundPadPosition_Pin3 As PointF = New PointF(ppntSignalPadPosition.X + pntProbeFootPrint_GND.X, ppntSignalPadPosition.Y + pntProbeFootPrint_GND.Y)
         Dim pntSignalPadPosition_Pin2_HOLE As PointF = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y) 'Starting location of sig-pad 2
         ' Pin 4 is directly below pin 2, one probe spacing down, with the same X.
         Dim pntSignalPadPosition_Pin4_HOLE As PointF = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngProbeSpacing) 'Starting location of sig-pad 4
-        ' This holds an X position, the left edge of the near-end ground pad. It is passed on as
-        ' the text position to every label call below.
-        sngImpedanceTraceTextAngle = pntSignalPadPosition_Pin3.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
+        ' The left edge of the near-end ground pad. It is passed on as the text limit to every
+        ' label call below.
+        sngStructureLeftExtent_X = pntGroundPadPosition_Pin3.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
 
         'Put reference layer
         If eThisLayerType = eLAYERTYPE.PLANE OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex)) OrElse (eThisLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureSignalLayer(intLayerNumber, pintStructureIndex)) Then 'A reference plane
@@ -80,7 +80,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             CEngineRef.Add_AntiPad(pntSignalPadPosition_Pin4_HOLE, eSHAPE.ROUND, pintSignalID + 2, CEngineRef.STYLE1M_Signal_Pad_Size + (CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
         End If
 
-        Dim pad_Probe3 As New CCouponPad_Ground(pintGroundID, pntSignalPadPosition_Pin3, eSHAPE.SQUARE, ePADTYPE.GROUND, _
+        Dim pad_Probe3 As New CCouponPad_Ground(pintGroundID, pntGroundPadPosition_Pin3, eSHAPE.SQUARE, ePADTYPE.GROUND, _
                                                                                New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(pad_Probe3)
         'Pin 2 differential trace signal
@@ -91,27 +91,27 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' Holes span StartLayer to EndLayer, so they are added only on the top-layer pass. Passes
         ' for other layers place pads and anti-pads but no holes.
         If (intLayerNumber = intTopLayerNumber) Then
-            CEngineRef.AddHole(pntSignalPadPosition_Pin3, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
+            CEngineRef.AddHole(pntGroundPadPosition_Pin3, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
             CEngineRef.AddHole(pntSignalPadPosition_Pin2_HOLE, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
             CEngineRef.AddHole(pntSignalPadPosition_Pin4_HOLE, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
         End If
 
         'Generate transmission line
-        Dim sngAntiTraceWidth As Single = sngTraceWidth + (sngStructure_DielectricThickness * 2)
+        Dim sngAntiTraceWidth As Single = sngTraceWidth + (sngTraceClearance * 2)
         Dim pntP1 As PointF = pntSignalPadPosition_Pin2_HOLE
         ' Y1 and Y2 straddle the midpoint by half the centre spacing, so the trace edges are
         ' exactly S1 apart. Example: centre 11, W1 0.1, S1 0.2 gives Y1 10.85 and Y2 11.15.
-        Dim sngY1 As Single = sngStructureYExtent - (sngTraceCenterSpacing / 2)
-        Dim sngY2 As Single = sngStructureYExtent + (sngTraceCenterSpacing / 2)
+        Dim sngY1 As Single = sngStructureCenterY - (sngTraceCenterSpacing / 2)
+        Dim sngY2 As Single = sngStructureCenterY + (sngTraceCenterSpacing / 2)
         ' The upper trace leaves pin 2 and drops by this amount while moving the same distance in
         ' X, so the jog is at 45 degrees. For the lower trace, pad 4 sits spacing/2 below the
         ' centre line and Y2 sits (W1+S1)/2 below it, so the jog is the same size in the other
         ' direction and the pair stays mirrored. Example: pad Y 10, spacing 2, W1+S1 0.3 gives
         ' 0.85. This stays positive only while W1+S1 is less than the pad spacing.
         Dim sngDeltaYToTrace As Single = sngY1 - ppntSignalPadPosition.Y 'Starting point for the traces
-        Dim sngAntiPadXLocation = ppntSignalPadPosition.X + sngDeltaYToTrace
+        Dim sngJogEndX = ppntSignalPadPosition.X + sngDeltaYToTrace
 
-        Dim pntP2 As New PointF(sngAntiPadXLocation, sngY1)
+        Dim pntP2 As New PointF(sngJogEndX, sngY1)
         Dim pntP2_B As PointF = New PointF(pntP2.X, pntP2.Y)
         Dim pntP3 As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - (sngDeltaYToTrace), sngY1)
         Dim pntP3_B As New PointF(pntP3.X, pntP3.Y)
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim pntP4 As New PointF(pntP3.X + (sngDeltaYToTrace), ppntSignalPadPosition.Y) 'Ending point of the upper transmission line.
         Dim pntP5 As PointF = pntSignalPadPosition_Pin4_HOLE
 
-        Dim pntP6 As New PointF(sngAntiPadXLocation, sngY2)
+        Dim pntP6 As New PointF(sngJogEndX, sngY2)
         Dim pntP6_B As New PointF(pntP6.X, pntP6.Y)
         Dim pntP7 As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - (sngDeltaYToTrace), sngY2)
         Dim pntP7_B As New PointF(pntP7.X, pntP7.Y)
@@ -159,7 +159,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             End If
         End If
         'Create pads at the far end of the traces
-        Dim pntSP3_Next As New PointF(pntP4.X + Math.Abs(pntProbeFootPrint_GND.X), ppntSignalPadPosition.Y + pntProbeFootPrint_GND.Y)
+        Dim pntGP3_Next As New PointF(pntP4.X + Math.Abs(pntProbeFootPrint_GND.X), ppntSignalPadPosition.Y + pntProbeFootPrint_GND.Y)
         ' The far-end pads sit exactly on the trace endpoints P4 and P8, mirroring the near-end
         ' layout one trace length to the right.
         Dim pntSP2_Next As New PointF(pntP4.X, pntP4.Y)
@@ -171,41 +171,41 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             CEngineRef.Add_AntiPad(pntSP4_HOLE, eSHAPE.ROUND, 3 + pintSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + (CEngineRef.STYLE1M_Anti_Pad_Addition_Size), intLayerNumber)
         End If
 
-        Dim pad_Probe3_Next As New CCouponPad_Ground(pintGroundID + 1, pntSP3_Next, eSHAPE.SQUARE, ePADTYPE.GROUND, _
+        Dim pad_Probe3_Next As New CCouponPad_Ground(pintGroundID + 1, pntGP3_Next, eSHAPE.SQUARE, ePADTYPE.GROUND, _
                                                                               New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(pad_Probe3_Next)
         CEngineRef.AddPad_Signal(intTracePadNumber, pintSignalID + 1, pntSP2_Next, eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
         CEngineRef.AddPad_Signal(intTracePadNumber, pintSignalID + 3, pntSP4_HOLE, eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         If intLayerNumber = intTopLayerNumber Then
-            CEngineRef.AddHole(pntSP3_Next, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
+            CEngineRef.AddHole(pntGP3_Next, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
             CEngineRef.AddHole(pntSP2_Next, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
             CEngineRef.AddHole(pntSP4_HOLE, CEngineRef.STYLE1M_Via_Hole_Size, udtHoleStartEndLayerData.StartLayer, udtHoleStartEndLayerData.EndLayer)
         End If
 
         ' Using greater-or-equal means the right extent only ever grows across calls. Both ground
         ' pads are checked because either may lie furthest right.
-        If (pntSignalPadPosition_Pin3.X >= _sngStructuresRightExtent) Then
-            _sngStructuresRightExtent = pntSignalPadPosition_Pin3.X
+        If (pntGroundPadPosition_Pin3.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntGroundPadPosition_Pin3.X
         End If
-        If (pntSP3_Next.X >= _sngStructuresRightExtent) Then
-            _sngStructuresRightExtent = pntSP3_Next.X
+        If (pntGP3_Next.X >= _sngStructuresRightExtent) Then
+            _sngStructuresRightExtent = pntGP3_Next.X
         End If
 
         'Add text for the top-most layer.
         If (CEngineRef.AllText_On_UpperSurfaceLayer_On) Then
             ' Upper-surface labels are written in normal reading order. Lower-surface labels below
-            ' use the reversed generator, and the arrow is placed at the minimum X it returns.
+            ' use the reversed generator, and the arrow is placed at the X it returns.
             If intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber Then 'On the top-most layer.
                 Dim strProbe_ImpedanceTrace As String
                 strProbe_ImpedanceTrace = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1) 'Find the text to add
 
                 Dim sngMaxX As Single = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                                 strProbe_ImpedanceTrace, intTracePadNumber, sngImpedanceTraceTextAngle, _
+                                                 strProbe_ImpedanceTrace, intTracePadNumber, sngStructureLeftExtent_X, _
                                                  intLayerNumber)
                 GenerateGerberStringLines_ArrowSymbol(New PointF(sngMaxX, ppntSignalPadPosition.Y), _
                                                                                     "->", _
-                                                                                     intTracePadNumber, sngImpedanceTraceTextAngle, intLayerNumber)
+                                                                                     intTracePadNumber, sngStructureLeftExtent_X, intLayerNumber)
             End If
         End If
         'Add text for the bottom-most layer.
@@ -213,15 +213,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             If intLayerNumber = CEngineRef.StackupRef.LastLayerNumber Then
                 Dim strProbe_ImpedanceTrace As String = GenerateImpedanceString(pintStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1) 'Find the text to add
 
-                Dim sngMinX As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                                  strProbe_ImpedanceTrace, intTracePadNumber, sngImpedanceTraceTextAngle)
-                GenerateGerberStringLines_ArrowSymbol(New PointF(sngMinX, ppntSignalPadPosition.Y), _
+                Dim sngMaxX As Single = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
+                                                  strProbe_ImpedanceTrace, intTracePadNumber, sngStructureLeftExtent_X)
+                GenerateGerberStringLines_ArrowSymbol(New PointF(sngMaxX, ppntSignalPadPosition.Y), _
                                                                                      "->", _
-                                                                                     intTracePadNumber, sngImpedanceTraceTextAngle, intLayerNumber)
+                                                                                     intTracePadNumber, sngStructureLeftExtent_X, intLayerNumber)
             End If
         End If
         If CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers Then
-            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intTracePadNumber, sngImpedanceTraceTextAngle)
+            GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intTracePadNumber, sngStructureLeftExtent_X)
         End If
 
         ' Records the Y of the lower signal pad only. The ground pad and anti-pad extents are not
