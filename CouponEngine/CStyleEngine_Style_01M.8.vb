@@ -19,11 +19,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                                                     ByVal pintStructureIndex As Integer, ByVal pLayer As StackLayerData.CLayer, _
                                                     ByVal ppntSignalPadPosition As PointF)
 
-        Dim sngGND_Pad_Y As Single
+        Dim sngStructureLeftExtent_X As Single
         Dim sngCurrentUnits_Conversion_Factor As Single
 
         'initialize
-        sngGND_Pad_Y = 0
+        sngStructureLeftExtent_X = 0
 
         'get the current unit of measure conversion factor
         sngCurrentUnits_Conversion_Factor = _
@@ -35,9 +35,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                              * sngCurrentUnits_Conversion_Factor)
 
         'define the drill hole start/end layers
-        Dim histHoleLayerStartEnd As structHOLELAYER_DATA
+        Dim structHoleLayerStartEnd As structHOLELAYER_DATA
         'get the drill hole start end layer data
-        histHoleLayerStartEnd = Get_DrillHole_StartEnd_Layer()
+        structHoleLayerStartEnd = Get_DrillHole_StartEnd_Layer()
 
         'get the first layer for use in drill hole start/end
         Dim intFirstLayer As Integer = _CEngineRef.StackupRef.LayersList(0).LayerNumber
@@ -81,8 +81,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sngSignalAreaMidY As Single = _
                  ppntSignalPadPosition.Y + (sngYOffset / 2)
 
-        'get the width of the structure
-        Dim sngStructureTotalWidth As Single = _
+        'get the separation of the two traces
+        Dim sngTraceSeparation As Single = _
                  Abs(0 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2) + _
                  Abs(0 + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2)
 
@@ -113,9 +113,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim cpadGND_N As New CCouponPad_Ground(pintGroundID + 2, New PointF(ppntSignalPadPosition.X + pntBottomRightSignalGND_N_PadOffset.X, ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(cpadGND_N)
 
-        ' Holds an x value, the left edge of the first ground pad, which is passed to every text
-        ' routine below.
-        sngGND_Pad_Y = ppntSignalPadPosition.X + pntBottomLeftSignalGND_P_PadOffset.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
+        ' The left edge of the first ground pad, which is passed to every text routine below.
+        sngStructureLeftExtent_X = ppntSignalPadPosition.X + pntBottomLeftSignalGND_P_PadOffset.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
 
         'add the holes
         'Do this only on the first (top) layer so that for subsequent layers the addhole will skip adding the holes due to duplicate locations.
@@ -125,42 +124,42 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             ' Each hole carries its own start and end layer from Get_DrillHole_StartEnd_Layer, so
             ' adding it on one layer is enough. These four positions must stay equal to the pad
             ' centers above.
-            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + pntBottomLeftSignalGND_P_PadOffset.X, ppntSignalPadPosition.Y + pntBottomLeftSignalGND_P_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + pntBottomLeftSignalGND_P_PadOffset.X, ppntSignalPadPosition.Y + pntBottomLeftSignalGND_P_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
 
-            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngYOffset), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngYOffset), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + pntBottomRightSignalGND_N_PadOffset.X, ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + pntBottomRightSignalGND_N_PadOffset.X, ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
         End If
 
         'calc the y positions of the traces around the middle of the signal area
-        Dim sngBottomLeftSignalTrace_Y_Offset As Single
-        Dim sngTopLeftSignalTrace_Y_Offset As Single
-        Dim sngBottomLeftSignalTrace_Y_Pos As Single
+        Dim sngFirstTrace_Y As Single
+        Dim sngSecondTrace_Y As Single
+        Dim sngJogLength As Single
 
         ' The two trace lines are |Structure_O1| apart and centered on the midpoint between the
         ' signal pad rows. The first pad's trace takes the line with the smaller y, and the second
         ' pad's trace takes the larger one.
-        sngBottomLeftSignalTrace_Y_Offset = sngSignalAreaMidY - (sngStructureTotalWidth / 2)
-        sngTopLeftSignalTrace_Y_Offset = sngSignalAreaMidY + (sngStructureTotalWidth / 2)
+        sngFirstTrace_Y = sngSignalAreaMidY - (sngTraceSeparation / 2)
+        sngSecondTrace_Y = sngSignalAreaMidY + (sngTraceSeparation / 2)
 
         'calc the offset in y of the trace from the signal pad center
-        sngBottomLeftSignalTrace_Y_Pos = sngBottomLeftSignalTrace_Y_Offset - ppntSignalPadPosition.Y
+        sngJogLength = sngFirstTrace_Y - ppntSignalPadPosition.Y
 
-        Dim sngBottomRightSignalTrace_X_Pos As Single
+        Dim sngJogEndX As Single
         ' X where the diagonal jog from a start pad meets its trace line. The jog moves
-        ' sngBottomLeftSignalTrace_Y_Pos in y and the same distance in x, so it is drawn at 45
+        ' sngJogLength in y and the same distance in x, so it is drawn at 45
         ' degrees. With pad Y 10, sngYOffset 4 and Structure_O1 1, the trace lines sit at y 11.5
         ' and 12.5, the jog is 1.5 and this x is pad X + 1.5.
-        sngBottomRightSignalTrace_X_Pos = (ppntSignalPadPosition.X) + sngBottomLeftSignalTrace_Y_Pos
+        sngJogEndX = (ppntSignalPadPosition.X) + sngJogLength
 
         'points of the trace starting at the first signal pad
         Dim pntTopLeftSignalTrace_P_StartPoint, pntTopLeftSignalTrace_N_StartPoint As PointF
         pntTopLeftSignalTrace_P_StartPoint = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        pntTopLeftSignalTrace_N_StartPoint = New PointF(sngBottomRightSignalTrace_X_Pos, sngBottomLeftSignalTrace_Y_Offset)
+        pntTopLeftSignalTrace_N_StartPoint = New PointF(sngJogEndX, sngFirstTrace_Y)
 
         Dim pntTopLeftSignalTrace_N_MidStartPoint As PointF
         ' Copy of the jog end, so the middle segment starts where the first segment stops.
@@ -171,27 +170,27 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         ' the end pad exactly TraceLength to the right of the start pad. With TraceLength 20 and a
         ' jog of 1.5, the straight part runs from pad X + 1.5 to pad X + 18.5. A TraceLength under
         ' twice the jog makes this segment run backwards.
-        pntTopLeftSignalTrace_P_MidEndPoint = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngBottomLeftSignalTrace_Y_Pos, sngBottomLeftSignalTrace_Y_Offset)
+        pntTopLeftSignalTrace_P_MidEndPoint = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength, sngFirstTrace_Y)
         pntTopLeftSignalTrace_N_MidEndPoint = New PointF(pntTopLeftSignalTrace_P_MidEndPoint.X, pntTopLeftSignalTrace_P_MidEndPoint.Y)
 
         Dim pntTopLeftSignalTrace_P_EndPoint As PointF
-        pntTopLeftSignalTrace_P_EndPoint = New PointF(pntTopLeftSignalTrace_N_MidEndPoint.X + sngBottomLeftSignalTrace_Y_Pos, ppntSignalPadPosition.Y)
+        pntTopLeftSignalTrace_P_EndPoint = New PointF(pntTopLeftSignalTrace_N_MidEndPoint.X + sngJogLength, ppntSignalPadPosition.Y)
 
         'points of the trace starting at the second signal pad
         Dim pntBottomLeftSignalTrace_P_StartPoint, pntBottomLeftSignalTrace_N_StartPoint As PointF
         pntBottomLeftSignalTrace_P_StartPoint = New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngYOffset)
-        pntBottomLeftSignalTrace_N_StartPoint = New PointF(sngBottomRightSignalTrace_X_Pos, sngTopLeftSignalTrace_Y_Offset)
+        pntBottomLeftSignalTrace_N_StartPoint = New PointF(sngJogEndX, sngSecondTrace_Y)
 
         Dim pntBottomLeftSignalTrace_N_MidStartPoint As PointF
         pntBottomLeftSignalTrace_N_MidStartPoint = New PointF(pntBottomLeftSignalTrace_N_StartPoint.X, pntBottomLeftSignalTrace_N_StartPoint.Y)
 
         Dim pntBottomLeftSignalTrace_P_MidEndPoint As PointF
-        pntBottomLeftSignalTrace_P_MidEndPoint = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngBottomLeftSignalTrace_Y_Pos, sngTopLeftSignalTrace_Y_Offset)
+        pntBottomLeftSignalTrace_P_MidEndPoint = New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength, sngSecondTrace_Y)
         Dim pntBottomLeftSignalTrace_N_MidEndPoint As PointF
         pntBottomLeftSignalTrace_N_MidEndPoint = New PointF(pntBottomLeftSignalTrace_P_MidEndPoint.X, pntBottomLeftSignalTrace_P_MidEndPoint.Y)
 
         Dim pntBottomLeftSignalTrace_P_EndPoint As PointF
-        pntBottomLeftSignalTrace_P_EndPoint = New PointF(pntBottomLeftSignalTrace_N_MidEndPoint.X + sngBottomLeftSignalTrace_Y_Pos, ppntSignalPadPosition.Y + sngYOffset)
+        pntBottomLeftSignalTrace_P_EndPoint = New PointF(pntBottomLeftSignalTrace_N_MidEndPoint.X + sngJogLength, ppntSignalPadPosition.Y + sngYOffset)
 
         '-------------------------------------------------------------------------------------------------------
         'add the traces on the signal layers
@@ -257,15 +256,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         'on first layer only add the holes
         If intLayerNumber = intFirstLayer Then
 
-            CEngineRef.AddHole(New PointF(pntTopLeftSignalTrace_P_EndPoint.X, pntTopLeftSignalTrace_P_EndPoint.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntTopLeftSignalTrace_P_EndPoint.X, pntTopLeftSignalTrace_P_EndPoint.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
             ' Must repeat the position of cpadGND_P_End so the hole lands in its pad.
-            CEngineRef.AddHole(New PointF(pntTopLeftSignalTrace_P_EndPoint.X + Abs(pntBottomLeftSignalGND_P_PadOffset.X), ppntSignalPadPosition.Y + pntBottomLeftSignalGND_P_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntTopLeftSignalTrace_P_EndPoint.X + Abs(pntBottomLeftSignalGND_P_PadOffset.X), ppntSignalPadPosition.Y + pntBottomLeftSignalGND_P_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
-            CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X, pntBottomLeftSignalTrace_P_EndPoint.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X, pntBottomLeftSignalTrace_P_EndPoint.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
             ' Must repeat the position of cpadGND_N_End so the hole lands in its pad.
-            CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X + Abs(pntBottomRightSignalGND_N_PadOffset.X), ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, histHoleLayerStartEnd.StartLayer, histHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X + Abs(pntBottomRightSignalGND_N_PadOffset.X), ppntSignalPadPosition.Y + pntBottomRightSignalGND_N_PadOffset.Y), CEngineRef.STYLE1M_Via_Hole_Size, structHoleLayerStartEnd.StartLayer, structHoleLayerStartEnd.EndLayer, eHOLE_TYPE.NORMAL)
 
         End If
 
@@ -292,12 +291,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                 Dim sngLastPosition As Single
                 ' Returns the x where the text ended, and the arrow starts there.
                 sngLastPosition = GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                 strImpedance, iStructureID, sngGND_Pad_Y, intLayerNumber)
+                                 strImpedance, iStructureID, sngStructureLeftExtent_X, intLayerNumber)
 
                 'output the arrow text
                 Dim strArrow As String = "->"
                 GenerateGerberStringLines_ArrowSymbol(New PointF(sngLastPosition, ppntSignalPadPosition.Y), strArrow, _
-                               iStructureID, sngGND_Pad_Y, pLayer.LayerNumber)
+                               iStructureID, sngStructureLeftExtent_X, pLayer.LayerNumber)
 
             End If
         End If
@@ -317,7 +316,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
                 ' The returned x again places the arrow, just past the reversed text.
                 sngLastPosition = GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), _
-                                 strImpedance, iStructureID, sngGND_Pad_Y)
+                                 strImpedance, iStructureID, sngStructureLeftExtent_X)
 
                 'output the arrow text
                 Dim strArrow As String
@@ -325,7 +324,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                 strArrow = "->"
 
                 GenerateGerberStringLines_ArrowSymbol(New PointF(sngLastPosition, ppntSignalPadPosition.Y), strArrow, _
-                             iStructureID, sngGND_Pad_Y, pLayer.LayerNumber)
+                             iStructureID, sngStructureLeftExtent_X, pLayer.LayerNumber)
             End If
         End If
 
@@ -333,7 +332,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         If CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers = True Then
             'generate the text at the signal/ground pad location
             GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, _
-                              ppntSignalPadPosition, iStructureID, sngGND_Pad_Y)
+                              ppntSignalPadPosition, iStructureID, sngStructureLeftExtent_X)
         End If
 
         'record the end of this structure
