@@ -12,9 +12,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
     ''' pads and antipads but no trace.
     ''' </summary>
     Private Sub Generate_BroadsideStructure_3_Pin(ByVal intSignalID As Int32, ByVal intGroundID As Int32, ByVal pintStructureIndex As Int32, ByVal pLayer As CLayer, ByVal ppntSignalPadPosition As PointF)
-        Dim sngGND_Pad_DriftX As Single = 0
+        Dim sngStructureLeftExtent_X As Single = 0
         Dim sngUnitsConversionFactor As Single = _CEngineRef.GetCurrentUnitsConversionFactor
-        Dim intLayerID_New As Integer
+        Dim intStructureID As Integer
 
         ' ppntSignalPadPosition is passed ByVal, so this shift stays local. If the footprint's
         ' ground Y is negative, the ground pad (placed at pad Y + ground Y) lands exactly on the Y
@@ -30,122 +30,122 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim ppntSignalPosition_Min = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.X * sngUnitsConversionFactor, CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversionFactor)
         Dim ppntSignalPosition_Max = New PointF(CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.X * sngUnitsConversionFactor, CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversionFactor)
 
-        Dim ppntGND_Min_Disp_Coupon = New PointF(ppntSignalPadPosition.X + ppntSignalPosition_Min.X, ppntSignalPadPosition.Y + ppntSignalPosition_Min.Y)
-        Dim ppntGND_Max_Disp_Coupon = New PointF(ppntSignalPadPosition.X + ppntSignalPosition_Max.X, ppntSignalPadPosition.Y + ppntSignalPosition_Max.Y)
-        ' Spacing between the two probe signal pads. The near pads sit at Y and Y + DY, so the
-        ' structure ends at Y + DY.
-        Dim sngGND_Pad_DY As Single = (CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversionFactor) - (CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversionFactor)
+        Dim ppntSignal_Min_Disp_Coupon = New PointF(ppntSignalPadPosition.X + ppntSignalPosition_Min.X, ppntSignalPadPosition.Y + ppntSignalPosition_Min.Y)
+        Dim ppntSignal_Max_Disp_Coupon = New PointF(ppntSignalPadPosition.X + ppntSignalPosition_Max.X, ppntSignalPadPosition.Y + ppntSignalPosition_Max.Y)
+        ' Spacing between the two probe signal pads. The near pads sit at Y and Y + pitch, so the
+        ' structure ends at Y + pitch.
+        Dim sngSignalPadPitch As Single = (CEngineRef.Probe.ProbeFootPrintArray_Differential(1).Position.Y * sngUnitsConversionFactor) - (CEngineRef.Probe.ProbeFootPrintArray_Differential(0).Position.Y * sngUnitsConversionFactor)
 
         Dim enumNewLayerType As eLAYERTYPE = pLayer.LayerType
-        Dim intLayerID_Cur = pLayer.LayerNumber
+        Dim intLayerNumber = pLayer.LayerNumber
 
         'Use local layerID variable to get correct Structure type.
-        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerID_Cur Then
-            intLayerID_New = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+        If CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 = intLayerNumber Then
+            intStructureID = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         Else
             ' Layers other than SignalLayer1 encode the ID as -1000 - Structure_ID. The text
             ' routines decode it: ID 5 becomes -1005, and Abs(-1005 + 1000) gives 5.
-            intLayerID_New = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
+            intStructureID = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_ID
         End If
 
 
         'Left and right side pads for coupling
-        Dim sngSignalYPosition As Single = ppntSignalPadPosition.Y + (sngGND_Pad_DY / 2)
+        Dim sngStructureCenterY As Single = ppntSignalPadPosition.Y + (sngSignalPadPitch / 2)
 
         'Calculate size of holes and get top layer with pad.
 
-        Dim sngCoupleSize As Single = Math.Abs(0 - (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2)) + Math.Abs(0 + (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2))
+        Dim sngTraceSeparation As Single = Math.Abs(0 - (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2)) + Math.Abs(0 + (CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2))
 
         'Antipads for the probe signal pads
-        If enumNewLayerType = eLAYERTYPE.PLANE OrElse (enumNewLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerID_Cur, pintStructureIndex) = True) Then
+        If enumNewLayerType = eLAYERTYPE.PLANE OrElse (enumNewLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) = True) Then
             ' Antipads go only on plane layers, or on mixed layers acting as this structure's
             ' reference plane. Near pads use IDs intSignalID and +2; the far pads below use +1 and
             ' +3.
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerID_Cur)
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGND_Pad_DY), eSHAPE.ROUND, intSignalID + 2, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerID_Cur)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, intSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), eSHAPE.ROUND, intSignalID + 2, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
         End If
-        Dim objGNDPad1 = New CCouponPad_Ground(intGroundID, New PointF(ppntSignalPadPosition.X + ppntGNDPadPosition.X, ppntSignalPadPosition.Y + ppntGNDPadPosition.Y), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerID_Cur)
+        Dim objGNDPad1 = New CCouponPad_Ground(intGroundID, New PointF(ppntSignalPadPosition.X + ppntGNDPadPosition.X, ppntSignalPadPosition.Y + ppntGNDPadPosition.Y), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(objGNDPad1)
-        CEngineRef.AddPad_Signal(intLayerID_New, intSignalID, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerID_Cur)
-        CEngineRef.AddPad_Signal(intLayerID_New, intSignalID + 2, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGND_Pad_DY), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerID_Cur)
+        CEngineRef.AddPad_Signal(intStructureID, intSignalID, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructureID, intSignalID + 2, New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         ' Left edge of the first ground pad. The text routines flag a pad collision when text
         ' reaches this X.
-        sngGND_Pad_DriftX = ppntSignalPadPosition.X + ppntGNDPadPosition.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
+        sngStructureLeftExtent_X = ppntSignalPadPosition.X + ppntGNDPadPosition.X - (CEngineRef.STYLE1M_Ground_Pad_Size / 2)
 
         'Drill holes for the probe pads
-        If intLayerID_Cur = intTopLayer Then
+        If intLayerNumber = intTopLayer Then
             ' Each hole spans the drill extent from StartLayer to EndLayer, so holes are added
             ' only while handling the top layer instead of once per layer.
             CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X + ppntGNDPadPosition.X, ppntSignalPadPosition.Y + ppntGNDPadPosition.Y), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
             CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
-            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGND_Pad_DY), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
+            CEngineRef.AddHole(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
         End If
 
         'Calc traces        
-        Dim sngGND_Trace_Min_Y As Single = sngSignalYPosition - (sngCoupleSize / 2)
-        ' sngCoupleSize equals |Structure_O1|, so the two horizontal runs are exactly O1 apart,
+        Dim sngTrace_Min_Y As Single = sngStructureCenterY - (sngTraceSeparation / 2)
+        ' sngTraceSeparation equals |Structure_O1|, so the two horizontal runs are exactly O1 apart,
         ' centred on the midpoint between the near pads.
-        Dim sngGND_Trace_Max_Y As Single = sngSignalYPosition + (sngCoupleSize / 2)
-        Dim sngGND_Trace_DX As Single
+        Dim sngTrace_Max_Y As Single = sngStructureCenterY + (sngTraceSeparation / 2)
+        Dim sngJogLength As Single
         ' The X step equals the Y step from pad to run, which makes each bend 45 degrees. Example:
-        ' DY = 2 and O1 = 0.2 give midpoint Y + 1, Min_Y = Y + 0.9 and DX = 0.9.
-        sngGND_Trace_DX = sngGND_Trace_Min_Y - ppntSignalPadPosition.Y
-        Dim sng_ExtendedX As Single = ppntSignalPadPosition.X + sngGND_Trace_DX
+        ' pitch = 2 and O1 = 0.2 give midpoint Y + 1, Min_Y = Y + 0.9 and a jog of 0.9.
+        sngJogLength = sngTrace_Min_Y - ppntSignalPadPosition.Y
+        Dim sngJogEndX As Single = ppntSignalPadPosition.X + sngJogLength
 
         'Left Vertical Trace
         Dim ppntTrace_Left_Min_Disp_Coupon As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y)
-        Dim ppntTrace_Left_Min_Bend_Disp_Coupon As New PointF(sng_ExtendedX, sngGND_Trace_Min_Y)
+        Dim ppntTrace_Left_Min_Bend_Disp_Coupon As New PointF(sngJogEndX, sngTrace_Min_Y)
         Dim ppntTrace_1_Min As New PointF(ppntTrace_Left_Min_Bend_Disp_Coupon.X, ppntTrace_Left_Min_Bend_Disp_Coupon.Y)
         'Left Horizontal Trace       
-        Dim ppntTrace_Left_Min_Bend_Right_Disp_Coupon As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngGND_Trace_DX, sngGND_Trace_Min_Y)
-        ' The run stops DX short so the closing bend ends at pad X + TraceLength. The far pads
+        Dim ppntTrace_Left_Min_Bend_Right_Disp_Coupon As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength, sngTrace_Min_Y)
+        ' The run stops one jog short so the closing bend ends at pad X + TraceLength. The far pads
         ' therefore sit exactly TraceLength to the right of the near pads.
         Dim ppntTrace_2 As New PointF(ppntTrace_Left_Min_Bend_Right_Disp_Coupon.X, ppntTrace_Left_Min_Bend_Right_Disp_Coupon.Y)
         'Right Vertical Trace
-        Dim ppntTrace_Left_Min_End_Disp_Coupon As New PointF(ppntTrace_2.X + sngGND_Trace_DX, ppntSignalPadPosition.Y)
+        Dim ppntTrace_Left_Min_End_Disp_Coupon As New PointF(ppntTrace_2.X + sngJogLength, ppntSignalPadPosition.Y)
 
-        Dim ppntTrace_3_Min As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngGND_Pad_DY)
-        Dim ppntTrace_Right_Min_Bend_Disp_Coupon As New PointF(sng_ExtendedX, sngGND_Trace_Max_Y)
+        Dim ppntTrace_3_Min As New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch)
+        Dim ppntTrace_Right_Min_Bend_Disp_Coupon As New PointF(sngJogEndX, sngTrace_Max_Y)
         Dim ppntTrace_4_Min As New PointF(ppntTrace_Right_Min_Bend_Disp_Coupon.X, ppntTrace_Right_Min_Bend_Disp_Coupon.Y)
         'Left Horizontal Trace       
-        Dim ppntTrace_Right_Min_Bend_Right_Disp_Coupon_Min As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngGND_Trace_DX, sngGND_Trace_Max_Y)
+        Dim ppntTrace_Right_Min_Bend_Right_Disp_Coupon_Min As New PointF(ppntSignalPadPosition.X + CEngineRef.STYLE1M_TraceLength - sngJogLength, sngTrace_Max_Y)
         Dim ppntTrace_5_Min As New PointF(ppntTrace_Right_Min_Bend_Right_Disp_Coupon_Min.X, ppntTrace_Right_Min_Bend_Right_Disp_Coupon_Min.Y)
         'Right Vertical Trace
-        Dim ppntTrace_Right_Min_End_Disp_Coupon As New PointF(ppntTrace_5_Min.X + sngGND_Trace_DX, ppntSignalPadPosition.Y + sngGND_Pad_DY)
+        Dim ppntTrace_Right_Min_End_Disp_Coupon As New PointF(ppntTrace_5_Min.X + sngJogLength, ppntSignalPadPosition.Y + sngSignalPadPitch)
 
-        ' SignalLayer1 carries the pair leaving the pad at Y + DY and running at Max_Y.
+        ' SignalLayer1 carries the pair leaving the pad at Y + pitch and running at Max_Y.
         ' SignalLayer2 carries the pair leaving the pad at Y and running at Min_Y. Both use width
         ' W1.
-        If intLayerID_Cur = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 Then 'Top Layer
+        If intLayerNumber = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 Then 'Top Layer
             If enumNewLayerType = eLAYERTYPE.SIGNAL OrElse enumNewLayerType = eLAYERTYPE.MIXED Then
-                CEngineRef.AddTrace(intLayerID_New, ppntTrace_3_Min, ppntTrace_Right_Min_Bend_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerID_Cur, eTRACETYPE.STRUCTURE_TRACK) 'Right Vertical Trace
-                CEngineRef.AddTrace(intLayerID_New, ppntTrace_4_Min, ppntTrace_Right_Min_Bend_Right_Disp_Coupon_Min, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerID_Cur, eTRACETYPE.STRUCTURE_TRACK) 'Trace Bend + gap right
-                CEngineRef.AddTrace(intLayerID_New, ppntTrace_5_Min, ppntTrace_Right_Min_End_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerID_Cur, eTRACETYPE.STRUCTURE_TRACK) 'Left Vertical Trace
+                CEngineRef.AddTrace(intStructureID, ppntTrace_3_Min, ppntTrace_Right_Min_Bend_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK) 'Right Vertical Trace
+                CEngineRef.AddTrace(intStructureID, ppntTrace_4_Min, ppntTrace_Right_Min_Bend_Right_Disp_Coupon_Min, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK) 'Trace Bend + gap right
+                CEngineRef.AddTrace(intStructureID, ppntTrace_5_Min, ppntTrace_Right_Min_End_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK) 'Left Vertical Trace
             End If
-        ElseIf intLayerID_Cur = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer2 Then 'Bottom Layer
+        ElseIf intLayerNumber = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer2 Then 'Bottom Layer
             If enumNewLayerType = eLAYERTYPE.SIGNAL OrElse enumNewLayerType = eLAYERTYPE.MIXED Then
-                CEngineRef.AddTrace(intLayerID_New, ppntTrace_Left_Min_Disp_Coupon, ppntTrace_Left_Min_Bend_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerID_Cur, eTRACETYPE.STRUCTURE_TRACK) 'Right Vertical Trace
-                CEngineRef.AddTrace(intLayerID_New, ppntTrace_1_Min, ppntTrace_Left_Min_Bend_Right_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerID_Cur, eTRACETYPE.STRUCTURE_TRACK) 'Trace Bend + gap right
-                CEngineRef.AddTrace(intLayerID_New, ppntTrace_2, ppntTrace_Left_Min_End_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerID_Cur, eTRACETYPE.STRUCTURE_TRACK) 'Left Vertical Trace
+                CEngineRef.AddTrace(intStructureID, ppntTrace_Left_Min_Disp_Coupon, ppntTrace_Left_Min_Bend_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK) 'Right Vertical Trace
+                CEngineRef.AddTrace(intStructureID, ppntTrace_1_Min, ppntTrace_Left_Min_Bend_Right_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK) 'Trace Bend + gap right
+                CEngineRef.AddTrace(intStructureID, ppntTrace_2, ppntTrace_Left_Min_End_Disp_Coupon, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNumber, eTRACETYPE.STRUCTURE_TRACK) 'Left Vertical Trace
             End If
         End If
 
         'Antipad for Left Trace end
-        If enumNewLayerType = eLAYERTYPE.PLANE OrElse (enumNewLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerID_Cur, pintStructureIndex) = True) Then
-            CEngineRef.Add_AntiPad(New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X, ppntTrace_Left_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, intSignalID + 1, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerID_Cur)
+        If enumNewLayerType = eLAYERTYPE.PLANE OrElse (enumNewLayerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) = True) Then
+            CEngineRef.Add_AntiPad(New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X, ppntTrace_Left_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, intSignalID + 1, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
             'Antipad for Right Trace
-            CEngineRef.Add_AntiPad(New PointF(ppntTrace_Right_Min_End_Disp_Coupon.X, ppntTrace_Right_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, intSignalID + 3, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerID_Cur)
+            CEngineRef.Add_AntiPad(New PointF(ppntTrace_Right_Min_End_Disp_Coupon.X, ppntTrace_Right_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, intSignalID + 3, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
         End If
         ' The second ground pad sits |ground X| to the right of the far pads, using the same Y as
         ' the first ground pad.
-        Dim objGNDPad2 = New CCouponPad_Ground(intGroundID + 1, New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X + Math.Abs(ppntGNDPadPosition.X), ppntSignalPadPosition.Y + ppntGNDPadPosition.Y), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerID_Cur)
+        Dim objGNDPad2 = New CCouponPad_Ground(intGroundID + 1, New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X + Math.Abs(ppntGNDPadPosition.X), ppntSignalPadPosition.Y + ppntGNDPadPosition.Y), eSHAPE.SQUARE, ePADTYPE.GROUND, New SizeF(CEngineRef.STYLE1M_Ground_Pad_Size, CEngineRef.STYLE1M_Ground_Pad_Size), intLayerNumber)
         CEngineRef.AddPad_Ground(objGNDPad2)
-        CEngineRef.AddPad_Signal(intLayerID_New, intSignalID + 1, New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X, ppntTrace_Left_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerID_Cur)
-        CEngineRef.AddPad_Signal(intLayerID_New, intSignalID + 3, New PointF(ppntTrace_Right_Min_End_Disp_Coupon.X, ppntTrace_Right_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerID_Cur)
+        CEngineRef.AddPad_Signal(intStructureID, intSignalID + 1, New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X, ppntTrace_Left_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intStructureID, intSignalID + 3, New PointF(ppntTrace_Right_Min_End_Disp_Coupon.X, ppntTrace_Right_Min_End_Disp_Coupon.Y), eSHAPE.ROUND, CEngineRef.STYLE1M_Signal_Pad_Size, intLayerNumber)
 
         'add drill holes last
-        If intLayerID_Cur = intTopLayer Then
+        If intLayerNumber = intTopLayer Then
             CEngineRef.AddHole(New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X + Math.Abs(ppntGNDPadPosition.X), ppntSignalPadPosition.Y + ppntGNDPadPosition.Y), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
             CEngineRef.AddHole(New PointF(ppntTrace_Left_Min_End_Disp_Coupon.X, ppntTrace_Left_Min_End_Disp_Coupon.Y), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
             CEngineRef.AddHole(New PointF(ppntTrace_Right_Min_End_Disp_Coupon.X, ppntTrace_Right_Min_End_Disp_Coupon.Y), CEngineRef.STYLE1M_Via_Hole_Size, structDrillHoleExtent.StartLayer, structDrillHoleExtent.EndLayer, eHOLE_TYPE.NORMAL)
@@ -161,30 +161,30 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
                 Dim sImpedance As String = Me.GenerateImpedanceString(pintStructureIndex, intStructureLayer1, intStructureLayer2)
                 ' The returned value is the rightmost X of the text, so the arrow can start after
                 ' it.
-                Dim sng_X As Single = Me.GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), sImpedance, intLayerID_New, sngGND_Pad_DriftX, intLayerID_Cur)
+                Dim sngTextRightExtent As Single = Me.GenerateGerberStringLines(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), sImpedance, intStructureID, sngStructureLeftExtent_X, intLayerNumber)
 
                 Dim sArrow As String = "->"
-                Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sng_X, ppntSignalPadPosition.Y), sArrow, intLayerID_New, sngGND_Pad_DriftX, pLayer.LayerNumber)
+                Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), sArrow, intStructureID, sngStructureLeftExtent_X, pLayer.LayerNumber)
             End If
         End If
 
         If CEngineRef.AllText_On_LowerSurfaceLayer_On = True Then
             If pLayer.LayerNumber = CEngineRef.StackupRef.LastLayerNumber Then
                 Dim sImpedance As String = Me.GenerateImpedanceString(pintStructureIndex, intStructureLayer1, intStructureLayer2)
-                Dim sng_X As Single = Me.GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), sImpedance, intLayerID_New, sngGND_Pad_DriftX)
+                Dim sngTextRightExtent As Single = Me.GenerateGerberStringLines_Reversed(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), sImpedance, intStructureID, sngStructureLeftExtent_X)
 
                 Dim sArrow As String = "->"
-                Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sng_X, ppntSignalPadPosition.Y), sArrow, intLayerID_New, sngGND_Pad_DriftX, pLayer.LayerNumber)
+                Me.GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, ppntSignalPadPosition.Y), sArrow, intStructureID, sngStructureLeftExtent_X, pLayer.LayerNumber)
             End If
         End If
 
         If CEngineRef.STYLE1M_ShowImpedanceTextOnInnerLayers = True Then
             'Impedance Text for structure
-            Me.GenerateText_ImpedanceStrings_InnerLayer(intLayerID_Cur, pintStructureIndex, ppntSignalPadPosition, intLayerID_New, sngGND_Pad_DriftX)
+            Me.GenerateText_ImpedanceStrings_InnerLayer(intLayerNumber, pintStructureIndex, ppntSignalPadPosition, intStructureID, sngStructureLeftExtent_X)
         End If
 
         'Save last structure Y extent for full board generation
-        _sngLastStructureYExtent = ppntSignalPadPosition.Y + sngGND_Pad_DY
+        _sngLastStructureYExtent = ppntSignalPadPosition.Y + sngSignalPadPitch
     End Sub
 #End Region
 
@@ -199,15 +199,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
     End Function
 
     Private Sub Generate_CouponSize()
-        Dim sngCurrentStorage As Single
+        Dim sngAutoWidth As Single
 
-        sngCurrentStorage = Get_AutoWidth_Size()
+        sngAutoWidth = Get_AutoWidth_Size()
 
         'now set size using offsets and current increasing values
         CEngineRef.STYLE1M_Coupon_Length = CEngineRef.STYLE1M_Coupon_Length
         ' CouponSize is (length, width): the length comes from the setting and the width from the
         ' structures.
-        CEngineRef.CouponSize = New SizeF(CEngineRef.STYLE1M_Coupon_Length, sngCurrentStorage)
+        CEngineRef.CouponSize = New SizeF(CEngineRef.STYLE1M_Coupon_Length, sngAutoWidth)
 
         'Flag if length is too short
         If _sngStructuresRightExtent > CEngineRef.STYLE1M_Coupon_Length Then
