@@ -113,13 +113,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
         ' records. Structures with ToBeGenerated False are skipped without any record.
         For i As Integer = 0 To CEngineRef.ImpStructuresRef.StructuresUsedList.Count - 1
 
-            Dim iProcessedStructureIndex As Integer = -1
+            Dim iProcessedStructureID As Integer = -1
             Dim objStruct As CStructure = CEngineRef.ImpStructuresRef.StructuresUsedList.Item(i)
 
             If objStruct.ToBeGenerated Then
                 If CStructuresMain.IsTypeOnlyRegularSingleEnded(objStruct.Structure_MainType).Item1 Then
                     Dim intSignalPadIndex As Integer
-                    Dim intConjunctGroundPadIndex As Integer
+                    Dim intEndSignalPadIndex As Integer
                     ' False selects the alternating pad search and True the non-alternating
                     ' one. Every branch below repeats the same switch.
                     If CEngineRef.STYLE2_3_StructurePlacementPattern = False Then
@@ -135,14 +135,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         Continue For
                     End If
 
-                    'find the index of a ground pad that the signal pad can connect to
-                    intConjunctGroundPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(intSignalPadIndex).SignalID, objStruct.SignalLayer1)
+                    'find the index of the signal pad at the opposite end
+                    intEndSignalPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(intSignalPadIndex).SignalID, objStruct.SignalLayer1)
 
                     ' This branch, like every other branch below, keys the structure by its
                     ' Structure_ID, which the CITS export looks the grouped list up by.
-                    iProcessedStructureIndex = objStruct.Structure_ID
-                    Me.Add_Structure_SingleEnded(iProcessedStructureIndex, intSignalPadIndex, intConjunctGroundPadIndex, objStruct)
-                    se_structs.Add(iProcessedStructureIndex)
+                    iProcessedStructureID = objStruct.Structure_ID
+                    Me.Add_Structure_SingleEnded(iProcessedStructureID, intSignalPadIndex, intEndSignalPadIndex, objStruct)
+                    se_structs.Add(iProcessedStructureID)
                 ElseIf CStructuresMain.IsTypeOnlyRegularDifferential(objStruct.Structure_MainType).Item1 Then
 
                     Dim iPairPadIndexes As MConstants_MISC.structDIFF_PAD_PAIR_DATA
@@ -160,21 +160,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         Continue For
                     End If
 
-                    Dim iPad1GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
-                    Dim iPad2GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
+                    Dim iPad1EndPadIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
+                    Dim iPad2EndPadIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
 
-                    iProcessedStructureIndex = objStruct.Structure_ID
+                    iProcessedStructureID = objStruct.Structure_ID
                     ' Above or below is decided from the pair's first pad alone. Each pad's
-                    ' ground attachment is looked up separately above.
+                    ' opposite end pad is looked up separately above.
                     If IsSignalAboveOrBelowGND(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         'signal pads are above the GND pads
-                        Add_Structure_Diff_Above(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex, iPad2GndAttachIndex, objStruct)
+                        Add_Structure_Diff_Above(iProcessedStructureID, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1EndPadIndex, iPad2EndPadIndex, objStruct)
                     Else
                         'signal pads are below the GND pads
-                        Add_Structure_Diff_Below(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex, iPad2GndAttachIndex, objStruct)
+                        Add_Structure_Diff_Below(iProcessedStructureID, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1EndPadIndex, iPad2EndPadIndex, objStruct)
                     End If
 
-                    diff_structs.Add(iProcessedStructureIndex)                                       'Get the index of the struct
+                    diff_structs.Add(iProcessedStructureID)                                       'Get the index of the struct
                 ElseIf CStructuresMain.IsTypeAnyCoplanarStrips(objStruct.Structure_MainType) Then
                     _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(i, objStruct.Structure_ID, objStruct.Structure_Name,
                                                                          objStruct.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.StructureUnsupportedForStyle))
@@ -183,7 +183,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 ElseIf CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(objStruct.Structure_MainType).Item1 Then
 
                     Dim intSignalPadIndex As Integer
-                    Dim intConjunctGroundPadIndex As Integer
+                    Dim intEndSignalPadIndex As Integer
                     If CEngineRef.STYLE2_3_StructurePlacementPattern = False Then
                         intSignalPadIndex = Get_Next_Available_PadIndex(objStruct.SignalLayer1)
                     Else
@@ -195,11 +195,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         Continue For
                     End If
 
-                    'find the index of a ground pad that the signal pad can connect to
-                    intConjunctGroundPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(intSignalPadIndex).SignalID, objStruct.SignalLayer1)
-                    iProcessedStructureIndex = objStruct.Structure_ID
-                    Me.Add_Structure_SingleEnded_Coplanar_Waveguide(iProcessedStructureIndex, intSignalPadIndex, intConjunctGroundPadIndex, objStruct)
-                    se_structs.Add(iProcessedStructureIndex)
+                    'find the index of the signal pad at the opposite end
+                    intEndSignalPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(intSignalPadIndex).SignalID, objStruct.SignalLayer1)
+                    iProcessedStructureID = objStruct.Structure_ID
+                    Me.Add_Structure_SingleEnded_Coplanar_Waveguide(iProcessedStructureID, intSignalPadIndex, intEndSignalPadIndex, objStruct)
+                    se_structs.Add(iProcessedStructureID)
 
                 ElseIf CStructuresMain.IsTypeOnlyDifferentialCoplanarWaveguide(objStruct.Structure_MainType).Item1 Then
                     Dim iPairPadIndexes As MConstants_MISC.structDIFF_PAD_PAIR_DATA
@@ -215,22 +215,22 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         Continue For
                     End If
 
-                    'find the indexes of ground pads that the signal pads can connect to
-                    Dim iPad1GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
-                    Dim iPad2GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
+                    'find the indexes of the signal pads at the opposite end
+                    Dim iPad1EndPadIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
+                    Dim iPad2EndPadIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
 
-                    iProcessedStructureIndex = objStruct.Structure_ID
+                    iProcessedStructureID = objStruct.Structure_ID
                     If IsSignalAboveOrBelowGND(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         'signal pads are above the GND pads
-                        Add_Structure_Diff_Coplanar_Waveguide_Above(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex,
-                                                                        iPad2GndAttachIndex, objStruct)
+                        Add_Structure_Diff_Coplanar_Waveguide_Above(iProcessedStructureID, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1EndPadIndex,
+                                                                        iPad2EndPadIndex, objStruct)
                     Else
                         'signal pads are below the GND pads
-                        Add_Structure_Diff_Coplanar_Waveguide_Below(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex,
-                                                                        iPad2GndAttachIndex, objStruct)
+                        Add_Structure_Diff_Coplanar_Waveguide_Below(iProcessedStructureID, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1EndPadIndex,
+                                                                        iPad2EndPadIndex, objStruct)
                     End If
 
-                    diff_structs.Add(iProcessedStructureIndex)                                        'Get the index of the struct
+                    diff_structs.Add(iProcessedStructureID)                                        'Get the index of the struct
 
                 ElseIf CStructuresMain.IsTypeOnlyBroadside(objStruct.Structure_MainType) Then
                     Dim iPairPadIndexes As MConstants_MISC.structDIFF_PAD_PAIR_DATA
@@ -246,21 +246,21 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         Continue For
                     End If
 
-                    'find the indexes of ground pads that the signal pads can connect to
-                    Dim iPad1GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
-                    Dim iPad2GndAttachIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
+                    'find the indexes of the signal pads at the opposite end
+                    Dim iPad1EndPadIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID, objStruct.SignalLayer1)
+                    Dim iPad2EndPadIndex As Integer = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad2Index).SignalID, objStruct.SignalLayer1)
 
-                    iProcessedStructureIndex = objStruct.Structure_ID
+                    iProcessedStructureID = objStruct.Structure_ID
                     If IsSignalAboveOrBelowGND(CEngineRef.SignalPadList.Item(iPairPadIndexes.Pad1Index).SignalID) = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         'signal pads are above the GND pads
-                        Add_Structure_Broadside_Above(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex,
-                                                                        iPad2GndAttachIndex, objStruct)
+                        Add_Structure_Broadside_Above(iProcessedStructureID, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1EndPadIndex,
+                                                                        iPad2EndPadIndex, objStruct)
                     Else
                         'signal pads are below the GND pads
-                        Add_Structure_Broadside_Below(iProcessedStructureIndex, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1GndAttachIndex,
-                                                                        iPad2GndAttachIndex, objStruct)
+                        Add_Structure_Broadside_Below(iProcessedStructureID, iPairPadIndexes.Pad1Index, iPairPadIndexes.Pad2Index, iPad1EndPadIndex,
+                                                                        iPad2EndPadIndex, objStruct)
                     End If
-                    diff_structs.Add(iProcessedStructureIndex)                                        'Get the index of the struct
+                    diff_structs.Add(iProcessedStructureID)                                        'Get the index of the struct
                 Else
                     ' Types that match no branch are skipped and are not added to
                     ' IncompatibleStructuresList.

@@ -109,18 +109,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(M, structure_data.Structure_ID, structure_data.Structure_Name, structure_data.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.NoSpaceOrPadAvailable))
                     Continue For
                 Else
-                    ' GndIndex is used as an index into SignalPadList, as the next lines read
-                    ' it.
-                    Dim GndIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(SEIndex).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
+                    Dim EndPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(SEIndex).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
                     Dim SigStartPos = CEngineRef.SignalPadList(SEIndex).PadCenterPoint
                     ' Calculate the structures center position & end position. 
-                    Dim SigEndPos = CEngineRef.SignalPadList(GndIndex).PadCenterPoint
+                    Dim SigEndPos = CEngineRef.SignalPadList(EndPadIndex).PadCenterPoint
 
-                    Dim TempID = structure_data.Structure_ID
+                    Dim StructID = structure_data.Structure_ID
 
                     ' 11/12/2019 added proper trace/space calcs and handling of diff non-com structures.
-                    Add_Structure_SingleEnded(TempID, SEIndex, GndIndex, structure_data)
-                    GroupedLayerRegularStructuresList.Add(TempID)
+                    Add_Structure_SingleEnded(StructID, SEIndex, EndPadIndex, structure_data)
+                    GroupedLayerRegularStructuresList.Add(StructID)
                 End If
             ElseIf IsTypeOnlyRegularDifferential(structure_data.Structure_MainType).Item1 = True Then
                 '11/18/2019 Added proper trace/space calcs for vert and horz diff structs
@@ -136,20 +134,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(M, structure_data.Structure_ID, structure_data.Structure_Name, structure_data.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.NoSpaceOrPadAvailable))
                     Continue For
                 Else
-                    Dim GndPad1Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad1Index).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
-                    Dim GndPad2Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad2Index).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
+                    Dim EndPad1Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad1Index).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
+                    Dim EndPad2Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad2Index).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
 
-                    Dim TempID = structure_data.Structure_ID
+                    Dim StructID = structure_data.Structure_ID
 
                     If Me.IsSignalAboveOrBelowGND(CEngineRef.SignalPadList(DiffPadPairIndex.Pad1Index).SignalID) = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
-                        Add_Structure_Diff_Above(TempID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, GndPad1Index, GndPad2Index, structure_data)
+                        Add_Structure_Diff_Above(StructID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, EndPad1Index, EndPad2Index, structure_data)
                     Else
-                        Add_Structure_Diff_Below(TempID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, GndPad1Index, GndPad2Index, structure_data)
+                        Add_Structure_Diff_Below(StructID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, EndPad1Index, EndPad2Index, structure_data)
                     End If
                     ' Regular differential structures go into the second group. In
                     ' Style2_3_GroupedStructureTypesList they therefore follow every
                     ' single-ended structure.
-                    GroupedLayerOnPlaneStructuresList.Add(TempID)
+                    GroupedLayerOnPlaneStructuresList.Add(StructID)
                 End If
             ElseIf IsTypeAnyCoplanarStrips(structure_data.Structure_MainType) = True Then
                 ' Coplanar strips are never placed in this style. They are only recorded as
@@ -158,26 +156,26 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                                                                    CUnGeneratedStructure.eUnGeneratedReasonCode.StructureUnsupportedForStyle))
             ElseIf IsTypeOnlySingleEndedCoplanarWaveguide(structure_data.Structure_MainType).Item1 = True Then
 
-                Dim Temp_SignalIndexA As Integer
+                Dim SignalPadIndex As Integer
                 If CEngineRef.STYLE2_3_StructurePlacementPattern = False Then
-                    Temp_SignalIndexA = Get_Next_Available_PadIndex(structure_data.SignalLayer1) ' Get the next signal pad that has not been assigned a Structure ID.
+                    SignalPadIndex = Get_Next_Available_PadIndex(structure_data.SignalLayer1) ' Get the next signal pad that has not been assigned a Structure ID.
                 Else
-                    Temp_SignalIndexA = Get_Next_Available_PadIndex_NonAlternating(structure_data.SignalLayer1) ' Get the next signal pad that has not been assigned a Structure ID.
+                    SignalPadIndex = Get_Next_Available_PadIndex_NonAlternating(structure_data.SignalLayer1) ' Get the next signal pad that has not been assigned a Structure ID.
                 End If
 
-                If Temp_SignalIndexA = -1 Then
+                If SignalPadIndex = -1 Then
                     ' Record the structure on the structures not placed list.
                     _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(M, structure_data.Structure_ID, structure_data.Structure_Name, structure_data.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.NoSpaceOrPadAvailable))
                     Continue For
                 Else
-                    Dim Temp_EndPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(Temp_SignalIndexA).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
+                    Dim EndPadIndex = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(SignalPadIndex).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
 
                     ' Calculate the structures center position & end position
 
-                    Dim TempID = structure_data.Structure_ID
+                    Dim StructID = structure_data.Structure_ID
 
-                    Add_Structure_SingleEnded_Coplanar_Waveguide(TempID, Temp_SignalIndexA, Temp_EndPadIndex, structure_data)
-                    GroupedLayerRegularStructuresList.Add(TempID)
+                    Add_Structure_SingleEnded_Coplanar_Waveguide(StructID, SignalPadIndex, EndPadIndex, structure_data)
+                    GroupedLayerRegularStructuresList.Add(StructID)
                 End If
             ElseIf IsTypeOnlyDifferentialCoplanarWaveguide(structure_data.Structure_MainType).Item1 = True Then
                 ' Redundent check for code but ok to leave for future design additions.
@@ -191,19 +189,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 ' True exactly when a pair was found, since the pair finders set both indexes
                 ' or neither.
                 If DiffPadPairIndex.Pad1Index <> -1 OrElse DiffPadPairIndex.Pad2Index <> -1 Then ' Allow to continue if at least one single pad are still available.
-                    Dim GndPad1Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad1Index).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
-                    Dim GndPad2Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad2Index).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
+                    Dim EndPad1Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad1Index).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
+                    Dim EndPad2Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(DiffPadPairIndex.Pad2Index).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
 
-                    Dim TempID = structure_data.Structure_ID
+                    Dim StructID = structure_data.Structure_ID
 
                     If Me.IsSignalAboveOrBelowGND(CEngineRef.SignalPadList(DiffPadPairIndex.Pad1Index).SignalID) = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         ' Calculate the structures center position & end position
-                        Add_Structure_Diff_Coplanar_Waveguide_Above(TempID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, GndPad1Index, GndPad2Index, structure_data)
+                        Add_Structure_Diff_Coplanar_Waveguide_Above(StructID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, EndPad1Index, EndPad2Index, structure_data)
                     Else
                         ' 11/21/2019 Added proper trace/space calcs for vert and horz diff structs.
-                        Add_Structure_Diff_Coplanar_Waveguide_Below(TempID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, GndPad1Index, GndPad2Index, structure_data)
+                        Add_Structure_Diff_Coplanar_Waveguide_Below(StructID, DiffPadPairIndex.Pad1Index, DiffPadPairIndex.Pad2Index, EndPad1Index, EndPad2Index, structure_data)
                     End If
-                    GroupedLayerOnPlaneStructuresList.Add(TempID)
+                    GroupedLayerOnPlaneStructuresList.Add(StructID)
                 Else
                     _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(M, structure_data.Structure_ID, structure_data.Structure_Name, structure_data.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.NoSpaceOrPadAvailable))
                     Continue For
@@ -221,17 +219,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                     _CEngineRef.IncompatibleStructuresList.Add(New CUnGeneratedStructure(M, structure_data.Structure_ID, structure_data.Structure_Name, structure_data.SignalLayer1, CUnGeneratedStructure.eUnGeneratedReasonCode.NoSpaceOrPadAvailable))
                     Continue For
                 Else
-                    Dim Temp_GndPad1ID = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(BroadsideDiffPadPairIndex.Pad1Index).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
-                    Dim Temp_GndPad2ID = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(BroadsideDiffPadPairIndex.Pad2Index).SignalID, structure_data.SignalLayer1) ' Gets the opposite ground pad to the end of the same layer.
-                    Dim TempID = structure_data.Structure_ID
+                    Dim EndPad1Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(BroadsideDiffPadPairIndex.Pad1Index).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
+                    Dim EndPad2Index = Get_Opposite_EndPad_Index_Style2_3(CEngineRef.SignalPadList(BroadsideDiffPadPairIndex.Pad2Index).SignalID, structure_data.SignalLayer1) ' Gets the signal pad at the opposite end on the same layer.
+                    Dim StructID = structure_data.Structure_ID
 
                     If Me.IsSignalAboveOrBelowGND(CEngineRef.SignalPadList(BroadsideDiffPadPairIndex.Pad1Index).SignalID) = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
                         ' Calculate the structures center position & end position
-                        Add_Structure_Broadside_Above(TempID, BroadsideDiffPadPairIndex.Pad1Index, BroadsideDiffPadPairIndex.Pad2Index, Temp_GndPad1ID, Temp_GndPad2ID, structure_data)
+                        Add_Structure_Broadside_Above(StructID, BroadsideDiffPadPairIndex.Pad1Index, BroadsideDiffPadPairIndex.Pad2Index, EndPad1Index, EndPad2Index, structure_data)
                     Else
-                        Add_Structure_Broadside_Below(TempID, BroadsideDiffPadPairIndex.Pad1Index, BroadsideDiffPadPairIndex.Pad2Index, Temp_GndPad1ID, Temp_GndPad2ID, structure_data)
+                        Add_Structure_Broadside_Below(StructID, BroadsideDiffPadPairIndex.Pad1Index, BroadsideDiffPadPairIndex.Pad2Index, EndPad1Index, EndPad2Index, structure_data)
                     End If
-                    GroupedLayerOnPlaneStructuresList.Add(TempID)
+                    GroupedLayerOnPlaneStructuresList.Add(StructID)
                 End If
             End If
             ' Completed: Start processing the regular grouped structure types first.
