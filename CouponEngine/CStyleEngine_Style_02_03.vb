@@ -443,13 +443,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 Continue For
             End If
 
-            Dim intPowerPlaneHeight = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
-            Dim intPowerPlaneStart = New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, 0)
-            Dim intPowerPlaneEnd = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, 0)
+            Dim sngPowerPlaneHeight = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
+            Dim pntPowerPlaneStart = New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, 0)
+            Dim pntPowerPlaneEnd = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, 0)
             ' This is the plane length AddPlane takes (end X), so the plane is centred with one cutback at each end.
-            Dim intPowerPlaneCenterX = intPowerPlaneStart.X + (intPowerPlaneEnd.X - intPowerPlaneStart.X)
+            Dim sngPowerPlaneEndX = pntPowerPlaneStart.X + (pntPowerPlaneEnd.X - pntPowerPlaneStart.X)
 
-            CEngineRef.AddPlane(intPowerPlaneStart, intPowerPlaneEnd, intPowerPlaneHeight, intPowerPlaneCenterX, CEngineRef.StackupRef.LayersList(i).LayerNumber)
+            CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneEnd, sngPowerPlaneHeight, sngPowerPlaneEndX, CEngineRef.StackupRef.LayersList(i).LayerNumber)
         Next
     End Sub
     ''' <summary>
@@ -661,19 +661,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
     ''' Example: 16 signal pads give IDs 1 to 7 for ABOVEGND and 2 to 8 otherwise.
     ''' </summary>
     Private Function Get_First_And_Last_PadID_InRow(a_AboveOrBelow As MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT) As MConstants_MISC.structFIRST_LAST_PAD_ID_IN_ROW_DATA
-        Dim TempData As MConstants_MISC.structFIRST_LAST_PAD_ID_IN_ROW_DATA
+        Dim FirstLastPadID As MConstants_MISC.structFIRST_LAST_PAD_ID_IN_ROW_DATA
         If a_AboveOrBelow = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
-            TempData.FirstPadID = 1
+            FirstLastPadID.FirstPadID = 1
         Else
-            TempData.FirstPadID = 2
+            FirstLastPadID.FirstPadID = 2
         End If
         If a_AboveOrBelow = MConstants_MISC.eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND Then
-            TempData.LastPadID = CInt(CEngineRef.TotalNumberOfSignalPads / 2 - 1)
+            FirstLastPadID.LastPadID = CInt(CEngineRef.TotalNumberOfSignalPads / 2 - 1)
         Else
-            TempData.LastPadID = CInt(CEngineRef.TotalNumberOfSignalPads / 2)
+            FirstLastPadID.LastPadID = CInt(CEngineRef.TotalNumberOfSignalPads / 2)
         End If
 
-        Return TempData
+        Return FirstLastPadID
     End Function
     ''' <summary>
     ''' This function will return the layer number for the signal Plane or the layer in which common structures can
@@ -685,7 +685,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
     Private Function Get_Plane_Or_MixedPlane_Layer_Above_Current_Layer(a_intTargetLayer As Integer) As Integer
         ' Returns the nearest qualifying layer with a lower number. Returns 0 when the target
         ' is layer 1 or no layer qualifies.
-        Dim Temp_LayerNumber As Integer = 0
+        Dim intPlaneLayerNumber As Integer = 0
         If a_intTargetLayer > 1 Then
             For y = a_intTargetLayer - 1 To 1 Step -1
                 ' And binds tighter than OrElse, so this reads as IsPlaneLayer(y) OrElse
@@ -693,12 +693,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 ' qualifies even when it holds structures, and And does not short-circuit, so
                 ' Get_NumberOfStructures_On_Layer runs whenever the first test is False.
                 If CEngineRef.IsPlaneLayer(y) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(y) And Get_NumberOfStructures_On_Layer(y) = 0 Then
-                    Temp_LayerNumber = y
+                    intPlaneLayerNumber = y
                     Exit For
                 End If
             Next
         End If
-        Return Temp_LayerNumber
+        Return intPlaneLayerNumber
     End Function
     ''' <summary>
     ''' This function returns the number of structures placed on the target layer.
