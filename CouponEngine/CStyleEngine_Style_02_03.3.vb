@@ -320,7 +320,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
         Dim lsngTraceYSpacing As Single
         Dim leStyle2_3_SignalPadPlacement As eSTYLE2_3_SIGNALPLACEMENT
         'Determin GND below or above
-        Dim star_X_Offset As Single
+        Dim start_X_Offset As Single
         If (CEngineRef.IsSignalLayer(lintLayerNumber) OrElse CEngineRef.IsMixedLayerProcessedAsSignal(lintLayerNumber)) Then
 
             lsngTraceYSpacing = GetTraceYSpacing(CEngineRef.SignalPadList(a_intStartPadIndex).SignalID, lintLayerNumber, lsngStructureLineWidth, 0, 0, 0, 0, a_structure.Structure_MainType)
@@ -333,57 +333,57 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             ' signs. If the placement is neither, the offset stays 0, so the trace runs straight
             ' with no diagonal leg.
             If (leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND) Then
-                star_X_Offset = -1 * (CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance))
+                start_X_Offset = -1 * (CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance))
                 leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND
             ElseIf (leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.BELOWGND) Then
                 lsngTraceYSpacing = -lsngTraceYSpacing
-                star_X_Offset = CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance)
+                start_X_Offset = CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance)
                 leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.BELOWGND
             End If
 
             '*******************************************
             'Determine location of the lower signal pad
-            Dim ulngXTracePointA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            Dim ulngXTracePointB As New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            Dim pntXTracePointA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            Dim pntXTracePointB As New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
 
             ' Abs moves both ends of the main run toward each other whatever the side. This takes
             ' the start pad as the left end.
-            ulngXTracePointA.X = ulngXTracePointA.X + System.Math.Abs(star_X_Offset)
-            ulngXTracePointB.X = ulngXTracePointB.X - System.Math.Abs(star_X_Offset)
+            pntXTracePointA.X = pntXTracePointA.X + System.Math.Abs(start_X_Offset)
+            pntXTracePointB.X = pntXTracePointB.X - System.Math.Abs(start_X_Offset)
 
             '**************************************
             'Add the main trace
-            CEngineRef.AddTrace(lintStructureID, ulngXTracePointA, ulngXTracePointB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(lintStructureID, pntXTracePointA, pntXTracePointB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'add lines from the ground setup                    
-            Dim ulngXTraceAngleA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            Dim ulngXTraceAngleB As PointF
-            Dim ulngXTraceAngleC As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y)
+            Dim pntXTraceAngleA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            Dim pntXTraceAngleB As PointF
+            Dim pntXTraceAngleC As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y)
 
             ' The vertical leg stops |offset| short of the main run, and the run starts |offset|
             ' in from the pad in X. So the connecting leg is a 45 degree diagonal. For example,
             ' with the pad at (0,0), a spacing of 50, an offset of 10 and ABOVEGND, the path is
             ' (0,0) to (0,40) to (10,50).
-            ulngXTraceAngleA.Y = ulngXTraceAngleA.Y + star_X_Offset
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleA, ulngXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleA.Y = pntXTraceAngleA.Y + start_X_Offset
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleA, pntXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-            ulngXTraceAngleB = ulngXTracePointA
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleB, ulngXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleB = pntXTracePointA
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleB, pntXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
 
             '*************************************************************
             'Determine location of the ground below the upper signal pad
-            ulngXTraceAngleA = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            ulngXTraceAngleC = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y)
+            pntXTraceAngleA = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            pntXTraceAngleC = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y)
 
-            ulngXTraceAngleA.Y = ulngXTraceAngleA.Y + star_X_Offset
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleA, ulngXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleA.Y = pntXTraceAngleA.Y + start_X_Offset
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleA, pntXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-            ulngXTraceAngleB = ulngXTracePointB
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleB, ulngXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleB = pntXTracePointB
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleB, pntXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'Update the availably vertical space 
-            UpdateVerticalSpaceUsed_SE(ulngXTracePointA.Y, lsngStructureLineWidth, start_ppntCorrectedPadLocation.Y, leStyle2_3_SignalPadPlacement)
+            UpdateVerticalSpaceUsed_SE(pntXTracePointA.Y, lsngStructureLineWidth, start_ppntCorrectedPadLocation.Y, leStyle2_3_SignalPadPlacement)
             'Assign the structure layer to the pad so the pad doesn't get created
             Assign_LabelID_To_SignalPad_Single(CEngineRef.SignalPadList(a_intStartPadIndex).SignalID, _
                                                CEngineRef.SignalPadList(a_intEndPadIndex).SignalID, _
@@ -420,7 +420,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
         Dim lsngTraceYSpacing As Single
         Dim leStyle2_3_SignalPadPlacement As eSTYLE2_3_SIGNALPLACEMENT
         'Determin GND below or above
-        Dim star_X_Offset As Single
+        Dim start_X_Offset As Single
         If (CEngineRef.IsMixedLayerProcessedAsPlane(lintLayerNumber)) Then
 
             lsngTraceYSpacing = GetTraceYSpacing(CEngineRef.SignalPadList(a_intStartPadIndex).SignalID, lintLayerNumber, lsngStructureLineWidth, 0, 0, 0, 0, a_structure.Structure_MainType)
@@ -430,53 +430,53 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             leStyle2_3_SignalPadPlacement = IsSignalAboveOrBelowGND(CEngineRef.SignalPadList(a_intStartPadIndex).SignalID)
 
             If (leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND) Then
-                star_X_Offset = -1 * (CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance))
+                start_X_Offset = -1 * (CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance))
                 leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.ABOVEGND
             ElseIf (leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.BELOWGND) Then
                 lsngTraceYSpacing = -lsngTraceYSpacing
-                star_X_Offset = (CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance))
+                start_X_Offset = (CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance))
                 leStyle2_3_SignalPadPlacement = eSTYLE2_3_SIGNALPLACEMENT.BELOWGND
             End If
 
             '*******************************************
             'Determine location of the lower signal pad
-            Dim ulngXTracePointA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            Dim ulngXTracePointB As New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            ulngXTracePointA.X = ulngXTracePointA.X + System.Math.Abs(star_X_Offset)
-            ulngXTracePointB.X = ulngXTracePointB.X - System.Math.Abs(star_X_Offset)
+            Dim pntXTracePointA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            Dim pntXTracePointB As New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            pntXTracePointA.X = pntXTracePointA.X + System.Math.Abs(start_X_Offset)
+            pntXTracePointB.X = pntXTracePointB.X - System.Math.Abs(start_X_Offset)
             '**************************************
             'Add the main trace
-            CEngineRef.AddAntiTrace(ulngXTracePointA, ulngXTracePointB, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
-            CEngineRef.AddTrace(lintStructureID, ulngXTracePointA, ulngXTracePointB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddAntiTrace(pntXTracePointA, pntXTracePointB, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
+            CEngineRef.AddTrace(lintStructureID, pntXTracePointA, pntXTracePointB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'add lines from the ground setup                    
-            Dim ulngXTraceAngleA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            Dim ulngXTraceAngleB As PointF
-            Dim ulngXTraceAngleC As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y)
-            ulngXTraceAngleA.Y = ulngXTraceAngleA.Y + star_X_Offset
-            CEngineRef.AddAntiTrace(ulngXTraceAngleA, ulngXTraceAngleC, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleA, ulngXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntXTraceAngleA As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            Dim pntXTraceAngleB As PointF
+            Dim pntXTraceAngleC As New PointF(start_ppntCorrectedPadLocation.X, start_ppntCorrectedPadLocation.Y)
+            pntXTraceAngleA.Y = pntXTraceAngleA.Y + start_X_Offset
+            CEngineRef.AddAntiTrace(pntXTraceAngleA, pntXTraceAngleC, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleA, pntXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
 
-            ulngXTraceAngleB = ulngXTracePointA
-            CEngineRef.AddAntiTrace(ulngXTraceAngleB, ulngXTraceAngleA, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleB, ulngXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleB = pntXTracePointA
+            CEngineRef.AddAntiTrace(pntXTraceAngleB, pntXTraceAngleA, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleB, pntXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
 
             '*************************************************************
             'Determine location of the ground below the upper signal pad
-            ulngXTraceAngleA = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
-            ulngXTraceAngleC = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y)
-            ulngXTraceAngleA.Y = ulngXTraceAngleA.Y + star_X_Offset
-            CEngineRef.AddAntiTrace(ulngXTraceAngleA, ulngXTraceAngleC, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleA, ulngXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleA = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y + lsngTraceYSpacing)
+            pntXTraceAngleC = New PointF(end_ppntCorrectedPadLocation.X, end_ppntCorrectedPadLocation.Y)
+            pntXTraceAngleA.Y = pntXTraceAngleA.Y + start_X_Offset
+            CEngineRef.AddAntiTrace(pntXTraceAngleA, pntXTraceAngleC, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleA, pntXTraceAngleC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-            ulngXTraceAngleB = ulngXTracePointB
-            CEngineRef.AddAntiTrace(ulngXTraceAngleB, ulngXTraceAngleA, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
-            CEngineRef.AddTrace(lintStructureID, ulngXTraceAngleB, ulngXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            pntXTraceAngleB = pntXTracePointB
+            CEngineRef.AddAntiTrace(pntXTraceAngleB, pntXTraceAngleA, lsngAntitraceWidth, lintLayerNumber, eTRACE_PEN_SHAPE.ROUND, False)
+            CEngineRef.AddTrace(lintStructureID, pntXTraceAngleB, pntXTraceAngleA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'Update the availably vertical space 
-            UpdateVerticalSpaceUsed_SE(ulngXTracePointA.Y, lsngStructureLineWidth, start_ppntCorrectedPadLocation.Y, leStyle2_3_SignalPadPlacement)
+            UpdateVerticalSpaceUsed_SE(pntXTracePointA.Y, lsngStructureLineWidth, start_ppntCorrectedPadLocation.Y, leStyle2_3_SignalPadPlacement)
             'Assign the structure layer to the pad so the pad doesn't get created
             Assign_LabelID_To_SignalPad_Single(CEngineRef.SignalPadList(a_intStartPadIndex).SignalID, _
                                                CEngineRef.SignalPadList(a_intEndPadIndex).SignalID, _
@@ -519,82 +519,82 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             ' pad at 45 degrees. Pad 1 legs go outward (start X minus, end X plus) and pad 2 legs
             ' go inward (start X plus, end X minus).
             Dim lsngVerticalLineLength As Single = CEngineRef.GetSquareDistanceFromS1(start_ppntCorrectedSignalPad1Location, start_ppntCorrectedSignalPad2Location, lsngStructureSpacing, lsngStructureLineWidth)
-            Dim lsngStructure_S1_Half As Single = (lsngStructureSpacing + lsngStructureLineWidth)
+            Dim lsngStructure_S1_Plus_W1 As Single = (lsngStructureSpacing + lsngStructureLineWidth)
 
 
             lsngTraceYSpacing = GetTraceYSpacing(CEngineRef.SignalPadList(a_intStartSigPad1Index).SignalID, lintLayerNumber, lsngStructureLineWidth, lsngStructureSpacing, 0, 0, 0, a_structure.Structure_MainType)
 
             'Start by determining the location of the ground outside of the actual structure.  
             'Then we can determine at what coordinate to begin the angled track
-            Dim lintYExtend As Single = CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance)
+            Dim lsngYExtend As Single = CEngineRef.GetAngledTraceDragBackDistance(CEngineRef.STYLE2_3_AngledTraceDistance)
             ' The Y spacing is negated unconditionally, so this routine always routes the pair on
             ' the BELOWGND side. That matches the placement passed to UpdateVerticalSpaceUsed_DIFF
             ' further down.
             lsngTraceYSpacing = -lsngTraceYSpacing
 
             'go down vertically from the signal pad and the amount of 'S1'
-            Dim lngTopMainTrace1PointA As New PointF(start_ppntCorrectedSignalPad1Location.X, start_ppntCorrectedSignalPad1Location.Y)
-            Dim lngTopMainTrace1PointB As New PointF(start_ppntCorrectedSignalPad1Location.X - lsngVerticalLineLength, start_ppntCorrectedSignalPad1Location.Y - lsngVerticalLineLength)
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTrace1PointA, lngTopMainTrace1PointB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTrace1PointA As New PointF(start_ppntCorrectedSignalPad1Location.X, start_ppntCorrectedSignalPad1Location.Y)
+            Dim pntTopMainTrace1PointB As New PointF(start_ppntCorrectedSignalPad1Location.X - lsngVerticalLineLength, start_ppntCorrectedSignalPad1Location.Y - lsngVerticalLineLength)
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTrace1PointA, pntTopMainTrace1PointB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
 
-            ' The vertical leg stops lintYExtend short of the horizontal run. The next segment
+            ' The vertical leg stops lsngYExtend short of the horizontal run. The next segment
             ' then cuts the corner by the same amount on both axes. For example, with an extend of
             ' 10 the corner becomes a 45 degree chamfer of 10 by 10.
-            Dim lngTopMainTrace1PointC As New PointF(lngTopMainTrace1PointB.X, lngTopMainTrace1PointA.Y + lsngTraceYSpacing + lintYExtend)
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTrace1PointB, lngTopMainTrace1PointC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTrace1PointC As New PointF(pntTopMainTrace1PointB.X, pntTopMainTrace1PointA.Y + lsngTraceYSpacing + lsngYExtend)
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTrace1PointB, pntTopMainTrace1PointC, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'add a trace to parallel to the signal trace - go left
-            Dim lngTopMainTraceOut1PointD As New PointF((start_ppntCorrectedSignalPad1Location.X - lsngVerticalLineLength) + lintYExtend, lngTopMainTrace1PointA.Y + lsngTraceYSpacing) ' this is rounting the top left corner
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTrace1PointC, lngTopMainTraceOut1PointD, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTraceOut1PointD As New PointF((start_ppntCorrectedSignalPad1Location.X - lsngVerticalLineLength) + lsngYExtend, pntTopMainTrace1PointA.Y + lsngTraceYSpacing) ' this is rounting the top left corner
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTrace1PointC, pntTopMainTraceOut1PointD, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'This routes the bottom left trace
-            Dim lngTopMainTraceOut1PointE As New PointF(end_ppntCorrectedSignalPad1Location.X + lsngVerticalLineLength - lintYExtend, lngTopMainTrace1PointA.Y + lsngTraceYSpacing)
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTraceOut1PointD, lngTopMainTraceOut1PointE, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTraceOut1PointE As New PointF(end_ppntCorrectedSignalPad1Location.X + lsngVerticalLineLength - lsngYExtend, pntTopMainTrace1PointA.Y + lsngTraceYSpacing)
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTraceOut1PointD, pntTopMainTraceOut1PointE, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
             'routing bottom right trace
-            Dim lngTopMainTraceOut1PointZ As New PointF(end_ppntCorrectedSignalPad1Location.X + lsngVerticalLineLength, lngTopMainTrace1PointC.Y)
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTraceOut1PointE, lngTopMainTraceOut1PointZ, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTraceOut1PointZ As New PointF(end_ppntCorrectedSignalPad1Location.X + lsngVerticalLineLength, pntTopMainTrace1PointC.Y)
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTraceOut1PointE, pntTopMainTraceOut1PointZ, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
             'routing bottom right trace
-            Dim lngTopMainTraceBottomRight_PointY As New PointF(end_ppntCorrectedSignalPad1Location.X + lsngVerticalLineLength, end_ppntCorrectedSignalPad1Location.Y - lsngVerticalLineLength)
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTraceOut1PointZ, lngTopMainTraceBottomRight_PointY, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTraceBottomRight_PointY As New PointF(end_ppntCorrectedSignalPad1Location.X + lsngVerticalLineLength, end_ppntCorrectedSignalPad1Location.Y - lsngVerticalLineLength)
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTraceOut1PointZ, pntTopMainTraceBottomRight_PointY, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'routing bottom right trace
-            Dim lngTopMainTraceReturnToOriginal As New PointF(end_ppntCorrectedSignalPad1Location.X, end_ppntCorrectedSignalPad1Location.Y)
-            CEngineRef.AddTrace(lintStructureID, lngTopMainTraceBottomRight_PointY, lngTopMainTraceReturnToOriginal, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntTopMainTraceReturnToOriginal As New PointF(end_ppntCorrectedSignalPad1Location.X, end_ppntCorrectedSignalPad1Location.Y)
+            CEngineRef.AddTrace(lintStructureID, pntTopMainTraceBottomRight_PointY, pntTopMainTraceReturnToOriginal, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             '******************************************
             'Routing Bottom Right to Bottom Left
             Dim lsng_SP2P_Delta As Single = CEngineRef.Get_Diff_Second_Trace_Delta_Point(lsngStructureSpacing, lsngStructureLineWidth, 0)
-            Dim lngLowerMainTrace2PointAA = New PointF(start_ppntCorrectedSignalPad2Location.X + lsngVerticalLineLength, start_ppntCorrectedSignalPad2Location.Y - lsngVerticalLineLength)
-            CEngineRef.AddTrace(lintStructureID, start_ppntCorrectedSignalPad2Location, lngLowerMainTrace2PointAA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntLowerMainTrace2PointAA = New PointF(start_ppntCorrectedSignalPad2Location.X + lsngVerticalLineLength, start_ppntCorrectedSignalPad2Location.Y - lsngVerticalLineLength)
+            CEngineRef.AddTrace(lintStructureID, start_ppntCorrectedSignalPad2Location, pntLowerMainTrace2PointAA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
             'change to y plus go up
-            Dim lngLowerMainTrace2PointAB = New PointF(lngLowerMainTrace2PointAA.X, lngTopMainTrace1PointC.Y - lsng_SP2P_Delta)
-            CEngineRef.AddTrace(lintStructureID, lngLowerMainTrace2PointAA, lngLowerMainTrace2PointAB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntLowerMainTrace2PointAB = New PointF(pntLowerMainTrace2PointAA.X, pntTopMainTrace1PointC.Y - lsng_SP2P_Delta)
+            CEngineRef.AddTrace(lintStructureID, pntLowerMainTrace2PointAA, pntLowerMainTrace2PointAB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'change to plus go to the left
-            Dim lngLowerMainTrace2PointBA = New PointF(lngTopMainTraceOut1PointD.X - lsng_SP2P_Delta, start_ppntCorrectedSignalPad2Location.Y + lsngTraceYSpacing - lsngStructure_S1_Half)
+            Dim pntLowerMainTrace2PointBA = New PointF(pntTopMainTraceOut1PointD.X - lsng_SP2P_Delta, start_ppntCorrectedSignalPad2Location.Y + lsngTraceYSpacing - lsngStructure_S1_Plus_W1)
             ' The horizontal run of pad 2 sits S1 + W1 below pad 2's trace line. When both pads
             ' share a Y, that centre pitch leaves an edge gap of S1 between the two W1-wide
             ' tracks. For example, W1 = 5 and S1 = 7 give a pitch of 12 and a gap of 7.
-            CEngineRef.AddTrace(lintStructureID, lngLowerMainTrace2PointAB, lngLowerMainTrace2PointBA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(lintStructureID, pntLowerMainTrace2PointAB, pntLowerMainTrace2PointBA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'add a trace across to the left to the end pad
-            Dim lngLowerMainTrace2PointBZ = New PointF(lngTopMainTraceOut1PointE.X + lsng_SP2P_Delta, start_ppntCorrectedSignalPad2Location.Y + lsngTraceYSpacing - lsngStructure_S1_Half)
-            CEngineRef.AddTrace(lintStructureID, lngLowerMainTrace2PointBA, lngLowerMainTrace2PointBZ, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntLowerMainTrace2PointBZ = New PointF(pntTopMainTraceOut1PointE.X + lsng_SP2P_Delta, start_ppntCorrectedSignalPad2Location.Y + lsngTraceYSpacing - lsngStructure_S1_Plus_W1)
+            CEngineRef.AddTrace(lintStructureID, pntLowerMainTrace2PointBA, pntLowerMainTrace2PointBZ, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'now at the top right pad corral - go vertically down
-            Dim lngLowerMainTrace2PointCA As New PointF(end_ppntCorrectedSignalPad2Location.X - lsngVerticalLineLength, lngTopMainTraceOut1PointZ.Y - lsng_SP2P_Delta)
-            CEngineRef.AddTrace(lintStructureID, lngLowerMainTrace2PointBZ, lngLowerMainTrace2PointCA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntLowerMainTrace2PointCA As New PointF(end_ppntCorrectedSignalPad2Location.X - lsngVerticalLineLength, pntTopMainTraceOut1PointZ.Y - lsng_SP2P_Delta)
+            CEngineRef.AddTrace(lintStructureID, pntLowerMainTrace2PointBZ, pntLowerMainTrace2PointCA, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim lngLowerMainTrace2PointCB As New PointF(lngLowerMainTrace2PointCA.X, end_ppntCorrectedSignalPad2Location.Y - lsngVerticalLineLength)
-            CEngineRef.AddTrace(lintStructureID, lngLowerMainTrace2PointCA, lngLowerMainTrace2PointCB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            Dim pntLowerMainTrace2PointCB As New PointF(pntLowerMainTrace2PointCA.X, end_ppntCorrectedSignalPad2Location.Y - lsngVerticalLineLength)
+            CEngineRef.AddTrace(lintStructureID, pntLowerMainTrace2PointCA, pntLowerMainTrace2PointCB, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             'got to the start of other pad.  Done.
-            CEngineRef.AddTrace(lintStructureID, lngLowerMainTrace2PointCB, end_ppntCorrectedSignalPad2Location, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
+            CEngineRef.AddTrace(lintStructureID, pntLowerMainTrace2PointCB, end_ppntCorrectedSignalPad2Location, lsngStructureLineWidth, lintLayerNumber, eTRACETYPE.STRUCTURE_TRACK)
 
             '****************************************
             'Update the availably vertical space 
-            UpdateVerticalSpaceUsed_DIFF(lngLowerMainTrace2PointBA.Y, lsngStructureLineWidth, start_ppntCorrectedSignalPad1Location.Y, eSTYLE2_3_SIGNALPLACEMENT.BELOWGND)
+            UpdateVerticalSpaceUsed_DIFF(pntLowerMainTrace2PointBA.Y, lsngStructureLineWidth, start_ppntCorrectedSignalPad1Location.Y, eSTYLE2_3_SIGNALPLACEMENT.BELOWGND)
 
             'Assign the structure layer to the pad so the pad doesn't get created
             Assign_LabelID_To_SignalPad_Pair(CEngineRef.SignalPadList(a_intStartSigPad1Index).SignalID,
