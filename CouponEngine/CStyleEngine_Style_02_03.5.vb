@@ -38,7 +38,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim LeftTopLaunchX As Single = LaunchPad1CenterPoint.X
             Dim RightTopLaunchX As Single = LaunchPad2CenterPoint.X
 
-            Dim sqrdistanceFOMO1 As Single = _CEngineRef.GetSquareDistanceFromO1(LaunchPad1CenterPoint, LaunchPad2CenterPoint, sngO1)
+            Dim sqrdistanceFromO1 As Single = _CEngineRef.GetSquareDistanceFromO1(LaunchPad1CenterPoint, LaunchPad2CenterPoint, sngO1)
             Dim sqrdistance As Single = sngO1
 
             Dim sngVerticalTraceSpacing As Single = GetTraceYSpacing(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, intSignalLayer1, sngW1, 0, sngO1, 0, 0, a_structure.Structure_MainType)
@@ -54,7 +54,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             ' The first leg is a 45 degree diagonal, with X and Y moving by the same amount. Pad 1
             ' goes left and pad 2 goes right, so the two legs spread apart before turning toward
             ' the run.
-            Dim BLR1_P0 As New PointF(LaunchPad1CenterPoint.X - sqrdistanceFOMO1, LaunchPad1CenterPoint.Y - sqrdistanceFOMO1)
+            Dim BLR1_P0 As New PointF(LaunchPad1CenterPoint.X - sqrdistanceFromO1, LaunchPad1CenterPoint.Y - sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR1_PnA, BLR1_P0, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             ' P1 repeats P0 so the vertical leg starts exactly where the diagonal ends.
@@ -71,17 +71,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
             ' The run is horizontal only when launch and receive pads share a Y, since its two
             ' ends take Y from different pads.
-            Dim BLR1_P3 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFOMO1 - objAngleTraceDBDist, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing)
+            Dim BLR1_P3 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFromO1 - objAngleTraceDBDist, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing)
             _CEngineRef.AddTrace(intStructureID, BLR1_P2B, BLR1_P3, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             ' This mirrors the launch corner: the run ends the drag-back distance short, and this
             ' segment climbs back toward the pad at 45 degrees.
-            Dim BLR1_P4 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFOMO1, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing + objAngleTraceDBDist)
+            Dim BLR1_P4 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFromO1, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing + objAngleTraceDBDist)
             _CEngineRef.AddTrace(intStructureID, BLR1_P3, BLR1_P4, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             ' The last diagonal mirrors the first, returning to the receive pad centre from the
             ' right.
-            Dim BLR1_P5 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFOMO1, ReceivePad1CenterPoint.Y - sqrdistanceFOMO1)
+            Dim BLR1_P5 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFromO1, ReceivePad1CenterPoint.Y - sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR1_P4, BLR1_P5, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             ' The chain ends on the receive pad centre, as it began on the launch pad centre.
@@ -94,7 +94,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim sngDiffBisideTraceDelta As Single = _CEngineRef.Get_Diff_Second_Trace_Delta_Point(0, sngW1, sngO1)
             'Target Pad Section (diff)
             Dim BLR2_PnA As New PointF(LaunchPad2CenterPoint.X, LaunchPad2CenterPoint.Y)
-            Dim BLR2_P0 As New PointF(LaunchPad2CenterPoint.X + sqrdistanceFOMO1, LaunchPad2CenterPoint.Y - sqrdistanceFOMO1)
+            Dim BLR2_P0 As New PointF(LaunchPad2CenterPoint.X + sqrdistanceFromO1, LaunchPad2CenterPoint.Y - sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR2_PnA, BLR2_P0, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             Dim BLR2_P1 As New PointF(BLR2_P0.X, BLR2_P0.Y)
@@ -111,10 +111,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             _CEngineRef.AddTrace(intStructureID, BLR2_P3, BLR2_P4, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             ' At the receive end pad 2 steps left by the same amount, mirroring the launch end.
-            Dim BLR2_P5 As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFOMO1, BLR1_P4.Y - sngDiffBisideTraceDelta)
+            Dim BLR2_P5 As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFromO1, BLR1_P4.Y - sngDiffBisideTraceDelta)
             _CEngineRef.AddTrace(intStructureID, BLR2_P4, BLR2_P5, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim BLR2_P0B As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFOMO1, ReceivePad2CenterPoint.Y - sqrdistanceFOMO1)
+            Dim BLR2_P0B As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFromO1, ReceivePad2CenterPoint.Y - sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR2_P5, BLR2_P0B, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             Dim BLR2_PnAB As PointF = ReceivePad2CenterPoint
@@ -156,7 +156,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim LeftTopLaunchX As Single = LaunchPad1CenterPoint.X
             Dim RightTopLaunchX As Single = LaunchPad2CenterPoint.X
 
-            Dim sqrdistanceFOMO1 As Single = _CEngineRef.GetSquareDistanceFromO1(LaunchPad1CenterPoint, LaunchPad2CenterPoint, sngO1)
+            Dim sqrdistanceFromO1 As Single = _CEngineRef.GetSquareDistanceFromO1(LaunchPad1CenterPoint, LaunchPad2CenterPoint, sngO1)
             Dim sqrdistance As Single = sngO1
 
             Dim sngVerticalTraceSpacing As Single = GetTraceYSpacing(_CEngineRef.SignalPadList(a_intStartSignalPad1Index).SignalID, intSignalLayer1, sngW1, 0, sngO1, 0, 0, a_structure.Structure_MainType)
@@ -166,7 +166,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim BLR1_PnA As New PointF(LaunchPad1CenterPoint.X, LaunchPad1CenterPoint.Y)
             ' Above the ground the row grows toward larger Y, so the spacing keeps its sign and
             ' every Y offset is flipped relative to the below case.
-            Dim BLR1_P0 As New PointF(LaunchPad1CenterPoint.X - sqrdistanceFOMO1, LaunchPad1CenterPoint.Y + sqrdistanceFOMO1)
+            Dim BLR1_P0 As New PointF(LaunchPad1CenterPoint.X - sqrdistanceFromO1, LaunchPad1CenterPoint.Y + sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR1_PnA, BLR1_P0, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             Dim BLR1_P1 As New PointF(BLR1_P0.X, BLR1_P0.Y)
@@ -178,13 +178,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim BLR1_P2B As New PointF(BLR1_P0.X + objAngleTraceDBDist, LaunchPad1CenterPoint.Y + sngVerticalTraceSpacing)
             _CEngineRef.AddTrace(intStructureID, BLR1_P2, BLR1_P2B, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim BLR1_P3 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFOMO1 - objAngleTraceDBDist, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing)
+            Dim BLR1_P3 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFromO1 - objAngleTraceDBDist, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing)
             _CEngineRef.AddTrace(intStructureID, BLR1_P2B, BLR1_P3, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim BLR1_P4 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFOMO1, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing - objAngleTraceDBDist)
+            Dim BLR1_P4 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFromO1, ReceivePad1CenterPoint.Y + sngVerticalTraceSpacing - objAngleTraceDBDist)
             _CEngineRef.AddTrace(intStructureID, BLR1_P3, BLR1_P4, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim BLR1_P5 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFOMO1, ReceivePad1CenterPoint.Y + sqrdistanceFOMO1)
+            Dim BLR1_P5 As New PointF(ReceivePad1CenterPoint.X + sqrdistanceFromO1, ReceivePad1CenterPoint.Y + sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR1_P4, BLR1_P5, sngW1, intSignalLayer1, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             Dim BLR1_P0B As PointF = ReceivePad1CenterPoint
@@ -194,7 +194,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim sngDiffBisideTraceDelta As Single = _CEngineRef.Get_Diff_Second_Trace_Delta_Point(0, sngW1, sngO1)
             'Target Pad Section (diff)
             Dim BLR2_PnA As New PointF(LaunchPad2CenterPoint.X, LaunchPad2CenterPoint.Y)
-            Dim BLR2_P0 As New PointF(LaunchPad2CenterPoint.X + sqrdistanceFOMO1, LaunchPad2CenterPoint.Y + sqrdistanceFOMO1)
+            Dim BLR2_P0 As New PointF(LaunchPad2CenterPoint.X + sqrdistanceFromO1, LaunchPad2CenterPoint.Y + sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR2_PnA, BLR2_P0, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             Dim BLR2_P1 As New PointF(BLR2_P0.X, BLR2_P0.Y)
@@ -207,10 +207,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim BLR2_P4 As New PointF(BLR1_P3.X + sngDiffBisideTraceDelta, ReceivePad2CenterPoint.Y + sngVerticalTraceSpacing + sngO1)
             _CEngineRef.AddTrace(intStructureID, BLR2_P3, BLR2_P4, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim BLR2_P5 As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFOMO1, BLR1_P4.Y + sngDiffBisideTraceDelta)
+            Dim BLR2_P5 As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFromO1, BLR1_P4.Y + sngDiffBisideTraceDelta)
             _CEngineRef.AddTrace(intStructureID, BLR2_P4, BLR2_P5, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
-            Dim BLR2_P0B As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFOMO1, ReceivePad2CenterPoint.Y + sqrdistanceFOMO1)
+            Dim BLR2_P0B As New PointF(ReceivePad2CenterPoint.X - sqrdistanceFromO1, ReceivePad2CenterPoint.Y + sqrdistanceFromO1)
             _CEngineRef.AddTrace(intStructureID, BLR2_P5, BLR2_P0B, sngW1, intSignalLayer2, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
             Dim BLR2_PnAB As PointF = ReceivePad2CenterPoint
@@ -429,7 +429,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
         End If
 
 
-        Dim intLayerIndex As Integer = 0
+        Dim intPadIndex As Integer = 0
         Dim k As Integer
         ' Add all trace widths for column that has structures assigned to it.
         For i = intFirstStackLayer To intTargetLayer ' Loop through each Signal layer (For example, RGB or RGBT or RGBTB or RGB B)
@@ -438,11 +438,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             For k = LR_PadIDs_Struct.LastPadID To LR_PadIDs_Struct.FirstPadID + 2 Step -2 ' Go through all signal pad with same Signal ID but opposite layer
 
                 ' Find the pad on layer specified in i and loop through all signal leads until we have the same SignalID
-                For intLayerIndex = 0 To _CEngineRef.SignalPadList.Count - 1
+                For intPadIndex = 0 To _CEngineRef.SignalPadList.Count - 1
                     ' StructureID > 0 skips unassigned pads and pads carrying the negative
                     ' off-layer marker.
-                    If (_CEngineRef.SignalPadList(intLayerIndex).PadLayer = i AndAlso _CEngineRef.SignalPadList(intLayerIndex).SignalID = k AndAlso _CEngineRef.SignalPadList(intLayerIndex).StructureID > 0) Then
-                        Dim intTempStructureIndex As Integer = Get_Structure_Index(_CEngineRef.SignalPadList(intLayerIndex).StructureID)
+                    If (_CEngineRef.SignalPadList(intPadIndex).PadLayer = i AndAlso _CEngineRef.SignalPadList(intPadIndex).SignalID = k AndAlso _CEngineRef.SignalPadList(intPadIndex).StructureID > 0) Then
+                        Dim intTempStructureIndex As Integer = Get_Structure_Index(_CEngineRef.SignalPadList(intPadIndex).StructureID)
 
                         sngW1 = _CEngineRef.ImpStructuresRef.StructuresUsedList(intTempStructureIndex).Structure_W1
                         sngS1 = _CEngineRef.ImpStructuresRef.StructuresUsedList(intTempStructureIndex).Structure_S1
@@ -488,7 +488,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                         End If
 
                     End If
-                Next intLayerIndex
+                Next intPadIndex
 
             Next k
         Next i
@@ -503,7 +503,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
     ''' </summary>
     Private Function NumberOfstructuresAssignedOnRowOfPads(intTargetPadSignalID, intTargetLayer)
 
-        Dim intLayerIndex As Integer = 0
+        Dim intPadIndex As Integer = 0
         Dim intStructureCount As Integer = 0
         Dim intPreviousStructureID As Integer = 0
         Dim intParallelPadSignalID As Integer = 0
@@ -536,16 +536,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             For intParallelPadSignalID = LR_PadIDs_Struct.LastPadID To intTargetPadSignalID + 2 Step -2
                 ' Look through every signal pad (Target Pad Signal ID) on Layer i in order to find a trace.  Once it has been determined that a structure
                 ' has been assigned to the same column for a specific layer the search is stopped since only one structure can be assigned to
-                For intLayerIndex = 0 To _CEngineRef.SignalPadList.Count - 1
+                For intPadIndex = 0 To _CEngineRef.SignalPadList.Count - 1
                     ' The check against the previous structure ID keeps one structure spread over
                     ' adjacent columns from being counted twice in a row. Exit For stops at the
                     ' first matching pad, so each column and layer adds at most one.
-                    If (_CEngineRef.SignalPadList(intLayerIndex).PadLayer = i AndAlso _CEngineRef.SignalPadList(intLayerIndex).SignalID = intParallelPadSignalID AndAlso _CEngineRef.SignalPadList(intLayerIndex).StructureID > 0 AndAlso _CEngineRef.SignalPadList(intLayerIndex).StructureID <> intPreviousStructureID) Then
+                    If (_CEngineRef.SignalPadList(intPadIndex).PadLayer = i AndAlso _CEngineRef.SignalPadList(intPadIndex).SignalID = intParallelPadSignalID AndAlso _CEngineRef.SignalPadList(intPadIndex).StructureID > 0 AndAlso _CEngineRef.SignalPadList(intPadIndex).StructureID <> intPreviousStructureID) Then
                         intStructureCount = intStructureCount + 1
-                        intPreviousStructureID = _CEngineRef.SignalPadList(intLayerIndex).StructureID
+                        intPreviousStructureID = _CEngineRef.SignalPadList(intPadIndex).StructureID
                         Exit For
                     End If
-                Next intLayerIndex
+                Next intPadIndex
             Next intParallelPadSignalID
         Next i
 
