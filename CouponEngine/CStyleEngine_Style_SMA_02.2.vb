@@ -6,7 +6,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ''' otherwise. The first signal pin moves on to where the next structure starts.
     ''' </summary>
     Private Sub Generate_SMA2_SingleEndedCoplanarWaveguideStructure(ByRef a_intSignalID As Integer, ByRef a_intGroundID As Integer, ByRef a_intStructureIndex As Integer, ByRef a_pntFirstSignalPin As PointF, ByRef a_intLayerIndex As Integer)
-        Dim sngProbeSamtec_Rotation As Single = 0
+        Dim sngStructureLeftExtent_X As Single = 0
         Dim sngUnitsConversionFactor As Single = GetUnitsConversionFactor()
         ' The caller's point is shifted by footprint entry 0 on every call, scaled to the current
         ' units. It becomes the port 1 center and also the anchor for the labels.
@@ -27,10 +27,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim pntPinGnd3Port2 As New PointF(pntSMAPort2Center.X + CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.X * sngUnitsConversionFactor, pntSMAPort2Center.Y + CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.Y * sngUnitsConversionFactor)
         Dim pntPinGnd4Port2 As New PointF(pntSMAPort2Center.X + CEngineRef.Probe.ProbeFootPrintArray_SMA(4).Position.X * sngUnitsConversionFactor, pntSMAPort2Center.Y + CEngineRef.Probe.ProbeFootPrintArray_SMA(4).Position.Y * sngUnitsConversionFactor)
 
-        ' This holds an X coordinate, not an angle: the left edge of the port 1 ground pin 1 pad
-        ' (its center minus half the pad size). The label calls below receive it as a whole number
-        ' at the text and unrounded at the arrow.
-        sngProbeSamtec_Rotation = pntPinGnd1Port1.X - CEngineRef.STYLE_SMA2_Ground_Pad_Size / 2
+        ' The left edge of the port 1 ground pin 1 pad (its center minus half the pad size). The
+        ' label calls below receive it as a whole number at the text and unrounded at the arrow.
+        sngStructureLeftExtent_X = pntPinGnd1Port1.X - CEngineRef.STYLE_SMA2_Ground_Pad_Size / 2
 
         ' Extents are taken from all eight ground pin positions, even when only four of those pads
         ' are drawn.
@@ -40,7 +39,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim sngStructure_W1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_W1
         Dim sngStructure_D1 As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_D1
         ' The clearance width is W1 plus D1 on each side. For example W1 = 5 and D1 = 3 give 11.
-        Dim sngTraceWidth As Single = sngStructure_W1 + (sngStructure_D1 * 2)
+        Dim sngAntiTraceWidth As Single = sngStructure_W1 + (sngStructure_D1 * 2)
 
         ' The drill start and end layers are read once and shared by every hole in this structure.
         Dim structHoleDrillRule As MConstants_MISC.structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
@@ -50,14 +49,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
         If a_intStructureIndex = intFirstStructureIndex Then bolIsFirstStructureInCouponFlow = True Else bolIsFirstStructureInCouponFlow = False
 
-        Dim intNetType_Port1 As Integer
+        Dim intNetNumber_Port1 As Integer
         ' On the structure's own signal layer the ports carry the structure ID as their net. On
         ' any other layer they get -1000 minus the ID, so ID 7 becomes -1007 and never matches the
         ' structure net.
         If CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = intLayerNumber Then
-            intNetType_Port1 = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
+            intNetNumber_Port1 = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
         Else
-            intNetType_Port1 = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
+            intNetNumber_Port1 = -1000 - CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
         End If
 
         ' Round anti-pads, sized as the signal pad plus the anti-pad allowance, are added on every
@@ -68,8 +67,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             CEngineRef.Add_AntiPad(pntSMAPort2Center, MConstants_MISC.eSHAPE.ROUND, a_intSignalID + 1, CEngineRef.STYLE_SMA2_Signal_Pad_Size + CEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size, intLayerNumber)
         End If
 
-        CEngineRef.AddPad_Signal(intNetType_Port1, a_intSignalID, pntSMAPort1Center, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE_SMA2_Signal_Pad_Size, intLayerNumber)
-        CEngineRef.AddPad_Signal(intNetType_Port1, a_intSignalID + 1, pntSMAPort2Center, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE_SMA2_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intNetNumber_Port1, a_intSignalID, pntSMAPort1Center, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE_SMA2_Signal_Pad_Size, intLayerNumber)
+        CEngineRef.AddPad_Signal(intNetNumber_Port1, a_intSignalID + 1, pntSMAPort2Center, MConstants_MISC.eSHAPE.ROUND, CEngineRef.STYLE_SMA2_Signal_Pad_Size, intLayerNumber)
         ' Two IDs are consumed, one for each port.
         a_intSignalID += 2
 
@@ -144,7 +143,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             ' around the narrower W1 track.
             If CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
                 Dim intStructureID As Integer = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
-                CEngineRef.AddAntiTrace(pntSMAPort1Center, pntSMAPort2Center, sngTraceWidth, intLayerNumber, MConstants_MISC.eTRACE_PEN_SHAPE.ROUND, False)
+                CEngineRef.AddAntiTrace(pntSMAPort1Center, pntSMAPort2Center, sngAntiTraceWidth, intLayerNumber, MConstants_MISC.eTRACE_PEN_SHAPE.ROUND, False)
                 CEngineRef.AddTrace(intStructureID, pntSMAPort1Center, pntSMAPort2Center, sngStructure_W1, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
         End If
@@ -153,11 +152,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             'Write down Single-Ended Impedance Value
 
             Dim strImpedanceText As String = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
-            ' The value returned here is used as the X position of the arrow, so it must be a
-            ' coordinate and not a width.
-            Dim sngStringLength As Single = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText, intNetType_Port1, CInt(sngProbeSamtec_Rotation))
+            ' The value returned here is used as the X position of the arrow.
+            Dim sngTextRightExtent As Single = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText, intNetNumber_Port1, CInt(sngStructureLeftExtent_X))
             Dim strSymbol As String = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStringLength, a_pntFirstSignalPin.Y), strSymbol, intNetType_Port1, sngProbeSamtec_Rotation, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, a_pntFirstSignalPin.Y), strSymbol, intNetNumber_Port1, sngStructureLeftExtent_X, intLayerNumber)
         End If
         If CEngineRef.AllText_On_LowerSurfaceLayer_On AndAlso intLayerNumber = CEngineRef.StackupRef.LastLayerNumber() Then
             'Write down Single-Ended Impedance Value
@@ -165,9 +163,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             Dim strImpedanceText As String = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
             ' The lower surface uses the reversed text generator so the label reads correctly from
             ' the bottom side.
-            Dim sngStringLength As Single = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText, intNetType_Port1, CInt(sngProbeSamtec_Rotation))
+            Dim sngTextRightExtent As Single = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText, intNetNumber_Port1, CInt(sngStructureLeftExtent_X))
             Dim strSymbol As String = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStringLength, a_pntFirstSignalPin.Y), strSymbol, intNetType_Port1, sngProbeSamtec_Rotation, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, a_pntFirstSignalPin.Y), strSymbol, intNetNumber_Port1, sngStructureLeftExtent_X, intLayerNumber)
         End If
         ' X stays on the port 1 column, and the next call adds footprint entry 0 on top of it
         ' again.

@@ -18,7 +18,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
                                                        ByRef a_intStructureIndex As Integer,
                                                        ByRef a_pntFirstSignalPin As PointF,
                                                        ByRef a_intLayerIndex As Integer)
-        Dim sngDrawing_Text_Height As Single = 0.0#
+        Dim sngStructureLeftExtent_X As Single = 0.0#
         Dim blnIsFirstStructure As Boolean = False
         Dim intFirstStructure_Match As Integer
         ' Only the first structure allowed on this layer gets the full ground set when
@@ -34,20 +34,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         ' TraceLength are used unscaled, so they must already be in drawing units.
         Dim _sngUnitsConversion As Single = GetUnitsConversionFactor()
 
-        Dim sngY_Differential As Single
-        Dim sngX_Differential As Single
+        Dim sngDistanceY As Single
+        Dim sngLegSpacing As Single
 
         ' Both branches add the absolute X offsets of footprint entries 1 and 3. This X-based sum
         ' is then used as the vertical gap between the two legs (pnt_A to pnt_A1).
         If CEngineRef.STYLE_SMA2_Intermediate_Signal_Pads Then
-            sngX_Differential = (Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.X * _sngUnitsConversion) +
+            sngLegSpacing = (Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.X * _sngUnitsConversion) +
                                 Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.X * _sngUnitsConversion))
         Else
-            sngX_Differential = (Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.X * _sngUnitsConversion) +
+            sngLegSpacing = (Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.X * _sngUnitsConversion) +
                                 Math.Abs(CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.X * _sngUnitsConversion))
             ' Without intermediate pads the gap is doubled. For example, entry X values of -0.05
             ' and 0.05 with a factor of 1000 give 100, which becomes 200.
-            sngX_Differential = sngX_Differential * 2
+            sngLegSpacing = sngLegSpacing * 2
         End If
 
         'From the PCB start point, move each reference to the start of the probe footprint array
@@ -59,9 +59,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim pnt_A As New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y)
         Dim pnt_B As New PointF(pnt_A.X + CEngineRef.STYLE_SMA2_TraceLength, pnt_A.Y)
 
-        ' Leg two sits directly below leg one, shifted down by sngX_Differential with the same X
+        ' Leg two sits directly below leg one, shifted down by sngLegSpacing with the same X
         ' and length.
-        Dim pnt_A1 As New PointF(pnt_A.X, a_pntFirstSignalPin.Y + sngX_Differential)
+        Dim pnt_A1 As New PointF(pnt_A.X, a_pntFirstSignalPin.Y + sngLegSpacing)
         Dim pnt_B1 As New PointF(pnt_A1.X + CEngineRef.STYLE_SMA2_TraceLength, pnt_A1.Y)
 
         'Construct Ground pad points
@@ -127,8 +127,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         pnt_PadstackB1_4.Y = pnt_B1.Y + (CEngineRef.Probe.ProbeFootPrintArray_SMA(4).Position.Y * _sngUnitsConversion)
 
         ' This is the X of the left edge of ground pad A_1, for example 120 - 30 / 2 = 105. It is
-        ' later passed as the text height.
-        sngDrawing_Text_Height = pnt_PadstackA_1.X - (CEngineRef.STYLE_SMA2_Ground_Pad_Size / 2)
+        ' later passed to the text routines as the structure's left extent.
+        sngStructureLeftExtent_X = pnt_PadstackA_1.X - (CEngineRef.STYLE_SMA2_Ground_Pad_Size / 2)
 
         'Need to calculate DetermineExtentOfStructure_OutsideCoupon before calling AddAntipad
         'Determine the location of last structure in the X direction so Y dimension offset may be calculated
@@ -146,7 +146,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim sngStructureTrace_Space As Single = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_S1
         ' This is the Y midway between the two legs, for example 500 + 200 / 2 = 600. The escape
         ' traces are centred on it.
-        Dim sngStructureTrace_YPosition_Centered As Single = pnt_A.Y + (sngX_Differential / 2)
+        Dim sngStructureTrace_YPosition_Centered As Single = pnt_A.Y + (sngLegSpacing / 2)
 
         'get hole start/end layer data
         Dim hdata As MConstants_MISC.structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
@@ -398,7 +398,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
                                                             (sngTotalTraceWidth / 2)
                 ' This is the vertical drop from leg one to its escape line, for example 594 - 500
                 ' = 94. Leg two rises by the same amount (700 - 606 = 94), because both legs sit
-                ' sngX_Differential / 2 from the centre. If W + S exceeds sngX_Differential, the
+                ' sngLegSpacing / 2 from the centre. If W + S exceeds sngLegSpacing, the
                 ' stub turns negative and the escape lines lie outside the legs.
                 Dim sngEscapeY_Stub As Single = sngEscapeY_TopOfEscape - pnt_A.Y
                 ' This is the horizontal offset of ground pad 2 from the signal pad, which is
@@ -459,37 +459,37 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         ' Upper-surface text is drawn only on the first layer number. The label always describes
         ' SignalLayer1, even though this layer may not be that signal layer.
         If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intLayerNum_Passed = CEngineRef.StackupRef.FirstLayerNumber() Then
-            Dim strDataString As String
-            Dim sngStarting_X_Position_End As Single
+            Dim strImpedanceText As String
+            Dim sngTextRightExtent As Single
 
-            strDataString = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
+            strImpedanceText = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
             ' The text and arrow are placed at a_pntFirstSignalPin, which still equals pnt_A here.
-            ' They must stay ahead of the point update below. CInt rounds the height to the
+            ' They must stay ahead of the point update below. CInt rounds the left extent to the
             ' nearest integer, with halves going to even.
-            sngStarting_X_Position_End = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strDataString,
-                                                                    intStructureID_Negative, CInt(sngDrawing_Text_Height))
+            sngTextRightExtent = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText,
+                                                                    intStructureID_Negative, CInt(sngStructureLeftExtent_X))
             ' The arrow begins at the X that the text routine returns as the end of the label, on
             ' the same Y.
             Dim strArrowSymbol As String = "->"
 
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStarting_X_Position_End, a_pntFirstSignalPin.Y), strArrowSymbol, intStructureID_Negative,
-                                                    sngDrawing_Text_Height, intLayerNum_Passed)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, a_pntFirstSignalPin.Y), strArrowSymbol, intStructureID_Negative,
+                                                    sngStructureLeftExtent_X, intLayerNum_Passed)
         End If
 
         ' Lower-surface text is drawn only on the last layer number. It uses the reversed text
         ' routine but the same label, the same start point and the same arrow placement.
         If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intLayerNum_Passed = CEngineRef.StackupRef.LastLayerNumber() Then
-            Dim strDataString As String
-            Dim sngStarting_X_Position_End As Single
+            Dim strImpedanceText As String
+            Dim sngTextRightExtent As Single
 
-            strDataString = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
-            sngStarting_X_Position_End = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y),
-                                                                            strDataString, intStructureID_Negative, CInt(sngDrawing_Text_Height))
+            strImpedanceText = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
+            sngTextRightExtent = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y),
+                                                                            strImpedanceText, intStructureID_Negative, CInt(sngStructureLeftExtent_X))
 
             Dim strArrowSymbol As String = "->"
 
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngStarting_X_Position_End, a_pntFirstSignalPin.Y), strArrowSymbol, intStructureID_Negative,
-                                                            sngDrawing_Text_Height, intLayerNum_Passed)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextRightExtent, a_pntFirstSignalPin.Y), strArrowSymbol, intStructureID_Negative,
+                                                            sngStructureLeftExtent_X, intLayerNum_Passed)
         End If
 
         'Calculate the ending location to increment the drawing for the next structure
@@ -501,11 +501,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             ' pads) or four times it (otherwise). For example, a Y of 0.05 with a factor of 1000
             ' gives a step of 100 or 200. X is left at pnt_A.X, which already includes entry 0's
             ' offset, and the next call adds that offset again.
-            sngY_Differential = (CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.Y * 2 * _sngUnitsConversion)
-            a_pntFirstSignalPin.Y = pnt_A1.Y + sngY_Differential
+            sngDistanceY = (CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.Y * 2 * _sngUnitsConversion)
+            a_pntFirstSignalPin.Y = pnt_A1.Y + sngDistanceY
         Else
-            sngY_Differential = (CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.Y * 4 * _sngUnitsConversion)
-            a_pntFirstSignalPin.Y = pnt_A1.Y + sngY_Differential
+            sngDistanceY = (CEngineRef.Probe.ProbeFootPrintArray_SMA(1).Position.Y * 4 * _sngUnitsConversion)
+            a_pntFirstSignalPin.Y = pnt_A1.Y + sngDistanceY
         End If
 
         If pnt_PadstackA1_1.Y > _sngLastStructureYExtent Then

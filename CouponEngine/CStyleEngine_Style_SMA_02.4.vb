@@ -9,7 +9,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ''' are only read.
     ''' </summary>
     Private Sub Generate_SMA2_BroadsideStructure(ByRef a_intSignalID As Integer, ByRef a_intGroundID As Integer, ByRef a_intStructureIndex As Integer, ByRef a_pntFirstSignalPin As PointF, ByRef a_intLayerIndex As Integer)
-        Dim sngTextOffset As Single = 0
+        Dim sngStructureLeftExtent_X As Single = 0
         Dim blnFirstStructure As Boolean = False
         ' Only the first structure allowed on this layer keeps the fuller ground set when
         ' intermediate signal pads are on. Every later one gets fewer ground pads and holes.
@@ -61,8 +61,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim pntGnd4_2 As New PointF(pntSignal4.X + CEngineRef.Probe.ProbeFootPrintArray_SMA(2).Position.X * sngUnits, pntSignal4.Y + CEngineRef.Probe.ProbeFootPrintArray_SMA(2).Position.Y * sngUnits)
         Dim pntGnd4_3 As New PointF(pntSignal4.X + CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.X * sngUnits, pntSignal4.Y + CEngineRef.Probe.ProbeFootPrintArray_SMA(3).Position.Y * sngUnits)
         Dim pntGnd4_4 As New PointF(pntSignal4.X + CEngineRef.Probe.ProbeFootPrintArray_SMA(4).Position.X * sngUnits, pntSignal4.Y + CEngineRef.Probe.ProbeFootPrintArray_SMA(4).Position.Y * sngUnits)
-        ' Left edge of the first ground pad, used as the X offset for the label text.
-        sngTextOffset = pntGnd1_1.X - CEngineRef.STYLE_SMA2_Ground_Pad_Size / 2.0F
+        ' Left edge of the first ground pad, which the label text must not reach.
+        sngStructureLeftExtent_X = pntGnd1_1.X - CEngineRef.STYLE_SMA2_Ground_Pad_Size / 2.0F
         ' Only the upper row's ground positions are passed here.
         DetermineExtentOfStructure_OutsideCoupon(pntGnd1_1, pntGnd1_2, pntGnd1_3, pntGnd1_4, pntGnd2_1, pntGnd2_2, pntGnd2_3, pntGnd2_4)
         Dim intLayerNumber As Integer = CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber
@@ -309,17 +309,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         ' reversed text routine.
         If CEngineRef.AllText_On_UpperSurfaceLayer_On AndAlso intLayerNumber = CEngineRef.StackupRef.FirstLayerNumber() Then
             Dim strImpedance As String = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
-            ' CInt rounds the offset to the nearest whole number with ties to even, so 0.35
+            ' CInt rounds the left extent to the nearest whole number with ties to even, so 0.35
             ' becomes 0 and 2.5 becomes 2. The arrow call receives the unrounded Single.
-            Dim sngTextEndX As Single = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedance, intStructureID, CInt(sngTextOffset))
+            Dim sngTextEndX As Single = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedance, intStructureID, CInt(sngStructureLeftExtent_X))
             Dim strArrow As String = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextEndX, a_pntFirstSignalPin.Y), strArrow, intStructureID, sngTextOffset, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextEndX, a_pntFirstSignalPin.Y), strArrow, intStructureID, sngStructureLeftExtent_X, intLayerNumber)
         End If
         If CEngineRef.AllText_On_LowerSurfaceLayer_On AndAlso intLayerNumber = CEngineRef.StackupRef.LastLayerNumber() Then
             Dim strImpedance As String = GenerateImpedanceString(a_intStructureIndex, CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
-            Dim sngTextEndX As Single = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedance, intStructureID, CInt(sngTextOffset))
+            Dim sngTextEndX As Single = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedance, intStructureID, CInt(sngStructureLeftExtent_X))
             Dim strArrow As String = "->"
-            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextEndX, a_pntFirstSignalPin.Y), strArrow, intStructureID, sngTextOffset, intLayerNumber)
+            GenerateGerberStringLines_ArrowSymbol(New PointF(sngTextEndX, a_pntFirstSignalPin.Y), strArrow, intStructureID, sngStructureLeftExtent_X, intLayerNumber)
         End If
 
         ' Sets the origin for the next structure. X keeps the entry-0 offset added above, so

@@ -16,7 +16,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ''' returns the right-most X reached by any stroke. Empty text adds a string with no lines and
     ''' returns 0.
     ''' </summary>
-    Public Function GenerateGerberStringLines(ByVal ppntOriginPoint As PointF, ByVal pstrText As String, ByVal pintStructID As Integer, ByVal psngStructureLeftExtent_X As Integer) As Single
+    Public Function GenerateGerberStringLines(ByVal ppntOriginPoint As PointF, ByVal pstrText As String, ByVal pintStructID As Integer, ByVal pintStructureLeftExtent_X As Integer) As Single
 
         Dim locLayerNum As Integer = Me._cEngineRef.StackupRef.FirstLayerNumber
 
@@ -35,7 +35,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         ' Only the height of this size is used, to centre the text vertically on the origin point.
         charStringSize = Me.CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize, Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing)
 
-        Dim NoOffsetX As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         ' Read before AddGerberString_And_Lines below, so it is one more than the number of
         ' strings held at this moment.
         Dim intNextGerberStringBufferNum As Integer = Me.CEngineRef.GerberStringList.Count + 1
@@ -49,7 +49,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
             ' Each character starts a fixed step further right, whatever its glyph width. With
             ' size 50 and extra spacing 10, the character at index 2 starts at 120.
-            NoOffsetX = (Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize + Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing) * intCharTxtNum
+            sngCharOffsetX = (Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize + Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing) * intCharTxtNum
 
             ' The line objects from the font are changed in place and then kept in
             ' listMeasuringLine. No copy is made here.
@@ -66,12 +66,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
                 TxtLine.EndPoint = New PointF(sngEndPosX_Scaled, sngEndPosY_Scaled)
 
                 '2. Adjust the position relative to the origin point
-                Dim sngStartPosX_Final As Single = TxtLine.StartPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + NoOffsetX
+                Dim sngStartPosX_Final As Single = TxtLine.StartPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + sngCharOffsetX
                 ' Subtracting half the string height makes ppntOriginPoint.Y the vertical centre
                 ' of the text, not its baseline.
                 Dim sngStartPosY_Final As Single = TxtLine.StartPoint.Y + (ppntOriginPoint.Y + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y) - charStringSize.Height / 2
 
-                Dim sngEndPosX_Final As Single = TxtLine.EndPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + NoOffsetX
+                Dim sngEndPosX_Final As Single = TxtLine.EndPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + sngCharOffsetX
                 Dim sngEndPosY_Final As Single = TxtLine.EndPoint.Y + (ppntOriginPoint.Y + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y) - charStringSize.Height / 2
 
                 TxtLine.StartPoint = New PointF(sngStartPosX_Final, sngStartPosY_Final)
@@ -108,7 +108,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         If sngTempImpTextExtent_Left <= 0 Then Me._blnImpTextOutOfCouponBoundary = True
         ' Touching counts as well. A right edge equal to the structure's left X is reported as a
         ' pad collision.
-        If sngTempImpTextExtent_Right >= psngStructureLeftExtent_X Then Me._blnImpText_PadCollision = True
+        If sngTempImpTextExtent_Right >= pintStructureLeftExtent_X Then Me._blnImpText_PadCollision = True
 
         Return sngTempImpTextExtent_Right
 
@@ -117,7 +117,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ''' <summary>
     ''' Reverses a string right to left
     ''' </summary>
-    Public Function GenerateGerberStringLines_Reversed(ByVal ppntOriginPoint As PointF, ByVal pstrText As String, ByVal pintStructID As Integer, ByVal psngStructureLeftExtent_X As Integer) As Single
+    Public Function GenerateGerberStringLines_Reversed(ByVal ppntOriginPoint As PointF, ByVal pstrText As String, ByVal pintStructID As Integer, ByVal pintStructureLeftExtent_X As Integer) As Single
 
         ' The mirrored form goes on the last stackup layer, while the normal form goes on the
         ' first.
@@ -139,7 +139,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim charStringSize As New SizeF
         charStringSize = Me.CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize, Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing)
 
-        Dim NoOffsetX As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         Dim intNextGerberStringBufferNum As Integer = Me.CEngineRef.GerberStringList.Count + 1
 
         For intCharTxtNum As Integer = 0 To charStringArray.Length - 1
@@ -149,7 +149,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             listTextLines.Clear()
             listTextLines = Me.CEngineRef.CouponFont.Generate_Lines_For_Character(char_string)
 
-            NoOffsetX = (Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize + Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing) * intCharTxtNum
+            sngCharOffsetX = (Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize + Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing) * intCharTxtNum
 
             For Each TxtLine As CGerberCharFontLine In listTextLines
 
@@ -170,10 +170,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
                 TxtLine.EndPoint = New PointF(sngEndPosX_Scaled, sngEndPosY_Scaled)
 
                 '2. Adjust the position relative to the origin point
-                Dim sngStartPosX_Final As Single = TxtLine.StartPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + NoOffsetX
+                Dim sngStartPosX_Final As Single = TxtLine.StartPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + sngCharOffsetX
                 Dim sngStartPosY_Final As Single = TxtLine.StartPoint.Y + (ppntOriginPoint.Y + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y) - charStringSize.Height / 2
 
-                Dim sngEndPosX_Final As Single = TxtLine.EndPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + NoOffsetX
+                Dim sngEndPosX_Final As Single = TxtLine.EndPoint.X + (ppntOriginPoint.X + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.X) + sngCharOffsetX
                 Dim sngEndPosY_Final As Single = TxtLine.EndPoint.Y + (ppntOriginPoint.Y + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y) - charStringSize.Height / 2
 
                 TxtLine.StartPoint = New PointF(sngStartPosX_Final, sngStartPosY_Final)
@@ -203,7 +203,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Me.CEngineRef.AddGerberString_And_Lines(locGerberStringObj)
 
         If sngTempImpTextExtent_Left <= 0 Then Me._blnImpTextOutOfCouponBoundary = True
-        If sngTempImpTextExtent_Right >= psngStructureLeftExtent_X Then Me._blnImpText_PadCollision = True
+        If sngTempImpTextExtent_Right >= pintStructureLeftExtent_X Then Me._blnImpText_PadCollision = True
 
         Return sngTempImpTextExtent_Right
 
@@ -227,7 +227,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         Dim charStringSize As New SizeF
         charStringSize = Me.CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize, Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing)
 
-        Dim NoOffsetX As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         Dim intNextGerberStringBufferNum As Integer = Me.CEngineRef.GerberStringList.Count + 1
 
         'NOTE: Add half the impedance text height to move the origin (since it is centered around origin point)
@@ -240,7 +240,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
             listTextLines.Clear()
             listTextLines = Me.CEngineRef.CouponFont.Generate_Lines_For_Character(char_string)
 
-            NoOffsetX = (Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize + Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing) * intCharTxtNum
+            sngCharOffsetX = (Me.CEngineRef.STYLE_SMA2_ImpedanceTextSize + Me.CEngineRef.STYLE_SMA2_ImpedanceTextAdditionalCharSpacing) * intCharTxtNum
 
             For Each TxtLine As CGerberCharFontLine In listTextLines
 
@@ -255,12 +255,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
                 TxtLine.EndPoint = New PointF(sngEndPosX_Scaled, sngEndPosY_Scaled)
 
                 '2. Adjust the position relative to the origin point
-                Dim sngStartPosX_Final As Single = TxtLine.StartPoint.X + ppntOriginPoint.X + NoOffsetX
+                Dim sngStartPosX_Final As Single = TxtLine.StartPoint.X + ppntOriginPoint.X + sngCharOffsetX
                 ' X here leaves out STYLE_SMA2_ImpedanceTextOffset.X. Only the Y offset and the
                 ' half-size shift of the origin apply.
                 Dim sngStartPosY_Final As Single = TxtLine.StartPoint.Y + (ppntOriginPoint.Y + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y) - charStringSize.Height / 2
 
-                Dim sngEndPosX_Final As Single = TxtLine.EndPoint.X + ppntOriginPoint.X + NoOffsetX
+                Dim sngEndPosX_Final As Single = TxtLine.EndPoint.X + ppntOriginPoint.X + sngCharOffsetX
                 Dim sngEndPosY_Final As Single = TxtLine.EndPoint.Y + (ppntOriginPoint.Y + Me.CEngineRef.STYLE_SMA2_ImpedanceTextOffset.Y) - charStringSize.Height / 2
 
                 TxtLine.StartPoint = New PointF(sngStartPosX_Final, sngStartPosY_Final)

@@ -89,9 +89,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 		Dim intSignalPadID As Integer = 1 'start with pad #1 for signal structures (per coupon)
 		Dim intGroundPadID As Integer = 1 'start with pad #1 ground structures (per coupon)
     Dim structuretype As MConstants.eSTRUCTURE_MAINTYPE
-    Dim sizOtherStructureSize As SizeF
+    Dim sizUserTextSize As SizeF
     'ok now lets walk through the structures in used order
-    Dim pntOtherStructurePosition As PointF
+    Dim pntUserTextPosition As PointF
     For intLayerCounter As Integer = 0 To _cEngineRef.StackupRef.LayersList.Count - 1
 
       ' The start position is reset for each layer, so every layer places the same structures at
@@ -182,19 +182,19 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     Generate_Coupon_Outline()
 
     'rendering reference code data (gerber comments)
-    sizOtherStructureSize = _cEngineRef.GetGerberStringSize_UserDefinedText()
+    sizUserTextSize = _cEngineRef.GetGerberStringSize_UserDefinedText()
 
     ' The user text is centred on the top edge. For example, (1000 - 300) / 2 = 350.
-    pntOtherStructurePosition = New PointF(_cEngineRef.CouponSize.Width / 2, _cEngineRef.CouponSize.Height)
-    pntOtherStructurePosition.X -= sizOtherStructureSize.Width / 2
+    pntUserTextPosition = New PointF(_cEngineRef.CouponSize.Width / 2, _cEngineRef.CouponSize.Height)
+    pntUserTextPosition.X -= sizUserTextSize.Width / 2
 
     'add the user defined text
     If _cEngineRef.AllText_On_UpperSurfaceLayer_On = True Then
-      _cEngineRef.Generate_User_Defined_Text_Top_Layer(pntOtherStructurePosition)
+      _cEngineRef.Generate_User_Defined_Text_Top_Layer(pntUserTextPosition)
     End If
 
     If _cEngineRef.AllText_On_LowerSurfaceLayer_On Then
-      _cEngineRef.Generate_User_Defined_Text_Bottom_Layer(pntOtherStructurePosition)
+      _cEngineRef.Generate_User_Defined_Text_Bottom_Layer(pntUserTextPosition)
     End If
 
 		' Copper thieving runs after all other copper has been added.
@@ -304,7 +304,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     'the total count as a continous running variable
 
     'scaling factor to add the conf to the computed circuit features
-    Dim intDistanceFromCoupon As Single = 0
+    Dim sngStructureLeftExtent_X As Single = 0
 
     ' Probe footprint positions are scaled by this factor, while the STYLE_SMA2 sizes and the
     ' trace length are used unscaled.
@@ -340,18 +340,18 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
                                        pntSig2.Y + _cEngineRef.Probe.ProbeFootPrintArray_SMA(4).Position.Y * sngConversionFactor)
 
     'extents due to flash width
-    intDistanceFromCoupon = pntGnd1.X - _cEngineRef.STYLE_SMA2_Ground_Pad_Size / 2
+    sngStructureLeftExtent_X = pntGnd1.X - _cEngineRef.STYLE_SMA2_Ground_Pad_Size / 2
 
     'check the extents of the structure relative to the coupon.
     DetermineExtentOfStructure_OutsideCoupon(pntGnd1, pntGnd2, pntGnd3, pntGnd4, pntGnd5, pntGnd6, pntGnd7, pntGnd8)
 
     'layer number
-    Dim lngLayerName As Integer = _cEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber
+    Dim intLayerNumber As Integer = _cEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber
 
     'output the structure onto the board
 
-		'determine the radius of the trace
-    Dim sngRadius As Single = _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_W1
+		'determine the width of the trace
+    Dim sngTraceWidth As Single = _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_W1
 
 
     'output signal traces and pads
@@ -359,16 +359,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     HoleLayerData = Get_DrillHole_StartEnd_Layer()
 
     Dim BlnFirstStructure As Boolean = False
-    Dim l_first_struture As Integer = FindFirstAllowableStructureToBeRendered(a_intLayerIndex)
+    Dim l_intFirstStructure As Integer = FindFirstAllowableStructureToBeRendered(a_intLayerIndex)
 
-    If a_intStructureIndex = l_first_struture Then
+    If a_intStructureIndex = l_intFirstStructure Then
       BlnFirstStructure = True
     Else
       BlnFirstStructure = False
     End If
 
     Dim AssocNetNumber_Signal As Integer
-    If _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = lngLayerName Then
+    If _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = intLayerNumber Then
       AssocNetNumber_Signal = _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
     Else
       ' Pads on layers other than the structure's own signal layer get a negative net number
@@ -385,16 +385,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     If (_cEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse
         _cEngineRef.IsMixedLayerProcessedAsPlane(_cEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) = True) Then
 
-      _cEngineRef.Add_AntiPad(pntSig1, MConstants_MISC.eSHAPE.ROUND, a_intSignalID, (_cEngineRef.STYLE_SMA2_Signal_Pad_Size + _cEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size), lngLayerName)
-      _cEngineRef.Add_AntiPad(pntSig2, MConstants_MISC.eSHAPE.ROUND, a_intSignalID + 1, (_cEngineRef.STYLE_SMA2_Signal_Pad_Size + _cEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size), lngLayerName)
+      _cEngineRef.Add_AntiPad(pntSig1, MConstants_MISC.eSHAPE.ROUND, a_intSignalID, (_cEngineRef.STYLE_SMA2_Signal_Pad_Size + _cEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size), intLayerNumber)
+      _cEngineRef.Add_AntiPad(pntSig2, MConstants_MISC.eSHAPE.ROUND, a_intSignalID + 1, (_cEngineRef.STYLE_SMA2_Signal_Pad_Size + _cEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size), intLayerNumber)
 
     End If
 
 
     'add the signal pads
-    _cEngineRef.AddPad_Signal(AssocNetNumber_Signal, a_intSignalID, pntSig1, MConstants_MISC.eSHAPE.ROUND, _cEngineRef.STYLE_SMA2_Signal_Pad_Size, lngLayerName)
+    _cEngineRef.AddPad_Signal(AssocNetNumber_Signal, a_intSignalID, pntSig1, MConstants_MISC.eSHAPE.ROUND, _cEngineRef.STYLE_SMA2_Signal_Pad_Size, intLayerNumber)
 
-    _cEngineRef.AddPad_Signal(AssocNetNumber_Signal, a_intSignalID + 1, pntSig2, MConstants_MISC.eSHAPE.ROUND, _cEngineRef.STYLE_SMA2_Signal_Pad_Size, lngLayerName)
+    _cEngineRef.AddPad_Signal(AssocNetNumber_Signal, a_intSignalID + 1, pntSig2, MConstants_MISC.eSHAPE.ROUND, _cEngineRef.STYLE_SMA2_Signal_Pad_Size, intLayerNumber)
 
     ' Each structure uses two signal pad numbers, n at the start and n + 1 at the end.
     a_intSignalID += 2
@@ -402,23 +402,23 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     'add the ground pads
     If BlnFirstStructure = True OrElse _cEngineRef.STYLE_SMA2_Intermediate_Signal_Pads = False Then
 
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID, pntGnd1, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 1, pntGnd2, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 2, pntGnd3, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 3, pntGnd4, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID, pntGnd1, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 1, pntGnd2, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 2, pntGnd3, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 3, pntGnd4, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
 
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 4, pntGnd5, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 5, pntGnd6, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 6, pntGnd7, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 7, pntGnd8, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 4, pntGnd5, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 5, pntGnd6, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 6, pntGnd7, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 7, pntGnd8, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
 
       a_intGroundID += 8
     Else
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID, pntGnd1, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 1, pntGnd2, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID, pntGnd1, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 1, pntGnd2, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
 
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 2, pntGnd5, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
-      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 3, pntGnd6, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), lngLayerName))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 2, pntGnd5, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
+      _cEngineRef.AddPad_Ground(New CCouponPad_Ground(a_intGroundID + 3, pntGnd6, MConstants_MISC.eSHAPE.SQUARE, MConstants_MISC.ePADTYPE.GROUND, New System.Drawing.SizeF(_cEngineRef.STYLE_SMA2_Ground_Pad_Size, _cEngineRef.STYLE_SMA2_Ground_Pad_Size), intLayerNumber))
 
       a_intGroundID += 4
     End If
@@ -427,7 +427,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ' the first entry in the layer list. This stops each drill being repeated on every layer.
     lngTopMostLayerNumber = _cEngineRef.StackupRef.LayersList(0).LayerNumber 'assume that the top layer corresponds to the lowest layer number in use
 
-    If lngLayerName = lngTopMostLayerNumber Then
+    If intLayerNumber = lngTopMostLayerNumber Then
       'only add for the top most layer (since holes go through all layers)
       _cEngineRef.AddHole(pntSig1, _cEngineRef.STYLE_SMA2_Via_Hole_Size, HoleLayerData.StartLayer, HoleLayerData.EndLayer)
       _cEngineRef.AddHole(pntSig2, _cEngineRef.STYLE_SMA2_Via_Hole_Size, HoleLayerData.StartLayer, HoleLayerData.EndLayer)
@@ -458,12 +458,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     End If
 
     'only signal layers have traces drawn
-    If _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = lngLayerName Then
+    If _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = intLayerNumber Then
       If (_cEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse
           _cEngineRef.IsMixedLayerProcessedAsSignal(_cEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) = True) Then
 
         _cEngineRef.AddTrace(_cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID, pntSig1, pntSig2,
-                               sngRadius, lngLayerName, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+                               sngTraceWidth, intLayerNumber, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
       End If
     End If
 
@@ -473,25 +473,25 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
 
       ' Each structure on the first layer gets its own label and arrow. The bottom-layer copy
       ' below is written reversed on the last layer.
-      If lngLayerName = _cEngineRef.StackupRef.FirstLayerNumber() Then
+      If intLayerNumber = _cEngineRef.StackupRef.FirstLayerNumber() Then
         '  Get information layer
         'set the position of the impedance text
-        Dim strImportantText As String = GenerateImpedanceString(a_intStructureIndex, _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
-        Dim sngReturnedText_X_Position As Single = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImportantText, AssocNetNumber_Signal, CInt(intDistanceFromCoupon))
+        Dim strImpedanceText As String = GenerateImpedanceString(a_intStructureIndex, _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
+        Dim sngReturnedText_X_Position As Single = GenerateGerberStringLines(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText, AssocNetNumber_Signal, CInt(sngStructureLeftExtent_X))
 
-        Dim aStr As String = "->"
-        GenerateGerberStringLines_ArrowSymbol(New PointF(sngReturnedText_X_Position, a_pntFirstSignalPin.Y), aStr, AssocNetNumber_Signal, intDistanceFromCoupon, lngLayerName)
+        Dim strArrow As String = "->"
+        GenerateGerberStringLines_ArrowSymbol(New PointF(sngReturnedText_X_Position, a_pntFirstSignalPin.Y), strArrow, AssocNetNumber_Signal, sngStructureLeftExtent_X, intLayerNumber)
 
       End If
 
     End If
 
     If _cEngineRef.AllText_On_LowerSurfaceLayer_On Then
-      If lngLayerName = _cEngineRef.StackupRef.LastLayerNumber() Then
-        Dim strImportantText As String = GenerateImpedanceString(a_intStructureIndex, _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
-        Dim sngReturnedText_X_Position As Single = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImportantText, AssocNetNumber_Signal, CInt(intDistanceFromCoupon))
-        Dim aStr As String = "->"
-        GenerateGerberStringLines_ArrowSymbol(New PointF(sngReturnedText_X_Position, a_pntFirstSignalPin.Y), aStr, AssocNetNumber_Signal, intDistanceFromCoupon, lngLayerName)
+      If intLayerNumber = _cEngineRef.StackupRef.LastLayerNumber() Then
+        Dim strImpedanceText As String = GenerateImpedanceString(a_intStructureIndex, _cEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1)
+        Dim sngReturnedText_X_Position As Single = GenerateGerberStringLines_Reversed(New PointF(a_pntFirstSignalPin.X, a_pntFirstSignalPin.Y), strImpedanceText, AssocNetNumber_Signal, CInt(sngStructureLeftExtent_X))
+        Dim strArrow As String = "->"
+        GenerateGerberStringLines_ArrowSymbol(New PointF(sngReturnedText_X_Position, a_pntFirstSignalPin.Y), strArrow, AssocNetNumber_Signal, sngStructureLeftExtent_X, intLayerNumber)
       End If
     End If
 
