@@ -764,17 +764,17 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
     ''' </summary>
     Private Function Get_DrillHole_StartEnd_Layer() As MConstants_MISC.structHOLELAYER_DATA
 
-        Dim HL2 As MConstants_MISC.structHOLELAYER_DATA
+        Dim structHoleLayers As MConstants_MISC.structHOLELAYER_DATA
         Dim intLayerNum As Integer = _cEngineRef.StackupRef.LayersList(0).LayerNumber
-        HL2.StartLayer = intLayerNum
-        HL2.EndLayer = intLayerNum
+        structHoleLayers.StartLayer = intLayerNum
+        structHoleLayers.EndLayer = intLayerNum
 
         If CEngineRef.StackupRef.LayersList.Count > 0 Then
-            HL2.StartLayer = CEngineRef.StackupRef.LayersList(0).LayerNumber
-            HL2.EndLayer = CEngineRef.StackupRef.LayersList(CEngineRef.StackupRef.LayersList.Count - 1).LayerNumber
+            structHoleLayers.StartLayer = CEngineRef.StackupRef.LayersList(0).LayerNumber
+            structHoleLayers.EndLayer = CEngineRef.StackupRef.LayersList(CEngineRef.StackupRef.LayersList.Count - 1).LayerNumber
         End If
 
-        Return HL2
+        Return structHoleLayers
 
     End Function
 
@@ -888,33 +888,33 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         'Only generate on the Top layer
         Dim intStructureLayerNum As Integer = _cEngineRef.StackupRef.LayersList(0).LayerNumber
 
-        Dim intLayerArray1 As New ArrayList
-        Dim intLineArray1 As New ArrayList
+        Dim arrAllLines As New ArrayList
+        Dim arrCharLines As New ArrayList
 
         Dim peTextDrawMode As MConstants_MISC.eTEXT_DRAW_MODE
 
         ' Example: text size 0.05 gives a scale of 0.002 per font unit.
         Dim sngTextScale As Single = CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize / 25
-        Dim CharArray1() As Char = pstrText.ToCharArray
+        Dim chrText() As Char = pstrText.ToCharArray
 
         Dim sngStartPoint_X As Single
         Dim sngStartPoint_Y As Single
         Dim sngEndPoint_X As Single
         Dim sngEndPoint_Y As Single
 
-        Dim sngPos As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         Dim intStringIndex As Integer = CEngineRef.GerberStringList.Count + 1 'Count + 1 because we want an index that starts at 1.0 for the first string
-        For intCount = 0 To CharArray1.Length - 1
-            Dim strChar As String = CharArray1(intCount)
+        For intCount = 0 To chrText.Length - 1
+            Dim strChar As String = chrText(intCount)
             '----------------------------------------------------
-            intLineArray1.Clear()
-            intLineArray1 = CEngineRef.CouponFont.Generate_Lines_For_Character(strChar)
+            arrCharLines.Clear()
+            arrCharLines = CEngineRef.CouponFont.Generate_Lines_For_Character(strChar)
             ' The advance per character is the unscaled text size plus the extra spacing. Example:
             ' size 0.05 and spacing 0.01 put the fourth character (index 3) at 0.18.
-            sngPos = (CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextAdditionalCharSpacing) * intCount 'Get text offset (per char) by adding the character width and the current gap between chars
+            sngCharOffsetX = (CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextAdditionalCharSpacing) * intCount 'Get text offset (per char) by adding the character width and the current gap between chars
 
             '-----------------------------------------------------
-            For Each objChar As CGerberCharFontLine In intLineArray1
+            For Each objChar As CGerberCharFontLine In arrCharLines
                 sngStartPoint_X = CType((objChar.StartPoint.X) * sngTextScale, Single)
                 sngStartPoint_Y = CType((objChar.StartPoint.Y) * sngTextScale, Single)
                 sngEndPoint_X = CType((objChar.EndPoint.X) * sngTextScale, Single)
@@ -924,15 +924,15 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 objChar.StartPoint = New PointF(sngStartPoint_X, sngStartPoint_Y)
                 objChar.EndPoint = New PointF(sngEndPoint_X, sngEndPoint_Y)
 
-                Dim sngFinalStartPoint_X As Single = (objChar.StartPoint.X + ppntOrigin.X) + sngPos
+                Dim sngFinalStartPoint_X As Single = (objChar.StartPoint.X + ppntOrigin.X) + sngCharOffsetX
                 Dim sngFinalStartPoint_Y As Single = (objChar.StartPoint.Y + ppntOrigin.Y)
-                Dim sngFinalEndPoint_X As Single = (objChar.EndPoint.X + ppntOrigin.X) + sngPos
+                Dim sngFinalEndPoint_X As Single = (objChar.EndPoint.X + ppntOrigin.X) + sngCharOffsetX
                 Dim sngFinalEndPoint_Y As Single = (objChar.EndPoint.Y + ppntOrigin.Y)
 
                 'Add the scaled coordinates to the supplied origin
                 objChar.StartPoint = New PointF(sngFinalStartPoint_X, sngFinalStartPoint_Y)
                 objChar.EndPoint = New PointF(sngFinalEndPoint_X, sngFinalEndPoint_Y)
-                intLayerArray1.Add(objChar)
+                arrAllLines.Add(objChar)
             Next objChar
         Next
 
@@ -953,7 +953,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         Dim objBestCouponGerberString As New CCouponGerberString(pstrText, intStringIndex,
                                                        pintStructureID,
                                                        peTextType,
-                                                       intLayerArray1,
+                                                       arrAllLines,
                                                        CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextStrokeSize,
                                                        intStructureLayerNum,
                                                        peTextDrawMode)
@@ -985,30 +985,30 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         ' out in reverse, which together with the mirror gives readable bottom-side text.
         pstrText = CStringFunctions.Reverse(pstrText)
 
-        Dim intLayerArray1 As New ArrayList
-        Dim intLineArray1 As New ArrayList
+        Dim arrAllLines As New ArrayList
+        Dim arrCharLines As New ArrayList
 
         Dim peTextDrawMode As MConstants_MISC.eTEXT_DRAW_MODE
 
         Dim sngTextScale As Single = CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize / 25
-        Dim CharArray1() As Char = pstrText.ToCharArray
+        Dim chrText() As Char = pstrText.ToCharArray
 
         Dim sngStartPoint_X As Single
         Dim sngStartPoint_Y As Single
         Dim sngEndPoint_X As Single
         Dim sngEndPoint_Y As Single
 
-        Dim sngPos As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         Dim intStringIndex As Integer = CEngineRef.GerberStringList.Count + 1 'Count + 1 because we want an index that starts at 1.0 for the first string
-        For intCount = 0 To CharArray1.Length - 1
-            Dim strChar As String = CharArray1(intCount)
+        For intCount = 0 To chrText.Length - 1
+            Dim strChar As String = chrText(intCount)
             '----------------------------------------------------
-            intLineArray1.Clear()
-            intLineArray1 = CEngineRef.CouponFont.Generate_Lines_For_Character(strChar)
-            sngPos = (CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextAdditionalCharSpacing) * intCount 'Get text offset (per char) by adding the character width and the current gap between chars
+            arrCharLines.Clear()
+            arrCharLines = CEngineRef.CouponFont.Generate_Lines_For_Character(strChar)
+            sngCharOffsetX = (CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextAdditionalCharSpacing) * intCount 'Get text offset (per char) by adding the character width and the current gap between chars
 
             '-----------------------------------------------------
-            For Each objChar As CGerberCharFontLine In intLineArray1
+            For Each objChar As CGerberCharFontLine In arrCharLines
                 'Mirror the character left to right
                 objChar.StartPoint = New Point(-objChar.StartPoint.X + 24, objChar.StartPoint.Y)
                 ' Each character is mirrored as x becomes 24 − x. Point takes integers, so the
@@ -1024,16 +1024,16 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 objChar.StartPoint = New PointF(sngStartPoint_X, sngStartPoint_Y)
                 objChar.EndPoint = New PointF(sngEndPoint_X, sngEndPoint_Y)
 
-                Dim sngFinalStartPoint_X As Single = (objChar.StartPoint.X + ppntOrigin.X) + sngPos
+                Dim sngFinalStartPoint_X As Single = (objChar.StartPoint.X + ppntOrigin.X) + sngCharOffsetX
                 Dim sngFinalStartPoint_Y As Single = (objChar.StartPoint.Y + ppntOrigin.Y)
-                Dim sngFinalEndPoint_X As Single = (objChar.EndPoint.X + ppntOrigin.X) + sngPos
+                Dim sngFinalEndPoint_X As Single = (objChar.EndPoint.X + ppntOrigin.X) + sngCharOffsetX
                 Dim sngFinalEndPoint_Y As Single = (objChar.EndPoint.Y + ppntOrigin.Y)
 
                 'Add the scaled coordinates to the supplied origin
                 objChar.StartPoint = New PointF(sngFinalStartPoint_X, sngFinalStartPoint_Y)
                 objChar.EndPoint = New PointF(sngFinalEndPoint_X, sngFinalEndPoint_Y)
 
-                intLayerArray1.Add(objChar)
+                arrAllLines.Add(objChar)
             Next objChar
         Next
 
@@ -1052,7 +1052,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         Dim objBestCouponGerberString As New CCouponGerberString(pstrText, intStringIndex,
                                                        pintStructureID,
                                                         peTextType,
-                                                       intLayerArray1,
+                                                       arrAllLines,
                                                        CEngineRef.STYLE_ATLAS_DELTA_L3_ImpedanceTextStrokeSize,
                                                        intStructureLayerNum,
                                                        peTextDrawMode)
