@@ -180,7 +180,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
                 ' Plane height is the coupon height less the cutback at top and bottom. For
                 ' example, a coupon 1.6 high with a 0.02 cutback gives 1.56, drawn along the
                 ' vertical centre line.
-                Dim dblPowerPlaneHeight As Single = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
+                Dim sngPowerPlaneHeight As Single = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
                 Dim pntPowerPlaneStart As New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
                 ' The stop X is pulled in by twice the cutback while the start moves in by one
                 ' cutback. For example, a width of 4.5 and a cutback of 0.02 give a run from 0.02
@@ -188,8 +188,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
                 Dim pntPowerPlaneStop As New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
                 ' This is start X plus (stop X − start X), which equals stop X; with the numbers
                 ' above it is 4.46.
-                Dim dblPowerPlaneYoriginOffset As Single = pntPowerPlaneStart.X + (pntPowerPlaneStop.X - pntPowerPlaneStart.X)
-                CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneStop, dblPowerPlaneHeight, dblPowerPlaneYoriginOffset, .LayerNumber)
+                Dim sngPowerPlaneEndX As Single = pntPowerPlaneStart.X + (pntPowerPlaneStop.X - pntPowerPlaneStart.X)
+                CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneStop, sngPowerPlaneHeight, sngPowerPlaneEndX, .LayerNumber)
 
             End With
         Next
