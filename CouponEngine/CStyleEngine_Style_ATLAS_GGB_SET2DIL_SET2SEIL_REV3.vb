@@ -201,8 +201,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             Dim pntStart As New PointF(0 + _cEngineRef.PowerPlane_Edge_Cutback, _cEngineRef.CouponSize.Height / 2)
             Dim pntEnd As New PointF(_cEngineRef.CouponSize.Width - 2 * _cEngineRef.PowerPlane_Edge_Cutback, _cEngineRef.CouponSize.Height / 2)
             ' This is the plane length AddPlane takes (end X), so the plane is centred with one cutback at each end.
-            Dim sngPlaneCentre_X As Single = pntStart.X + (pntEnd.X - pntStart.X)
-            _cEngineRef.AddPlane(pntStart, pntEnd, sngPlaneHeight, sngPlaneCentre_X, _cEngineRef.StackupRef.LayersList(i).LayerNumber)
+            Dim sngPlaneLength As Single = pntStart.X + (pntEnd.X - pntStart.X)
+            _cEngineRef.AddPlane(pntStart, pntEnd, sngPlaneHeight, sngPlaneLength, _cEngineRef.StackupRef.LayersList(i).LayerNumber)
         Next
 
         Generate_Coupon_Outline()
@@ -439,13 +439,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
 
             If CurrentLayer = lngReferencePadLayer Then
                 'add the reference trace
-                Dim sgnRefTraceWidth As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Ref_Thru_TraceWidth
+                Dim sngRefTraceWidth As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Ref_Thru_TraceWidth
                 ' The trace start moves by +half the width in Y and the end by −half the
                 ' width. When pad 1 has the smaller Y, this pulls both ends in by half the
                 ' width.
-                Dim RefTraceStart As New PointF(pntSig1_Ref.X, pntSig1_Ref.Y + sgnRefTraceWidth / 2)
-                Dim RefTraceEnd As New PointF(pntSig2_Ref.X, pntSig2_Ref.Y - sgnRefTraceWidth / 2)
-                _cEngineRef.AddTrace(-1, RefTraceStart, RefTraceEnd, sgnRefTraceWidth, CurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                Dim RefTraceStart As New PointF(pntSig1_Ref.X, pntSig1_Ref.Y + sngRefTraceWidth / 2)
+                Dim RefTraceEnd As New PointF(pntSig2_Ref.X, pntSig2_Ref.Y - sngRefTraceWidth / 2)
+                _cEngineRef.AddTrace(-1, RefTraceStart, RefTraceEnd, sngRefTraceWidth, CurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
 
                 If _cEngineRef.IsPlaneLayer(lngReferencePadLayer) OrElse _cEngineRef.IsMixedLayerProcessedAsPlane(lngReferencePadLayer) Then
 
@@ -651,13 +651,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                         'only add the test traces if this is the test layer
                         'put the test trace here
                         Dim sngFibreAngle As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Angle
-                        Dim sngNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
+                        Dim intNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
 
                         ' A fibre angle above 0 draws the weave and exactly 0 draws the
                         ' straight trace. A negative angle draws no test trace, so the
                         ' dual-launch end points and right extent keep their earlier values.
                         If sngFibreAngle > 0 Then
-                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pntLeadIn_AngledTrace1_End, pntLeadIn_AngledTrace2_End, pintStructureLayer, sngW1, sngS1, sngFibreAngle, sngNumberOfAngledStems)
+                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pntLeadIn_AngledTrace1_End, pntLeadIn_AngledTrace2_End, pintStructureLayer, sngW1, sngS1, sngFibreAngle, intNumberOfAngledStems)
                         ElseIf sngFibreAngle = 0 Then
                             Add_Test_Trace_NonFibreWeaveMode_Differential(pintStructureID, pintStructureLayer, sngW1, pntLeadIn_AngledTrace1_End, pntLeadIn_AngledTrace2_End)
                         End If
@@ -688,10 +688,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                         'add the test traces
                         'put the test trace here
                         Dim sngFibreAngle As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Angle
-                        Dim sngNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
+                        Dim intNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
 
                         If sngFibreAngle > 0 Then
-                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pnt_LeadIn_AngledTrace1_End, pnt_LeadIn_AngledTrace2_End, pintStructureLayer, sngW1, sngS1, sngFibreAngle, sngNumberOfAngledStems)
+                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pnt_LeadIn_AngledTrace1_End, pnt_LeadIn_AngledTrace2_End, pintStructureLayer, sngW1, sngS1, sngFibreAngle, intNumberOfAngledStems)
                         ElseIf sngFibreAngle = 0 Then
                             Add_Test_Trace_NonFibreWeaveMode_Differential(pintStructureID, pintStructureLayer, sngW1, pnt_LeadIn_AngledTrace1_End, pnt_LeadIn_AngledTrace2_End)
                         End If
@@ -857,10 +857,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                         'only add the test traces if this is the test layer
                         'put the test trace here
                         Dim sngFibreAngle As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Angle
-                        Dim sngNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
+                        Dim intNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
 
                         If sngFibreAngle > 0 Then
-                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pntLeadIn_AngledTrace1_End, pntLeadIn_AngledTrace2_End, pintStructureLayer, psngW1, psngSET2SEILTraceSeparation, sngFibreAngle, sngNumberOfAngledStems)
+                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pntLeadIn_AngledTrace1_End, pntLeadIn_AngledTrace2_End, pintStructureLayer, psngW1, psngSET2SEILTraceSeparation, sngFibreAngle, intNumberOfAngledStems)
                         ElseIf sngFibreAngle = 0 Then
                             Add_Test_Trace_NonFibreWeaveMode_SingleEnded(pintStructureID, pintStructureLayer, psngW1, psngSET2SEILTraceSeparation, pntLeadIn_AngledTrace1_End, pntLeadIn_AngledTrace2_End)
                         End If
@@ -887,10 +887,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                         'add the test traces
                         'put the test trace here
                         Dim sngFibreAngle As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Angle
-                        Dim sngNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
+                        Dim intNumberOfAngledStems As Integer = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_FibreWeave_Segments
 
                         If sngFibreAngle > 0 Then
-                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pnt_LeadIn_AngledTrace1_End, pnt_LeadIn_AngledTrace2_End, pintStructureLayer, psngW1, psngSET2SEILTraceSeparation, sngFibreAngle, sngNumberOfAngledStems)
+                            Add_Test_Trace_FibreWeaveMode(pintStructureID, pntIndexHole3_Test, sngIndexHoleSize, pnt_LeadIn_AngledTrace1_End, pnt_LeadIn_AngledTrace2_End, pintStructureLayer, psngW1, psngSET2SEILTraceSeparation, sngFibreAngle, intNumberOfAngledStems)
                         ElseIf sngFibreAngle = 0 Then
                             Add_Test_Trace_NonFibreWeaveMode_SingleEnded(pintStructureID, pintStructureLayer, psngW1, psngSET2SEILTraceSeparation, pnt_LeadIn_AngledTrace1_End, pnt_LeadIn_AngledTrace2_End)
                         End If
@@ -954,7 +954,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         'add the footprint for the second launch
         Dim reverse_hole_layer_data As structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
 
-        Dim sngSignalPadSize_Reverse As New SizeF(0.012 * _cEngineRef.GetCurrentUnitsConversionFactor, 0.008 * _cEngineRef.GetCurrentUnitsConversionFactor)
+        Dim sizSignalPadSize_Reverse As New SizeF(0.012 * _cEngineRef.GetCurrentUnitsConversionFactor, 0.008 * _cEngineRef.GetCurrentUnitsConversionFactor)
         Dim sngIndexHoleSize As Single = 0.05 * _cEngineRef.GetCurrentUnitsConversionFactor
 
         'add the launch pads, holes and stitching holes
@@ -983,13 +983,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                 GenerateGroundContactArea_And_StitchingHoles_ReverseLaunch(IndexHole1_Reverse, IndexHole2_Reverse, IndexHole3_Reverse, IndexHole4_Reverse, Stitching1_Reverse, Stitching2_Reverse, Stitching3_Reverse, current_Layer, pintStructureLayer)
 
                 If iLaunchLayer = current_Layer Then
-                    _cEngineRef.AddPad_Signal_Rect(pintStructureID, SignalPad1_Reverse, eSHAPE.RECTANGLE, pintSignalID, sngSignalPadSize_Reverse, iLaunchLayer)
+                    _cEngineRef.AddPad_Signal_Rect(pintStructureID, SignalPad1_Reverse, eSHAPE.RECTANGLE, pintSignalID, sizSignalPadSize_Reverse, iLaunchLayer)
                     pintSignalID += 1
-                    _cEngineRef.AddPad_Signal_Rect(pintStructureID, SignalPad2_Reverse, eSHAPE.RECTANGLE, pintSignalID, sngSignalPadSize_Reverse, iLaunchLayer)
+                    _cEngineRef.AddPad_Signal_Rect(pintStructureID, SignalPad2_Reverse, eSHAPE.RECTANGLE, pintSignalID, sizSignalPadSize_Reverse, iLaunchLayer)
                     If _cEngineRef.StackupRef.GetLayerType_ByNumber(iLaunchLayer) = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse _cEngineRef.IsMixedLayerProcessedAsPlane(iLaunchLayer) Then
                         'add a rectangular antipad
-                        _cEngineRef.Add_AntiPad(SignalPad1_Reverse, eSHAPE.RECTANGLE, pintSignalID, New SizeF(sngSignalPadSize_Reverse.Width * 2, sngSignalPadSize_Reverse.Height * 3), iLaunchLayer)
-                        _cEngineRef.Add_AntiPad(SignalPad2_Reverse, eSHAPE.RECTANGLE, pintSignalID + 1, New SizeF(sngSignalPadSize_Reverse.Width * 2, sngSignalPadSize_Reverse.Height * 3), iLaunchLayer)
+                        _cEngineRef.Add_AntiPad(SignalPad1_Reverse, eSHAPE.RECTANGLE, pintSignalID, New SizeF(sizSignalPadSize_Reverse.Width * 2, sizSignalPadSize_Reverse.Height * 3), iLaunchLayer)
+                        _cEngineRef.Add_AntiPad(SignalPad2_Reverse, eSHAPE.RECTANGLE, pintSignalID + 1, New SizeF(sizSignalPadSize_Reverse.Width * 2, sizSignalPadSize_Reverse.Height * 3), iLaunchLayer)
                     End If
 
                 End If
@@ -1048,9 +1048,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                             Dim sngTrackSeparation As Single = sngPlaneVoidSize / 100
 
                             'draw a large square plane void between both stitching holes
-                            Dim sngStartVoid_Y As Single = SignalPad2_Reverse.Y + sngSignalPadSize_Reverse.Height / 2
-                            Dim sngStartVoid_X As Single = SignalPad2_Reverse.X + sngSignalPadSize_Reverse.Width
-                            Dim sngEndVoid_Y As Single = SignalPad2_Reverse.Y - sngSignalPadSize_Reverse.Height / 2
+                            Dim sngStartVoid_Y As Single = SignalPad2_Reverse.Y + sizSignalPadSize_Reverse.Height / 2
+                            Dim sngStartVoid_X As Single = SignalPad2_Reverse.X + sizSignalPadSize_Reverse.Width
+                            Dim sngEndVoid_Y As Single = SignalPad2_Reverse.Y - sizSignalPadSize_Reverse.Height / 2
                             Dim sngEndVoid_X As Single = ProbeExit_LeadIn_Via1.X + sngSignalPadSize / 2
                             Dim sngStartY, sngEndY As Single
                             sngStartY = 0
@@ -1146,9 +1146,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         ' and when it is 1 the offset is made positive. Starting from 0 with a non-negative
         ' CTrig2 height, the stems run −, +, −, + in Y. An even stem count therefore ends at
         ' the starting Y, and an odd count ends one offset away.
-        Dim bln_Up_Down As Integer = 0
+        Dim int_Up_Down As Integer = 0
         For iAngledTrace_Index As Integer = 0 To pintNumberOfAngledStems - 1
-            If bln_Up_Down = 0 Then
+            If int_Up_Down = 0 Then
                 sngAngled_Offset_Y = -sngAngled_Offset_Y
             Else
                 sngAngled_Offset_Y = Math.Abs(sngAngled_Offset_Y)
@@ -1162,10 +1162,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
 
             sngTrack1_Length += GetLengthOfAngledTraceStem(pntPrev_Stemend, pnt_StemEnd)
             pntPrev_Stemend = pnt_StemEnd
-            If bln_Up_Down = 0 Then
-                bln_Up_Down = 1
+            If int_Up_Down = 0 Then
+                int_Up_Down = 1
             Else
-                bln_Up_Down = 0
+                int_Up_Down = 0
             End If
         Next
 
@@ -1208,10 +1208,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         ' Trace A's loop left this offset with the sign of its last stem. Forcing it positive
         ' makes Trace B's toggle sequence start in the same direction as Trace A's.
         sngAngled_Offset_Y = Math.Abs(sngAngled_Offset_Y) 'first make sure offset is positive
-        bln_Up_Down = 0 'if bln Up_Down is false then down else if truethen up. Begin going down. Applies again for trace B
+        int_Up_Down = 0 'if int_Up_Down is 0 then down, else up. Begin going down. Applies again for trace B
         Dim pnt_StemEnd2 As PointF
         For iAngledTrace_Index As Integer = 0 To pintNumberOfAngledStems - 1
-            If bln_Up_Down = 0 Then
+            If int_Up_Down = 0 Then
                 sngAngled_Offset_Y = -sngAngled_Offset_Y
             Else
                 sngAngled_Offset_Y = Math.Abs(sngAngled_Offset_Y)
@@ -1235,7 +1235,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
                 Dim sngAngled_Offset_X1, sngAngled_Offset_Y1 As Single
                 sngAngled_Offset_X1 = sizLastStemEndPoint.Width
                 sngAngled_Offset_Y1 = sizLastStemEndPoint.Height
-                If bln_Up_Down = 0 Then
+                If int_Up_Down = 0 Then
                     sngAngled_Offset_Y1 = -sngAngled_Offset_Y1
                 End If
                 ' The last Trace B stem is placed from Trace A's last angled stem end, not
@@ -1257,10 +1257,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             sngTrack2_Length += GetLengthOfAngledTraceStem(pntPrev_StemEnd2, pnt_StemEnd2)
 
             pntPrev_StemEnd2 = pnt_StemEnd2
-            If bln_Up_Down = 0 Then
-                bln_Up_Down = 1
+            If int_Up_Down = 0 Then
+                int_Up_Down = 1
             Else
-                bln_Up_Down = 0
+                int_Up_Down = 0
             End If
         Next
 
@@ -1453,22 +1453,22 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         sngTolerance = _cEngineRef.ImpStructuresRef.StructuresUsedList(intStructureIndex).TargetTolerance
         Dim strImpedanceText As New StringBuilder(String.Empty)
 
-        Dim sngFormat As String = ""
+        Dim strFormat As String = ""
 
         ' Units not listed here leave the format string empty.
         Select Case _cEngineRef.Units
 
             Case CUnits.eUNITS.MILS
-                sngFormat = "##0.####"
+                strFormat = "##0.####"
 
             Case CUnits.eUNITS.INCH
-                sngFormat = "##0.#"
+                strFormat = "##0.#"
 
             Case CUnits.eUNITS.MM
-                sngFormat = "##0.##"
+                strFormat = "##0.##"
 
             Case CUnits.eUNITS.CENTIMETRES
-                sngFormat = "##0.#"
+                strFormat = "##0.#"
 
         End Select
 
@@ -1486,35 +1486,35 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         If sngTargetImpedance < 10 Then
             strImpedanceText.Append("   " & sngTargetImpedance.ToString & "Ω")
             strImpedanceText.Append(" (")
-            strImpedanceText.Append("W1=" & Format(sngW1, sngFormat))
+            strImpedanceText.Append("W1=" & Format(sngW1, strFormat))
             If CStructuresMain.IsTypeOnlyRegularDifferential(enmStructMainType).Item1 Then
-                strImpedanceText.Append(" S1=" & Format(sngS1, sngFormat))
+                strImpedanceText.Append(" S1=" & Format(sngS1, strFormat))
             End If
             If CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(enmStructMainType).isOffset Then
-                strImpedanceText.Append(" O1=" & Format(sngO1, sngFormat))
+                strImpedanceText.Append(" O1=" & Format(sngO1, strFormat))
             End If
             strImpedanceText.Append(")")
 
         ElseIf sngTargetImpedance >= 10 AndAlso sngTargetImpedance < 100 Then
             strImpedanceText.Append("  " & sngTargetImpedance.ToString & "Ω")
             strImpedanceText.Append(" (")
-            strImpedanceText.Append("W1=" & Format(sngW1, sngFormat))
+            strImpedanceText.Append("W1=" & Format(sngW1, strFormat))
             If CStructuresMain.IsTypeOnlyRegularDifferential(enmStructMainType).Item1 Then
-                strImpedanceText.Append(" S1=" & Format(sngS1, sngFormat))
+                strImpedanceText.Append(" S1=" & Format(sngS1, strFormat))
             End If
             If CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(enmStructMainType).isOffset Then
-                strImpedanceText.Append(" O1=" & Format(sngO1, sngFormat))
+                strImpedanceText.Append(" O1=" & Format(sngO1, strFormat))
             End If
             strImpedanceText.Append(")")
         ElseIf sngTargetImpedance >= 100 Then
             strImpedanceText.Append(" " & sngTargetImpedance.ToString & "Ω")
             strImpedanceText.Append(" (")
-            strImpedanceText.Append("W1=" & Format(sngW1, sngFormat))
+            strImpedanceText.Append("W1=" & Format(sngW1, strFormat))
             If CStructuresMain.IsTypeOnlyRegularDifferential(enmStructMainType).Item1 Then
-                strImpedanceText.Append(" S1=" & Format(sngS1, sngFormat))
+                strImpedanceText.Append(" S1=" & Format(sngS1, strFormat))
             End If
             If CStructuresMain.IsTypeOnlySingleEndedCoplanarWaveguide(enmStructMainType).isOffset Then
-                strImpedanceText.Append(" O1=" & Format(sngO1, sngFormat))
+                strImpedanceText.Append(" O1=" & Format(sngO1, strFormat))
             End If
             strImpedanceText.Append(")")
 
@@ -1539,49 +1539,49 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         'the point of call uses a point to position the string data from and the structure ID from which the string is being generated for
         Dim outerlayer As Integer = _cEngineRef.StackupRef.LayersList(0).LayerNumber
         'create a string variable which will hold the data to add to array of Gerber strings at the very end of the subroutine
-        Dim pCX As New ArrayList
+        Dim arrAllLines As New ArrayList
         'create character
-        Dim pCXchar As New ArrayList
+        Dim arrCharLines As New ArrayList
         Dim sngRefSize As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize / 25
-        Dim cA() As Char = pstrText.ToCharArray 'get the string as a array of characters
+        Dim chrText() As Char = pstrText.ToCharArray 'get the string as a array of characters
         Dim sngCharCentreOffset As Single = 0 'value for offsetting where character appears in string
 
         ' Taken from the list count before this string is added, so it is one past the number
         ' of strings already held.
         Dim GerberStringID As Integer = _cEngineRef.GerberStringList.Count + 1
-        For i As Integer = 0 To cA.Length - 1
+        For i As Integer = 0 To chrText.Length - 1
 
-            Dim tch As String = CStr(cA(i))
-            pCXchar.Clear()
+            Dim strChar As String = CStr(chrText(i))
+            arrCharLines.Clear()
             'get the character line data
-            pCXchar = _cEngineRef.CouponFont.Generate_Lines_For_Character(tch)
-            Dim ch As CGerberCharFontLine
+            arrCharLines = _cEngineRef.CouponFont.Generate_Lines_For_Character(strChar)
+            Dim objCharLine As CGerberCharFontLine
 
             'create the character font line data from the standard font file line data
             sngCharCentreOffset = (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize + _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing) * i 'set the character's x offset. This adds spacing between characters to make the text look good !
             Dim sngStart_X, sngStart_Y, sngEnd_X, sngEnd_Y As Single
             Dim sngStart_X_Offset, sngStart_Y_Offset, sngEnd_X_Offset, sngEnd_Y_Offset As Single
 
-            For Each ch In pCXchar
+            For Each objCharLine In arrCharLines
 
                 'add the origin offset to the reference line data to get its location in terms of the current launch
-                sngStart_X = ch.StartPoint.X * sngRefSize
-                sngStart_Y = ch.StartPoint.Y * sngRefSize
-                sngEnd_X = ch.EndPoint.X * sngRefSize                    'work with the start and end point of the line in units of mil to prevent rounding errors
-                sngEnd_Y = ch.EndPoint.Y * sngRefSize
+                sngStart_X = objCharLine.StartPoint.X * sngRefSize
+                sngStart_Y = objCharLine.StartPoint.Y * sngRefSize
+                sngEnd_X = objCharLine.EndPoint.X * sngRefSize                    'work with the start and end point of the line in units of mil to prevent rounding errors
+                sngEnd_Y = objCharLine.EndPoint.Y * sngRefSize
 
-                ch.StartPoint = New PointF(sngStart_X, sngStart_Y)
-                ch.EndPoint = New PointF(sngEnd_X, sngEnd_Y)
+                objCharLine.StartPoint = New PointF(sngStart_X, sngStart_Y)
+                objCharLine.EndPoint = New PointF(sngEnd_X, sngEnd_Y)
 
-                sngStart_X_Offset = ch.StartPoint.X + ppntOrigin.X + sngCharCentreOffset
-                sngStart_Y_Offset = ch.StartPoint.Y + ppntOrigin.Y
-                sngEnd_X_Offset = ch.EndPoint.X + ppntOrigin.X + sngCharCentreOffset
-                sngEnd_Y_Offset = ch.EndPoint.Y + ppntOrigin.Y
+                sngStart_X_Offset = objCharLine.StartPoint.X + ppntOrigin.X + sngCharCentreOffset
+                sngStart_Y_Offset = objCharLine.StartPoint.Y + ppntOrigin.Y
+                sngEnd_X_Offset = objCharLine.EndPoint.X + ppntOrigin.X + sngCharCentreOffset
+                sngEnd_Y_Offset = objCharLine.EndPoint.Y + ppntOrigin.Y
 
-                ch.StartPoint = New PointF(sngStart_X_Offset, sngStart_Y_Offset)
-                ch.EndPoint = New PointF(sngEnd_X_Offset, sngEnd_Y_Offset)
+                objCharLine.StartPoint = New PointF(sngStart_X_Offset, sngStart_Y_Offset)
+                objCharLine.EndPoint = New PointF(sngEnd_X_Offset, sngEnd_Y_Offset)
 
-                pCX.Add(ch) 'add to the overall character line collection
+                arrAllLines.Add(objCharLine) 'add to the overall character line collection
 
             Next
 
@@ -1598,7 +1598,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         End If
 
         'once the collection of lines have been created, create an object containing the string and the line collection data
-        Dim CGS As New CCouponGerberString(pstrText, GerberStringID, pintStructureID, peTextType, pCX, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, outerlayer, DrawMode)
+        Dim CGS As New CCouponGerberString(pstrText, GerberStringID, pintStructureID, peTextType, arrAllLines, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, outerlayer, DrawMode)
         _cEngineRef.AddGerberString_And_Lines(CGS)
 
     End Sub
@@ -1614,52 +1614,52 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         Dim outerlayer As Integer = _cEngineRef.StackupRef.LayersList(_cEngineRef.StackupRef.LayersList.Count - 1).LayerNumber
         pstrText = StringTools.CStringFunctions.Reverse(pstrText)
         'create a string variable which will hold the data to add to array of Gerber strings at the very end of the subroutine
-        Dim pCX As New ArrayList
+        Dim arrAllLines As New ArrayList
         'create character
-        Dim pCXchar As New ArrayList
+        Dim arrCharLines As New ArrayList
         Dim sngRefSize As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize / 25
-        Dim cA() As Char = pstrText.ToCharArray 'get the string as a array of characters
+        Dim chrText() As Char = pstrText.ToCharArray 'get the string as a array of characters
         Dim sngCharCentreOffset As Single = 0 'value for offsetting where character appears in string
 
         Dim GerberStringID As Integer = _cEngineRef.GerberStringList.Count + 1
-        For i As Integer = 0 To cA.Length - 1
+        For i As Integer = 0 To chrText.Length - 1
 
-            Dim tch As String = CStr(cA(i))
-            pCXchar.Clear()
+            Dim strChar As String = CStr(chrText(i))
+            arrCharLines.Clear()
             'get the character line data
-            pCXchar = _cEngineRef.CouponFont.Generate_Lines_For_Character(tch)
-            Dim ch As CGerberCharFontLine
+            arrCharLines = _cEngineRef.CouponFont.Generate_Lines_For_Character(strChar)
+            Dim objCharLine As CGerberCharFontLine
 
             'create the character font line data from the standard font file line data
             sngCharCentreOffset = (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize + _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing) * i 'set the character's x offset. This adds spacing between characters to make the text look good !
             Dim sngStart_X, sngStart_Y, sngEnd_X, sngEnd_Y As Single
             Dim sngStart_X_Offset, sngStart_Y_Offset, sngEnd_X_Offset, sngEnd_Y_Offset As Single
 
-            For Each ch In pCXchar
+            For Each objCharLine In arrCharLines
 
                 ' New Point takes Integer coordinates, so the flipped font coordinates are
                 ' rounded to whole font units before scaling.
-                ch.StartPoint = New Point(-ch.StartPoint.X + 24, ch.StartPoint.Y)
-                ch.EndPoint = New Point(-ch.EndPoint.X + 24, ch.EndPoint.Y)
+                objCharLine.StartPoint = New Point(-objCharLine.StartPoint.X + 24, objCharLine.StartPoint.Y)
+                objCharLine.EndPoint = New Point(-objCharLine.EndPoint.X + 24, objCharLine.EndPoint.Y)
 
                 'add the origin offset to the reference line data to get its location in terms of the current launch
-                sngStart_X = ch.StartPoint.X * sngRefSize
-                sngStart_Y = ch.StartPoint.Y * sngRefSize
-                sngEnd_X = ch.EndPoint.X * sngRefSize                    'work with the start and end point of the line in units of mil to prevent rounding errors
-                sngEnd_Y = ch.EndPoint.Y * sngRefSize
+                sngStart_X = objCharLine.StartPoint.X * sngRefSize
+                sngStart_Y = objCharLine.StartPoint.Y * sngRefSize
+                sngEnd_X = objCharLine.EndPoint.X * sngRefSize                    'work with the start and end point of the line in units of mil to prevent rounding errors
+                sngEnd_Y = objCharLine.EndPoint.Y * sngRefSize
 
-                ch.StartPoint = New PointF(sngStart_X, sngStart_Y)
-                ch.EndPoint = New PointF(sngEnd_X, sngEnd_Y)
+                objCharLine.StartPoint = New PointF(sngStart_X, sngStart_Y)
+                objCharLine.EndPoint = New PointF(sngEnd_X, sngEnd_Y)
 
-                sngStart_X_Offset = ch.StartPoint.X + ppntOrigin.X + sngCharCentreOffset
-                sngStart_Y_Offset = ch.StartPoint.Y + ppntOrigin.Y
-                sngEnd_X_Offset = ch.EndPoint.X + ppntOrigin.X + sngCharCentreOffset
-                sngEnd_Y_Offset = ch.EndPoint.Y + ppntOrigin.Y
+                sngStart_X_Offset = objCharLine.StartPoint.X + ppntOrigin.X + sngCharCentreOffset
+                sngStart_Y_Offset = objCharLine.StartPoint.Y + ppntOrigin.Y
+                sngEnd_X_Offset = objCharLine.EndPoint.X + ppntOrigin.X + sngCharCentreOffset
+                sngEnd_Y_Offset = objCharLine.EndPoint.Y + ppntOrigin.Y
 
-                ch.StartPoint = New PointF(sngStart_X_Offset, sngStart_Y_Offset)
-                ch.EndPoint = New PointF(sngEnd_X_Offset, sngEnd_Y_Offset)
+                objCharLine.StartPoint = New PointF(sngStart_X_Offset, sngStart_Y_Offset)
+                objCharLine.EndPoint = New PointF(sngEnd_X_Offset, sngEnd_Y_Offset)
 
-                pCX.Add(ch) 'add to the overall character line collection
+                arrAllLines.Add(objCharLine) 'add to the overall character line collection
 
             Next
 
@@ -1675,7 +1675,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
         End If
 
         'once the collection of lines have been created, create an object containing the string and the line collection data
-        Dim CGS As New CCouponGerberString(pstrText, GerberStringID, pintStructureID, peTextType, pCX, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, outerlayer, DrawMode)
+        Dim CGS As New CCouponGerberString(pstrText, GerberStringID, pintStructureID, peTextType, arrAllLines, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, outerlayer, DrawMode)
         _cEngineRef.AddGerberString_And_Lines(CGS)
 
     End Sub
@@ -1741,7 +1741,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
 
         'generate a rectangular contact pad ground footprint and 3 stitching holes
         Dim ContactAreaCentre As New PointF(pntIndexHole3_Ref.X - (pntIndexHole3_Ref.X - pntIndexHole2_Ref.X) / 2, pntIndexHole2_Ref.Y - (pntIndexHole2_Ref.Y - pntIndexHole1_Ref.Y) / 2)
-        Dim sngSignalPadSize_Reverse As New SizeF(0.012 * _cEngineRef.GetCurrentUnitsConversionFactor(), 0.008 * _cEngineRef.GetCurrentUnitsConversionFactor())
+        Dim sizSignalPadSize_Reverse As New SizeF(0.012 * _cEngineRef.GetCurrentUnitsConversionFactor(), 0.008 * _cEngineRef.GetCurrentUnitsConversionFactor())
 
         Dim sngStitchingHoleSize As Single = 0.01 * _cEngineRef.GetCurrentUnitsConversionFactor
         Dim hole_start_end_Layer As structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
@@ -1816,7 +1816,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
 
         'generate a rectangular contact pad ground footprint and 3 stitching holes
         Dim ContactAreaCentre As New PointF(pntIndexHole3_Ref.X - (pntIndexHole3_Ref.X - pntIndexHole2_Ref.X) / 2, pntIndexHole2_Ref.Y - (pntIndexHole2_Ref.Y - pntIndexHole1_Ref.Y) / 2)
-        Dim sngSignalPadSize_Reverse As New SizeF(0.012 * _cEngineRef.GetCurrentUnitsConversionFactor(), 0.008 * _cEngineRef.GetCurrentUnitsConversionFactor())
+        Dim sizSignalPadSize_Reverse As New SizeF(0.012 * _cEngineRef.GetCurrentUnitsConversionFactor(), 0.008 * _cEngineRef.GetCurrentUnitsConversionFactor())
 
         Dim sngStitchingHoleSize As Single = 0.01 * _cEngineRef.GetCurrentUnitsConversionFactor
         Dim hole_start_end_Layer As structHOLELAYER_DATA = Get_DrillHole_StartEnd_Layer()
@@ -1838,7 +1838,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             sngGroundContactVertWidth = 0.02 * _cEngineRef.GetCurrentUnitsConversionFactor                       'width of the big vertical ground plane
             ' The reference X is half a signal-pad width left of the contact centre, rather
             ' than the 0.031 offset the forward launch uses.
-            sngVertical_Center = ContactAreaCentre.X - sngSignalPadSize_Reverse.Width / 2                                                'the distance between both test traces
+            sngVertical_Center = ContactAreaCentre.X - sizSignalPadSize_Reverse.Width / 2                                                'the distance between both test traces
 
             pntTop_GroundContactPad = New PointF(sngVertical_Center + sngGroundContactTopBottomHeight_MAX / 2, ContactAreaCentre.Y - sngGroundContactVertLength / 2 + sngGroundContactTopBottomWidth / 2)
             pntBottom_GroundContactPad = New PointF(sngVertical_Center + sngGroundContactTopBottomHeight_MAX / 2, ContactAreaCentre.Y + sngGroundContactVertLength / 2 - sngGroundContactTopBottomHeight_MIN + sngGroundContactTopBottomHeight_MIN / 2)
