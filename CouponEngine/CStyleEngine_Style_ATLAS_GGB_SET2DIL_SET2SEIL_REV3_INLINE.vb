@@ -305,16 +305,16 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
             Else
                 ' The plane is cut back from both the top and bottom edges. Example: height
                 ' 1.0 and cutback 0.02 give 0.96.
-                Dim sngPlanHeight As Single = _cEngineRef.CouponSize.Height - (_CEngineRef.PowerPlane_Edge_Cutback * 2)
+                Dim sngPlaneHeight As Single = _cEngineRef.CouponSize.Height - (_CEngineRef.PowerPlane_Edge_Cutback * 2)
                 Dim pntCutout_UL_Position As New PointF(0.0! + _CEngineRef.PowerPlane_Edge_Cutback, _cEngineRef.CouponSize.Height / 2.0)
                 ' Example: a coupon width of 6.0 and a cutback of 0.02 put this point at X
                 ' 5.96.
                 Dim pntCutout_UR_Position As New PointF(_CEngineRef.CouponSize.Width - (_CEngineRef.PowerPlane_Edge_Cutback * 2), _cEngineRef.CouponSize.Height / 2.0)
 
-                ' This sum reduces to the right point's X, so in the example above the width
+                ' This sum reduces to the right point's X, so in the example above the length
                 ' passed on is 5.96.
-                Dim sngPlaneWidth As Single = pntCutout_UL_Position.X + (pntCutout_UR_Position.X - pntCutout_UL_Position.X)
-                _cEngineRef.AddPlane(pntCutout_UL_Position, pntCutout_UR_Position, sngPlanHeight, sngPlaneWidth, _cEngineRef.StackupRef.LayersList(i).LayerNumber)
+                Dim sngPlaneLength As Single = pntCutout_UL_Position.X + (pntCutout_UR_Position.X - pntCutout_UL_Position.X)
+                _cEngineRef.AddPlane(pntCutout_UL_Position, pntCutout_UR_Position, sngPlaneHeight, sngPlaneLength, _cEngineRef.StackupRef.LayersList(i).LayerNumber)
             End If
         Next
 
@@ -337,33 +337,33 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     ''' always probed from themselves.
     ''' </summary>
     Private Function GetStructure_LaunchLayer(pintStructureLayer As Integer) As Integer
-        Dim lowerLK As Integer = CEngineRef.StackupRef.FirstLayerNumber
-        Dim upperLK As Integer = CEngineRef.StackupRef.LastLayerNumber
+        Dim intFirstLayerNumber As Integer = CEngineRef.StackupRef.FirstLayerNumber
+        Dim intLastLayerNumber As Integer = CEngineRef.StackupRef.LastLayerNumber
         Dim intReturnLayerNumber As Integer
 
         If (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MIN_LENGTH_STUB) Then
-            If pintStructureLayer = lowerLK Then
-                intReturnLayerNumber = lowerLK
-            ElseIf pintStructureLayer = upperLK Then
-                intReturnLayerNumber = upperLK
-            ElseIf pintStructureLayer <= upperLK / 2 Then
-                intReturnLayerNumber = upperLK
-            ElseIf pintStructureLayer > upperLK / 2 Then
-                intReturnLayerNumber = lowerLK
+            If pintStructureLayer = intFirstLayerNumber Then
+                intReturnLayerNumber = intFirstLayerNumber
+            ElseIf pintStructureLayer = intLastLayerNumber Then
+                intReturnLayerNumber = intLastLayerNumber
+            ElseIf pintStructureLayer <= intLastLayerNumber / 2 Then
+                intReturnLayerNumber = intLastLayerNumber
+            ElseIf pintStructureLayer > intLastLayerNumber / 2 Then
+                intReturnLayerNumber = intFirstLayerNumber
             End If
         End If
 
         ' MAX_LENGTH_STUB mirrors the MIN_LENGTH_STUB choice for internal layers: upper-half
         ' layers launch from the first layer, lower-half layers from the last.
         If _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_Via_Stub_Mode = MConstants_MISC.eLOSS_VIA_STUB_MODE.MAX_LENGTH_STUB Then
-            If pintStructureLayer = lowerLK Then
-                intReturnLayerNumber = lowerLK
-            ElseIf pintStructureLayer = upperLK Then
-                intReturnLayerNumber = upperLK
-            ElseIf pintStructureLayer <= upperLK / 2 Then
-                intReturnLayerNumber = lowerLK
-            ElseIf pintStructureLayer > upperLK / 2 Then
-                intReturnLayerNumber = upperLK
+            If pintStructureLayer = intFirstLayerNumber Then
+                intReturnLayerNumber = intFirstLayerNumber
+            ElseIf pintStructureLayer = intLastLayerNumber Then
+                intReturnLayerNumber = intLastLayerNumber
+            ElseIf pintStructureLayer <= intLastLayerNumber / 2 Then
+                intReturnLayerNumber = intFirstLayerNumber
+            ElseIf pintStructureLayer > intLastLayerNumber / 2 Then
+                intReturnLayerNumber = intLastLayerNumber
             End If
         End If
         ' For a via stub mode other than the two handled, nothing is assigned and 0 is
@@ -407,12 +407,12 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     ''' </summary>
     Private Function GetActiveLayers(pintCurrentStructureLayer As Integer) As ArrayList
         'active layer list for area we need to check....
-        Dim pACtiveLayers As New ArrayList
+        Dim arrActiveLayers As New ArrayList
 
         If pintCurrentStructureLayer > 1 Then
             For lyr As Integer = pintCurrentStructureLayer To 1 Step -1
                 If (_CEngineRef.IsSignalLayer(lyr) OrElse _CEngineRef.IsMixedLayerProcessedAsSignal(lyr)) Then ''is a Signal or surface layer
-                    pACtiveLayers.Add(lyr)
+                    arrActiveLayers.Add(lyr)
                 ElseIf _CEngineRef.IsPlaneLayer(lyr) OrElse _CEngineRef.IsMixedLayerProcessedAsPlane(lyr) Then
                     Exit For
                 End If
@@ -420,17 +420,17 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
         End If
 
-        Return pACtiveLayers
+        Return arrActiveLayers
     End Function
 
     ''' <summary>
     ''' Matches by integer value, converting each ArrayList entry with CInt.
     ''' </summary>
-    Private Function IsStructurePartOfRegion(ByRef pActiveLayers As ArrayList, pSlotLayer As Integer) As Boolean
+    Private Function IsStructurePartOfRegion(ByRef arrActiveLayers As ArrayList, pSlotLayer As Integer) As Boolean
         Dim isIn As Boolean = False
 
-        For ix As Integer = 0 To pActiveLayers.Count - 1
-            If pSlotLayer = CInt(pActiveLayers(ix)) Then
+        For ix As Integer = 0 To arrActiveLayers.Count - 1
+            If pSlotLayer = CInt(arrActiveLayers(ix)) Then
                 isIn = True
                 Exit For
             End If
@@ -591,8 +591,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     'Loss Model Structures
     Private Sub Add_Reference_Thru_Launch(pntSig1_Ref As PointF, pntSig2_Ref As PointF, pntIndexHole1_Ref As PointF, pntIndexHole2_Ref As PointF, pntIndexHole3_Ref As PointF, pntIndexHole4_Ref As PointF,
                                           pntStitchingHole_1_Ref As PointF, pntStitchingHole_2_Ref As PointF, pntStitchingHole_3_Ref As PointF)
-        Dim fls As Integer = _CEngineRef.StackupRef.FirstLayerNumber
-        Dim lls As Integer = _CEngineRef.StackupRef.LastLayerNumber
+        Dim intFirstStackLayer As Integer = _CEngineRef.StackupRef.FirstLayerNumber
+        Dim intLastStackLayer As Integer = _CEngineRef.StackupRef.LastLayerNumber
 
         ' Fixed at 1, so the reference pads and thru trace appear only on layer 1. The holes
         ' and ground contacts are still handled for every layer.
@@ -616,10 +616,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         ' current units.
         Dim sngViaHole_HoleSize As Single = 0.05F * _cEngineRef.GetCurrentUnitsConversionFactor
 
-        For i = fls To lls
+        For i = intFirstStackLayer To intLastStackLayer
             Dim lyrNum As Integer = i
             'Drill Holes
-            If lyrNum = fls Then
+            If lyrNum = intFirstStackLayer Then
                 _CEngineRef.AddHole(pntIndexHole1_Ref, sngViaHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
                 _CEngineRef.AddHole(pntIndexHole2_Ref, sngViaHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
                 _CEngineRef.AddHole(pntIndexHole3_Ref, sngViaHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
@@ -646,16 +646,16 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
             If intStructureLayer = lyrNum Then
                 ' The reference pads pass 0 in the argument where test launches pass their
                 ' signal ID, and their antipads pass 0 and 1.
-                Dim sngTraceWidth As Integer = 0
+                Dim intRefSignalID As Integer = 0
                 'add launcher signal pads
-                _CEngineRef.AddPad_Signal_Rect(-1, pntSig1_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth, pin1_pin2_pad_size, intStructureLayer)
-                _CEngineRef.AddPad_Signal_Rect(-1, pntSig2_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth, pin1_pin2_pad_size, intStructureLayer)
+                _CEngineRef.AddPad_Signal_Rect(-1, pntSig1_Ref, MConstants_MISC.eSHAPE.RECTANGLE, intRefSignalID, pin1_pin2_pad_size, intStructureLayer)
+                _CEngineRef.AddPad_Signal_Rect(-1, pntSig2_Ref, MConstants_MISC.eSHAPE.RECTANGLE, intRefSignalID, pin1_pin2_pad_size, intStructureLayer)
 
                 If CEngineRef.StackupRef.GetLayerType_ByNumber(intStructureLayer) = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(intStructureLayer) Then
                     ' Antipads around a launch pad on a plane are twice the pad width and
                     ' three times its height. Example: 0.012 × 0.008 gives 0.024 × 0.024.
-                    _CEngineRef.Add_AntiPad(pntSig1_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), intStructureLayer)
-                    _CEngineRef.Add_AntiPad(pntSig2_Ref, MConstants_MISC.eSHAPE.RECTANGLE, sngTraceWidth + 1, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), intStructureLayer)
+                    _CEngineRef.Add_AntiPad(pntSig1_Ref, MConstants_MISC.eSHAPE.RECTANGLE, intRefSignalID, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), intStructureLayer)
+                    _CEngineRef.Add_AntiPad(pntSig2_Ref, MConstants_MISC.eSHAPE.RECTANGLE, intRefSignalID + 1, New Drawing.SizeF(pin1_pin2_pad_size.Width * 2, pin1_pin2_pad_size.Height * 3), intStructureLayer)
                 End If
             End If
 
@@ -726,8 +726,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     Private Sub Add_Test_LaunchPads_Traces_Differential(ByVal pintStructureID As Integer, pintStructureIndex As Integer, ByRef pintSignalID As Integer, pintStructureLayer As Integer, pntSig1_Test As PointF, pntSig2_Test As PointF, pntIndexHole1_Test As PointF, pntIndexHole2_Test As PointF, pntIndexHole3_Test As PointF, pntIndexHole4_Test As PointF,
                                                         pntStitchingHole_1_Test As PointF, pntStitchingHole_2_Test As PointF, pntStitchingHole_3_Test As PointF, pntProbeExit_LeadIn_Via1 As PointF, pntProbeExit_LeadIn_Via2 As PointF, pntGroundReturnVia As PointF, sngW1 As Single, sngS1 As Single)
 
-        Dim fls As Integer = _CEngineRef.StackupRef.FirstLayerNumber
-        Dim lls As Integer = _CEngineRef.StackupRef.LastLayerNumber
+        Dim intFirstStackLayer As Integer = _CEngineRef.StackupRef.FirstLayerNumber
+        Dim intLastStackLayer As Integer = _CEngineRef.StackupRef.LastLayerNumber
 
         ' The surface layer the probe lands on, which differs from the structure layer for
         ' internal structures.
@@ -760,12 +760,12 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
 
         If _cEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = CConstants.eLAYERTYPE.SIGNAL OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
-            For i = fls To lls
+            For i = intFirstStackLayer To intLastStackLayer
 
                 Dim lyrNum As Integer = i
 
                 'Drill Holes
-                If lyrNum = fls Then
+                If lyrNum = intFirstStackLayer Then
                     ' Index holes and impedance text are added on the first layer pass only,
                     ' so once per structure.
                     _CEngineRef.AddHole(pntIndexHole1_Test, sngIndexHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
@@ -812,7 +812,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                     ' On an internal layer the launch reaches the structure through two signal
                     ' vias and one ground return via. All three span the structure's own via
                     ' layer range.
-                    If (lyrNum > fls AndAlso lyrNum < lls) Then   'on an internal layer
+                    If (lyrNum > intFirstStackLayer AndAlso lyrNum < intLastStackLayer) Then   'on an internal layer
 
                         Dim HoleLayerData As New MConstants_MISC.structHOLELAYER_DATA()
                         HoleLayerData.StartLayer = CInt(Loss_Structure_Via_Hole_Layer_Start)
@@ -844,9 +844,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                         Dim sngVerticalCentreOfPair As Single = pntSig1_Test.Y + ((pntSig2_Test.Y - pntSig1_Test.Y) / 2)
                         ' Computed once from via 1 and mirrored for via 2. The lead-ins are
                         ' symmetric about the pair centre only if the vias are.
-                        Dim diffPairLaunchOffset_SizeF As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntProbeExit_LeadIn_Via1, sngS1, sngW1, sngVerticalCentreOfPair)
-                        Dim pntLeadInVia1_LeadInTrace1_End As New PointF(pntProbeExit_LeadIn_Via1.X + diffPairLaunchOffset_SizeF.X, pntProbeExit_LeadIn_Via1.Y + diffPairLaunchOffset_SizeF.Y)
-                        Dim pntLeadInVia2_LeadInTrace2_End As New PointF(pntProbeExit_LeadIn_Via2.X + diffPairLaunchOffset_SizeF.X, pntProbeExit_LeadIn_Via2.Y - diffPairLaunchOffset_SizeF.Y)
+                        Dim pntDiffPairLaunchOffset As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntProbeExit_LeadIn_Via1, sngS1, sngW1, sngVerticalCentreOfPair)
+                        Dim pntLeadInVia1_LeadInTrace1_End As New PointF(pntProbeExit_LeadIn_Via1.X + pntDiffPairLaunchOffset.X, pntProbeExit_LeadIn_Via1.Y + pntDiffPairLaunchOffset.Y)
+                        Dim pntLeadInVia2_LeadInTrace2_End As New PointF(pntProbeExit_LeadIn_Via2.X + pntDiffPairLaunchOffset.X, pntProbeExit_LeadIn_Via2.Y - pntDiffPairLaunchOffset.Y)
 
                         CEngineRef.AddTrace(pintStructureID, pntProbeExit_LeadIn_Via1, pntLeadInVia1_LeadInTrace1_End, sngTraceWidth_LeadIn, lyrNum, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
                         CEngineRef.AddTrace(pintStructureID, pntProbeExit_LeadIn_Via2, pntLeadInVia2_LeadInTrace2_End, sngTraceWidth_LeadIn, lyrNum, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
@@ -954,9 +954,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
                             ' The feed-in offset is computed from the Sig1 pad but applied
                             ' from the stub ends.
-                            Dim diffPairLaunchOffset_SizeF As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntSig1_Test, sngS1, sngW1, sngVerticalCentreOfPair)
-                            Dim pntSig1_FeedInPosition As New PointF(pntSig1_Test_Structure.X + diffPairLaunchOffset_SizeF.X, pntSig1_Test_Structure.Y + diffPairLaunchOffset_SizeF.Y)
-                            Dim pntSig2_FeedInPosition As New PointF(pntSig2_Test_Structure.X + diffPairLaunchOffset_SizeF.X, pntSig2_Test_Structure.Y - diffPairLaunchOffset_SizeF.Y)
+                            Dim pntDiffPairLaunchOffset As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntSig1_Test, sngS1, sngW1, sngVerticalCentreOfPair)
+                            Dim pntSig1_FeedInPosition As New PointF(pntSig1_Test_Structure.X + pntDiffPairLaunchOffset.X, pntSig1_Test_Structure.Y + pntDiffPairLaunchOffset.Y)
+                            Dim pntSig2_FeedInPosition As New PointF(pntSig2_Test_Structure.X + pntDiffPairLaunchOffset.X, pntSig2_Test_Structure.Y - pntDiffPairLaunchOffset.Y)
 
                             'Add straight stem length traces
                             CEngineRef.AddTrace(pintStructureID, pntSig1_Test_Structure, pntSig1_FeedInPosition, sngTraceWidth_LeadIn, pintCurrentLayerNumber, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
@@ -1000,8 +1000,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                                                            pntStitchingHole_1_Test As PointF, pntStitchingHole_2_Test As PointF, pntStitchingHole_3_Test As PointF, pntProbeExit_LeadIn_Via1 As PointF, pntProbeExit_LeadIn_Via2 As PointF, pntGroundReturnVia As PointF, sngW1 As Single, sngSET2SEILTraceSeparation As Single)
 
 
-        Dim fls As Integer = _CEngineRef.StackupRef.FirstLayerNumber
-        Dim lls As Integer = _CEngineRef.StackupRef.LastLayerNumber
+        Dim intFirstStackLayer As Integer = _CEngineRef.StackupRef.FirstLayerNumber
+        Dim intLastStackLayer As Integer = _CEngineRef.StackupRef.LastLayerNumber
 
         Dim pintCurrentLayerNumber As Integer = GetStructure_LaunchLayer(pintStructureLayer)
 
@@ -1031,12 +1031,12 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
 
         If _cEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = CConstants.eLAYERTYPE.SIGNAL OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
-            For i = fls To lls
+            For i = intFirstStackLayer To intLastStackLayer
 
                 Dim lyrNum As Integer = i
 
                 'Drill Holes
-                If lyrNum = fls Then
+                If lyrNum = intFirstStackLayer Then
                     _CEngineRef.AddHole(pntIndexHole1_Test, sngIndexHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
                     _CEngineRef.AddHole(pntIndexHole2_Test, sngIndexHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
                     _CEngineRef.AddHole(pntIndexHole3_Test, sngIndexHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE)
@@ -1072,7 +1072,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                 End If
 
                 If pintStructureLayer = lyrNum Then
-                    If (lyrNum > fls AndAlso lyrNum < lls) Then   'on an internal layer
+                    If (lyrNum > intFirstStackLayer AndAlso lyrNum < intLastStackLayer) Then   'on an internal layer
 
                         'add via lead_in traces from 1 to 2
                         Dim HoleLayerData As New MConstants_MISC.structHOLELAYER_DATA()
@@ -1106,9 +1106,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
                         ' The trace separation sets the gap between the two feed-in lines
                         ' here.
-                        Dim diffPairLaunchOffset_SizeF As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntProbeExit_LeadIn_Via1, sngSET2SEILTraceSeparation, sngW1, sngVerticalCentreOfPair)
-                        Dim pntLeadInVia1_LeadInTrace1_End As New PointF(pntProbeExit_LeadIn_Via1.X + diffPairLaunchOffset_SizeF.X, pntProbeExit_LeadIn_Via1.Y + diffPairLaunchOffset_SizeF.Y)
-                        Dim pntLeadInVia2_LeadInTrace2_End As New PointF(pntProbeExit_LeadIn_Via2.X + diffPairLaunchOffset_SizeF.X, pntProbeExit_LeadIn_Via2.Y - diffPairLaunchOffset_SizeF.Y)
+                        Dim pntDiffPairLaunchOffset As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntProbeExit_LeadIn_Via1, sngSET2SEILTraceSeparation, sngW1, sngVerticalCentreOfPair)
+                        Dim pntLeadInVia1_LeadInTrace1_End As New PointF(pntProbeExit_LeadIn_Via1.X + pntDiffPairLaunchOffset.X, pntProbeExit_LeadIn_Via1.Y + pntDiffPairLaunchOffset.Y)
+                        Dim pntLeadInVia2_LeadInTrace2_End As New PointF(pntProbeExit_LeadIn_Via2.X + pntDiffPairLaunchOffset.X, pntProbeExit_LeadIn_Via2.Y - pntDiffPairLaunchOffset.Y)
 
                         CEngineRef.AddTrace(pintStructureID, pntProbeExit_LeadIn_Via1, pntLeadInVia1_LeadInTrace1_End, sngTraceWidth_LeadIn, lyrNum, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
                         CEngineRef.AddTrace(pintStructureID, pntProbeExit_LeadIn_Via2, pntLeadInVia2_LeadInTrace2_End, sngTraceWidth_LeadIn, lyrNum, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
@@ -1198,9 +1198,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
                             CEngineRef.AddTrace(pintStructureID, pntSig2_Test, pntSig2_Test_Structure, sngTraceWidth_LeadIn, pintCurrentLayerNumber, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
 
                             Dim sngVerticalCentreOfPair As Single = pntSig1_Test.Y + ((pntSig2_Test.Y - pntSig1_Test.Y) / 2)
-                            Dim diffPairLaunchOffset_SizeF As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntSig1_Test, sngSET2SEILTraceSeparation, sngW1, sngVerticalCentreOfPair)
-                            Dim pntSig1_FeedInPosition As New PointF(pntSig1_Test_Structure.X + diffPairLaunchOffset_SizeF.X, pntSig1_Test_Structure.Y + diffPairLaunchOffset_SizeF.Y)
-                            Dim pntSig2_FeedInPosition As New PointF(pntSig2_Test_Structure.X + diffPairLaunchOffset_SizeF.X, pntSig2_Test_Structure.Y - diffPairLaunchOffset_SizeF.Y)
+                            Dim pntDiffPairLaunchOffset As PointF = Get_FeedIn_AngledTrace_EndPoint_OffsetPosition(pntSig1_Test, sngSET2SEILTraceSeparation, sngW1, sngVerticalCentreOfPair)
+                            Dim pntSig1_FeedInPosition As New PointF(pntSig1_Test_Structure.X + pntDiffPairLaunchOffset.X, pntSig1_Test_Structure.Y + pntDiffPairLaunchOffset.Y)
+                            Dim pntSig2_FeedInPosition As New PointF(pntSig2_Test_Structure.X + pntDiffPairLaunchOffset.X, pntSig2_Test_Structure.Y - pntDiffPairLaunchOffset.Y)
 
                             'Add straight stem length traces
                             CEngineRef.AddTrace(pintStructureID, pntSig1_Test_Structure, pntSig1_FeedInPosition, sngTraceWidth_LeadIn, pintCurrentLayerNumber, MConstants_MISC.eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
@@ -1328,8 +1328,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         End If
 
         'make Track2 start position
-        Dim pntTrack2Offset_SizeF As SizeF = Calculate_First_Horiz_Stem_End_Offsets_Track2(psngTrackStemAngle / 2, psngW1 + psngS1)
-        Dim pnt_Track2_FeedInStraight_End As New PointF(pnt_Track1_FeedInStraight_End.X + pntTrack2Offset_SizeF.Width, pnt_LeadIn_AngledTrace2_End.Y)
+        Dim sizTrack2Offset As SizeF = Calculate_First_Horiz_Stem_End_Offsets_Track2(psngTrackStemAngle / 2, psngW1 + psngS1)
+        Dim pnt_Track2_FeedInStraight_End As New PointF(pnt_Track1_FeedInStraight_End.X + sizTrack2Offset.Width, pnt_LeadIn_AngledTrace2_End.Y)
         Dim sngFirstHorizontalTrackTotalLength_Track2 As Single = pnt_Track2_FeedInStraight_End.X - pnt_LeadIn_AngledTrace2_End.X
         _CEngineRef.AddTrace(pintStructureID, pnt_LeadIn_AngledTrace2_End, pnt_Track2_FeedInStraight_End, psngW1, pintCurrentLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
         sngTotalStemLength_Track2 = sngTotalStemLength_Track2 + sngFirstHorizontalTrackTotalLength_Track2
@@ -1351,7 +1351,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
             If i = 0 Then
                 ' Only the first stem of track 2 is trimmed in X and lifted in Y by the start
                 ' offset. The middle stems reuse track 1's X and Y steps unchanged.
-                Dim anglestem_endoffset As SizeF = Calculate_First_Angled_Stem_End_Offsets_Track2(psngTrackStemAngle, pntTrack2Offset_SizeF.Width)
+                Dim anglestem_endoffset As SizeF = Calculate_First_Angled_Stem_End_Offsets_Track2(psngTrackStemAngle, sizTrack2Offset.Width)
                 Dim sngAngledStemXOffset_Track2_First As Single = anglestem_endoffset.Width
                 Dim sngAngledStemYOffset_Track2_First As Single = anglestem_endoffset.Height
 
@@ -1420,44 +1420,44 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     'tools
     Private Function GetAngledStemLength(psngOpposite_X As Single, psngAdjacent_Y As Single) As Single
         ' Returns the hypotenuse for the given X run and the absolute Y rise.
-        Dim testtrig As New CTrig2
-        testtrig.Calc_Triangle_With_a_And_b_Sides(psngOpposite_X, Math.Abs(psngAdjacent_Y))
-        Return testtrig.Get_SideC_Hypotenuse
+        Dim objTrig2 As New CTrig2
+        objTrig2.Calc_Triangle_With_a_And_b_Sides(psngOpposite_X, Math.Abs(psngAdjacent_Y))
+        Return objTrig2.Get_SideC_Hypotenuse
     End Function
 
     Private Function Calculate_First_Horiz_Stem_End_Offsets_Track2(psngAngle As Single, psngAdjacent As Single) As SizeF
         Dim anglestem_endoffset As New SizeF
-        Dim testtrig As New CTrig2
-        testtrig.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
-        anglestem_endoffset.Width = testtrig.Get_SideA
-        anglestem_endoffset.Height = testtrig.Get_SideB
+        Dim objTrig2 As New CTrig2
+        objTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
+        anglestem_endoffset.Width = objTrig2.Get_SideA
+        anglestem_endoffset.Height = objTrig2.Get_SideB
         Return anglestem_endoffset
     End Function
 
     Private Function Calculate_Last_Angled_Stem_End_Offsets_Track2(psngAngle As Single, psngAdjacent As Single) As SizeF
         Dim anglestem_endoffset As New SizeF
-        Dim testtrig As New CTrig2
-        testtrig.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
-        anglestem_endoffset.Width = testtrig.Get_SideA
-        anglestem_endoffset.Height = testtrig.Get_SideB
+        Dim objTrig2 As New CTrig2
+        objTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
+        anglestem_endoffset.Width = objTrig2.Get_SideA
+        anglestem_endoffset.Height = objTrig2.Get_SideB
         Return anglestem_endoffset
     End Function
 
     Private Function Calculate_First_Angled_Stem_End_Offsets_Track2(psngAngle As Single, psngAdjacent As Single) As SizeF
         Dim anglestem_endoffset As New SizeF
-        Dim testtrig As New CTrig2
-        testtrig.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
-        anglestem_endoffset.Width = testtrig.Get_SideB
-        anglestem_endoffset.Height = testtrig.Get_SideA
+        Dim objTrig2 As New CTrig2
+        objTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
+        anglestem_endoffset.Width = objTrig2.Get_SideB
+        anglestem_endoffset.Height = objTrig2.Get_SideA
         Return anglestem_endoffset
     End Function
 
     Private Function Calculate_Angled_Stem_Offets(psngAngle As Single, psngAngledStemLength As Single) As SizeF
         Dim anglestem_endoffset As New SizeF
-        Dim testtrig As New CTrig2
-        testtrig.Calc_Triangle_With_AngleA_HypSideC(psngAngle, psngAngledStemLength)
-        anglestem_endoffset.Width = testtrig.Get_SideB
-        anglestem_endoffset.Height = testtrig.Get_SideA
+        Dim objTrig2 As New CTrig2
+        objTrig2.Calc_Triangle_With_AngleA_HypSideC(psngAngle, psngAngledStemLength)
+        anglestem_endoffset.Width = objTrig2.Get_SideB
+        anglestem_endoffset.Height = objTrig2.Get_SideA
 
         Return anglestem_endoffset
     End Function
@@ -1468,10 +1468,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     Private Function GetLengthOfAngledTraceStem(pntStart As PointF, pntEnd As PointF) As Single
         Dim sngSeg_Opposite = pntEnd.X - pntStart.X
         Dim sngSeg_DistFromCentreOfPairToProbeExitTracks = System.Math.Abs(pntEnd.Y - pntStart.Y)
-        Dim testtrig As New CTrig2
+        Dim objTrig2 As New CTrig2
 
-        testtrig.Calc_Triangle_With_a_And_b_Sides(sngSeg_DistFromCentreOfPairToProbeExitTracks, sngSeg_Opposite)
-        Return testtrig.Get_SideC_Hypotenuse
+        objTrig2.Calc_Triangle_With_a_And_b_Sides(sngSeg_DistFromCentreOfPairToProbeExitTracks, sngSeg_Opposite)
+        Return objTrig2.Get_SideC_Hypotenuse
     End Function
 
     ''' <summary>
@@ -1630,8 +1630,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     ''' </summary>
     Public Sub GenerateGerberStringLines(ByVal ppntOrigin As PointF, ByVal pstrText As String, pintStructureID As Integer, peTextType As MConstants_MISC.eTEXTTYPE)
 
-        Dim fls As Integer = _cEngineRef.StackupRef.LayersList.Item(0).LayerNumber
-        Dim pCouponGerberCharFontLines As New ArrayList
+        Dim intFirstStackLayer As Integer = _cEngineRef.StackupRef.LayersList.Item(0).LayerNumber
+        Dim arrCouponGerberCharFontLines As New ArrayList
         Dim pCouponGerberCharFontLines_Temp As New ArrayList
 
         ' Glyph coordinates are multiplied by text size ÷ 25. Example: size 0.05 gives 0.002,
@@ -1640,7 +1640,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
 
         Dim charsInString() As Char = pstrText.ToCharArray()
-        Dim sngOffest As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         ' Takes the string list count before this string is added, so the first string gets
         ' index 1.
         Dim intStringCharIndex As Integer = _CEngineRef.GerberStringList.Count + 1
@@ -1652,46 +1652,46 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
             ' Characters advance by text size plus extra spacing per position. Example: size
             ' 0.05 and spacing 0.01 put the third character at 0.12.
-            sngOffest = (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize + _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing) * i
+            sngCharOffsetX = (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize + _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing) * i
 
 
             For Each SingleCouponGerberChar As CGerberCharFontLine In pCouponGerberCharFontLines_Temp
 
                 'primary com
-                Dim pntCommandStart_Transformed_X As Single = SingleCouponGerberChar.StartPoint.X * sngScale
-                Dim pntCommandStart_Transformed_Y As Single = SingleCouponGerberChar.StartPoint.Y * sngScale
-                Dim pntCommandEnd_Transformed_X As Single = SingleCouponGerberChar.EndPoint.X * sngScale
-                Dim pntCommandEnd_Transformed_Y As Single = SingleCouponGerberChar.EndPoint.Y * sngScale
+                Dim sngCommandStart_Transformed_X As Single = SingleCouponGerberChar.StartPoint.X * sngScale
+                Dim sngCommandStart_Transformed_Y As Single = SingleCouponGerberChar.StartPoint.Y * sngScale
+                Dim sngCommandEnd_Transformed_X As Single = SingleCouponGerberChar.EndPoint.X * sngScale
+                Dim sngCommandEnd_Transformed_Y As Single = SingleCouponGerberChar.EndPoint.Y * sngScale
 
                 ''posistion Transform
-                SingleCouponGerberChar.StartPoint = New PointF(pntCommandStart_Transformed_X, pntCommandStart_Transformed_Y)
-                SingleCouponGerberChar.EndPoint = New PointF(pntCommandEnd_Transformed_X, pntCommandEnd_Transformed_Y)
+                SingleCouponGerberChar.StartPoint = New PointF(sngCommandStart_Transformed_X, sngCommandStart_Transformed_Y)
+                SingleCouponGerberChar.EndPoint = New PointF(sngCommandEnd_Transformed_X, sngCommandEnd_Transformed_Y)
 
 
-                Dim NewStartX = SingleCouponGerberChar.StartPoint.X + ppntOrigin.X + sngOffest
+                Dim NewStartX = SingleCouponGerberChar.StartPoint.X + ppntOrigin.X + sngCharOffsetX
                 Dim NewStartY = SingleCouponGerberChar.StartPoint.Y + ppntOrigin.Y
-                Dim NewEndX = SingleCouponGerberChar.EndPoint.X + ppntOrigin.X + sngOffest
+                Dim NewEndX = SingleCouponGerberChar.EndPoint.X + ppntOrigin.X + sngCharOffsetX
                 Dim NewEndY = SingleCouponGerberChar.EndPoint.Y + ppntOrigin.Y
 
                 SingleCouponGerberChar.StartPoint = New PointF(NewStartX, NewStartY)
                 SingleCouponGerberChar.EndPoint = New PointF(NewEndX, NewEndY)
-                pCouponGerberCharFontLines.Add(SingleCouponGerberChar)
+                arrCouponGerberCharFontLines.Add(SingleCouponGerberChar)
             Next SingleCouponGerberChar
         Next
 
 
         Dim eTextDrawMode As MConstants_MISC.eTEXT_DRAW_MODE = MConstants_MISC.eTEXT_DRAW_MODE.POSITIVE
 
-        If _cEngineRef.IsSignalLayer(fls) OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(fls) Then      'is signal layer
+        If _cEngineRef.IsSignalLayer(intFirstStackLayer) OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(intFirstStackLayer) Then      'is signal layer
             eTextDrawMode = MConstants_MISC.eTEXT_DRAW_MODE.POSITIVE
-        ElseIf _cEngineRef.IsPlaneLayer(fls) OrElse _cEngineRef.IsMixedLayerProcessedAsPlane(fls) Then      'is plane layer
+        ElseIf _cEngineRef.IsPlaneLayer(intFirstStackLayer) OrElse _cEngineRef.IsMixedLayerProcessedAsPlane(intFirstStackLayer) Then      'is plane layer
             eTextDrawMode = MConstants_MISC.eTEXT_DRAW_MODE.NEGATIVE
         End If
 
 
-        Dim ppCouponGerberString As New CCouponGerberString(pstrText, intStringCharIndex, pintStructureID, peTextType, pCouponGerberCharFontLines, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, fls, eTextDrawMode)
+        Dim objCouponGerberString As New CCouponGerberString(pstrText, intStringCharIndex, pintStructureID, peTextType, arrCouponGerberCharFontLines, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, intFirstStackLayer, eTextDrawMode)
 
-        _CEngineRef.AddGerberString_And_Lines(ppCouponGerberString)
+        _CEngineRef.AddGerberString_And_Lines(objCouponGerberString)
     End Sub
 
     ''' <summary>
@@ -1700,19 +1700,19 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     ''' </summary>
     Public Sub GenerateGerberStringLines_Reversed(ByVal ppntOrigin As PointF, ByVal pstrText As String, pintStructureID As Integer, peTextType As MConstants_MISC.eTEXTTYPE)
 
-        Dim fls As Integer = _cEngineRef.StackupRef.LayersList.Item(_cEngineRef.StackupRef.LayersList.Count - 1).LayerNumber
+        Dim intFirstStackLayer As Integer = _cEngineRef.StackupRef.LayersList.Item(_cEngineRef.StackupRef.LayersList.Count - 1).LayerNumber
 
         pstrText = StringTools.CStringFunctions.Reverse(pstrText)
 
 
-        Dim pCouponGerberCharFontLines As New ArrayList
+        Dim arrCouponGerberCharFontLines As New ArrayList
         Dim pCouponGerberCharFontLines_Temp As New ArrayList
 
         Dim sngScale As Single = _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize / 25.0F
 
 
         Dim charsInString() As Char = pstrText.ToCharArray()
-        Dim sngOffest As Single = 0.0
+        Dim sngCharOffsetX As Single = 0.0
         Dim intStringCharIndex As Integer = _CEngineRef.GerberStringList.Count + 1
 
         For i As Integer = 0 To charsInString.Length - 1
@@ -1720,7 +1720,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
             pCouponGerberCharFontLines_Temp.Clear()
             pCouponGerberCharFontLines_Temp = _cEngineRef.CouponFont.Generate_Lines_For_Character(thisChar)
 
-            sngOffest = (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize + _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing) * i
+            sngCharOffsetX = (_cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextSize + _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextAdditionalCharSpacing) * i
 
             For Each SingleCouponGerberChar As CGerberCharFontLine In pCouponGerberCharFontLines_Temp
 
@@ -1730,31 +1730,31 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
 
                 'primary com
-                Dim pntCommandStart_Transformed_X As Single = SingleCouponGerberChar.StartPoint.X * sngScale
-                Dim pntCommandStart_Transformed_Y As Single = SingleCouponGerberChar.StartPoint.Y * sngScale
-                Dim pntCommandEnd_Transformed_X As Single = SingleCouponGerberChar.EndPoint.X * sngScale
-                Dim pntCommandEnd_Transformed_Y As Single = SingleCouponGerberChar.EndPoint.Y * sngScale
+                Dim sngCommandStart_Transformed_X As Single = SingleCouponGerberChar.StartPoint.X * sngScale
+                Dim sngCommandStart_Transformed_Y As Single = SingleCouponGerberChar.StartPoint.Y * sngScale
+                Dim sngCommandEnd_Transformed_X As Single = SingleCouponGerberChar.EndPoint.X * sngScale
+                Dim sngCommandEnd_Transformed_Y As Single = SingleCouponGerberChar.EndPoint.Y * sngScale
 
                 ''posistion Transform
-                SingleCouponGerberChar.StartPoint = New PointF(pntCommandStart_Transformed_X, pntCommandStart_Transformed_Y)
-                SingleCouponGerberChar.EndPoint = New PointF(pntCommandEnd_Transformed_X, pntCommandEnd_Transformed_Y)
+                SingleCouponGerberChar.StartPoint = New PointF(sngCommandStart_Transformed_X, sngCommandStart_Transformed_Y)
+                SingleCouponGerberChar.EndPoint = New PointF(sngCommandEnd_Transformed_X, sngCommandEnd_Transformed_Y)
 
 
-                Dim NewStartX = SingleCouponGerberChar.StartPoint.X + ppntOrigin.X + sngOffest
+                Dim NewStartX = SingleCouponGerberChar.StartPoint.X + ppntOrigin.X + sngCharOffsetX
                 Dim NewStartY = SingleCouponGerberChar.StartPoint.Y + ppntOrigin.Y
-                Dim NewEndX = SingleCouponGerberChar.EndPoint.X + ppntOrigin.X + sngOffest
+                Dim NewEndX = SingleCouponGerberChar.EndPoint.X + ppntOrigin.X + sngCharOffsetX
                 Dim NewEndY = SingleCouponGerberChar.EndPoint.Y + ppntOrigin.Y
 
                 SingleCouponGerberChar.StartPoint = New PointF(NewStartX, NewStartY)
                 SingleCouponGerberChar.EndPoint = New PointF(NewEndX, NewEndY)
-                pCouponGerberCharFontLines.Add(SingleCouponGerberChar)
+                arrCouponGerberCharFontLines.Add(SingleCouponGerberChar)
             Next SingleCouponGerberChar
         Next
 
 
         Dim eTextDrawMode As MConstants_MISC.eTEXT_DRAW_MODE = MConstants_MISC.eTEXT_DRAW_MODE.POSITIVE
 
-        Dim intCurrentLayerNumber As Integer = fls
+        Dim intCurrentLayerNumber As Integer = intFirstStackLayer
 
         If _cEngineRef.IsSignalLayer(intCurrentLayerNumber) OrElse _cEngineRef.IsMixedLayerProcessedAsSignal(intCurrentLayerNumber) Then      'is signal layer
             eTextDrawMode = MConstants_MISC.eTEXT_DRAW_MODE.POSITIVE
@@ -1762,10 +1762,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
             eTextDrawMode = MConstants_MISC.eTEXT_DRAW_MODE.NEGATIVE
         End If
 
-        Dim ppCouponGerberString As New CCouponGerberString(pstrText, intStringCharIndex, pintStructureID, peTextType, pCouponGerberCharFontLines, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, intCurrentLayerNumber, eTextDrawMode)
+        Dim objCouponGerberString As New CCouponGerberString(pstrText, intStringCharIndex, pintStructureID, peTextType, arrCouponGerberCharFontLines, _cEngineRef.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_ImpedanceTextStrokeSize, intCurrentLayerNumber, eTextDrawMode)
 
 
-        _CEngineRef.AddGerberString_And_Lines(ppCouponGerberString)
+        _CEngineRef.AddGerberString_And_Lines(objCouponGerberString)
     End Sub
 
 
@@ -1774,13 +1774,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
     Private Sub Add_Lead_In_Signal_And_Via_Holes(ppntViaPosition As PointF, pintCurrentLayer As Integer, pintStructureID As Integer, ByVal pHole_Start_End_Layers As MConstants_MISC.structHOLELAYER_DATA, sngLoss_SignalPadSize As Single, sngLoss_AntiPadAdditionalSize As Single, sngLoss_ViaHoleSize As Single, blnIsGroundReturnVia As Boolean)
         'Used in VIA2VIA model when adding the via through-hole LEADIN stubs & VIA thur holes...
 
-        Dim sngStartLayer As Integer = pHole_Start_End_Layers.StartLayer
-        Dim sngEndLayer As Integer = pHole_Start_End_Layers.EndLayer
+        Dim intStartLayer As Integer = pHole_Start_End_Layers.StartLayer
+        Dim intEndLayer As Integer = pHole_Start_End_Layers.EndLayer
         Dim blnTopToBottom As Boolean = False
 
-        If sngStartLayer < sngEndLayer Then
+        If intStartLayer < intEndLayer Then
             blnTopToBottom = True
-        ElseIf sngStartLayer > sngEndLayer Then
+        ElseIf intStartLayer > intEndLayer Then
             blnTopToBottom = False
         End If
 
@@ -1794,7 +1794,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         End If
 
 
-        For lyr As Integer = sngStartLayer To sngEndLayer Step iterateValue
+        For lyr As Integer = intStartLayer To intEndLayer Step iterateValue
 
             'Add Signal | NSMD pad
             _cEngineRef.AddPad_Signal(pintStructureID, 0, ppntViaPosition, MConstants_MISC.eSHAPE.ROUND, sngLoss_SignalPadSize, lyr)
@@ -1810,20 +1810,20 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
 
         Next
 
-        Dim sngStartLayer_Temp, sngEndLayer_Temp As Integer
+        Dim intHoleStartLayer, intHoleEndLayer As Integer
 
         ' The hole span is always passed low to high. Example: layers 6 to 2 put pads on 6, 5,
         ' 4, 3, 2 and a hole over 2–6.
         If pHole_Start_End_Layers.StartLayer > pHole_Start_End_Layers.EndLayer Then
-            sngStartLayer_Temp = pHole_Start_End_Layers.EndLayer
-            sngEndLayer_Temp = pHole_Start_End_Layers.StartLayer
+            intHoleStartLayer = pHole_Start_End_Layers.EndLayer
+            intHoleEndLayer = pHole_Start_End_Layers.StartLayer
         Else
-            sngStartLayer_Temp = pHole_Start_End_Layers.StartLayer
-            sngEndLayer_Temp = pHole_Start_End_Layers.EndLayer
+            intHoleStartLayer = pHole_Start_End_Layers.StartLayer
+            intHoleEndLayer = pHole_Start_End_Layers.EndLayer
         End If
 
         'add normal structural hole
-        _cEngineRef.AddHole(ppntViaPosition, sngLoss_ViaHoleSize, sngStartLayer_Temp, sngEndLayer_Temp, MConstants_MISC.eHOLE_TYPE.NORMAL)
+        _cEngineRef.AddHole(ppntViaPosition, sngLoss_ViaHoleSize, intHoleStartLayer, intHoleEndLayer, MConstants_MISC.eHOLE_TYPE.NORMAL)
 
     End Sub
 
@@ -1873,14 +1873,14 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
             ' it forms a C shape that opens toward +X.
             Dim pntGND3 As New PointF(sngCommonX + sngVerticalGNDBusLen / 2, sngGND3_Y + sngTotalTopGND_Y / 2)
 
-            Dim sg1 As New SizeF(sngGNDPad_WidthAngled, sngGNDPad_WidthLong)
-            Dim sg2 As New SizeF(sngGNDPadLenLong, sngGNDPadLenAngled)
-            Dim sg3 As New SizeF(sngVerticalGNDBusLen, sngTotalTopGND_Y)
+            Dim sizGND1 As New SizeF(sngGNDPad_WidthAngled, sngGNDPad_WidthLong)
+            Dim sizGND2 As New SizeF(sngGNDPadLenLong, sngGNDPadLenAngled)
+            Dim sizGND3 As New SizeF(sngVerticalGNDBusLen, sngTotalTopGND_Y)
 
             'add ground contact pads for index holes  
-            Dim GND1 As New CCouponGroundContactPad(0, pntGND1, MConstants_MISC.eSHAPE.RECTANGLE, sg1, pintCurrentLayer, MConstants_MISC.eORIENTATION.HORIZONTAL)
-            Dim GND2 As New CCouponGroundContactPad(0, pntGND2, MConstants_MISC.eSHAPE.RECTANGLE, sg2, pintCurrentLayer, MConstants_MISC.eORIENTATION.HORIZONTAL)
-            Dim GND3 As New CCouponGroundContactPad(0, pntGND3, MConstants_MISC.eSHAPE.RECTANGLE, sg3, pintCurrentLayer, MConstants_MISC.eORIENTATION.VERTICAL)
+            Dim GND1 As New CCouponGroundContactPad(0, pntGND1, MConstants_MISC.eSHAPE.RECTANGLE, sizGND1, pintCurrentLayer, MConstants_MISC.eORIENTATION.HORIZONTAL)
+            Dim GND2 As New CCouponGroundContactPad(0, pntGND2, MConstants_MISC.eSHAPE.RECTANGLE, sizGND2, pintCurrentLayer, MConstants_MISC.eORIENTATION.HORIZONTAL)
+            Dim GND3 As New CCouponGroundContactPad(0, pntGND3, MConstants_MISC.eSHAPE.RECTANGLE, sizGND3, pintCurrentLayer, MConstants_MISC.eORIENTATION.VERTICAL)
             _CEngineRef.AddGroundContactPad(GND1)
             _CEngineRef.AddGroundContactPad(GND2)
             _CEngineRef.AddGroundContactPad(GND3)
@@ -1899,8 +1899,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         _CEngineRef.AddGroundContactPad(pinStitch3)
 
 
-        Dim fls As Integer = _cEngineRef.StackupRef.FirstLayerNumber
-        If pintCurrentLayer = fls Then
+        Dim intFirstStackLayer As Integer = _cEngineRef.StackupRef.FirstLayerNumber
+        If pintCurrentLayer = intFirstStackLayer Then
             'stitching hole  
             _CEngineRef.AddHole(pntStitchingHole_1_Ref, sngIndexHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
             _CEngineRef.AddHole(pntStitchingHole_2_Ref, sngIndexHole_HoleSize, holeStartEndLayers.StartLayer, holeStartEndLayers.EndLayer, MConstants_MISC.eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
