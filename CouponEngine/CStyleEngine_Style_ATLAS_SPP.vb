@@ -180,11 +180,11 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
 
 
         ' Centre the user defined text along the coupon.
-        Dim ptUserDefinedText As SizeF = CEngineRef.GetGerberStringSize_UserDefinedText()
+        Dim sizUserDefinedText As SizeF = CEngineRef.GetGerberStringSize_UserDefinedText()
         ' The text is centred on the coupon width at Y = CouponSize.Height. A 4.0-wide coupon
         ' with 1.2-wide text starts the text at X 1.4.
         Dim ptCouponCentreUserDefText As New PointF(CEngineRef.CouponSize.Width / 2, CEngineRef.CouponSize.Height)
-        ptCouponCentreUserDefText.X = ptCouponCentreUserDefText.X - ptUserDefinedText.Width / 2
+        ptCouponCentreUserDefText.X = ptCouponCentreUserDefText.X - sizUserDefinedText.Width / 2
         'Generate Coupon Name on the upper surface layer
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
             CEngineRef.Generate_User_Defined_Text_Top_Layer(ptCouponCentreUserDefText, -1)
@@ -388,16 +388,16 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         CEngineRef.AddTrace(intStructureID, pnt00a, pnt00b, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
         clsTrig.Calc_Triangle_With_AngleA_HypSideC(5, sngSegmentHorizontal_Length)
-        Dim pNTTTBB As New PointF(pnt00b.X - clsTrig.Get_SideB, pnt00b.Y + clsTrig.Get_SideA)
+        Dim pnt00c As New PointF(pnt00b.X - clsTrig.Get_SideB, pnt00b.Y + clsTrig.Get_SideA)
 
         'ADD TRACE
-        CEngineRef.AddTrace(intStructureID, pnt00b, pNTTTBB, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+        CEngineRef.AddTrace(intStructureID, pnt00b, pnt00c, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
         ' The label is centred on pnt5.X at the Y of pnt1.
         Dim pntUpperLeftGerberTextOrigin As New PointF(pnt5.X, pnt1.Y)
         Dim strString As String = "DIF " & GenerateImpedanceString(CEngineRef.STYLE_ATLAS_SPP_DIFF_Reference_TraceLength, pintStructureIndex, intStructureLayer)
-        Dim sngSizeOfString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
-        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sngSizeOfString.Width / 2)), pntUpperLeftGerberTextOrigin.Y)
+        Dim sizString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
+        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sizString.Width / 2)), pntUpperLeftGerberTextOrigin.Y)
 
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
             GenerateGerberStringLines(pntNewTextStart, strString, 0, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
@@ -434,14 +434,14 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         Dim colOverallLineArray As New ArrayList
         Dim colStringCharArray As New ArrayList
         Dim sngScaleFactor As Single = CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextSize / 25
-        Dim pstrSplitString() As Char = pstrText.ToCharArray()
+        Dim chrText() As Char = pstrText.ToCharArray()
         Dim sngAnotherYOffset As Single = 0.0F
         ' The ID is one more than the number of strings already in GerberStringList.
         Dim intStructureStringID As Integer = CEngineRef.GerberStringList.Count + 1
-        For i As Integer = 0 To pstrSplitString.Length - 1
-            Dim pstrLetter As String = CStr(pstrSplitString(i))
+        For i As Integer = 0 To chrText.Length - 1
+            Dim strLetter As String = CStr(chrText(i))
             colStringCharArray.Clear()
-            colStringCharArray = CEngineRef.CouponFont.Generate_Lines_For_Character(pstrLetter)
+            colStringCharArray = CEngineRef.CouponFont.Generate_Lines_For_Character(strLetter)
 
             sngAnotherYOffset = (CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextAdditionalCharSpacing) * i
 
@@ -471,9 +471,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
             eTextDrawMode = MConstants_MISC.eTEXT_DRAW_MODE.NEGATIVE
         End If
 
-        Dim cpsTmpPad As New CCouponGerberString(pstrText, intStructureStringID, pintStructureID, peTextType, colOverallLineArray, CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextStrokeSize, intLayerNum, eTextDrawMode)
+        Dim objGerberString As New CCouponGerberString(pstrText, intStructureStringID, pintStructureID, peTextType, colOverallLineArray, CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextStrokeSize, intLayerNum, eTextDrawMode)
 
-        CEngineRef.AddGerberString_And_Lines(cpsTmpPad)
+        CEngineRef.AddGerberString_And_Lines(objGerberString)
     End Sub
     ''' <summary>
     ''' Bottom-layer counterpart of GenerateGerberStringLines. It uses the last entry of
@@ -486,13 +486,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         Dim colOverallLineArray As New ArrayList
         Dim colStringCharArray As New ArrayList
         Dim sngScaleFactor As Single = CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextSize / 25
-        Dim pstrSplitString() As Char = pstrText.ToCharArray()
+        Dim chrText() As Char = pstrText.ToCharArray()
         Dim sngAnotherYOffset As Single = 0.0F
         Dim intStructureStringID As Integer = CEngineRef.GerberStringList.Count + 1
-        For i As Integer = 0 To pstrSplitString.Length - 1
-            Dim pstrLetter As String = CStr(pstrSplitString(i))
+        For i As Integer = 0 To chrText.Length - 1
+            Dim strLetter As String = CStr(chrText(i))
             colStringCharArray.Clear()
-            colStringCharArray = CEngineRef.CouponFont.Generate_Lines_For_Character(pstrLetter)
+            colStringCharArray = CEngineRef.CouponFont.Generate_Lines_For_Character(strLetter)
 
             sngAnotherYOffset = (CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextAdditionalCharSpacing) * i
 
@@ -523,9 +523,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
             eTextDrawMode = MConstants_MISC.eTEXT_DRAW_MODE.NEGATIVE
         End If
 
-        Dim cpsTmpPad As New CCouponGerberString(pstrText, intStructureStringID, pintStructureID, peTextType, colOverallLineArray, CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextStrokeSize, intLayerNum, eTextDrawMode)
+        Dim objGerberString As New CCouponGerberString(pstrText, intStructureStringID, pintStructureID, peTextType, colOverallLineArray, CEngineRef.STYLE_ATLAS_SPP_ImpedanceTextStrokeSize, intLayerNum, eTextDrawMode)
 
-        CEngineRef.AddGerberString_And_Lines(cpsTmpPad)
+        CEngineRef.AddGerberString_And_Lines(objGerberString)
     End Sub
 
     ''' <summary>
@@ -717,15 +717,15 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         ' The same mirror as in the reference structure, written as launch X + 2 × gap. It
         ' yields the same X as 2 × pnt2h.X - launch X.
         Dim pntLowerRightPadCentre2 As New PointF(pTestLaunch_LowerLeft2.GroundContactBodyCenter.X + (sngHoleXDistanceCentreToCentreVar_LowerRightPad2 * 2), pTestLaunch_LowerLeft2.GroundContactBodyCenter.Y)
-        Dim _LowerRightPad5 As New CSPP_Launch(_cEngineRef, pntLowerRightPadCentre2, -5)
-        Generate_SPP_LaunchElements(_LowerRightPad5, intStructureID, intStructureLayer, intStructureLaunchLayer, pintSignalID)
+        Dim pTestLaunch_LowerRight2 As New CSPP_Launch(_cEngineRef, pntLowerRightPadCentre2, -5)
+        Generate_SPP_LaunchElements(pTestLaunch_LowerRight2, intStructureID, intStructureLayer, intStructureLaunchLayer, pintSignalID)
         ''-----------------------------------------------------------------------------------------------------------------
 
         Dim sngSegment20a_Length As Single = 0.24 * sngCurrentUnitsConversionFactor
         clsTrig.Calc_Triangle_With_AngleA_HypSideC(5, sngSegment20a_Length)
-        Dim pnt20a As New PointF(_LowerRightPad5.GroundContactBodyCenter.X - clsTrig.Get_SideA, _LowerRightPad5.GroundContactBodyCenter.Y - clsTrig.Get_SideB)
+        Dim pnt20a As New PointF(pTestLaunch_LowerRight2.GroundContactBodyCenter.X - clsTrig.Get_SideA, pTestLaunch_LowerRight2.GroundContactBodyCenter.Y - clsTrig.Get_SideB)
         'ADD TRACE
-        CEngineRef.AddTrace(intStructureID, _LowerRightPad5.GroundContactBodyCenter, pnt20a, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+        CEngineRef.AddTrace(intStructureID, pTestLaunch_LowerRight2.GroundContactBodyCenter, pnt20a, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
         Dim sngSegment20b_Length As Single = 0.016 * sngCurrentUnitsConversionFactor
         clsTrig.Calc_Triangle_With_AngleA_HypSideC(40, sngSegment20b_Length)
@@ -735,15 +735,15 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
         CEngineRef.AddTrace(intStructureID, pnt20a, pnt20b, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
         clsTrig.Calc_Triangle_With_AngleA_HypSideC(5, sngSegmentHorizontal_Length)
-        Dim pntTTBB As New PointF(pnt20b.X - clsTrig.Get_SideB, pnt20b.Y + clsTrig.Get_SideA)
+        Dim pnt00c As New PointF(pnt20b.X - clsTrig.Get_SideB, pnt20b.Y + clsTrig.Get_SideA)
 
         'ADD TRACE
-        CEngineRef.AddTrace(intStructureID, pnt20b, pntTTBB, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
+        CEngineRef.AddTrace(intStructureID, pnt20b, pnt00c, sngTraceWidth, intStructureLayer, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
 
         Dim pntUpperLeftGerberTextOrigin As New PointF(pnt5.X, pnt1.Y)
         Dim strString As String = "DIF " & GenerateImpedanceString(CEngineRef.STYLE_ATLAS_SPP_DIFF_TestTraceLength, pintStructureIndex, intStructureLayer)
-        Dim sngSizeOfString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
-        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sngSizeOfString.Width / 2)), pntUpperLeftGerberTextOrigin.Y)
+        Dim sizString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
+        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sizString.Width / 2)), pntUpperLeftGerberTextOrigin.Y)
 
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
             GenerateGerberStringLines(pntNewTextStart, strString, 0, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
@@ -754,15 +754,15 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
 
         ' The last launch's left index hole becomes the extents used by the coupon-length
         ' check.
-        _pntCurrentStructureTopExtents = CType(_LowerRightPad5.GroundContactIndexHole_Left, PointF)
-        _pntCurrentStructureRightExtents = CType(_LowerRightPad5.GroundContactIndexHole_Left, PointF)
+        _pntCurrentStructureTopExtents = CType(pTestLaunch_LowerRight2.GroundContactIndexHole_Left, PointF)
+        _pntCurrentStructureRightExtents = CType(pTestLaunch_LowerRight2.GroundContactIndexHole_Left, PointF)
 
         ' Overrides the value the differential reference set, so the next structure is spaced
         ' from this test structure's launches.
         _pntPreviousStructureTopMostLaunchCentre = New PointF(pTestLaunch_LowerLeft.GroundContactBodyCenter.X, pTestLaunch_LowerLeft2.GroundContactBodyCenter.Y)
 
 
-        Return New ArrayList() From {pTestLaunch_LowerRight, _LowerRightPad5}
+        Return New ArrayList() From {pTestLaunch_LowerRight, pTestLaunch_LowerRight2}
 
 
     End Function
@@ -817,9 +817,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
                 CEngineRef.AddGroundContactTrace(New CCouponGroundContactTrace(0, pRefLaunch_LowerLeft.GroundContactBodyStart, pRefLaunch_LowerLeft.GroundContactBodyEnd, sngSoldermaskAntiPadSize, intCurrentPlaneLayer, MConstants_MISC.eTRACETYPE.ATLAS_SPP_GND_CONTACT_BODY))
 
 
-                Dim sngGroundContactPadSize As New SizeF(0.15 * sngCurrentUnitsConversionFactor, 0.15 * sngCurrentUnitsConversionFactor)
-                Dim pGroundContactPad_1 As New CCouponGroundContactPad(0, pRefLaunch_LowerLeft.GroundContactBodyStart, MConstants_MISC.eSHAPE.ROUND, sngGroundContactPadSize, intCurrentPlaneLayer, MConstants_MISC.eORIENTATION.NONE)
-                Dim pGroundContactPad_2 As New CCouponGroundContactPad(0, pRefLaunch_LowerLeft.GroundContactBodyEnd, MConstants_MISC.eSHAPE.ROUND, sngGroundContactPadSize, intCurrentPlaneLayer, MConstants_MISC.eORIENTATION.NONE)
+                Dim sizGroundContactPad As New SizeF(0.15 * sngCurrentUnitsConversionFactor, 0.15 * sngCurrentUnitsConversionFactor)
+                Dim pGroundContactPad_1 As New CCouponGroundContactPad(0, pRefLaunch_LowerLeft.GroundContactBodyStart, MConstants_MISC.eSHAPE.ROUND, sizGroundContactPad, intCurrentPlaneLayer, MConstants_MISC.eORIENTATION.NONE)
+                Dim pGroundContactPad_2 As New CCouponGroundContactPad(0, pRefLaunch_LowerLeft.GroundContactBodyEnd, MConstants_MISC.eSHAPE.ROUND, sizGroundContactPad, intCurrentPlaneLayer, MConstants_MISC.eORIENTATION.NONE)
 
                 CEngineRef.AddGroundContactPad(pGroundContactPad_1)
                 CEngineRef.AddGroundContactPad(pGroundContactPad_2)
@@ -944,10 +944,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
 
         Dim pntUpperLeftGerberTextOrigin As New PointF(pnt_EndOfTrace.X, pnt_HalfTraceLength.Y)
         Dim strString As String = GenerateImpedanceString(CEngineRef.STYLE_ATLAS_SPP_SE_Reference_TraceLength, pintStructureIndex, intStructureLayer)
-        Dim sngSizeOfString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
+        Dim sizString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
         ' Dividing by 2.25 starts 0.9-wide text 0.4 left of the midpoint, where a divisor of 2
         ' would start it 0.45 left.
-        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sngSizeOfString.Width / 2.25)), pntUpperLeftGerberTextOrigin.Y)
+        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sizString.Width / 2.25)), pntUpperLeftGerberTextOrigin.Y)
 
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
             GenerateGerberStringLines(pntNewTextStart, strString, 0, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
@@ -986,8 +986,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
 
         Dim pntUpperLeftGerberTextOrigin As New PointF(pnt_EndOfTrace.X, pnt_HalfTraceLength.Y)
         Dim strString As String = GenerateImpedanceString(CEngineRef.STYLE_ATLAS_SPP_SE_TestTraceLength, pintStructureIndex, intStructureLayer)
-        Dim sngSizeOfString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
-        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sngSizeOfString.Width / 2)), pntUpperLeftGerberTextOrigin.Y)
+        Dim sizString As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strString, CEngineRef.UserCouponTextSize, CEngineRef.UserCouponTextAdditionalCharacterSpacing)
+        Dim pntNewTextStart As New PointF((pntUpperLeftGerberTextOrigin.X - (sizString.Width / 2)), pntUpperLeftGerberTextOrigin.Y)
 
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
             GenerateGerberStringLines(pntNewTextStart, strString, 0, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
