@@ -447,9 +447,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
             Dim pntPowerPlaneStart = New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, 0)
             Dim pntPowerPlaneEnd = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, 0)
             ' This is the plane length AddPlane takes (end X), so the plane is centred with one cutback at each end.
-            Dim sngPowerPlaneEndX = pntPowerPlaneStart.X + (pntPowerPlaneEnd.X - pntPowerPlaneStart.X)
+            Dim sngPowerPlaneLength = pntPowerPlaneStart.X + (pntPowerPlaneEnd.X - pntPowerPlaneStart.X)
 
-            CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneEnd, sngPowerPlaneHeight, sngPowerPlaneEndX, CEngineRef.StackupRef.LayersList(i).LayerNumber)
+            CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneEnd, sngPowerPlaneHeight, sngPowerPlaneLength, CEngineRef.StackupRef.LayersList(i).LayerNumber)
         Next
     End Sub
     ''' <summary>

@@ -188,8 +188,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
                 Dim pntPowerPlaneStop As New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
                 ' This is start X plus (stop X − start X), which equals stop X; with the numbers
                 ' above it is 4.46.
-                Dim sngPowerPlaneEndX As Single = pntPowerPlaneStart.X + (pntPowerPlaneStop.X - pntPowerPlaneStart.X)
-                CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneStop, sngPowerPlaneHeight, sngPowerPlaneEndX, .LayerNumber)
+                Dim sngPowerPlaneLength As Single = pntPowerPlaneStart.X + (pntPowerPlaneStop.X - pntPowerPlaneStart.X)
+                CEngineRef.AddPlane(pntPowerPlaneStart, pntPowerPlaneStop, sngPowerPlaneHeight, sngPowerPlaneLength, .LayerNumber)
 
             End With
         Next

@@ -169,8 +169,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
                 Dim pntStart As New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
                 Dim pntEnd As New PointF(CEngineRef.CouponSize.Width - (CEngineRef.PowerPlane_Edge_Cutback * 2), CEngineRef.CouponSize.Height / 2)
                 ' This sum reduces to pntEnd.X, which is 3.9 in the example above.
-                Dim tmpSngPolyCornerRadius As Single = pntStart.X + (pntEnd.X - pntStart.X)
-                CEngineRef.AddPlane(pntStart, pntEnd, tmpWidth, tmpSngPolyCornerRadius, CEngineRef.StackupRef.LayersList.Item(intLayerListCount).LayerNumber)
+                Dim tmpPlaneLength As Single = pntStart.X + (pntEnd.X - pntStart.X)
+                CEngineRef.AddPlane(pntStart, pntEnd, tmpWidth, tmpPlaneLength, CEngineRef.StackupRef.LayersList.Item(intLayerListCount).LayerNumber)
             End If
         Next intLayerListCount
 

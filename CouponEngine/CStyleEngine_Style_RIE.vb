@@ -180,7 +180,7 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                 Dim tmpPlaneSizeHeight As Single
                 Dim startPoint As PointF
                 Dim endPoint As PointF
-                Dim tmpTestPoint As Single
+                Dim tmpPlaneLength As Single
 
                 '--------------------------------------------------------------------------------
                 tmpPlaneSizeHeight = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
@@ -189,8 +189,8 @@ Public NotInheritable Class CStyleEngine_Style_RIE
                 ' 250.
                 startPoint = New PointF(0 + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
                 endPoint = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
-                tmpTestPoint = startPoint.X + (endPoint.X - startPoint.X)
-                CEngineRef.AddPlane(startPoint, endPoint, tmpPlaneSizeHeight, tmpTestPoint, CEngineRef.StackupRef.LayersList(intStackLayerIndex).LayerNumber)
+                tmpPlaneLength = startPoint.X + (endPoint.X - startPoint.X)
+                CEngineRef.AddPlane(startPoint, endPoint, tmpPlaneSizeHeight, tmpPlaneLength, CEngineRef.StackupRef.LayersList(intStackLayerIndex).LayerNumber)
                 '--------------------------------------------------------------------------------
             End If
         Next intStackLayerIndex

@@ -171,10 +171,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         ' For example, a width of 1000 with a cutback of 20 gives a plane from X 20 to X 960.
         Dim pntPower_Plane_End = New PointF(_cEngineRef.CouponSize.Width - _cEngineRef.PowerPlane_Edge_Cutback * 2, _cEngineRef.CouponSize.Height / 2)
 
-        'offset the width 
-        Dim sngPower_Plane__Offset_Width = pntPower_Plane_Start.X + (pntPower_Plane_End.X - pntPower_Plane_Start.X)
+        'plane length
+        Dim sngPowerPlane_Length = pntPower_Plane_Start.X + (pntPower_Plane_End.X - pntPower_Plane_Start.X)
 
-        _cEngineRef.AddPlane(pntPower_Plane_Start, pntPower_Plane_End, sngPowerPlane_Area_Height, sngPower_Plane__Offset_Width, _cEngineRef.StackupRef.LayersList(intLayerCounter).LayerNumber)
+        _cEngineRef.AddPlane(pntPower_Plane_Start, pntPower_Plane_End, sngPowerPlane_Area_Height, sngPowerPlane_Length, _cEngineRef.StackupRef.LayersList(intLayerCounter).LayerNumber)
       End If
 
     Next

@@ -165,8 +165,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 Dim pnt_Outline_Right As New PointF(CEngineRef.CouponSize.Width - (CEngineRef.PowerPlane_Edge_Cutback * 2), CEngineRef.CouponSize.Height / 2)
                 ' This sum reduces to pnt_Outline_Right.X: 0.01 + (5.98 − 0.01) = 5.98 in the
                 ' example above.
-                Dim sngCutback_pad_Width As Single = (pnt_Outline_Left.X + (pnt_Outline_Right.X - pnt_Outline_Left.X))
-                CEngineRef.AddPlane(pnt_Outline_Left, pnt_Outline_Right, Plane_Height, sngCutback_pad_Width, CEngineRef.StackupRef.LayersList(intCount).LayerNumber)
+                Dim sngPlaneLength As Single = (pnt_Outline_Left.X + (pnt_Outline_Right.X - pnt_Outline_Left.X))
+                CEngineRef.AddPlane(pnt_Outline_Left, pnt_Outline_Right, Plane_Height, sngPlaneLength, CEngineRef.StackupRef.LayersList(intCount).LayerNumber)
             End If
         Next
 
