@@ -453,7 +453,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 If objLayer.LayerType = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(objLayer.LayerNumber) Then
                     ' this is needed for cases where plane is only a portion of any area
                     ' add an antipad
-                    CEngineRef.Add_AntiPad(New System.Drawing.PointF(pntSigPadOffset.X, pntSigPadOffset.Y + sngSignalGndPadYDeltaDistance), 1, iPadIndex, CEngineRef.STYLE2_3_Signal_Pad_Size + CEngineRef.STYLE2_3_Anti_Pad_Addition_Size, objLayer.LayerNumber)
+                    CEngineRef.Add_AntiPad(New System.Drawing.PointF(pntSigPadOffset.X, pntSigPadOffset.Y + sngSignalGndPadYDeltaDistance), MConstants_MISC.eSHAPE.ROUND, iPadIndex, CEngineRef.STYLE2_3_Signal_Pad_Size + CEngineRef.STYLE2_3_Anti_Pad_Addition_Size, objLayer.LayerNumber)
                 End If
 
                 ' add a second pad above the ground pad
@@ -474,7 +474,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
                 If objLayer.LayerType = CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(objLayer.LayerNumber) Then
                     ' this is needed for cases where plane is only a portion of any area
                     ' add an antipad below the ground pad
-                    CEngineRef.Add_AntiPad(New System.Drawing.PointF(pntSigPadOffset.X, pntSigPadOffset.Y - sngSignalGndPadYDeltaDistance), 1, iPadIndex, CEngineRef.STYLE2_3_Signal_Pad_Size + CEngineRef.STYLE2_3_Anti_Pad_Addition_Size, objLayer.LayerNumber)
+                    CEngineRef.Add_AntiPad(New System.Drawing.PointF(pntSigPadOffset.X, pntSigPadOffset.Y - sngSignalGndPadYDeltaDistance), MConstants_MISC.eSHAPE.ROUND, iPadIndex, CEngineRef.STYLE2_3_Signal_Pad_Size + CEngineRef.STYLE2_3_Anti_Pad_Addition_Size, objLayer.LayerNumber)
                 End If
 
                 'add another pad below the ground pad

@@ -51,11 +51,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         Dim sngTraceSeparation As Single = Abs(0.0F - CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2.0F) + Abs(0.0F + CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_O1 / 2.0F)
 
         ' Anti-pads for the two signal pads at the start of the structure
-        If pLayer.LayerType = CType(2, StackLayerData.CConstants.eLAYERTYPE) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
-            ' Anti-pads are cut only on type 2 layers or on mixed layers treated as planes. Each
+        If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
+            ' Anti-pads are cut only on plane layers or on mixed layers treated as planes. Each
             ' is sized as the signal pad plus STYLE1_Anti_Pad_Addition_Size.
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), CType(1, MConstants_MISC.eSHAPE), pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), CType(1, MConstants_MISC.eSHAPE), pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngSignalPadPitch), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
         End If
 
         Dim objGroundPad1 As CCouponPad_Ground
@@ -105,15 +105,15 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
         ' This is a broadside pair. SignalLayer1 carries the lower trace and SignalLayer2 the
         ' upper one, so the two traces sit on different layers, O1 apart in plan view. Only layer
-        ' types 1 and 3 get traces.
+        ' types SIGNAL and MIXED get traces.
         If intLayerNum = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer1 Then
-            If eLayerType = CType(1, StackLayerData.CConstants.eLAYERTYPE) OrElse eLayerType = CType(3, StackLayerData.CConstants.eLAYERTYPE) Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 CEngineRef.AddTrace(intStructID, pntLowerSeg1Start, pntLowerSeg1End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
                 CEngineRef.AddTrace(intStructID, pntLowerSeg2Start, pntLowerSeg2End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
                 CEngineRef.AddTrace(intStructID, pntLowerSeg3Start, pntLowerSeg3End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
             End If
         ElseIf intLayerNum = CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).SignalLayer2 Then
-            If eLayerType = CType(1, StackLayerData.CConstants.eLAYERTYPE) OrElse eLayerType = CType(3, StackLayerData.CConstants.eLAYERTYPE) Then
+            If eLayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse eLayerType = StackLayerData.CConstants.eLAYERTYPE.MIXED Then
                 CEngineRef.AddTrace(intStructID, pntUpperSeg1Start, pntUpperSeg1End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
                 CEngineRef.AddTrace(intStructID, pntUpperSeg2Start, pntUpperSeg2End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
                 CEngineRef.AddTrace(intStructID, pntUpperSeg3Start, pntUpperSeg3End, CEngineRef.ImpStructuresRef.StructuresUsedList(pintStructureIndex).Structure_W1, intLayerNum, MConstants_MISC.eTRACETYPE.STRUCTURE_TRACK)
@@ -121,9 +121,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
         End If
 
         ' Anti-pads for the two signal pads at the end of the structure
-        If pLayer.LayerType = CType(2, StackLayerData.CConstants.eLAYERTYPE) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
-            CEngineRef.Add_AntiPad(New PointF(pntUpperSeg3End.X, pntUpperSeg3End.Y), CType(1, MConstants_MISC.eSHAPE), pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
-            CEngineRef.Add_AntiPad(New PointF(pntLowerSeg3End.X, pntLowerSeg3End.Y), CType(1, MConstants_MISC.eSHAPE), pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
+        If pLayer.LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(pLayer.LayerNumber) Then
+            CEngineRef.Add_AntiPad(New PointF(pntUpperSeg3End.X, pntUpperSeg3End.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
+            CEngineRef.Add_AntiPad(New PointF(pntLowerSeg3End.X, pntLowerSeg3End.Y), MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNum)
         End If
 
         Dim objGroundPad2 As CCouponPad_Ground

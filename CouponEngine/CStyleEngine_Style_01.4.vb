@@ -160,8 +160,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
 
             ' Only the signal pads get anti-pads, sized as the pad size plus
             ' STYLE1_Anti_Pad_Addition_Size. The square ground pads are placed with none.
-            CEngineRef.Add_AntiPad(pntPad1P, 1, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
-            CEngineRef.Add_AntiPad(pntPad3P, 1, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntPad1P, MConstants_MISC.eSHAPE.ROUND, pintSignalID, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntPad3P, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 2, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
         End If
 
         '!-------------------------------------------------------------------------------------------------------------
@@ -297,8 +297,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             ' Signal IDs run from pintSignalID to pintSignalID + 3 (pin 1, upper far end, pin 3,
             ' lower far end). Ground IDs follow the same pattern from pintGroundID, so the caller
             ' must leave four free values in each range.
-            CEngineRef.Add_AntiPad(pntViaPad1, 1, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
-            CEngineRef.Add_AntiPad(pntViaPad3, 1, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntViaPad1, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(pntViaPad3, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1_Signal_Pad_Size + CEngineRef.STYLE1_Anti_Pad_Addition_Size, intLayerNumber)
         End If
 
         '! UPPER RIGHT SIGNAL PAD

@@ -93,8 +93,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_01
             ' placed.
             ppntCurrentStructureOffset = New PointF(CEngineRef.STYLE1_FirstStructureOffset.X, CEngineRef.STYLE1_FirstStructureOffset.Y)
 
-            ' The first generated structure is compared against the enum's zero value.
-            pEnum_PrevStructTypeB = CType(0, eSTRUCTURE_MAINTYPE)
+            ' The first generated structure is compared against None.
+            pEnum_PrevStructTypeB = eSTRUCTURE_MAINTYPE.None
 
             '================================ FIRST ROUND OF TRANSITION STRUCTURES ===================================
 

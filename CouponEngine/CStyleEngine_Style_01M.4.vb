@@ -166,7 +166,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
             ' Add Anti - Pads
             CEngineRef.Add_AntiPad(pnt_2_PadCenter, _
-                                      1, _
+                                      MConstants_MISC.eSHAPE.ROUND, _
                                           pintSignalID, _
                 CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
                                              intLayerNumber)
@@ -175,7 +175,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             ' second uses +1 and +3, so four consecutive signal IDs are consumed. The ground
             ' pads take pintGroundID and +1.
             CEngineRef.Add_AntiPad(pnt_3_PadCenter, _
-                                      1, _
+                                      MConstants_MISC.eSHAPE.ROUND, _
                                           pintSignalID + 2, _
                 CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
                                              intLayerNumber)
@@ -393,14 +393,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
 
             ' Antipads for the signal pads
             CEngineRef.Add_AntiPad(ptnPin2_Pad2_Center, _
-                                      1, _
+                                      MConstants_MISC.eSHAPE.ROUND, _
                                           pintSignalID + 1, _
                                               CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
                                                   intLayerNumber)
 
             ' Each antipad uses the same signal ID as the signal pad it surrounds.
             CEngineRef.Add_AntiPad(ptnPin2_Pad3_Center, _
-                                  1, _
+                                  MConstants_MISC.eSHAPE.ROUND, _
                                       pintSignalID + 3, _
                                           CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, _
                                               intLayerNumber)

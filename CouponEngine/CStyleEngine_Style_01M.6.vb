@@ -204,12 +204,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             'Note that these antipads also apply to other layers besides power or gnd because for Mixed type layers
             'these anti-pads also apply to reference plane layers
 
-            CEngineRef.Add_AntiPad(pntSignalPadPosition_S1, 1, pintSignalID,
+            CEngineRef.Add_AntiPad(pntSignalPadPosition_S1, MConstants_MISC.eSHAPE.ROUND, pintSignalID,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
             'Top Structure (Upper Structure)
-            CEngineRef.Add_AntiPad(pntSignalPadPosition_S2, 1, pintSignalID + 2,
+            CEngineRef.Add_AntiPad(pntSignalPadPosition_S2, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 2,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
@@ -403,12 +403,12 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
             'Note that these antipads also apply to other layers besides power or gnd because for Mixed type layers
             'these anti-pads also apply to reference plane layers
 
-            CEngineRef.Add_AntiPad(pntFarSignalPadPosition_S1, 1, pintSignalID + 1,
+            CEngineRef.Add_AntiPad(pntFarSignalPadPosition_S1, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 1,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 
             'Top Structure (Upper Structure)
-            CEngineRef.Add_AntiPad(pntFarSignalPadPosition_S2, 1, pintSignalID + 3,
+            CEngineRef.Add_AntiPad(pntFarSignalPadPosition_S2, MConstants_MISC.eSHAPE.ROUND, pintSignalID + 3,
                     ((CEngineRef.STYLE1M_Signal_Pad_Size + _
                     CEngineRef.STYLE1M_Anti_Pad_Addition_Size)), intLayerNumber)
 

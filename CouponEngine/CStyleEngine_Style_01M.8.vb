@@ -90,10 +90,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         If layerType = eLAYERTYPE.PLANE OrElse layerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) Then
 
             'add an antipad at the first signal pad
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), 1, pintSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y), eSHAPE.ROUND, pintSignalID, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
 
             'add an antipad at the second signal pad
-            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngYOffset), 1, pintSignalID + 2, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(New PointF(ppntSignalPadPosition.X, ppntSignalPadPosition.Y + sngYOffset), eSHAPE.ROUND, pintSignalID + 2, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
 
         End If
 
@@ -230,10 +230,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         If layerType = eLAYERTYPE.PLANE OrElse layerType = eLAYERTYPE.MIXED AndAlso CEngineRef.LayerIsStructureRefPlane(intLayerNumber, pintStructureIndex) Then
 
             'add an antipad at the end of the first trace
-            CEngineRef.Add_AntiPad(New PointF(pntTopLeftSignalTrace_P_EndPoint.X, pntTopLeftSignalTrace_P_EndPoint.Y), 1, pintSignalID + 1, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(New PointF(pntTopLeftSignalTrace_P_EndPoint.X, pntTopLeftSignalTrace_P_EndPoint.Y), eSHAPE.ROUND, pintSignalID + 1, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
 
             'add an antipad at the end of the second trace
-            CEngineRef.Add_AntiPad(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X, pntBottomLeftSignalTrace_P_EndPoint.Y), 1, pintSignalID + 3, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
+            CEngineRef.Add_AntiPad(New PointF(pntBottomLeftSignalTrace_P_EndPoint.X, pntBottomLeftSignalTrace_P_EndPoint.Y), eSHAPE.ROUND, pintSignalID + 3, CEngineRef.STYLE1M_Signal_Pad_Size + CEngineRef.STYLE1M_Anti_Pad_Addition_Size, intLayerNumber)
 
         End If
 

@@ -84,10 +84,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         End If
         Dim intFirstLayerNumber As Integer
 
-        ' Anti-pads go only on plane layers (type 2) or mixed layers treated as planes, to
+        ' Anti-pads go only on plane layers or mixed layers treated as planes, to
         ' clear the signal pads from copper there. Each one is round, sized as the signal pad
         ' plus the addition, and carries the same ID as the signal pad it clears.
-        If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = CType(2, StackLayerData.CConstants.eLAYERTYPE) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
+        If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = StackLayerData.CConstants.eLAYERTYPE.PLANE OrElse CEngineRef.IsMixedLayerProcessedAsPlane(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
             CEngineRef.Add_AntiPad(pntSignal1, MConstants_MISC.eSHAPE.ROUND, a_intSignalID, CEngineRef.STYLE_SMA2_Signal_Pad_Size + CEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size, intLayerNumber)
             CEngineRef.Add_AntiPad(pntSignal2, MConstants_MISC.eSHAPE.ROUND, a_intSignalID + 1, CEngineRef.STYLE_SMA2_Signal_Pad_Size + CEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size, intLayerNumber)
             CEngineRef.Add_AntiPad(pntSignal3, MConstants_MISC.eSHAPE.ROUND, a_intSignalID + 2, CEngineRef.STYLE_SMA2_Signal_Pad_Size + CEngineRef.STYLE_SMA2_Anti_Pad_Addition_Size, intLayerNumber)
@@ -241,10 +241,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
         End If
 
         ' Both traces are drawn in the pass for SignalLayer1, and only if that layer is a
-        ' signal layer (type 1) or a mixed layer treated as signal. The lower trace is placed
+        ' signal layer or a mixed layer treated as signal. The lower trace is placed
         ' on SignalLayer2 from here, so the pass for SignalLayer2 adds no traces.
         If CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).SignalLayer1 = intLayerNumber Then
-            If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = CType(1, StackLayerData.CConstants.eLAYERTYPE) OrElse CEngineRef.IsMixedLayerProcessedAsSignal(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
+            If CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerType = StackLayerData.CConstants.eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal(CEngineRef.StackupRef.LayersList(a_intLayerIndex).LayerNumber) Then
                 Dim intTraceStructureID As Integer = CEngineRef.ImpStructuresRef.StructuresUsedList(a_intStructureIndex).Structure_ID
                 ' The sum of the two absolute values equals the absolute offset, so the sign
                 ' of O1 does not matter. Example: row spacing 0.4 and offset 0.1 give the
