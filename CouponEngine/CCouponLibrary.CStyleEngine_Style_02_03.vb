@@ -330,8 +330,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
         ' For example, a max vertical distance of 0.3 and a text size of 0.05 give 0.3 * 2 +
         ' 0.05 * 4 = 0.8.
-        Dim sngTemp As Single = CEngineRef.STYLE2_3_MaxVerticalDistanceUsed * 2 + (CEngineRef.UserCouponTextSize * 4)
-        Return sngTemp
+        Return CEngineRef.STYLE2_3_MaxVerticalDistanceUsed * 2 + (CEngineRef.UserCouponTextSize * 4)
 
     End Function
 

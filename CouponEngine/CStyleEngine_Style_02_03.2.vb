@@ -181,7 +181,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
   ' from the left edge and one below the top.
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
-  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
   Dim pointTextLocation As New PointF(objAreaBoundaries.Left + sizeStringProperties.Height, objAreaBoundaries.Top - sizeStringProperties.Height)
 
   For C As Integer = 0 To arrLayersAndStructures.Count - 1
@@ -212,14 +212,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
    If _CEngineRef.DisplayImpedanceTolerance Then
     strText &= " Tol:" & CEngineRef.ImpStructuresRef.StructuresUsedList(structLabelLayerData.StructureIndex).TargetTolerance & "%"
    End If
-   sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+   sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
    ' Widest label so far in the current column. It sets the next column's X and, in the mirrored
    ' routines, the right edge the labels align to.
    If sizeStringProperties.Width >= sngTextMaxLength Then sngTextMaxLength = sizeStringProperties.Width
 
    If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
 
-    Call GenerateGerberStringLines_TopLayer(pointTextLocation, strText.ToString, intStructureID, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
+    Call GenerateGerberStringLines_TopLayer(pointTextLocation, strText, intStructureID, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
 
     ' Rows are spaced 1.25 text heights apart. This advance, and so every column break, happens
     ' only when top-layer text is on; otherwise the position stays at the first row and nothing
@@ -276,7 +276,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
-  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
   Dim pointTextLocation As New PointF(objAreaBoundaries.Left + sizeStringProperties.Height, objAreaBoundaries.Top - sizeStringProperties.Height)
 
   ' These four lists run in parallel, with one entry per label of the current column. They are
@@ -310,7 +310,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
    If _CEngineRef.DisplayImpedanceTolerance Then
     strText &= " Tol:" & CEngineRef.ImpStructuresRef.StructuresUsedList(structLabelLayerData.StructureIndex).TargetTolerance & "%"
    End If
-   sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+   sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
    If sizeStringProperties.Width >= sngTextMaxLength Then sngTextMaxLength = sizeStringProperties.Width
 
    arrStringCoordinates_Bottom.Add(pointTextLocation)
@@ -390,7 +390,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
-  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
   Dim pointTextLocation As New PointF(objAreaBoundaries.Left + sizeStringProperties.Height, objAreaBoundaries.Top - sizeStringProperties.Height)
 
   For C As Integer = 0 To arrLayersAndStructures.Count - 1
@@ -428,10 +428,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
     If _CEngineRef.DisplayImpedanceTolerance Then
      strText &= " Tol:" & CEngineRef.ImpStructuresRef.StructuresUsedList(structLabelLayerData.StructureIndex).TargetTolerance & "%"
     End If
-    sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+    sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
     If sizeStringProperties.Width >= sngTextMaxLength Then sngTextMaxLength = sizeStringProperties.Width
 
-    Call GenerateGerberStringLines_InnerLayer(pointTextLocation, strText.ToString, intStructureID, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT, CInt(pintLayerNumber))
+    Call GenerateGerberStringLines_InnerLayer(pointTextLocation, strText, intStructureID, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT, CInt(pintLayerNumber))
 
     pointTextLocation = New PointF(pointTextLocation.X, CSng(pointTextLocation.Y - sizeStringProperties.Height * 1.25))
 
@@ -478,7 +478,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
 
   Dim strText As String = "123L"
   Dim sngTextMaxLength As Single = 0.0F
-  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+  sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
   Dim pointTextLocation As New PointF(objAreaBoundaries.Left + sizeStringProperties.Height, objAreaBoundaries.Top - sizeStringProperties.Height)
 
   Dim arrStringText_Bottom As New ArrayList
@@ -511,7 +511,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_02_03
    If _CEngineRef.DisplayImpedanceTolerance Then
     strText &= " Tol:" & CEngineRef.ImpStructuresRef.StructuresUsedList(structLabelLayerData.StructureIndex).TargetTolerance & "%"
    End If
-   sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText.ToString, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
+   sizeStringProperties = CEngineRef.CouponFont.Get_Gerber_String_Size(strText, CEngineRef.STYLE2_3_ImpedanceTextSize, CEngineRef.STYLE2_3_ImpedanceTextAdditionalCharSpacing)
    If sizeStringProperties.Width >= sngTextMaxLength Then sngTextMaxLength = sizeStringProperties.Width
 
    arrStringCoordinates_Bottom.Add(pointTextLocation)

@@ -1945,8 +1945,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3_I
         If Not startLaunchSlot = -1 Then
 
             Dim sngMaxTraceEndPoint As Single = 0.0
-            Dim ll = pintStructureLayer
-            startLaunchLayer = GetStructure_LaunchLayer(ll)
+            startLaunchLayer = GetStructure_LaunchLayer(pintStructureLayer)
 
             For Each trace As CCouponTrace In _cEngineRef.TraceList
                 'find trace length from structure layer, min - start slot

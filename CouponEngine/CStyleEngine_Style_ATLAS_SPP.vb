@@ -408,8 +408,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
 
         ' Both extents take the left index hole of the last launch placed, and
         ' Generate_CouponSize compares its X with the coupon length.
-        _pntCurrentStructureTopExtents = CType(pRefLaunch_LowerRight3.GroundContactIndexHole_Left, PointF)
-        _pntCurrentStructureRightExtents = CType(pRefLaunch_LowerRight3.GroundContactIndexHole_Left, PointF)
+        _pntCurrentStructureTopExtents = pRefLaunch_LowerRight3.GroundContactIndexHole_Left
+        _pntCurrentStructureRightExtents = pRefLaunch_LowerRight3.GroundContactIndexHole_Left
 
         ' X comes from the first launch and Y from the second trace's left launch. The next
         ' structure's spacing is added to this Y.
@@ -754,8 +754,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
 
         ' The last launch's left index hole becomes the extents used by the coupon-length
         ' check.
-        _pntCurrentStructureTopExtents = CType(pTestLaunch_LowerRight2.GroundContactIndexHole_Left, PointF)
-        _pntCurrentStructureRightExtents = CType(pTestLaunch_LowerRight2.GroundContactIndexHole_Left, PointF)
+        _pntCurrentStructureTopExtents = pTestLaunch_LowerRight2.GroundContactIndexHole_Left
+        _pntCurrentStructureRightExtents = pTestLaunch_LowerRight2.GroundContactIndexHole_Left
 
         ' Overrides the value the differential reference set, so the next structure is spaced
         ' from this test structure's launches.
@@ -956,13 +956,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
             GenerateGerberStringLines_Reversed(pntNewTextStart, strString, 0, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
         End If
 
-        _pntCurrentStructureTopExtents = CType(pRefLaunch_Right.GroundContactIndexHole_Right, PointF)
-        _pntCurrentStructureRightExtents = CType(pRefLaunch_Right.GroundContactIndexHole_Right, PointF)
+        _pntCurrentStructureTopExtents = pRefLaunch_Right.GroundContactIndexHole_Right
+        _pntCurrentStructureRightExtents = pRefLaunch_Right.GroundContactIndexHole_Right
 
         ' Only the single-ended reference sets this point. The single-ended test structure
         ' leaves it unchanged, so the next structure is spaced from the reference's left
         ' launch.
-        _pntPreviousStructureTopMostLaunchCentre = CType(pRefLaunch_Left.GroundContactBodyCenter, PointF)
+        _pntPreviousStructureTopMostLaunchCentre = pRefLaunch_Left.GroundContactBodyCenter
     End Sub
 
     Private Sub Generate_SingleEnded_TestStructure(ByVal pintStructureIndex As Integer, ByRef pintSignalID As Integer, ByRef pTestLaunch_Left As CSPP_Launch, ByRef pTestLaunch_Right As CSPP_Launch)
@@ -996,8 +996,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_SPP
             GenerateGerberStringLines_Reversed(pntNewTextStart, strString, 0, MConstants_MISC.eTEXTTYPE.IMPEDANCE_TEXT)
         End If
 
-        _pntCurrentStructureTopExtents = CType(pTestLaunch_Right.GroundContactIndexHole_Right, PointF)
-        _pntCurrentStructureRightExtents = CType(pTestLaunch_Right.GroundContactIndexHole_Right, PointF)
+        _pntCurrentStructureTopExtents = pTestLaunch_Right.GroundContactIndexHole_Right
+        _pntCurrentStructureRightExtents = pTestLaunch_Right.GroundContactIndexHole_Right
 
     End Sub
 

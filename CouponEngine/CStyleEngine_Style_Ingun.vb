@@ -293,10 +293,10 @@ Label_CANNOT_BE_GENERATED_4:
         Dim strInvert2 As String = "3"
         Dim strNonInvert2 As String = "4"
 
-        Dim szNonInvert As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szInvert1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert1.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert2.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szNonInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert2.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szNonInvert As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szInvert1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert1, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert2, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szNonInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert2, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
 
         '** 2 Front
         Dim ptOrg1 As New PointF(0.0 + (szNonInvert.Width * 1.1), (szNonInvert.Height * 0.1))
@@ -305,11 +305,11 @@ Label_CANNOT_BE_GENERATED_4:
         Dim ptOrg3 As New PointF(0.0 + (szInvert2.Width * 0.1), _CEngineRef.CouponSize.Height - (szInvert1.Height * 1.4))
         Dim ptOrg4 As New PointF(_CEngineRef.CouponSize.Width - (szNonInvert2.Width * 2.4), (szNonInvert.Height * 0.2))
 
-        GenerateGerberStringLines(ptOrg1, strNonInvert.ToString, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
-        GenerateGerberStringLines(ptOrg2, strInvert1.ToString, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines(ptOrg1, strNonInvert, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines(ptOrg2, strInvert1, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
         ' The back markers are drawn mirrored so they read correctly on the last layer.
-        GenerateGerberStringLines_Reversed(ptOrg3, strInvert2.ToString, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
-        GenerateGerberStringLines_Reversed(ptOrg4, strNonInvert2.ToString, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines_Reversed(ptOrg3, strInvert2, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines_Reversed(ptOrg4, strNonInvert2, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
 
     End Sub
 
@@ -323,10 +323,10 @@ Label_CANNOT_BE_GENERATED_4:
         Dim strInvert2 As String = "◊"
         Dim strNonInvert2 As String = "*"
 
-        Dim szNonInvert As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szInvert1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert1.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert2.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szNonInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert2.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szNonInvert As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szInvert1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert1, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strInvert2, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szNonInvert2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strNonInvert2, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
 
         '** 2 Front
         Dim ptOrg1 As New PointF(0.0 + (szNonInvert.Width * 0.3), (szNonInvert.Height * 0.3))
@@ -335,10 +335,10 @@ Label_CANNOT_BE_GENERATED_4:
         Dim ptOrg3 As New PointF(0.0 + (szInvert2.Width * 0.3), _CEngineRef.CouponSize.Height - (szInvert1.Height * 1.35))
         Dim ptOrg4 As New PointF(_CEngineRef.CouponSize.Width - (szNonInvert2.Width * 1.3), (szNonInvert.Height * 0.3))
 
-        GenerateGerberStringLines(ptOrg1, strNonInvert.ToString, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
-        GenerateGerberStringLines(ptOrg2, strInvert1.ToString, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
-        GenerateGerberStringLines_Reversed(ptOrg3, strInvert2.ToString, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
-        GenerateGerberStringLines_Reversed(ptOrg4, strNonInvert2.ToString, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines(ptOrg1, strNonInvert, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines(ptOrg2, strInvert1, 0, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines_Reversed(ptOrg3, strInvert2, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
+        GenerateGerberStringLines_Reversed(ptOrg4, strNonInvert2, 0, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_TEXT)
 
     End Sub
 
@@ -694,8 +694,8 @@ Label_CANNOT_BE_GENERATED_4:
 
 
         '** Text Strings
-        Dim szLine1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_1.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szLine2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_2.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szLine1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_1, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szLine2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_2, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
 
         '** Slot Line reliant-placement
         Dim ppntSlotLineOrigin As PointF
@@ -795,22 +795,22 @@ Label_CANNOT_BE_GENERATED_4:
                 ' The argument order maps half the ground pad size to the tail length and the
                 ' two 0.2 × pad gaps to head width and head length.
                 Generate_SingleEnded_ArrowLines(pintSignalPadID, ppntGroundPadPosition, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
-                GenerateGerberStringLines(ppntTextOrigin_2, strLine_2.ToString, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines(ppntTextOrigin_2, strLine_2, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             Else
                 Generate_SingleEnded_ArrowLines(pintSignalPadID, ppntGroundPadPosition, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             End If
         End If
         If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intWhichSide = 1 Then
             If bShowImpedance_And_Tolerance = True Then
                 Generate_SingleEnded_ArrowLines(pintSignalPadID, ppntGroundPadPosition, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
                 ' The bottom label is drawn mirrored on the last layer.
-                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
-                GenerateGerberStringLines_Reversed(ppntTextOrigin_2, strLine_2.ToString, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines_Reversed(ppntTextOrigin_2, strLine_2, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             Else
                 Generate_SingleEnded_ArrowLines(pintSignalPadID, ppntGroundPadPosition, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             End If
         End If
 
@@ -1004,8 +1004,8 @@ Label_CANNOT_BE_GENERATED_4:
 
 
         '** Text Strings
-        Dim szLine1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_1.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
-        Dim szLine2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_2.ToString, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szLine1 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_1, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
+        Dim szLine2 As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(strLine_2, CEngineRef.STYLE_INGUN_ImpedanceTextSize, CEngineRef.STYLE_INGUN_ImpedanceTextAdditionalCharSpacing)
 
         Dim ppntSlotLineOrigin_1, ppntSlotLineOrigin_2 As PointF
 
@@ -1070,21 +1070,21 @@ Label_CANNOT_BE_GENERATED_4:
         If CEngineRef.AllText_On_UpperSurfaceLayer_On = True AndAlso intWhichSide = 0 Then
             If bShowImpedance_And_Tolerance = True Then
                 Generate_Differential_ArrowLines(pintSignalPadID_1, pintSignalPadID_2, ppntGroundPadPosition_1, ppntGroundPadPosition_2, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
-                GenerateGerberStringLines(ppntTextOrigin_2, strLine_2.ToString, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines(ppntTextOrigin_2, strLine_2, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             Else
                 Generate_Differential_ArrowLines(pintSignalPadID_1, pintSignalPadID_2, ppntGroundPadPosition_1, ppntGroundPadPosition_2, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.FirstLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             End If
         End If
         If CEngineRef.AllText_On_LowerSurfaceLayer_On = True AndAlso intWhichSide = 1 Then
             If bShowImpedance_And_Tolerance = True Then
                 Generate_Differential_ArrowLines(pintSignalPadID_1, pintSignalPadID_2, ppntGroundPadPosition_1, ppntGroundPadPosition_2, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
-                GenerateGerberStringLines_Reversed(ppntTextOrigin_2, strLine_2.ToString, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines_Reversed(ppntTextOrigin_2, strLine_2, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             Else
                 Generate_Differential_ArrowLines(pintSignalPadID_1, pintSignalPadID_2, ppntGroundPadPosition_1, ppntGroundPadPosition_2, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), sngHalfGroundPadSize, sngGap_End, sngGap_Before)
-                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1.ToString, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
+                GenerateGerberStringLines_Reversed(ppntTextOrigin_1, strLine_1, pintStructureID, CEngineRef.StackupRef.LastLayerNumber(), eTEXTTYPE.IMPEDANCE_INDEX_TEXT)
             End If
         End If
 

@@ -426,9 +426,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_SMA_02
     ''' of 800 with an offset of 100 gives 900.
     ''' </summary>
     Public Function Get_AutoWidth_Size() As Single
-        Dim sngCorrectedOverallStructureOffset As Single = _sngLastStructureYExtent
-
-        Return sngCorrectedOverallStructureOffset + Me.CEngineRef.STYLE_SMA2_FirstStructureOffset.Y
+        Return _sngLastStructureYExtent + Me.CEngineRef.STYLE_SMA2_FirstStructureOffset.Y
 
     End Function
 

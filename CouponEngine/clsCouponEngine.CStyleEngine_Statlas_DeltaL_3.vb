@@ -181,7 +181,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         Dim sngTextWidth As Single = szegerberstringTotalSize.Width
 
         'Move the text start point back 1/2 text width
-        ppntOrigin.X -= CType(sngTextWidth / 2, Single)
+        ppntOrigin.X -= sngTextWidth / 2
 
         'Generate the User Defined Text on the Top and Bottom surface layers
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then CEngineRef.Generate_User_Defined_Text_Top_Layer(ppntOrigin, -1) 'IT reversed left to right depending on surface
@@ -586,10 +586,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 If CEngineRef.IsPlaneLayer(intCurrentLayerNumber) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(intCurrentLayerNumber) Then
                     If Not pblnSimulateMode Then
                         Dim sngAntiPadAdditionale As Single = CEngineRef.STYLE_ATLAS_DELTA_L3_Anti_Pad_Additional_Size
-                        CEngineRef.Add_AntiPad(pntIndexHoleA1_Test, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngAntiPadAdditionale, Single), intCurrentLayerNumber)
-                        CEngineRef.Add_AntiPad(pntIndexHoleA2_Test, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngAntiPadAdditionale, Single), intCurrentLayerNumber)
-                        CEngineRef.Add_AntiPad(pntIndexHoleA3_Test, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngAntiPadAdditionale, Single), intCurrentLayerNumber)
-                        CEngineRef.Add_AntiPad(pntIndexHoleA4_Test, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngAntiPadAdditionale, Single), intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA1_Test, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngAntiPadAdditionale, intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA2_Test, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngAntiPadAdditionale, intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA3_Test, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngAntiPadAdditionale, intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA4_Test, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngAntiPadAdditionale, intCurrentLayerNumber)
                     End If
                 End If
                 ' This is called on every layer pass; the routine itself draws only on the launch
@@ -669,8 +669,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                             Dim sngRectangularAntiPadWidth As Single = 0.117 * CEngineRef.GetCurrentUnitsConversionFactor()
                             Dim sngRectangularAntiPadLength2 As Single = CType(0.167 * CEngineRef.GetCurrentUnitsConversionFactor(), Single)
                             Dim sngRectangularAntiPadWidth2 As Single = CType(0.077 * CEngineRef.GetCurrentUnitsConversionFactor(), Single)
-                            Dim sngAntiPadWidth As Single = CType(sngRectangularAntiPadWidth - sngRectangularAntiPadWidth2, Single)
-                            Dim sngAntiPadLength As Single = CType(sngRectangularAntiPadLength2 - (sngRectangularAntiPadLength * 2), Single)
+                            Dim sngAntiPadWidth As Single = sngRectangularAntiPadWidth - sngRectangularAntiPadWidth2
+                            Dim sngAntiPadLength As Single = sngRectangularAntiPadLength2 - (sngRectangularAntiPadLength * 2)
                             Dim pntAntiPad As New PointF(pntSigC1_Test.X, CType(pntSigC1_Test.Y + ((0.0394 * sngUnitsConvFactor) / 2.0), Single))
                             If Not pblnSimulateMode Then
                                 CEngineRef.Add_AntiPad(pntAntiPad, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, New SizeF(sngAntiPadWidth, sngAntiPadLength), intLaunchLayerNum)
@@ -830,34 +830,34 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             ' values up to three digits: 5, 50 and 100 all take four characters before it.
             sbImpedance.Append("   " & sngTargetImedance.ToString & "Ω")
             sbImpedance.Append(" (")
-            sbImpedance.Append("W1=" & Format(CType(sngW1, Single), strFormat))
+            sbImpedance.Append("W1=" & Format(sngW1, strFormat))
             If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).Item1 Then
-                sbImpedance.Append(" S1=" & Format(CType(sngS1, Single), strFormat))
+                sbImpedance.Append(" S1=" & Format(sngS1, strFormat))
             End If
             If CStructuresMain.IsTypeAnyOffset(eStructType) Then
-                sbImpedance.Append(" O1=" & Format(CType(sngO1, Single), strFormat))
+                sbImpedance.Append(" O1=" & Format(sngO1, strFormat))
             End If
             sbImpedance.Append(")")
         ElseIf sngTargetImedance >= 10 AndAlso sngTargetImedance < 100 Then
             sbImpedance.Append("  " & sngTargetImedance.ToString & "Ω")
             sbImpedance.Append(" (")
-            sbImpedance.Append("W1=" & Format(CType(sngW1, Single), strFormat))
+            sbImpedance.Append("W1=" & Format(sngW1, strFormat))
             If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).Item1 Then
-                sbImpedance.Append(" S1=" & Format(CType(sngS1, Single), strFormat))
+                sbImpedance.Append(" S1=" & Format(sngS1, strFormat))
             End If
             If CStructuresMain.IsTypeAnyOffset(eStructType) Then
-                sbImpedance.Append(" O1=" & Format(CType(sngO1, Single), strFormat))
+                sbImpedance.Append(" O1=" & Format(sngO1, strFormat))
             End If
             sbImpedance.Append(")")
         ElseIf sngTargetImedance >= 100 Then
             sbImpedance.Append(" " & sngTargetImedance.ToString & "Ω")
             sbImpedance.Append(" (")
-            sbImpedance.Append("W1=" & Format(CType(sngW1, Single), strFormat))
+            sbImpedance.Append("W1=" & Format(sngW1, strFormat))
             If CStructuresMain.IsTypeOnlyRegularDifferential(eStructType).Item1 Then
-                sbImpedance.Append(" S1=" & Format(CType(sngS1, Single), strFormat))
+                sbImpedance.Append(" S1=" & Format(sngS1, strFormat))
             End If
             If CStructuresMain.IsTypeAnyOffset(eStructType) Then
-                sbImpedance.Append(" O1=" & Format(CType(sngO1, Single), strFormat))
+                sbImpedance.Append(" O1=" & Format(sngO1, strFormat))
             End If
             sbImpedance.Append(")")
         End If
@@ -915,10 +915,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
 
             '-----------------------------------------------------
             For Each objChar As CGerberCharFontLine In arrCharLines
-                sngStartPoint_X = CType((objChar.StartPoint.X) * sngTextScale, Single)
-                sngStartPoint_Y = CType((objChar.StartPoint.Y) * sngTextScale, Single)
-                sngEndPoint_X = CType((objChar.EndPoint.X) * sngTextScale, Single)
-                sngEndPoint_Y = CType((objChar.EndPoint.Y) * sngTextScale, Single)
+                sngStartPoint_X = (objChar.StartPoint.X) * sngTextScale
+                sngStartPoint_Y = (objChar.StartPoint.Y) * sngTextScale
+                sngEndPoint_X = (objChar.EndPoint.X) * sngTextScale
+                sngEndPoint_Y = (objChar.EndPoint.Y) * sngTextScale
                 'The line data is loaded in as 2 sets of (x,y) pairs. First set = first coordinate (Start point) and second set = second coordinate 
                 'Now scale the data coordinates by multiplying them by the scale factor
                 objChar.StartPoint = New PointF(sngStartPoint_X, sngStartPoint_Y)
@@ -1015,10 +1015,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 ' mirrored font coordinates are rounded to whole font units before scaling.
                 objChar.EndPoint = New Point(-objChar.EndPoint.X + 24, objChar.EndPoint.Y)
 
-                sngStartPoint_X = CType((objChar.StartPoint.X) * sngTextScale, Single)
-                sngStartPoint_Y = CType((objChar.StartPoint.Y) * sngTextScale, Single)
-                sngEndPoint_X = CType((objChar.EndPoint.X) * sngTextScale, Single)
-                sngEndPoint_Y = CType((objChar.EndPoint.Y) * sngTextScale, Single)
+                sngStartPoint_X = (objChar.StartPoint.X) * sngTextScale
+                sngStartPoint_Y = (objChar.StartPoint.Y) * sngTextScale
+                sngEndPoint_X = (objChar.EndPoint.X) * sngTextScale
+                sngEndPoint_Y = (objChar.EndPoint.Y) * sngTextScale
                 'The line data is loaded in as 2 sets of (x,y) pairs. First set = first coordinate (Start point) and second set = second coordinate 
                 'Now scale the data coordinates by multiplying them by the scale factor
                 objChar.StartPoint = New PointF(sngStartPoint_X, sngStartPoint_Y)
@@ -1103,13 +1103,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             ' bar closes the C.
             Dim sngLine_1_Trace_X As Single = CType(pntIndexHole1.X + (0.05379 * CEngineRef.GetCurrentUnitsConversionFactor()), Single)
             Dim sngLine_1_Trace_Y As Single = CType(pntIndexHole1.Y - (0.03329 * CEngineRef.GetCurrentUnitsConversionFactor()), Single)
-            Dim pntTrace1Point1 As New PointF(CType(sngLine_1_Trace_X + (sngPerpendicularTraceWidth / 2), Single), CType(sngLine_1_Trace_Y + (sngTrace1_TotalLineWidth / 2), Single))
+            Dim pntTrace1Point1 As New PointF(sngLine_1_Trace_X + (sngPerpendicularTraceWidth / 2), sngLine_1_Trace_Y + (sngTrace1_TotalLineWidth / 2))
             Dim sngLine_2_Trace_X As Single = sngLine_1_Trace_X
             Dim sngLine_2_Trace_Y As Single = CType(pntIndexHole1.Y + (0.09296 * CEngineRef.GetCurrentUnitsConversionFactor()), Single)
-            Dim pntTrace2Point1 As New PointF(CType(sngLine_2_Trace_X + (sngAntiPadLength / 2), Single), CType(sngLine_2_Trace_Y + (sngAntiPadWidth / 2), Single))
+            Dim pntTrace2Point1 As New PointF(sngLine_2_Trace_X + (sngAntiPadLength / 2), sngLine_2_Trace_Y + (sngAntiPadWidth / 2))
             Dim sngLine_3_Trace_X As Single = sngLine_1_Trace_X
             Dim sngLine_3_Trace_Y As Single = sngLine_1_Trace_Y
-            Dim pntTrace3Point1 As New PointF(CType(sngLine_3_Trace_X + (sngPerpendicularTraceWidth2 / 2), Single), CType(sngLine_3_Trace_Y + (sngTrace2_TotalLineWidth / 2), Single))
+            Dim pntTrace3Point1 As New PointF(sngLine_3_Trace_X + (sngPerpendicularTraceWidth2 / 2), sngLine_3_Trace_Y + (sngTrace2_TotalLineWidth / 2))
 
             'Lower Track
             Dim objGroundContactLine1 As New CCouponGroundContactPad(0, pntTrace1Point1, MConstants_MISC.eSHAPE.RECTANGLE, New SizeF(sngPerpendicularTraceWidth, sngTrace1_TotalLineWidth), pintCurrentLayer, MConstants_MISC.eORIENTATION.HORIZONTAL)
@@ -1179,7 +1179,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 CEngineRef.AddPad_Signal(pintStructureID, 0, ppntPosition, MConstants_MISC.eSHAPE.ROUND, sngLoss_SignalPadSize, intLayerCount)
                 'Antipad if the layer is a plane
                 If CEngineRef.IsPlaneLayer(intLayerCount) OrElse _cEngineRef.IsMixedLayerProcessedAsPlane(intLayerCount) Then
-                    CEngineRef.Add_AntiPad(ppntPosition, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngLoss_SignalPadSize + sngLoss_AntiPadAdditionalSize, Single), intLayerCount)
+                    CEngineRef.Add_AntiPad(ppntPosition, MConstants_MISC.eSHAPE.ROUND, 0, sngLoss_SignalPadSize + sngLoss_AntiPadAdditionalSize, intLayerCount)
                 End If
             End If
         Next
@@ -1281,9 +1281,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         Dim sngTraceX As Single = ppntSignalPad.X + (0.058 * sngUnitsConvFactor)
         Dim sngTraceY As Single = 0.0
         If whichTrace = 1 Then
-            sngTraceY = CType(psngCentreOfDiffPairY - (pS1 / 2) - (pW1 / 2), Single)
+            sngTraceY = psngCentreOfDiffPairY - (pS1 / 2) - (pW1 / 2)
         ElseIf whichTrace = 2 Then
-            sngTraceY = CType(psngCentreOfDiffPairY + (pS1 / 2) + (pW1 / 2), Single)
+            sngTraceY = psngCentreOfDiffPairY + (pS1 / 2) + (pW1 / 2)
         End If
 
         Return New PointF(sngTraceX, sngTraceY)
@@ -1470,8 +1470,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         ' is its own start X plus the length, so the ends keep the start stagger.
         Dim pntStartPoint_Trace_1 As PointF = pnt_LeadIn_AngledTrace1_End
         Dim pntStartPoint_Trace_2 As PointF = pnt_LeadIn_AngledTrace2_End
-        Dim sngEndPosition_X1 As Single = CType(pntStartPoint_Trace_1.X + psngTraceLength, Single)
-        Dim sngEndPosition_X2 As Single = CType(pntStartPoint_Trace_2.X + psngTraceLength, Single)
+        Dim sngEndPosition_X1 As Single = pntStartPoint_Trace_1.X + psngTraceLength
+        Dim sngEndPosition_X2 As Single = pntStartPoint_Trace_2.X + psngTraceLength
 
         Dim pntEndPosition_Trace_1 As New PointF(sngEndPosition_X1, pntStartPoint_Trace_1.Y)
         Dim pntEndPosition_Trace_2 As New PointF(sngEndPosition_X2, pntStartPoint_Trace_2.Y)
@@ -1552,10 +1552,10 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                 If CEngineRef.IsPlaneLayer(intCurrentLayerNumber) OrElse CEngineRef.IsMixedLayerProcessedAsPlane(intCurrentLayerNumber) Then
                     Dim sngSecondPadAdditionalSize As Single = CEngineRef.STYLE_ATLAS_DELTA_L3_Anti_Pad_Additional_Size
                     If Not pblnSimulateMode Then
-                        CEngineRef.Add_AntiPad(pntIndexHoleA1_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngSecondPadAdditionalSize, Single), intCurrentLayerNumber)
-                        CEngineRef.Add_AntiPad(pntIndexHoleA2_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngSecondPadAdditionalSize, Single), intCurrentLayerNumber)
-                        CEngineRef.Add_AntiPad(pntIndexHoleA3_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngSecondPadAdditionalSize, Single), intCurrentLayerNumber)
-                        CEngineRef.Add_AntiPad(pntIndexHoleA4_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, CType(sngSignalPadOverLap + sngSecondPadAdditionalSize, Single), intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA1_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngSecondPadAdditionalSize, intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA2_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngSecondPadAdditionalSize, intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA3_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngSecondPadAdditionalSize, intCurrentLayerNumber)
+                        CEngineRef.Add_AntiPad(pntIndexHoleA4_Reverse, MConstants_MISC.eSHAPE.ROUND, 0, sngSignalPadOverLap + sngSecondPadAdditionalSize, intCurrentLayerNumber)
                     End If
                 End If
                 '=====================================================================================================
@@ -1622,8 +1622,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
                             Dim sngRectangularAntiPadWidth As Single = CType(0.117 * CEngineRef.GetCurrentUnitsConversionFactor(), Single)
                             Dim sngRectangularAntiPadLength2 As Single = CType(0.167 * CEngineRef.GetCurrentUnitsConversionFactor(), Single)
                             Dim sngRectangularAntiPadWidth2 As Single = CType(0.077 * CEngineRef.GetCurrentUnitsConversionFactor(), Single)
-                            Dim sngAntiPadWidth As Single = CType(sngRectangularAntiPadWidth - sngRectangularAntiPadWidth2, Single)
-                            Dim sngAntiPadLength As Single = CType(sngRectangularAntiPadLength2 - (sngRectangularAntiPadLength * 2), Single)
+                            Dim sngAntiPadWidth As Single = sngRectangularAntiPadWidth - sngRectangularAntiPadWidth2
+                            Dim sngAntiPadLength As Single = sngRectangularAntiPadLength2 - (sngRectangularAntiPadLength * 2)
                             Dim pntAntiPad As New PointF(pntSig1_Test_Reverse.X, CType(pntSig1_Test_Reverse.Y + ((0.0394 * sngUnitsConvFactor) / 2.0), Single))
                             If Not pblnSimulateMode Then
                                 CEngineRef.Add_AntiPad(pntAntiPad, MConstants_MISC.eSHAPE.RECTANGLE, pintSignalID, New SizeF(sngAntiPadWidth, sngAntiPadLength), intLaunchLayerNum)
@@ -1708,15 +1708,15 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
             Dim sngPerpendicularTraceWidth2 As Single = CType(0.077 * CEngineRef.GetCurrentUnitsConversionFactor(), Single)
             Dim sngLine_1_Trace_X As Single = CType(pntIndexHole1.X - (0.170791 * CEngineRef.GetCurrentUnitsConversionFactor()), Single)
             Dim sngLine_1_Trace_Y As Single = CType(pntIndexHole1.Y - (0.03329 * CEngineRef.GetCurrentUnitsConversionFactor()), Single)
-            Dim pnt_GroundContact_Line1_Point1 As New PointF(CType(sngLine_1_Trace_X + (sngPerpendicularTraceWidth / 2), Single), CType(sngLine_1_Trace_Y + (sngTrace1_TotalLineWidth / 2), Single))
+            Dim pnt_GroundContact_Line1_Point1 As New PointF(sngLine_1_Trace_X + (sngPerpendicularTraceWidth / 2), sngLine_1_Trace_Y + (sngTrace1_TotalLineWidth / 2))
             Dim sngLine_2_Trace_X As Single = sngLine_1_Trace_X
             Dim sngLine_2_Trace_Y As Single = CType(pntIndexHole1.Y + (0.09296 * CEngineRef.GetCurrentUnitsConversionFactor()), Single)
-            Dim pnt_GroundContact_Line2_Point1 As New PointF(CType(sngLine_2_Trace_X + (sngAntiPadLength / 2), Single), CType(sngLine_2_Trace_Y + (sngAntiPadWidth / 2), Single))
+            Dim pnt_GroundContact_Line2_Point1 As New PointF(sngLine_2_Trace_X + (sngAntiPadLength / 2), sngLine_2_Trace_Y + (sngAntiPadWidth / 2))
             ' The vertical bar moves right by 0.117 − 0.077 = 0.040, so it sits at the end nearest
             ' A1, as on the forward side.
             Dim sngLine_3_Trace_X As Single = sngLine_1_Trace_X + (sngPerpendicularTraceWidth - sngPerpendicularTraceWidth2)
             Dim sngLine_3_Trace_Y As Single = sngLine_1_Trace_Y
-            Dim pnt_GroundContact_Line3_Point1 As New PointF(CType(sngLine_3_Trace_X + (sngPerpendicularTraceWidth2 / 2), Single), CType(sngLine_3_Trace_Y + (sngTrace2_TotalLineWidth / 2), Single))
+            Dim pnt_GroundContact_Line3_Point1 As New PointF(sngLine_3_Trace_X + (sngPerpendicularTraceWidth2 / 2), sngLine_3_Trace_Y + (sngTrace2_TotalLineWidth / 2))
 
             'Lower Track, Upper Track and the Vertical track joining them
             Dim objGroundContactLine1 As New CCouponGroundContactPad(0, pnt_GroundContact_Line1_Point1, MConstants_MISC.eSHAPE.RECTANGLE, New SizeF(sngPerpendicularTraceWidth, sngTrace1_TotalLineWidth), pintCurrentLayer, MConstants_MISC.eORIENTATION.HORIZONTAL)
@@ -1769,8 +1769,7 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
 
         Dim objTrig2 As New CTrig2
         objTrig2.Calc_Triangle_With_a_And_b_Sides(sngAdjLength, sngOppLength)
-        Dim sngLineLength As Single = objTrig2.Get_SideC_Hypotenuse
-        Return sngLineLength
+        Return objTrig2.Get_SideC_Hypotenuse
 
 
     End Function
@@ -1816,9 +1815,8 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L_3
         'Calculate Stem Length
         Dim objTrig2 As New CTrig2
         objTrig2.Calc_Triangle_With_a_And_b_Sides(psngOpposite_X, Abs(psngAdjacent_Y))
-        Dim sngLineLength As Single = objTrig2.Get_SideC_Hypotenuse
 
-        Return sngLineLength
+        Return objTrig2.Get_SideC_Hypotenuse
 
     End Function
 
