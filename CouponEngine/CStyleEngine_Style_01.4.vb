@@ -1,14 +1,11 @@
 Imports System.Math
 
-Imports CS_DataStructures
-Imports CS_DataStructures.MConstants_MISC
+Imports CouponEngine.MConstants_MISC
 Imports StringTools
 
 Imports Metrics
 Imports StackLayerData
 Imports CouponEngine.CCouponEngine
-Imports ControlledImpedanceStructures.ControlledImpedance_Structures
-Imports ControlledImpedanceStructures.ControlledImpedance_Structures.CStructure
 
 Partial Public NotInheritable Class CStyleEngine_Style_01
     '! ---------------------------------------------------------------------------------------------------------------------

@@ -7,7 +7,6 @@ Imports ApplicationSettings
 Imports System.Math
 Imports System.WeakReference
 Imports CouponEngine.MConstants_MISC
-Imports CouponEngine.MConstants_Enums
 Imports System.Drawing.Drawing2D
 
 Partial Public NotInheritable Class CStyleEngine_Style_01

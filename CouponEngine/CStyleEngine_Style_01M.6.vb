@@ -2,13 +2,7 @@ Option Explicit On
 
 Imports System.Drawing
 Imports CouponEngine.CCouponEngine
-Imports ControlledImpedanceStructures.CStructures
-Imports StackLayerData.CStackLayerData
 Imports StringTools
-Imports CouponEngine.MTangentLines
-
-
-Imports ApplicationSettings.MSettings_CouponOptions
 
 Partial Public NotInheritable Class CStyleEngine_Style_01M
 

@@ -1,6 +1,4 @@
 Imports System.Drawing
-Imports CouponEngine.CConstants_Layout
-Imports CouponEngine.CConstants_Silkscreen
 Imports ControlledImpedanceStructures
 Imports StackLayerData
 Imports StackLayerData.CConstants

@@ -1,5 +1,4 @@
 Imports StackLayerData.CConstants
-Imports CouponEngine.ApplicationSettings.MessageLog
 Imports System.Math
 Imports CouponEngine.MConstants_MISC
 
