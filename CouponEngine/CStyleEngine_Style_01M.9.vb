@@ -233,7 +233,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sngScaleFactor As Single = CEngineRef.STYLE1M_ImpedanceTextSize / 25
 
         Dim chrCharacters() As Char = pstrText.ToCharArray
-        Dim sngStringSize As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, CEngineRef.STYLE1M_ImpedanceTextSize, CEngineRef.STYLE1M_ImpedanceTextAdditionalCharSpacing)
+        Dim sizStringSize As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, CEngineRef.STYLE1M_ImpedanceTextSize, CEngineRef.STYLE1M_ImpedanceTextAdditionalCharSpacing)
 
 
         Dim sngCharStartX As Single = 0
@@ -355,7 +355,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_01M
         Dim sngScaleFactor As Single = CEngineRef.STYLE1M_ImpedanceTextSize / 25
 
         Dim chrCharacters() As Char = pstrText.ToCharArray
-        Dim sngStringSize As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, CEngineRef.STYLE1M_ImpedanceTextSize, CEngineRef.STYLE1M_ImpedanceTextAdditionalCharSpacing)
+        Dim sizStringSize As SizeF = CEngineRef.CouponFont.Get_Gerber_String_Size(pstrText, CEngineRef.STYLE1M_ImpedanceTextSize, CEngineRef.STYLE1M_ImpedanceTextAdditionalCharSpacing)
 
 
         Dim sngCharStartX As Single = 0

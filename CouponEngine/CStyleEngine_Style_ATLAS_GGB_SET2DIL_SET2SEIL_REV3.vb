@@ -1771,13 +1771,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             pntBottom_GroundContactPad = New PointF(sngVertical_Center + sngGroundContactTopBottomHeight_MAX / 2, ContactAreaCentre.Y + sngGroundContactVertLength / 2 - sngGroundContactTopBottomHeight_MIN + sngGroundContactTopBottomHeight_MIN / 2)
             pntVertical_GroundContactPad = New PointF(sngVertical_Center + sngGroundContactVertWidth / 2, ContactAreaCentre.Y - sngGroundContactVertLength / 2 + sngGroundContactVertLength / 2)
 
-            Dim pntNTV_Top_GroundContactPad As New CCouponGroundContactPad(0, pntTop_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomWidth), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            Dim pntNTV_Bottom_GroundContactPad As New CCouponGroundContactPad(0, pntBottom_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomHeight_MIN), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            Dim pntNTV_Vertical_GroundContactPad As New CCouponGroundContactPad(0, pntVertical_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactVertWidth, sngGroundContactVertLength), pintCurrentLayer, eORIENTATION.VERTICAL)
+            Dim objNTV_Top_GroundContactPad As New CCouponGroundContactPad(0, pntTop_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomWidth), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Dim objNTV_Bottom_GroundContactPad As New CCouponGroundContactPad(0, pntBottom_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomHeight_MIN), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Dim objNTV_Vertical_GroundContactPad As New CCouponGroundContactPad(0, pntVertical_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactVertWidth, sngGroundContactVertLength), pintCurrentLayer, eORIENTATION.VERTICAL)
 
-            _cEngineRef.AddGroundContactPad(pntNTV_Top_GroundContactPad)
-            _cEngineRef.AddGroundContactPad(pntNTV_Bottom_GroundContactPad)
-            _cEngineRef.AddGroundContactPad(pntNTV_Vertical_GroundContactPad)
+            _cEngineRef.AddGroundContactPad(objNTV_Top_GroundContactPad)
+            _cEngineRef.AddGroundContactPad(objNTV_Bottom_GroundContactPad)
+            _cEngineRef.AddGroundContactPad(objNTV_Vertical_GroundContactPad)
 
         End If
 
@@ -1786,13 +1786,13 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
 
         ' Stitching lands are 220 % of the hole. With a factor of 1, a 0.01 hole gets a 0.022
         ' land.
-        Dim pntNTV_Stitch_Left As New CCouponGroundContactPad(0, pntStitchingHole_1_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
-        Dim pntNTV_Stitch_middle As New CCouponGroundContactPad(0, pntStitchingHole_2_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
-        Dim pntNTV_Stitch_Right As New CCouponGroundContactPad(0, pntStitchingHole_3_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
+        Dim objNTV_Stitch_Left As New CCouponGroundContactPad(0, pntStitchingHole_1_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
+        Dim objNTV_Stitch_middle As New CCouponGroundContactPad(0, pntStitchingHole_2_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
+        Dim objNTV_Stitch_Right As New CCouponGroundContactPad(0, pntStitchingHole_3_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
 
-        _cEngineRef.AddGroundContactPad(pntNTV_Stitch_Left)
-        _cEngineRef.AddGroundContactPad(pntNTV_Stitch_middle)
-        _cEngineRef.AddGroundContactPad(pntNTV_Stitch_Right)
+        _cEngineRef.AddGroundContactPad(objNTV_Stitch_Left)
+        _cEngineRef.AddGroundContactPad(objNTV_Stitch_middle)
+        _cEngineRef.AddGroundContactPad(objNTV_Stitch_Right)
 
         'add a stitching hole
         Dim firstLayer As Integer = _cEngineRef.StackupRef.FirstLayerNumber
@@ -1847,26 +1847,26 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
             ' forms a bracket open toward −X.
             pntVertical_GroundContactPad = New PointF(sngVertical_Center + (sngGroundContactTopBottomHeight_MAX - sngGroundContactVertWidth) + sngGroundContactVertWidth / 2, ContactAreaCentre.Y - sngGroundContactVertLength / 2 + sngGroundContactVertLength / 2)
 
-            Dim pntNTV_Top_GroundContactPad As New CCouponGroundContactPad(0, pntTop_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomWidth), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            Dim pntNTV_Bottom_GroundContactPad As New CCouponGroundContactPad(0, pntBottom_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomHeight_MIN), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            Dim pntNTV_Vertical_GroundContactPad As New CCouponGroundContactPad(0, pntVertical_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactVertWidth, sngGroundContactVertLength), pintCurrentLayer, eORIENTATION.VERTICAL)
+            Dim objNTV_Top_GroundContactPad As New CCouponGroundContactPad(0, pntTop_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomWidth), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Dim objNTV_Bottom_GroundContactPad As New CCouponGroundContactPad(0, pntBottom_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactTopBottomHeight_MAX, sngGroundContactTopBottomHeight_MIN), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Dim objNTV_Vertical_GroundContactPad As New CCouponGroundContactPad(0, pntVertical_GroundContactPad, eSHAPE.RECTANGLE, New SizeF(sngGroundContactVertWidth, sngGroundContactVertLength), pintCurrentLayer, eORIENTATION.VERTICAL)
 
-            _cEngineRef.AddGroundContactPad(pntNTV_Top_GroundContactPad)
-            _cEngineRef.AddGroundContactPad(pntNTV_Bottom_GroundContactPad)
-            _cEngineRef.AddGroundContactPad(pntNTV_Vertical_GroundContactPad)
+            _cEngineRef.AddGroundContactPad(objNTV_Top_GroundContactPad)
+            _cEngineRef.AddGroundContactPad(objNTV_Bottom_GroundContactPad)
+            _cEngineRef.AddGroundContactPad(objNTV_Vertical_GroundContactPad)
 
         End If
 
         'add stitching hole contact pads
         Dim sngNTV_LandSize As Single = sngStitchingHoleSize * (sngNTV_LandPercent / 100)
 
-        Dim pntNTV_Stitch_Left As New CCouponGroundContactPad(0, pntStitchingHole_1_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
-        Dim pntNTV_Stitch_middle As New CCouponGroundContactPad(0, pntStitchingHole_2_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
-        Dim pntNTV_Stitch_Right As New CCouponGroundContactPad(0, pntStitchingHole_3_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
+        Dim objNTV_Stitch_Left As New CCouponGroundContactPad(0, pntStitchingHole_1_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
+        Dim objNTV_Stitch_middle As New CCouponGroundContactPad(0, pntStitchingHole_2_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
+        Dim objNTV_Stitch_Right As New CCouponGroundContactPad(0, pntStitchingHole_3_Ref, eSHAPE.ROUND, New SizeF(sngNTV_LandSize, sngNTV_LandSize), pintCurrentLayer, eORIENTATION.NONE)
 
-        _cEngineRef.AddGroundContactPad(pntNTV_Stitch_Left)
-        _cEngineRef.AddGroundContactPad(pntNTV_Stitch_middle)
-        _cEngineRef.AddGroundContactPad(pntNTV_Stitch_Right)
+        _cEngineRef.AddGroundContactPad(objNTV_Stitch_Left)
+        _cEngineRef.AddGroundContactPad(objNTV_Stitch_middle)
+        _cEngineRef.AddGroundContactPad(objNTV_Stitch_Right)
 
         'add a stitching hole
         Dim firstLayer As Integer = _cEngineRef.StackupRef.FirstLayerNumber
