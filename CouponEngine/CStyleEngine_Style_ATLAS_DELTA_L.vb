@@ -86,29 +86,29 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     ''' The resource text is split at each period so every sentence gets its own line.
     ''' </summary>
     Public Sub Check_For_Incompatible_Structures()
-        Dim yblnFoundIncompatWarning As Boolean = False
+        Dim blnFoundIncompatWarning As Boolean = False
 
         For intStructCnt = 0 To CEngineRef.ImpedanceStructuresRef.StructuresUsedColl.Count - 1
             If CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructCnt).ToBeGenerated Then
                 Select Case CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructCnt).Structure_MainType
                     Case eSTRUCTURE_MAINTYPE.DIFFERENTIAL_BROADSIDE_COUPLED_GROUND_REF, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_MICROSTRIP
                     Case Else
-                        yblnFoundIncompatWarning = True
+                        blnFoundIncompatWarning = True
                         Exit For
                 End Select
 
             End If
         Next
 
-        If yblnFoundIncompatWarning Then
+        If blnFoundIncompatWarning Then
             'Generate warning here
 
             Dim astrResdictPhrases() As String = Split(_locStringResource.GetString("STR_INCOMPATIBLE_STRUCTURE_FOR_COUPON_STYLE_GGB_SET2DIL"), ".")
-            Dim yMsg = ""
+            Dim strMsg = ""
             For Each instrPhrase In astrResdictPhrases
-                yMsg &= Trim(instrPhrase) & Chr(13) & Chr(10)
+                strMsg &= Trim(instrPhrase) & Chr(13) & Chr(10)
             Next
-            MsgBox(yMsg, MsgBoxStyle.Information)
+            MsgBox(strMsg, MsgBoxStyle.Information)
         End If
 
     End Sub
@@ -122,7 +122,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     Public Function Generate() As CUnGeneratedStructure_Collection
 
         CEngineRef.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_DELTA_L
-        Dim yUnGeneratedStructureColl As New CUnGeneratedStructure_Collection
+        Dim UnGeneratedStructureColl As New CUnGeneratedStructure_Collection
 
         _sngMostRecentStructureTop_Extent = 0
         _sngMostRecentStructureRight_Extent = 0
@@ -131,8 +131,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         ' Generate Probe
         CEngineRef.Probe.Generate_ATLAS_DELTA_L_ProbeFootprint()
 
-        Dim yeStruct_MainType As eSTRUCTURE_MAINTYPE
-        Dim yintSignalID As Integer = 1
+        Dim eStruct_MainType As eSTRUCTURE_MAINTYPE
+        Dim intSignalID As Integer = 1
 
         ' Generate Launches
 
@@ -148,28 +148,28 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         ' structure takes the next pair of rows.
         For intStructureIndex = 0 To CEngineRef.ImpedanceStructuresRef.StructuresUsedColl.Count - 1
             If CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).ToBeGenerated Then
-                yeStruct_MainType = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_MainType
-                Dim ynStructLayerFirst = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_Layer_First
-                Dim intLaunchLayer = GetStructure_LaunchLayer(ynStructLayerFirst)
-                Select Case yeStruct_MainType
+                eStruct_MainType = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_MainType
+                Dim nStructLayerFirst = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_Layer_First
+                Dim intLaunchLayer = GetStructure_LaunchLayer(nStructLayerFirst)
+                Select Case eStruct_MainType
 
                     Case eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_MICROSTRIP
 
                         ' On the first or last layer, a structure is drawn only if that layer is a
                         ' signal layer or a mixed layer processed as signal. Inner layers are not
                         ' checked here.
-                        If ynStructLayerFirst = _cEngineRef.StackupRef.FirstLayerNumber OrElse ynStructLayerFirst = _cEngineRef.StackupRef.LastLayerNumber Then
-                            If _cEngineRef.IsSignalLayer(ynStructLayerFirst) OrElse _cEngineRef.IsMixedLayerProcessedAsSignal_By_LayerNum(ynStructLayerFirst) Then
-                                Generate_Differential_DELTA_L_Structures_2_OR_3_Line(intTestSignal1ID, intStructureIndex, pntIndexHoleA1, ynStructLayerFirst)
+                        If nStructLayerFirst = _cEngineRef.StackupRef.FirstLayerNumber OrElse nStructLayerFirst = _cEngineRef.StackupRef.LastLayerNumber Then
+                            If _cEngineRef.IsSignalLayer(nStructLayerFirst) OrElse _cEngineRef.IsMixedLayerProcessedAsSignal_By_LayerNum(nStructLayerFirst) Then
+                                Generate_Differential_DELTA_L_Structures_2_OR_3_Line(intTestSignal1ID, intStructureIndex, pntIndexHoleA1, nStructLayerFirst)
                             End If
                         Else
-                            Generate_Differential_DELTA_L_Structures_2_OR_3_Line(intTestSignal1ID, intStructureIndex, pntIndexHoleA1, ynStructLayerFirst)
+                            Generate_Differential_DELTA_L_Structures_2_OR_3_Line(intTestSignal1ID, intStructureIndex, pntIndexHoleA1, nStructLayerFirst)
                         End If
 
                     Case eSTRUCTURE_MAINTYPE.DIFFERENTIAL_BROADSIDE_COUPLED_GROUND_REF
 
                     Case Else
-                        yUnGeneratedStructureColl.Add(New CUnGeneratedStructure(intStructureIndex, CUnGeneratedStructure.eUnGeneratedReasonCode.StructureUnsupportedForStyle))
+                        UnGeneratedStructureColl.Add(New CUnGeneratedStructure(intStructureIndex, CUnGeneratedStructure.eUnGeneratedReasonCode.StructureUnsupportedForStyle))
                 End Select
 
             End If
@@ -186,20 +186,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
                 ' 1 coupon with a 0.02 cutback gives a height of 0.96, a start X of 0.5 and an end
                 ' X of 10 - 0.48 - 0.04 = 9.48.
                 Dim sngPlaneACRectHeight = CEngineRef.CouponSize.Height - CEngineRef.PowerPlane_Edge_Cutback * 2
-                Dim yPlaneACPoint_1, yPlaneACPoint_2 As PointF
+                Dim PlaneACPoint_1, PlaneACPoint_2 As PointF
                 Dim sngPlaneACTrace1Width As Single
                 If CEngineRef.PlaneDrawMode = ePLANE_DRAW_MODE.AS_TRACE Then
-                    yPlaneACPoint_1 = New PointF((0) + sngPlaneACRectHeight / 2 + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
-                    yPlaneACPoint_2 = New PointF(CEngineRef.CouponSize.Width - sngPlaneACRectHeight / 2 - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
-                    ' This works out to yPlaneACPoint_2.X.
-                    sngPlaneACTrace1Width = yPlaneACPoint_1.X + (yPlaneACPoint_2.X - yPlaneACPoint_1.X)
-                    CEngineRef.AddPlane(yPlaneACPoint_1, yPlaneACPoint_2, sngPlaneACRectHeight, sngPlaneACTrace1Width, CEngineRef.StackupRef.LayersCollection(intLayerCount).LayerNumber)
+                    PlaneACPoint_1 = New PointF((0) + sngPlaneACRectHeight / 2 + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
+                    PlaneACPoint_2 = New PointF(CEngineRef.CouponSize.Width - sngPlaneACRectHeight / 2 - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
+                    ' This works out to PlaneACPoint_2.X.
+                    sngPlaneACTrace1Width = PlaneACPoint_1.X + (PlaneACPoint_2.X - PlaneACPoint_1.X)
+                    CEngineRef.AddPlane(PlaneACPoint_1, PlaneACPoint_2, sngPlaneACRectHeight, sngPlaneACTrace1Width, CEngineRef.StackupRef.LayersCollection(intLayerCount).LayerNumber)
                 ElseIf CEngineRef.PlaneDrawMode = ePLANE_DRAW_MODE.AS_FLASH_PAD Then
 
-                    yPlaneACPoint_1 = New PointF((0) + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
-                    yPlaneACPoint_2 = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
-                    sngPlaneACTrace1Width = yPlaneACPoint_1.X + (yPlaneACPoint_2.X - yPlaneACPoint_1.X)
-                    CEngineRef.AddPlane(yPlaneACPoint_1, yPlaneACPoint_2, sngPlaneACRectHeight, sngPlaneACTrace1Width, CEngineRef.StackupRef.LayersCollection(intLayerCount).LayerNumber)
+                    PlaneACPoint_1 = New PointF((0) + CEngineRef.PowerPlane_Edge_Cutback, CEngineRef.CouponSize.Height / 2)
+                    PlaneACPoint_2 = New PointF(CEngineRef.CouponSize.Width - CEngineRef.PowerPlane_Edge_Cutback * 2, CEngineRef.CouponSize.Height / 2)
+                    sngPlaneACTrace1Width = PlaneACPoint_1.X + (PlaneACPoint_2.X - PlaneACPoint_1.X)
+                    CEngineRef.AddPlane(PlaneACPoint_1, PlaneACPoint_2, sngPlaneACRectHeight, sngPlaneACTrace1Width, CEngineRef.StackupRef.LayersCollection(intLayerCount).LayerNumber)
 
                 End If
 
@@ -208,22 +208,22 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
         Generate_Coupon_Outline()
 
-        Dim ypntOrigin As PointF
-        Dim ySize = CEngineRef.GetGerberStringSize_UserDefinedText
+        Dim pntOrigin As PointF
+        Dim sizUserText = CEngineRef.GetGerberStringSize_UserDefinedText
         'originates at bottom left of first letter
 
 
-        ypntOrigin = New PointF(CEngineRef.CouponSize.Width / 2, CEngineRef.CouponSize.Height)
+        pntOrigin = New PointF(CEngineRef.CouponSize.Width / 2, CEngineRef.CouponSize.Height)
         ' Centres the text on X using half its measured width: with a coupon width of 10 and text
         ' 3 wide, X is 3.5. Y is the coupon's top edge.
-        ypntOrigin.X -= ySize.Width / 2
+        pntOrigin.X -= sizUserText.Width / 2
 
         If CEngineRef.AllText_On_UpperSurfaceLayer_On Then
-            CEngineRef.Generate_User_Defined_Text_Top_Layer(ypntOrigin)
+            CEngineRef.Generate_User_Defined_Text_Top_Layer(pntOrigin)
         End If
 
         If CEngineRef.AllText_On_LowerSurfaceLayer_On Then
-            CEngineRef.Generate_User_Defined_Text_Bottom_Layer(ypntOrigin)
+            CEngineRef.Generate_User_Defined_Text_Bottom_Layer(pntOrigin)
         End If
 
         If CEngineRef.CopperThievingOn Then
@@ -237,7 +237,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
         _cEngineRef.Shell_Sort_AntiTraces_By_Layer(eSORT_ORDER.ASCENDING)
 
-        Return yUnGeneratedStructureColl
+        Return UnGeneratedStructureColl
     End Function
 
     ''' <summary>
@@ -307,9 +307,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         If _cEngineRef.STYLE_ATLAS_DELTA_L_2_OR_3_Line = 3 Then
             ' This must follow the medium line, because the start is found from the right extent
             ' that line's reverse launch has just set.
-            Dim ypntProbeTestStart_2_Inch_Line = CalculateStartPositionFor2InchTest()
+            Dim pntProbeTestStart_2_Inch_Line = CalculateStartPositionFor2InchTest()
             ' Only X is taken from the computed point. Y stays on the medium line's row.
-            ppntFirstIndexHole = New PointF(ypntProbeTestStart_2_Inch_Line.X, ppntFirstIndexHole.Y)
+            ppntFirstIndexHole = New PointF(pntProbeTestStart_2_Inch_Line.X, ppntFirstIndexHole.Y)
 
             Generate_Differential_DELTA_L_Structure(eDELTA_L_LINE_TYPE.Short_Line, pintSignalID, pintStructureIndex, ppntFirstIndexHole, pintStructureLayer)
         End If
@@ -363,11 +363,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngS1 As Single = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(pintStructureIndex).Structure_S1
         Dim intStructureID = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(pintStructureIndex).Structure_ID
 
-        Dim ysizeUnused As SizeF = Nothing
+        Dim sizeUnused As SizeF = Nothing
         ' The reverse reference below reads _pntTestTrace1End_ForDualLaunch, which the
-        ' Add_Test_Trace_* methods set, so this launch-and-trace step must come first. ysizeUnused
+        ' Add_Test_Trace_* methods set, so this launch-and-trace step must come first. sizeUnused
         ' is passed empty.
-        Add_Test_LaunchPads_And_Traces(False, intStructureID, pintStructureIndex, pintSignalID, pintStructureLayer, pntSig1_Test_1, pntSig2_Test_1, pntIndexHoleA1_1, pntIndexHoleA2_1, pntIndexHoleA3_1, pntIndexHoleA4_1, pntStitchingHole_B1_1, pntStitchingHole_B2_1, pntStitchingHole_B3_1, pntStitchingHole_B4_1, pntStitchingHole_B5_1, pntProbeExit_LeadIn_Via_D1_1, pntProbeExit_LeadIn_Via_D2_1, sngW1, sngS1, sngTrackScaleFactor, ysizeUnused, peLineType)
+        Add_Test_LaunchPads_And_Traces(False, intStructureID, pintStructureIndex, pintSignalID, pintStructureLayer, pntSig1_Test_1, pntSig2_Test_1, pntIndexHoleA1_1, pntIndexHoleA2_1, pntIndexHoleA3_1, pntIndexHoleA4_1, pntStitchingHole_B1_1, pntStitchingHole_B2_1, pntStitchingHole_B3_1, pntStitchingHole_B4_1, pntStitchingHole_B5_1, pntProbeExit_LeadIn_Via_D1_1, pntProbeExit_LeadIn_Via_D2_1, sngW1, sngS1, sngTrackScaleFactor, sizeUnused, peLineType)
 
         Dim sngSectionE_Second_Line_Y_Offset = 0.058F * sngUnit
 
@@ -428,10 +428,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         For intHoleCount = 0 To _cEngineRef.HoleCollection.Count - 1
             If _cEngineRef.HoleCollection(intHoleCount).HoleType = eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE Then
                 If _cEngineRef.HoleCollection(intHoleCount).HoleCenterPoint.X > (_sngMostRecentStructureRight_Extent) Then
-                    Dim yPoint = New PointF(_cEngineRef.HoleCollection(intHoleCount).HoleCenterPoint.X - 0.00898F * sngUnit, 0.0497F * sngUnit)
-                    If yPoint.X - 0.041F * sngUnit > _sngMostRecentStructureRight_Extent Then
-                        yPoint = New PointF(_cEngineRef.HoleCollection(intHoleCount + 40).HoleCenterPoint.X - 0.00898F * sngUnit, 0.0497F * sngUnit)
-                        pntIndexHole_2 = yPoint
+                    Dim pntPoint = New PointF(_cEngineRef.HoleCollection(intHoleCount).HoleCenterPoint.X - 0.00898F * sngUnit, 0.0497F * sngUnit)
+                    If pntPoint.X - 0.041F * sngUnit > _sngMostRecentStructureRight_Extent Then
+                        pntPoint = New PointF(_cEngineRef.HoleCollection(intHoleCount + 40).HoleCenterPoint.X - 0.00898F * sngUnit, 0.0497F * sngUnit)
+                        pntIndexHole_2 = pntPoint
                         Exit For
                     End If
                 End If
@@ -446,18 +446,18 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     ''' whole stack.
     ''' </summary>
     Private Function Get_DrillHole_StartEnd_Layer() As structHOLELAYER_DATA
-        Dim yLayerData As New structHOLELAYER_DATA
+        Dim LayerData As New structHOLELAYER_DATA
         Dim intDefault As Integer = _cEngineRef.StackupRef.LayersCollection(0).LayerNumber
-        yLayerData.StartLayer = intDefault
-        yLayerData.EndLayer = intDefault
+        LayerData.StartLayer = intDefault
+        LayerData.EndLayer = intDefault
 
         If CEngineRef.StackupRef.LayersCollection.Count > 0 Then
-            yLayerData.StartLayer = CEngineRef.StackupRef.LayersCollection(0).LayerNumber
-            yLayerData.EndLayer = CEngineRef.StackupRef.LayersCollection(CEngineRef.StackupRef.LayersCollection.Count - 1).LayerNumber
+            LayerData.StartLayer = CEngineRef.StackupRef.LayersCollection(0).LayerNumber
+            LayerData.EndLayer = CEngineRef.StackupRef.LayersCollection(CEngineRef.StackupRef.LayersCollection.Count - 1).LayerNumber
         End If
 
 
-        Return yLayerData
+        Return LayerData
     End Function
 
     ''' <summary>
@@ -468,7 +468,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     ''' and the length.
     ''' </summary>
     Private Function GenerateImpedanceString(ByRef intStructureIndex As Integer, ByVal intStructLayerNum As Integer, ByVal psngTraceLength As Single) As String
-        Dim yMainType As eSTRUCTURE_MAINTYPE = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_MainType
+        Dim MainType As eSTRUCTURE_MAINTYPE = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_MainType
         Dim sngImpedance As Single
         sngImpedance = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_TargetImpedance
 
@@ -477,95 +477,95 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngO1 As Single = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(intStructureIndex).Structure_O1
 
 
-        Dim ystrBuilder As StringBuilder = New StringBuilder(String.Empty)
+        Dim strBuilder As StringBuilder = New StringBuilder(String.Empty)
 
         Dim sngLengthFinal As Single = 0
-        Dim ystrFormatString = ""
+        Dim strFormatString = ""
         ' MILS passes the length through unchanged; CMS divides it by 25400, INCHES by 25.4 and MM
         ' by 1000. The length itself is appended without the format string.
         Select Case CEngineRef.Units
             Case eUNITS.MILS
-                ystrFormatString = "##0.####"
+                strFormatString = "##0.####"
                 sngLengthFinal = psngTraceLength
             Case eUNITS.CENTIMETRES
-                ystrFormatString = "##0.#"
+                strFormatString = "##0.#"
                 sngLengthFinal = psngTraceLength / 25400
             Case eUNITS.INCH
-                ystrFormatString = "##0.##"
+                strFormatString = "##0.##"
                 sngLengthFinal = psngTraceLength / 25.4
             Case eUNITS.MM
-                ystrFormatString = "##0.#"
+                strFormatString = "##0.#"
                 sngLengthFinal = psngTraceLength / 1000
         End Select
-        ystrBuilder.Append("L")
+        strBuilder.Append("L")
         If intStructLayerNum < 10 Then
-            ystrBuilder.Append(intStructLayerNum & ":")
+            strBuilder.Append(intStructLayerNum & ":")
         ElseIf (intStructLayerNum >= 10) Then
-            ystrBuilder.Append(intStructLayerNum & ":")
+            strBuilder.Append(intStructLayerNum & ":")
         End If
 
         If sngImpedance < 10 Then
-            ystrBuilder.Append("   " & sngImpedance.ToString & "Ω")
-            ystrBuilder.Append(" (")
-            ystrBuilder.Append("W1=" & Format(sngW1, ystrFormatString))
+            strBuilder.Append("   " & sngImpedance.ToString & "Ω")
+            strBuilder.Append(" (")
+            strBuilder.Append("W1=" & Format(sngW1, strFormatString))
 
-            Select Case yMainType
+            Select Case MainType
                 Case eSTRUCTURE_MAINTYPE.SINGLE_SIDED_EMBEDDED_MICROSTRIP, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_MICROSTRIP, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_ASYMMETRIC_BROADSIDE_COUPLED_EDGEGND_REF
-                    ystrBuilder.Append(" S1=" & Format(sngS1, ystrFormatString))
+                    strBuilder.Append(" S1=" & Format(sngS1, strFormatString))
                 Case Else
                     'Do Nothing
             End Select
 
-            If yMainType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_GROUND_REF Then
-                ystrBuilder.Append(" O1=" & Format(sngO1, ystrFormatString))
+            If MainType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_GROUND_REF Then
+                strBuilder.Append(" O1=" & Format(sngO1, strFormatString))
             End If
 
 
-            ystrBuilder.Append(")")
+            strBuilder.Append(")")
 
         ElseIf sngImpedance >= 10 AndAlso sngImpedance < 100 Then
-            ystrBuilder.Append("  " & sngImpedance.ToString & "Ω")
-            ystrBuilder.Append(" (")
-            ystrBuilder.Append("W1=" & Format(sngW1, ystrFormatString))
+            strBuilder.Append("  " & sngImpedance.ToString & "Ω")
+            strBuilder.Append(" (")
+            strBuilder.Append("W1=" & Format(sngW1, strFormatString))
 
-            Select Case yMainType
+            Select Case MainType
                 Case eSTRUCTURE_MAINTYPE.SINGLE_SIDED_EMBEDDED_MICROSTRIP, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_MICROSTRIP, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_ASYMMETRIC_BROADSIDE_COUPLED_EDGEGND_REF
-                    ystrBuilder.Append(" S1=" & Format(sngS1, ystrFormatString))
+                    strBuilder.Append(" S1=" & Format(sngS1, strFormatString))
                 Case Else
                     'Do Nothing
             End Select
 
 
-            If yMainType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_GROUND_REF Then
-                ystrBuilder.Append(" O1=" & Format(sngO1, ystrFormatString))
+            If MainType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_GROUND_REF Then
+                strBuilder.Append(" O1=" & Format(sngO1, strFormatString))
             End If
 
-            ystrBuilder.Append(")")
+            strBuilder.Append(")")
 
         ElseIf sngImpedance >= 100 Then
-            ystrBuilder.Append(" " & sngImpedance.ToString & "Ω")
-            ystrBuilder.Append(" (")
-            ystrBuilder.Append("W1=" & Format(sngW1, ystrFormatString))
+            strBuilder.Append(" " & sngImpedance.ToString & "Ω")
+            strBuilder.Append(" (")
+            strBuilder.Append("W1=" & Format(sngW1, strFormatString))
 
-            Select Case yMainType
+            Select Case MainType
                 Case eSTRUCTURE_MAINTYPE.SINGLE_SIDED_EMBEDDED_MICROSTRIP, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_MICROSTRIP, eSTRUCTURE_MAINTYPE.DIFFERENTIAL_ASYMMETRIC_BROADSIDE_COUPLED_EDGEGND_REF
-                    ystrBuilder.Append(" S1=" & Format(sngS1, ystrFormatString))
+                    strBuilder.Append(" S1=" & Format(sngS1, strFormatString))
                 Case Else
                     'Do Nothing
             End Select
 
 
-            If yMainType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_GROUND_REF Then
-                ystrBuilder.Append(" O1=" & Format(sngO1, ystrFormatString))
+            If MainType = eSTRUCTURE_MAINTYPE.DIFFERENTIAL_EDGE_COUPLED_GROUND_REF Then
+                strBuilder.Append(" O1=" & Format(sngO1, strFormatString))
             End If
 
-            ystrBuilder.Append(")")
+            strBuilder.Append(")")
         End If
 
 
-        ystrBuilder.Append("  " & (sngLengthFinal) & " INCH")
+        strBuilder.Append("  " & (sngLengthFinal) & " INCH")
 
-        Return ystrBuilder.ToString
+        Return strBuilder.ToString
 
     End Function
 
@@ -578,9 +578,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     Public Sub GenerateGerberStringLines(ByVal ppntOrigin As PointF, ByVal pstrText As String, ByVal pintStructureID As Integer, ByVal peTextType As eTEXTTYPE)
 
         Dim intLayerNum = _cEngineRef.StackupRef.LayersCollection(0).LayerNumber
-        Dim yGerberStrokeColl As New ArrayList
-        Dim ytmpGerberStrokeColl As New ArrayList
-        Dim yarrChars() As Char
+        Dim GerberStrokeColl As New ArrayList
+        Dim tmpGerberStrokeColl As New ArrayList
+        Dim arrChars() As Char
         Dim szTextOutput As String
 
         Dim sngScaleFactor As Single = CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextSize / 25
@@ -597,44 +597,44 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngAdditionalCharSpace As Single
 
 
-        yarrChars = pstrText.ToCharArray
+        arrChars = pstrText.ToCharArray
         sngAdditionalCharSpace = 0
         Dim intObjectID As Integer = _cEngineRef.GerberStringCollection.Count + 1
 
-        For intCharCnt = 0 To yarrChars.Length - 1
-            szTextOutput = yarrChars(intCharCnt)
-            ytmpGerberStrokeColl.Clear()
-            ytmpGerberStrokeColl = _cEngineRef.CouponFont.Generate_Lines_For_Character(szTextOutput)
+        For intCharCnt = 0 To arrChars.Length - 1
+            szTextOutput = arrChars(intCharCnt)
+            tmpGerberStrokeColl.Clear()
+            tmpGerberStrokeColl = _cEngineRef.CouponFont.Generate_Lines_For_Character(szTextOutput)
 
             sngAdditionalCharSpace = (CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextAdditionalCharSpacing) * intCharCnt
 
-            For Each yGerberLineSegment As CGerberCharFontLine In ytmpGerberStrokeColl
+            For Each GerberLineSegment As CGerberCharFontLine In tmpGerberStrokeColl
 
                 'Rotate/Scale Font to get the correct measurement
                 'Perform Scale Here
-                sngStartPointTranslate_X = yGerberLineSegment.StartPoint.X * sngScaleFactor
-                sngStartPointTranslate_Y = yGerberLineSegment.StartPoint.Y * sngScaleFactor
-                sngEndPointTranslate_X = yGerberLineSegment.EndPoint.X * sngScaleFactor
-                sngEndPointTranslate_Y = yGerberLineSegment.EndPoint.Y * sngScaleFactor
-                yGerberLineSegment.StartPoint = New PointF(sngStartPointTranslate_X, sngStartPointTranslate_Y)
-                yGerberLineSegment.EndPoint = New PointF(sngEndPointTranslate_X, sngEndPointTranslate_Y)
+                sngStartPointTranslate_X = GerberLineSegment.StartPoint.X * sngScaleFactor
+                sngStartPointTranslate_Y = GerberLineSegment.StartPoint.Y * sngScaleFactor
+                sngEndPointTranslate_X = GerberLineSegment.EndPoint.X * sngScaleFactor
+                sngEndPointTranslate_Y = GerberLineSegment.EndPoint.Y * sngScaleFactor
+                GerberLineSegment.StartPoint = New PointF(sngStartPointTranslate_X, sngStartPointTranslate_Y)
+                GerberLineSegment.EndPoint = New PointF(sngEndPointTranslate_X, sngEndPointTranslate_Y)
 
-                sngXTranslate_Forward = yGerberLineSegment.StartPoint.X + ppntOrigin.X + sngAdditionalCharSpace
-                sngYTranslate_Forward = yGerberLineSegment.StartPoint.Y + ppntOrigin.Y
-                sngXTranslate_Back = yGerberLineSegment.EndPoint.X + ppntOrigin.X + sngAdditionalCharSpace
-                sngYTranslate_Back = yGerberLineSegment.EndPoint.Y + ppntOrigin.Y
+                sngXTranslate_Forward = GerberLineSegment.StartPoint.X + ppntOrigin.X + sngAdditionalCharSpace
+                sngYTranslate_Forward = GerberLineSegment.StartPoint.Y + ppntOrigin.Y
+                sngXTranslate_Back = GerberLineSegment.EndPoint.X + ppntOrigin.X + sngAdditionalCharSpace
+                sngYTranslate_Back = GerberLineSegment.EndPoint.Y + ppntOrigin.Y
 
                 'Perform Translate Here
-                yGerberLineSegment.StartPoint = New PointF(sngXTranslate_Forward, sngYTranslate_Forward)
-                yGerberLineSegment.EndPoint = New PointF(sngXTranslate_Back, sngYTranslate_Back)
+                GerberLineSegment.StartPoint = New PointF(sngXTranslate_Forward, sngYTranslate_Forward)
+                GerberLineSegment.EndPoint = New PointF(sngXTranslate_Back, sngYTranslate_Back)
 
-                yGerberStrokeColl.Add(yGerberLineSegment)
+                GerberStrokeColl.Add(GerberLineSegment)
 
             Next
         Next
 
-        Dim yNewGerberString As New CCouponGerberString(pstrText, intObjectID, pintStructureID, peTextType, yGerberStrokeColl, CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextStrokeSize, intLayerNum)
-        CEngineRef.AddGerberString_And_Lines(yNewGerberString)
+        Dim NewGerberString As New CCouponGerberString(pstrText, intObjectID, pintStructureID, peTextType, GerberStrokeColl, CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextStrokeSize, intLayerNum)
+        CEngineRef.AddGerberString_And_Lines(NewGerberString)
 
     End Sub
 
@@ -649,9 +649,9 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
         pstrText = CStringFunctions.Reverse(pstrText)
 
-        Dim yGerberStrokeColl As New ArrayList
-        Dim ytmpGerberStrokeColl As New ArrayList
-        Dim yarrChars() As Char
+        Dim GerberStrokeColl As New ArrayList
+        Dim tmpGerberStrokeColl As New ArrayList
+        Dim arrChars() As Char
         Dim szTextOutput As String
 
         Dim sngScaleFactor As Single = CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextSize / 25
@@ -668,49 +668,49 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngAdditionalCharSpace As Single
 
 
-        yarrChars = pstrText.ToCharArray
+        arrChars = pstrText.ToCharArray
         sngAdditionalCharSpace = 0
         Dim intObjectID As Integer = _cEngineRef.GerberStringCollection.Count + 1
 
-        For intCharCnt = 0 To yarrChars.Length - 1
-            szTextOutput = yarrChars(intCharCnt)
-            ytmpGerberStrokeColl.Clear()
-            ytmpGerberStrokeColl = _cEngineRef.CouponFont.Generate_Lines_For_Character(szTextOutput)
+        For intCharCnt = 0 To arrChars.Length - 1
+            szTextOutput = arrChars(intCharCnt)
+            tmpGerberStrokeColl.Clear()
+            tmpGerberStrokeColl = _cEngineRef.CouponFont.Generate_Lines_For_Character(szTextOutput)
 
             sngAdditionalCharSpace = (CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextSize + CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextAdditionalCharSpacing) * intCharCnt
 
-            For Each yGerberLineSegment As CGerberCharFontLine In ytmpGerberStrokeColl
+            For Each GerberLineSegment As CGerberCharFontLine In tmpGerberStrokeColl
 
                 ' The mirrored coordinates pass through Point, so they are whole numbers before
                 ' scaling.
-                yGerberLineSegment.StartPoint = New Point(-yGerberLineSegment.StartPoint.X + 24, yGerberLineSegment.StartPoint.Y)
-                yGerberLineSegment.EndPoint = New Point(-yGerberLineSegment.EndPoint.X + 24, yGerberLineSegment.EndPoint.Y)
+                GerberLineSegment.StartPoint = New Point(-GerberLineSegment.StartPoint.X + 24, GerberLineSegment.StartPoint.Y)
+                GerberLineSegment.EndPoint = New Point(-GerberLineSegment.EndPoint.X + 24, GerberLineSegment.EndPoint.Y)
 
                 'Rotate/Scale Font to get the correct measurement
                 'Perform Scale Here
-                sngStartPointTranslate_X = yGerberLineSegment.StartPoint.X * sngScaleFactor
-                sngStartPointTranslate_Y = yGerberLineSegment.StartPoint.Y * sngScaleFactor
-                sngEndPointTranslate_X = yGerberLineSegment.EndPoint.X * sngScaleFactor
-                sngEndPointTranslate_Y = yGerberLineSegment.EndPoint.Y * sngScaleFactor
-                yGerberLineSegment.StartPoint = New PointF(sngStartPointTranslate_X, sngStartPointTranslate_Y)
-                yGerberLineSegment.EndPoint = New PointF(sngEndPointTranslate_X, sngEndPointTranslate_Y)
+                sngStartPointTranslate_X = GerberLineSegment.StartPoint.X * sngScaleFactor
+                sngStartPointTranslate_Y = GerberLineSegment.StartPoint.Y * sngScaleFactor
+                sngEndPointTranslate_X = GerberLineSegment.EndPoint.X * sngScaleFactor
+                sngEndPointTranslate_Y = GerberLineSegment.EndPoint.Y * sngScaleFactor
+                GerberLineSegment.StartPoint = New PointF(sngStartPointTranslate_X, sngStartPointTranslate_Y)
+                GerberLineSegment.EndPoint = New PointF(sngEndPointTranslate_X, sngEndPointTranslate_Y)
 
-                sngXTranslate_Forward = yGerberLineSegment.StartPoint.X + ppntOrigin.X + sngAdditionalCharSpace
-                sngYTranslate_Forward = yGerberLineSegment.StartPoint.Y + ppntOrigin.Y
-                sngXTranslate_Back = yGerberLineSegment.EndPoint.X + ppntOrigin.X + sngAdditionalCharSpace
-                sngYTranslate_Back = yGerberLineSegment.EndPoint.Y + ppntOrigin.Y
+                sngXTranslate_Forward = GerberLineSegment.StartPoint.X + ppntOrigin.X + sngAdditionalCharSpace
+                sngYTranslate_Forward = GerberLineSegment.StartPoint.Y + ppntOrigin.Y
+                sngXTranslate_Back = GerberLineSegment.EndPoint.X + ppntOrigin.X + sngAdditionalCharSpace
+                sngYTranslate_Back = GerberLineSegment.EndPoint.Y + ppntOrigin.Y
 
                 'Perform Translate Here
-                yGerberLineSegment.StartPoint = New PointF(sngXTranslate_Forward, sngYTranslate_Forward)
-                yGerberLineSegment.EndPoint = New PointF(sngXTranslate_Back, sngYTranslate_Back)
+                GerberLineSegment.StartPoint = New PointF(sngXTranslate_Forward, sngYTranslate_Forward)
+                GerberLineSegment.EndPoint = New PointF(sngXTranslate_Back, sngYTranslate_Back)
 
-                yGerberStrokeColl.Add(yGerberLineSegment)
+                GerberStrokeColl.Add(GerberLineSegment)
 
             Next
         Next
 
-        Dim yNewGerberString As New CCouponGerberString(pstrText, intObjectID, pintStructureID, peTextType, yGerberStrokeColl, CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextStrokeSize, intFinalLayer_Num)
-        CEngineRef.AddGerberString_And_Lines(yNewGerberString)
+        Dim NewGerberString As New CCouponGerberString(pstrText, intObjectID, pintStructureID, peTextType, GerberStrokeColl, CEngineRef.STYLE_ATLAS_DELTA_L_ImpedanceTextStrokeSize, intFinalLayer_Num)
+        CEngineRef.AddGerberString_And_Lines(NewGerberString)
 
     End Sub
 
@@ -737,13 +737,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngIndexHoleSize As Single = 0.026F * _cEngineRef.GetUnitsConversionFactor
 
         Dim sngDrillHoleSize As Single = 0.016F * _cEngineRef.GetUnitsConversionFactor
-        Dim yHole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
+        Dim Hole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
 
         If pintCurrentLayer = intLayer_LaunchLayer Then
-            Dim yGround_1 As CCouponGroundContactPad
-            Dim yGround_2 As CCouponGroundContactPad
-            Dim yGround_3 As CCouponGroundContactPad
-            Dim ypntPad_1, ypntPad_2, ypntPad_3 As PointF
+            Dim Ground_1 As CCouponGroundContactPad
+            Dim Ground_2 As CCouponGroundContactPad
+            Dim Ground_3 As CCouponGroundContactPad
+            Dim pntPad_1, pntPad_2, pntPad_3 As PointF
             Dim sngPad_1_Y_Pos As Single
             Dim sngPad_1_X_Pos As Single
             Dim sng_HorizontalLine_1_Width As Single = 0.04075F * _cEngineRef.GetUnitsConversionFactor
@@ -761,25 +761,25 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
             sngPad_1_X_Pos = pntIndexHole1.X + 0.05379F * _cEngineRef.GetUnitsConversionFactor
 
             sngPad_1_Y_Pos = pntIndexHole1.Y - 0.03329F * _cEngineRef.GetUnitsConversionFactor
-            ypntPad_1 = New PointF(sngPad_1_X_Pos + sng_HorizontalLine_2_Width / 2, sngPad_1_Y_Pos + sng_HorizontalLine_1_Width / 2)
+            pntPad_1 = New PointF(sngPad_1_X_Pos + sng_HorizontalLine_2_Width / 2, sngPad_1_Y_Pos + sng_HorizontalLine_1_Width / 2)
 
             sng_HorizontalLine_2_X_Pos = sngPad_1_X_Pos
             sng_HorizontalLine_2_Y_Pos = pntIndexHole1.Y + 0.09296F * _cEngineRef.GetUnitsConversionFactor
-            ypntPad_2 = New PointF(sng_HorizontalLine_2_X_Pos + sng_HorizontalLine_2_Width / 2, sng_HorizontalLine_2_Y_Pos + sng_HorizontalLine_2_Height / 2)
+            pntPad_2 = New PointF(sng_HorizontalLine_2_X_Pos + sng_HorizontalLine_2_Width / 2, sng_HorizontalLine_2_Y_Pos + sng_HorizontalLine_2_Height / 2)
 
             'Determine Pad_3 Position
             sng_VerticalLine_X_Pos = sngPad_1_X_Pos
             sng_VerticalLine_Y_Pos = sngPad_1_Y_Pos
 
-            ypntPad_3 = New PointF(sng_VerticalLine_X_Pos + sng_VerticalLine_Width / 2, sng_VerticalLine_Y_Pos + sng_VerticalLine_Height / 2)
-            yGround_1 = New CCouponGroundContactPad(0, ypntPad_1, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_1_Width), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            yGround_2 = New CCouponGroundContactPad(0, ypntPad_2, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_2_Height), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            yGround_3 = New CCouponGroundContactPad(0, ypntPad_3, eSHAPE.RECTANGLE, New SizeF(sng_VerticalLine_Width, sng_VerticalLine_Height), pintCurrentLayer, eORIENTATION.VERTICAL)
+            pntPad_3 = New PointF(sng_VerticalLine_X_Pos + sng_VerticalLine_Width / 2, sng_VerticalLine_Y_Pos + sng_VerticalLine_Height / 2)
+            Ground_1 = New CCouponGroundContactPad(0, pntPad_1, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_1_Width), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Ground_2 = New CCouponGroundContactPad(0, pntPad_2, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_2_Height), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Ground_3 = New CCouponGroundContactPad(0, pntPad_3, eSHAPE.RECTANGLE, New SizeF(sng_VerticalLine_Width, sng_VerticalLine_Height), pintCurrentLayer, eORIENTATION.VERTICAL)
 
             If Not pblnSimulationMode Then
-                CEngineRef.AddGroundContactPad(yGround_1)
-                CEngineRef.AddGroundContactPad(yGround_2)
-                CEngineRef.AddGroundContactPad(yGround_3)
+                CEngineRef.AddGroundContactPad(Ground_1)
+                CEngineRef.AddGroundContactPad(Ground_2)
+                CEngineRef.AddGroundContactPad(Ground_3)
             End If
 
         End If
@@ -790,11 +790,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         If pintCurrentLayer = intTopLayer AndAlso Not pblnSimulationMode Then
 
             ' Add  Launch Stitching Holes
-            CEngineRef.AddHole(pntStitchingHole_1, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_2, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_3, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_4, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_5, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_1, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_2, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_3, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_4, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_5, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
 
         End If
 
@@ -813,16 +813,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
         Dim intStartLayer As Integer = pHole_Start_End_Layers.StartLayer
         Dim intEndLayer As Integer = pHole_Start_End_Layers.EndLayer
-        Dim yblnTopToBottom As Boolean = False
+        Dim blnTopToBottom As Boolean = False
 
         If intStartLayer < intEndLayer Then
-            yblnTopToBottom = True
+            blnTopToBottom = True
         ElseIf intStartLayer > intEndLayer Then
-            yblnTopToBottom = False
+            blnTopToBottom = False
         End If
 
         Dim intIncrement As Integer
-        If yblnTopToBottom Then
+        If blnTopToBottom Then
             intIncrement = 1
         Else
             intIncrement = -1
@@ -870,7 +870,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim pntStitchingHole_F As PointF
         Dim sngStitchingCenterToCenter_Increment As Single
         Dim sngStitchHoleSize As Single
-        Dim yHole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
+        Dim Hole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
         sngStitchHoleSize = 0.016F * sngUnit
 
         sngStitchingCenterToCenter_Increment = 0.0393F * sngUnit
@@ -881,11 +881,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         'Add first two holes
         ' Add  Launch Stitching Holes
         If Not StichingHoleAlreadyExists(pntStitchingHole_E) Then
-            CEngineRef.AddHole(pntStitchingHole_E, sngStitchHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_E, sngStitchHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
         End If
 
         If Not StichingHoleAlreadyExists(pntStitchingHole_F) Then
-            CEngineRef.AddHole(pntStitchingHole_F, sngStitchHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_F, sngStitchHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
         End If
 
         pntStitchingHole_E.X = pntStitchingHole_E.X + sngStitchingCenterToCenter_Increment
@@ -896,10 +896,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
             If pntStitchingHole_E.X <= pntIndexHoleA1_RightSide.X Then
                 If Not StichingHoleAlreadyExists(pntStitchingHole_E) Then
-                    CEngineRef.AddHole(pntStitchingHole_E, sngStitchHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
+                    CEngineRef.AddHole(pntStitchingHole_E, sngStitchHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
                 End If
                 If Not StichingHoleAlreadyExists(pntStitchingHole_F) Then
-                    CEngineRef.AddHole(pntStitchingHole_F, sngStitchHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
+                    CEngineRef.AddHole(pntStitchingHole_F, sngStitchHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE)
                 End If
                 pntStitchingHole_E.X = pntStitchingHole_E.X + sngStitchingCenterToCenter_Increment
                 pntStitchingHole_F.X = pntStitchingHole_F.X + sngStitchingCenterToCenter_Increment
@@ -917,18 +917,18 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     ''' list.
     ''' </summary>
     Private Function StichingHoleAlreadyExists(ByVal ppntStitchingHolePosition As PointF) As Boolean
-        Dim yblnAlreadyExists As Boolean = False
+        Dim blnAlreadyExists As Boolean = False
 
         For intHoleCount = 0 To CEngineRef.HoleCollection.Count - 1
             If CEngineRef.HoleCollection(intHoleCount).HoleCenterPoint = ppntStitchingHolePosition Then
                 If CEngineRef.HoleCollection(intHoleCount).HoleType = eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE Then
-                    yblnAlreadyExists = True
+                    blnAlreadyExists = True
                     Exit For
                 End If
             End If
         Next
 
-        Return yblnAlreadyExists
+        Return blnAlreadyExists
     End Function
 
     ''' <summary>
@@ -940,7 +940,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     Private Function GetTestTraceStartPosition(ByVal ppntSignalPad As PointF, ByVal pS1 As Single, ByVal pW1 As Single, ByVal psngCentreOfDiffPairY As Single, ByVal whichTrace As Integer) As PointF
 
         Dim sngX, sngY As Single
-        Dim ypntReturn As PointF
+        Dim pntReturn As PointF
 
         sngX = ppntSignalPad.X + (0.058F * _cEngineRef.GetUnitsConversionFactor)
 
@@ -950,8 +950,8 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
             sngY = psngCentreOfDiffPairY + pS1 / 2 + pW1 / 2
         End If
 
-        ypntReturn = New PointF(sngX, sngY)
-        Return ypntReturn
+        pntReturn = New PointF(sngX, sngY)
+        Return pntReturn
 
     End Function
 
@@ -1231,7 +1231,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
                                             ByVal pntProbeExit_LeadIn_Via_D1_Reverse As PointF, ByVal pntProbeExit_LeadIn_Via_D2_Reverse As PointF, _
                                             ByVal sngW1 As Single, ByVal sngS1 As Single)
 
-        Dim yHole_Start_End_Layers As structHOLELAYER_DATA
+        Dim Hole_Start_End_Layers As structHOLELAYER_DATA
         Dim intTopSignalLayer_Num, intBottomSignalLayer_Num, intLaunchLayer_Num As Integer
         Dim sngLoss_Prb_ExitTraceWidth As Single
         Dim sngLoss_Prb_LeadInTraceWidth As Single
@@ -1240,7 +1240,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngLoss_Test_LeadIn_ViaHoleSize As Single
         Dim sngLoss_Test_LeadIn_ViaHoleLayerStart As Single
         Dim sngLoss_Test_LeadIn_ViaHoleLayerEnd As Single
-        Dim ynewHole_Start_End_Layers As structHOLELAYER_DATA
+        Dim newHole_Start_End_Layers As structHOLELAYER_DATA
         Dim sngUnitConversionFactor As Single = _cEngineRef.GetUnitsConversionFactor
 
         Dim intCurrentLayer As Integer
@@ -1260,7 +1260,7 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         sngLoss_Test_LeadIn_ViaHoleLayerStart = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(pintStructureIndex).Loss_Structure_Via_Hole_Layer_Start
         sngLoss_Test_LeadIn_ViaHoleLayerEnd = CEngineRef.ImpedanceStructuresRef.StructuresUsedColl(pintStructureIndex).Loss_Structure_Via_Hole_Layer_End
 
-        yHole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
+        Hole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
 
         ' Generate  Index Holes
         sngIndexHoleSize = 0.041F * sngUnitConversionFactor
@@ -1275,10 +1275,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
                 If intCurrentLayer = intTopSignalLayer_Num Then
                     If Not pblnSimulateMode Then
                         ' Index Holes
-                        CEngineRef.AddHole(pntIndexHoleA1_Reverse, sngIndexHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
-                        CEngineRef.AddHole(pntIndexHoleA2_Reverse, sngIndexHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
-                        CEngineRef.AddHole(pntIndexHoleA3_Reverse, sngIndexHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
-                        CEngineRef.AddHole(pntIndexHoleA4_Reverse, sngIndexHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
+                        CEngineRef.AddHole(pntIndexHoleA1_Reverse, sngIndexHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
+                        CEngineRef.AddHole(pntIndexHoleA2_Reverse, sngIndexHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
+                        CEngineRef.AddHole(pntIndexHoleA3_Reverse, sngIndexHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
+                        CEngineRef.AddHole(pntIndexHoleA4_Reverse, sngIndexHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_INDEX_HOLE)
                     End If
                 End If
 
@@ -1326,10 +1326,10 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         End If
 
         ' Generate Coupon Lead-ins
-        Dim ypntProbeExit_LeadIn_Via_D1 As PointF
-        Dim ypntProbeExit_LeadIn_Via_D2 As PointF
-        Dim ypntTraceOneEnd As PointF
-        Dim ypntTraceTwoEnd As PointF
+        Dim pntProbeExit_LeadIn_Via_D1 As PointF
+        Dim pntProbeExit_LeadIn_Via_D2 As PointF
+        Dim pntTraceOneEnd As PointF
+        Dim pntTraceTwoEnd As PointF
 
         If CEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = eLAYERTYPE.SIGNAL OrElse CEngineRef.IsMixedLayerProcessedAsSignal_By_LayerNum(pintStructureLayer) Then
             For intLayerCount = intTopSignalLayer_Num To intBottomSignalLayer_Num
@@ -1341,27 +1341,27 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
                     ' layer run from the pads to the vias, and lead-in traces on the structure
                     ' layer run from the vias to the test trace ends.
                     If intCurrentLayer > intTopSignalLayer_Num AndAlso intCurrentLayer < intBottomSignalLayer_Num Then
-                        ynewHole_Start_End_Layers.StartLayer = sngLoss_Test_LeadIn_ViaHoleLayerStart
-                        ynewHole_Start_End_Layers.EndLayer = sngLoss_Test_LeadIn_ViaHoleLayerEnd
-                        Add_Lead_In_Signal_And_Via_Holes(pblnSimulateMode, pntProbeExit_LeadIn_Via_D1_Reverse, pintStructureLayer, pintStructureID, ynewHole_Start_End_Layers, sngLoss_Test_SignalPadSize, sngLoss_Test_AntiPadAdditionalSize, sngLoss_Test_LeadIn_ViaHoleSize)
-                        Add_Lead_In_Signal_And_Via_Holes(pblnSimulateMode, pntProbeExit_LeadIn_Via_D2_Reverse, pintStructureLayer, pintStructureID, ynewHole_Start_End_Layers, sngLoss_Test_SignalPadSize, sngLoss_Test_AntiPadAdditionalSize, sngLoss_Test_LeadIn_ViaHoleSize)
+                        newHole_Start_End_Layers.StartLayer = sngLoss_Test_LeadIn_ViaHoleLayerStart
+                        newHole_Start_End_Layers.EndLayer = sngLoss_Test_LeadIn_ViaHoleLayerEnd
+                        Add_Lead_In_Signal_And_Via_Holes(pblnSimulateMode, pntProbeExit_LeadIn_Via_D1_Reverse, pintStructureLayer, pintStructureID, newHole_Start_End_Layers, sngLoss_Test_SignalPadSize, sngLoss_Test_AntiPadAdditionalSize, sngLoss_Test_LeadIn_ViaHoleSize)
+                        Add_Lead_In_Signal_And_Via_Holes(pblnSimulateMode, pntProbeExit_LeadIn_Via_D2_Reverse, pintStructureLayer, pintStructureID, newHole_Start_End_Layers, sngLoss_Test_SignalPadSize, sngLoss_Test_AntiPadAdditionalSize, sngLoss_Test_LeadIn_ViaHoleSize)
 
-                        ypntProbeExit_LeadIn_Via_D1 = New PointF(pntProbeExit_LeadIn_Via_D1_Reverse.X, pntProbeExit_LeadIn_Via_D1_Reverse.Y)
-                        ypntProbeExit_LeadIn_Via_D2 = New PointF(pntProbeExit_LeadIn_Via_D2_Reverse.X, pntProbeExit_LeadIn_Via_D2_Reverse.Y)
+                        pntProbeExit_LeadIn_Via_D1 = New PointF(pntProbeExit_LeadIn_Via_D1_Reverse.X, pntProbeExit_LeadIn_Via_D1_Reverse.Y)
+                        pntProbeExit_LeadIn_Via_D2 = New PointF(pntProbeExit_LeadIn_Via_D2_Reverse.X, pntProbeExit_LeadIn_Via_D2_Reverse.Y)
 
                         If Not pblnSimulateMode Then
                             'Add from index hole to ProbeTrace
-                            CEngineRef.AddTrace(pintStructureID, pntSig1_Test_Reverse, ypntProbeExit_LeadIn_Via_D1, sngLoss_Prb_ExitTraceWidth, intLaunchLayer_Num, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
-                            CEngineRef.AddTrace(pintStructureID, pntSig2_Test_Reverse, ypntProbeExit_LeadIn_Via_D2, sngLoss_Prb_ExitTraceWidth, intLaunchLayer_Num, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, pntSig1_Test_Reverse, pntProbeExit_LeadIn_Via_D1, sngLoss_Prb_ExitTraceWidth, intLaunchLayer_Num, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, pntSig2_Test_Reverse, pntProbeExit_LeadIn_Via_D2, sngLoss_Prb_ExitTraceWidth, intLaunchLayer_Num, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
                         End If
 
-                        ypntTraceOneEnd = New PointF(pntProbeExit_LeadIn_Via_D1_Reverse.X, pntProbeExit_LeadIn_Via_D1_Reverse.Y)
-                        ypntTraceTwoEnd = New PointF(pntProbeExit_LeadIn_Via_D2_Reverse.X, pntProbeExit_LeadIn_Via_D2_Reverse.Y)
+                        pntTraceOneEnd = New PointF(pntProbeExit_LeadIn_Via_D1_Reverse.X, pntProbeExit_LeadIn_Via_D1_Reverse.Y)
+                        pntTraceTwoEnd = New PointF(pntProbeExit_LeadIn_Via_D2_Reverse.X, pntProbeExit_LeadIn_Via_D2_Reverse.Y)
 
                         If Not pblnSimulateMode Then
                             'Add from probe exit to end of lead_in
-                            CEngineRef.AddTrace(pintStructureID, _pntTestTrace1End_ForDualLaunch, ypntTraceOneEnd, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
-                            CEngineRef.AddTrace(pintStructureID, _pntTestTrace2End_ForDualLaunch, ypntTraceTwoEnd, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, _pntTestTrace1End_ForDualLaunch, pntTraceOneEnd, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, _pntTestTrace2End_ForDualLaunch, pntTraceTwoEnd, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
                         End If
 
 
@@ -1383,29 +1383,29 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
 
                             ' The antipad centre sits 0.0394 / 2 = 0.0197 (unit-scaled) along Y
                             ' from the Sig1 pad.
-                            Dim ypntAntiPadLocation As New PointF(pntSig1_Test_Reverse.X, pntSig1_Test_Reverse.Y + 0.0394 * sngUnitConversionFactor / 2)
+                            Dim pntAntiPadLocation As New PointF(pntSig1_Test_Reverse.X, pntSig1_Test_Reverse.Y + 0.0394 * sngUnitConversionFactor / 2)
 
                             If Not pblnSimulateMode Then
                                 'Go from trace 1 to trace 2, using trace 1 location as starting point
-                                CEngineRef.AddPad_AntiPad(ypntAntiPadLocation, eSHAPE.RECTANGLE, pintSignalID, New SizeF(sng_AntiPadWidth, sng_AntiPadHeight), intLaunchLayer_Num)
+                                CEngineRef.AddPad_AntiPad(pntAntiPadLocation, eSHAPE.RECTANGLE, pintSignalID, New SizeF(sng_AntiPadWidth, sng_AntiPadHeight), intLaunchLayer_Num)
                                 ' The second antipad is moved left by one width, so the pair forms
                                 ' a single cutout twice as wide.
-                                ypntAntiPadLocation.X = ypntAntiPadLocation.X - sng_AntiPadWidth
-                                CEngineRef.AddPad_AntiPad(ypntAntiPadLocation, eSHAPE.RECTANGLE, pintSignalID, New SizeF(sng_AntiPadWidth, sng_AntiPadHeight), intLaunchLayer_Num)
+                                pntAntiPadLocation.X = pntAntiPadLocation.X - sng_AntiPadWidth
+                                CEngineRef.AddPad_AntiPad(pntAntiPadLocation, eSHAPE.RECTANGLE, pintSignalID, New SizeF(sng_AntiPadWidth, sng_AntiPadHeight), intLaunchLayer_Num)
                             End If
 
                         End If
                     ElseIf pintStructureLayer = intTopSignalLayer_Num OrElse pintStructureLayer = intBottomSignalLayer_Num Then
 
-                        Dim ypntProbeExitTraceProbeExitEnd_12mils_1 As PointF
-                        Dim ypntProbeExitTraceProbeExitEnd_12mils_2 As PointF
+                        Dim pntProbeExitTraceProbeExitEnd_12mils_1 As PointF
+                        Dim pntProbeExitTraceProbeExitEnd_12mils_2 As PointF
 
-                        ypntProbeExitTraceProbeExitEnd_12mils_1 = pntProbeExit_LeadIn_Via_D1_Reverse
-                        ypntProbeExitTraceProbeExitEnd_12mils_2 = pntProbeExit_LeadIn_Via_D2_Reverse
+                        pntProbeExitTraceProbeExitEnd_12mils_1 = pntProbeExit_LeadIn_Via_D1_Reverse
+                        pntProbeExitTraceProbeExitEnd_12mils_2 = pntProbeExit_LeadIn_Via_D2_Reverse
 
                         If Not pblnSimulateMode Then
-                            CEngineRef.AddTrace(pintStructureID, pntSig1_Test_Reverse, ypntProbeExitTraceProbeExitEnd_12mils_1, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
-                            CEngineRef.AddTrace(pintStructureID, pntSig2_Test_Reverse, ypntProbeExitTraceProbeExitEnd_12mils_2, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, pntSig1_Test_Reverse, pntProbeExitTraceProbeExitEnd_12mils_1, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, pntSig2_Test_Reverse, pntProbeExitTraceProbeExitEnd_12mils_2, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
                         End If
 
 
@@ -1413,16 +1413,16 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
                         sngAvg_Signal_Y_Value = pntSig1_Test_Reverse.Y + (pntSig2_Test_Reverse.Y - pntSig1_Test_Reverse.Y) / 2
 
                         Dim sngToBeGeneratedPadHeight As Single = sngW1 + sngS1
-                        Dim ypntTrace1End As PointF
-                        Dim ypntTrace2End As PointF
+                        Dim pntTrace1End As PointF
+                        Dim pntTrace2End As PointF
 
-                        ypntTrace1End = _pntTestTrace1End_ForDualLaunch
-                        ypntTrace2End = _pntTestTrace2End_ForDualLaunch
+                        pntTrace1End = _pntTestTrace1End_ForDualLaunch
+                        pntTrace2End = _pntTestTrace2End_ForDualLaunch
 
                         If Not pblnSimulateMode Then
                             'Add Trace to probe exit from the left
-                            CEngineRef.AddTrace(pintStructureID, ypntProbeExitTraceProbeExitEnd_12mils_1, ypntTrace1End, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
-                            CEngineRef.AddTrace(pintStructureID, ypntProbeExitTraceProbeExitEnd_12mils_2, ypntTrace2End, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, pntProbeExitTraceProbeExitEnd_12mils_1, pntTrace1End, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
+                            CEngineRef.AddTrace(pintStructureID, pntProbeExitTraceProbeExitEnd_12mils_2, pntTrace2End, sngLoss_Prb_LeadInTraceWidth, intCurrentLayer, eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK)
                         End If
 
                     End If
@@ -1452,13 +1452,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         'Ground Contact Area
 
         Dim sngDrillHoleSize As Single = 0.016F * _cEngineRef.GetUnitsConversionFactor
-        Dim yHole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
+        Dim Hole_Start_End_Layers = Get_DrillHole_StartEnd_Layer()
 
         If pintCurrentLayer = intLayer_LaunchLayer Then
-            Dim yGround_1 As CCouponGroundContactPad
-            Dim yGround_2 As CCouponGroundContactPad
-            Dim yGround_3 As CCouponGroundContactPad
-            Dim ypntPad_1, ypntPad_2, ypntPad_3 As PointF
+            Dim Ground_1 As CCouponGroundContactPad
+            Dim Ground_2 As CCouponGroundContactPad
+            Dim Ground_3 As CCouponGroundContactPad
+            Dim pntPad_1, pntPad_2, pntPad_3 As PointF
             Dim sngPad_1_Y_Pos As Single
             Dim sngPad_1_X_Pos As Single
             Dim sng_HorizontalLine_1_Width As Single = 0.04075F * _cEngineRef.GetUnitsConversionFactor
@@ -1477,20 +1477,20 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
             sng_HorizontalLine_2_X_Pos = sngPad_1_X_Pos
             sng_VerticalLine_X_Pos = (sngPad_1_X_Pos + ((0.117F * _cEngineRef.GetUnitsConversionFactor) - (0.077F * _cEngineRef.GetUnitsConversionFactor)))
             sngPad_1_Y_Pos = pntIndexHole1.Y - 0.03329F * _cEngineRef.GetUnitsConversionFactor
-            ypntPad_1 = New PointF(sngPad_1_X_Pos + (0.117F * _cEngineRef.GetUnitsConversionFactor) / 2, sngPad_1_Y_Pos + (0.04075F * _cEngineRef.GetUnitsConversionFactor) / 2)
+            pntPad_1 = New PointF(sngPad_1_X_Pos + (0.117F * _cEngineRef.GetUnitsConversionFactor) / 2, sngPad_1_Y_Pos + (0.04075F * _cEngineRef.GetUnitsConversionFactor) / 2)
             sng_HorizontalLine_2_Y_Pos = pntIndexHole1.Y + 0.09296F * _cEngineRef.GetUnitsConversionFactor
-            ypntPad_2 = New PointF(sng_HorizontalLine_2_X_Pos + (0.117F * _cEngineRef.GetUnitsConversionFactor) / 2, sng_HorizontalLine_2_Y_Pos + (0.04075F * _cEngineRef.GetUnitsConversionFactor) / 2)
+            pntPad_2 = New PointF(sng_HorizontalLine_2_X_Pos + (0.117F * _cEngineRef.GetUnitsConversionFactor) / 2, sng_HorizontalLine_2_Y_Pos + (0.04075F * _cEngineRef.GetUnitsConversionFactor) / 2)
 
             sng_VerticalLine_Y_Pos = sngPad_1_Y_Pos
-            ypntPad_3 = New PointF(sng_VerticalLine_X_Pos + (0.077F * _cEngineRef.GetUnitsConversionFactor) / 2, sng_VerticalLine_Y_Pos + (0.167F * _cEngineRef.GetUnitsConversionFactor) / 2)
-            yGround_1 = New CCouponGroundContactPad(0, ypntPad_1, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_1_Width), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            yGround_2 = New CCouponGroundContactPad(0, ypntPad_2, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_2_Height), pintCurrentLayer, eORIENTATION.HORIZONTAL)
-            yGround_3 = New CCouponGroundContactPad(0, ypntPad_3, eSHAPE.RECTANGLE, New SizeF(sng_VerticalLine_Width, sng_VerticalLine_Height), pintCurrentLayer, eORIENTATION.VERTICAL)
+            pntPad_3 = New PointF(sng_VerticalLine_X_Pos + (0.077F * _cEngineRef.GetUnitsConversionFactor) / 2, sng_VerticalLine_Y_Pos + (0.167F * _cEngineRef.GetUnitsConversionFactor) / 2)
+            Ground_1 = New CCouponGroundContactPad(0, pntPad_1, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_1_Width), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Ground_2 = New CCouponGroundContactPad(0, pntPad_2, eSHAPE.RECTANGLE, New SizeF(sng_HorizontalLine_2_Width, sng_HorizontalLine_2_Height), pintCurrentLayer, eORIENTATION.HORIZONTAL)
+            Ground_3 = New CCouponGroundContactPad(0, pntPad_3, eSHAPE.RECTANGLE, New SizeF(sng_VerticalLine_Width, sng_VerticalLine_Height), pintCurrentLayer, eORIENTATION.VERTICAL)
 
             If Not pblnSimulateMode Then
-                CEngineRef.AddGroundContactPad(yGround_1)
-                CEngineRef.AddGroundContactPad(yGround_2)
-                CEngineRef.AddGroundContactPad(yGround_3)
+                CEngineRef.AddGroundContactPad(Ground_1)
+                CEngineRef.AddGroundContactPad(Ground_2)
+                CEngineRef.AddGroundContactPad(Ground_3)
             End If
 
 
@@ -1502,11 +1502,11 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         If pintCurrentLayer = intTopLayer AndAlso Not pblnSimulateMode Then
 
             ' Add  Launch Stitching Holes
-            CEngineRef.AddHole(pntStitchingHole_1, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_2, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_3, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_4, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
-            CEngineRef.AddHole(pntStitchingHole_5, sngDrillHoleSize, yHole_Start_End_Layers.StartLayer, yHole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_1, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_2, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_3, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_4, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
+            CEngineRef.AddHole(pntStitchingHole_5, sngDrillHoleSize, Hole_Start_End_Layers.StartLayer, Hole_Start_End_Layers.EndLayer, eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE)
 
         End If
 
@@ -1525,17 +1525,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         '      i.e. a 1 degree angle can have a 45 degree angle opposite
         '           side or an 89 degree angle solution
         '       If for example you specifiy an 80 degree angle, only a solution of 1 degree can exist
-        Dim ysizeReturn As SizeF
+        Dim sizeReturn As SizeF
         ' Width is CTrig2's side B (the X run) and Height is side A (the Y rise), for the given
         ' angle and hypotenuse.
-        Dim yCTrig2 As New CTrig2
+        Dim objTrig2 As New CTrig2
 
 
-        yCTrig2.Calc_Triangle_With_AngleA_HypSideC(psngAngle, psngAngledStemLength)
-        ysizeReturn.Width = yCTrig2.Get_SideB
-        ysizeReturn.Height = yCTrig2.Get_SideA
+        objTrig2.Calc_Triangle_With_AngleA_HypSideC(psngAngle, psngAngledStemLength)
+        sizeReturn.Width = objTrig2.Get_SideB
+        sizeReturn.Height = objTrig2.Get_SideA
 
-        Return ysizeReturn
+        Return sizeReturn
 
     End Function
 
@@ -1547,13 +1547,13 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         Dim sngAdjacent As Single
         Dim sngOpposite As Single
         Dim sngHypoteneuse As Single
-        Dim yCTrig2 As New CTrig2
+        Dim objTrig2 As New CTrig2
 
         sngAdjacent = (pntEnd.X - pntStart.X)
         sngOpposite = Abs(pntEnd.Y - pntStart.Y)
         ' NOTE: function get_sides returns a SINGLE
-        yCTrig2.Calc_Triangle_With_a_And_b_Sides(sngOpposite, sngAdjacent)
-        sngHypoteneuse = yCTrig2.Get_SideC_Hypotenuse
+        objTrig2.Calc_Triangle_With_a_And_b_Sides(sngOpposite, sngAdjacent)
+        sngHypoteneuse = objTrig2.Get_SideC_Hypotenuse
         Return sngHypoteneuse
 
     End Function
@@ -1571,17 +1571,17 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         '      i.e. a 1 degree angle can have a 45 degree angle opposite
         '           side or an 89 degree angle solution
         '       If for example you specifiy an 80 degree angle, only a solution of 1 degree can exist
-        Dim ysizeReturn As SizeF
-        Dim yCTrig2 As New CTrig2
+        Dim sizeReturn As SizeF
+        Dim objTrig2 As New CTrig2
 
         ' Width is side A and Height is side B here.
         ' Calculate_First_Angled_Stem_End_Offsets_Track2 swaps them, so the two cannot be used in
         ' place of each other.
-        yCTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
-        ysizeReturn.Width = yCTrig2.Get_SideA
-        ysizeReturn.Height = yCTrig2.Get_SideB
+        objTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
+        sizeReturn.Width = objTrig2.Get_SideA
+        sizeReturn.Height = objTrig2.Get_SideB
 
-        Return ysizeReturn
+        Return sizeReturn
 
     End Function
 
@@ -1602,14 +1602,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         '      i.e. a 1 degree angle can have a 45 degree angle opposite
         '           side or an 89 degree angle solution
         '       If for example you specifiy an 80 degree angle, only a solution of 1 degree can exist
-        Dim ysizeReturn As SizeF
-        Dim yCTrig2 As New CTrig2
+        Dim sizeReturn As SizeF
+        Dim objTrig2 As New CTrig2
 
-        yCTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
-        ysizeReturn.Width = yCTrig2.Get_SideA
-        ysizeReturn.Height = yCTrig2.Get_SideB
+        objTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
+        sizeReturn.Width = objTrig2.Get_SideA
+        sizeReturn.Height = objTrig2.Get_SideB
 
-        Return ysizeReturn
+        Return sizeReturn
 
     End Function
 
@@ -1630,26 +1630,26 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
         '      i.e. a 1 degree angle can have a 45 degree angle opposite
         '           side or an 89 degree angle solution
         '       If for example you specifiy an 80 degree angle, only a solution of 1 degree can exist
-        Dim ysizeReturn As SizeF
-        Dim yCTrig2 As New CTrig2
+        Dim sizeReturn As SizeF
+        Dim objTrig2 As New CTrig2
 
         ' Width is side B and Height is side A, the reverse of the two Track2 functions above.
-        yCTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
-        ysizeReturn.Width = yCTrig2.Get_SideB
-        ysizeReturn.Height = yCTrig2.Get_SideA
+        objTrig2.Calc_Triangle_With_AngleA_AdjSideB(psngAngle, psngAdjacent)
+        sizeReturn.Width = objTrig2.Get_SideB
+        sizeReturn.Height = objTrig2.Get_SideA
 
-        Return ysizeReturn
+        Return sizeReturn
 
     End Function
 
     Private Function GetAngledStemLength(ByVal psngOpposite_X As Single, ByVal psngAdjacent_Y As Single) As Single
 
-        Dim yCTrig2 As New CTrig2
+        Dim objTrig2 As New CTrig2
 
 
         ' Y is taken as absolute, so the sign of the stem's rise does not change the length.
-        yCTrig2.Calc_Triangle_With_a_And_b_Sides(psngOpposite_X, Abs(psngAdjacent_Y))
-        Return yCTrig2.Get_SideC_Hypotenuse
+        objTrig2.Calc_Triangle_With_a_And_b_Sides(psngOpposite_X, Abs(psngAdjacent_Y))
+        Return objTrig2.Get_SideC_Hypotenuse
 
     End Function
 
@@ -1707,14 +1707,14 @@ Partial Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L
     ''' </summary>
     Public Function CheckForErrors() As CCouponError_Collection
 
-        Dim ypblnErrorFound As Boolean = False
+        Dim blnErrorFound As Boolean = False
 
         _ErrorColl.Clear()
 
         ' Error Type 1 : Coupon too short
         If _blnCouponTooShort Then
-            Dim yCError As New CCouponError(_locErrorStringResource.GetString("STR_ERR_001_COUPON_TOO_SHORT"), _locErrorStringResource.GetString("STR_SOL_001_COUPON_TOO_SHORT"))
-            _ErrorColl.Add(yCError)
+            Dim objError As New CCouponError(_locErrorStringResource.GetString("STR_ERR_001_COUPON_TOO_SHORT"), _locErrorStringResource.GetString("STR_SOL_001_COUPON_TOO_SHORT"))
+            _ErrorColl.Add(objError)
         End If
 
         Return _ErrorColl
