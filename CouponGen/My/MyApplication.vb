@@ -1,19 +1,11 @@
 Option Explicit On
 Option Strict On
 
-Imports CouponGen.CouponClass
-Imports CouponGen.License
 Imports StackLayerData
-Imports CellData
-Imports TraceData
-Imports StackupLayerData
 Imports ApplicationSettings
-Imports StripData
 Imports Strings = Microsoft.VisualBasic.Strings
 Imports System.Data.SqlTypes
 Imports StringTools
-Imports TrueBendRadiusOption
-Imports TextData
 Imports SI_ImageControl_DLL
 
 Namespace My
