@@ -15,12 +15,7 @@ Public Class LibrariesTests
     End Sub
 
     <Fact>
-    Public Sub UnitSpellings_AreOneUnit_AndINCHWritesItsOwnName()
-        ' ControlledImpedanceStructures converts with the structures.svf names and gets the engine's units, so they must be equal.
-        Assert.Equal(CUnits.eUNITS.INCH, CUnits.eUNITS.INCH)
-        Assert.Equal(CUnits.eUNITS.MILS, CUnits.eUNITS.MILS)
-        Assert.Equal(CUnits.eUNITS.MM, CUnits.eUNITS.MM)
-        Assert.Equal(CUnits.eUNITS.MICRONS, CUnits.eUNITS.MICRONS)
+    Public Sub Units_WriteTheirOwnNames()
         ' structures.svf is written with INCH.ToString and read back by the literal "INCH".
         Assert.Equal("INCH", CUnits.eUNITS.INCH.ToString())
         Assert.Equal("MILS", CUnits.eUNITS.MILS.ToString())
