@@ -24,9 +24,7 @@ Partial Public Class frmMain
         ' shows the passing title and the flash timer is stopped before returning True.
         If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _impedanceStructures.ToBeGeneratedCount() = 0 Then
             Initialise_validation_structures_report_dialog_form()
-            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
-            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
-            StopFlashTimer()
+            ShowValidationPassed()
             Return True
         End If
         Dim blnOkToContinue As Boolean = True
@@ -194,9 +192,7 @@ Partial Public Class frmMain
         ' The title and the flash timer follow the overall result, so a later passing run stops a
         ' flash that an earlier failure started.
         If blnOkToContinue = True Then ' not the most efficient way to do it, but easier to follow
-            _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2714) & Convert.ToChar(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
-            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
-            StopFlashTimer()
+            ShowValidationPassed()
         Else
             _frmValidateStructuresReportDialog.lblTitle.Text = Convert.ToChar(&H2716) & Convert.ToChar(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_NOT_OK")
             _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Red

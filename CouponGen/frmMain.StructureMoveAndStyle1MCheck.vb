@@ -190,9 +190,7 @@ Partial Public Class frmMain
         If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _
             _impedanceStructures.ToBeGeneratedCount = 0 Then
             Initialise_validation_structures_report_dialog_form()
-            _frmValidateStructuresReportDialog.lblTitle.Text = "✔" & ChrW(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
-            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
-            StopFlashTimer()
+            ShowValidationPassed()
             Return True
         End If
 
@@ -502,10 +500,7 @@ Partial Public Class frmMain
 
         'Do we have any errors to report or is everything ok with the current coupon 
         If blnValid Then
-            _frmValidateStructuresReportDialog.lblTitle.Text = "✔" & ChrW(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
-            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
-            ' The flash timer runs only while the last check found an invalid structure.
-            StopFlashTimer()
+            ShowValidationPassed()
         Else
             _frmValidateStructuresReportDialog.lblTitle.Text = "✖" & ChrW(&HFE0E) & " " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_NOT_OK_STYLE_1M")
             _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Red

@@ -20,9 +20,7 @@ Partial Public Class frmMain
     Private Function CheckAndReportForValidReferencePlanesForAllStructures_All_Other_Styles(ByVal blnForceOpen As Boolean) As Boolean
         If _impedanceStructures.StructuresUsedList.Count = 0 OrElse _impedanceStructures.ToBeGeneratedCount() = 0 Then
             Initialise_validation_structures_report_dialog_form()
-            _frmValidateStructuresReportDialog.lblTitle.Text = "✔︎ " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
-            _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
-            StopFlashTimer()
+            ShowValidationPassed()
             Return True
         End If
 
@@ -326,11 +324,7 @@ Partial Public Class frmMain
         ' The title and the flash timer follow the overall result. A failed report starts
         ' flashing, and only a later fully valid run stops it.
         If blnReportAllOK Then
-            With _frmValidateStructuresReportDialog
-                .lblTitle.Text = "✔︎ " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
-                .lblTitle.ForeColor = Color.Green
-            End With
-            StopFlashTimer()
+            ShowValidationPassed()
         Else
             With _frmValidateStructuresReportDialog
                 .lblTitle.Text = "✖︎ " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_NOT_OK")
@@ -371,6 +365,16 @@ Partial Public Class frmMain
             .rtxtReport.Clear()
             .rtxtReport.AppendText(" ")
         End With
+    End Sub
+
+    ''' <summary>
+    ''' Gives the report dialog the passing title and stops the flash timer, which runs only while
+    ''' the last check found an invalid structure.
+    ''' </summary>
+    Private Sub ShowValidationPassed()
+        _frmValidateStructuresReportDialog.lblTitle.Text = "✔︎ " & _locStringResource.GetString("STR_VALIDATION_ALL_STRUCTURES_OK")
+        _frmValidateStructuresReportDialog.lblTitle.ForeColor = Color.Green
+        StopFlashTimer()
     End Sub
 
     ''' <summary>
