@@ -210,10 +210,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -292,10 +289,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -370,10 +364,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -448,10 +439,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -525,10 +513,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -603,10 +588,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -689,10 +671,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -771,10 +750,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -849,10 +825,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
@@ -928,10 +901,7 @@ Partial Public NotInheritable Class frmCouponProperties
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValue_AutoWidth AndAlso sngNewValueOnForm = sngMinimumValue_AutoWidth Then
                 TextboxNeedsToBeReset = False
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm < sngMinimumValueOnForm Then
-                _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
-                TextboxNeedsToBeReset = True
-            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm > sngMinimumValueOnForm Then
+            ElseIf psngNewValue < sngMinimumValueOnForm AndAlso (sngNewValueOnForm < sngMinimumValueOnForm OrElse sngNewValueOnForm > sngMinimumValueOnForm) Then
                 _CurrentTextBox_Scrubbed.Text = sngMinimumValueOnForm.ToString
                 TextboxNeedsToBeReset = True
             ElseIf psngNewValue < sngMinimumValueOnForm AndAlso sngNewValueOnForm = sngMinimumValueOnForm Then
