@@ -262,8 +262,8 @@ Public Class CPolarInterAppClipboard
         fieldValueData.Value = 0
 
 
-        If strInput.Length > 0 AndAlso strInput.IndexOf("=") >= 0 Then
-            Dim location As Integer = strInput.IndexOf("=")
+        Dim location As Integer = strInput.IndexOf("=")
+        If location >= 0 Then
             Dim strField As String = strInput.Substring(0, location)
 
 

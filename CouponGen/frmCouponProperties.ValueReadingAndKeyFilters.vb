@@ -247,7 +247,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
         ' Empty or non-numeric text starts from zero. Otherwise the text is read by
         ' ToSingle_Fixed_Decimal, like the Get_ methods, so a comma or period decimal both work.
-        If _CurrentTextBox_Scrubbed.Text.Length = 0 OrElse Not IsNumeric(_CurrentTextBox_Scrubbed.Text) Then Return 0
+        If Not IsNumeric(_CurrentTextBox_Scrubbed.Text) Then Return 0
         Return ToSingle_Fixed_Decimal(_CurrentTextBox_Scrubbed.Text)
 
     End Function
