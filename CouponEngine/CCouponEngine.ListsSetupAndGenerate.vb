@@ -627,7 +627,7 @@ Partial Public Class CCouponEngine
 
     ''' <summary>
     ''' Lists are cleared in place rather than replaced. Any reference already obtained through the
-    ''' properties stays valid and sees the empty list.
+    ''' properties stays valid and sees the empty list. The traces' pens are released first.
     ''' </summary>
     Public Sub Clear_All_Collections()
         AntiPadList.Clear()
@@ -638,6 +638,9 @@ Partial Public Class CCouponEngine
         ThievingPadList.Clear()
         CoplanarGroundPadList.Clear()
         AntiTraceList.Clear()
+        For Each objTrace As CCouponTrace In TraceList
+            objTrace.Dispose()
+        Next
         TraceList.Clear()
         CrossHairLineList.Clear()
         CouponOutlineList.Clear()
