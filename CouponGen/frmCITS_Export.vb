@@ -359,7 +359,6 @@ Public Class frmCITS_Export
             Dim aStructure As CStructure = _StructuresRef(structIndex)
             If aStructure.ToBeGenerated Then
                 sw.WriteLine("<Description>" + aStructure.CITSTEST_StructureDescription.ToString() + "  (" & aStructure.Structure_ID & ")")
-                sw.WriteLine("<Description>  " + aStructure.CITSTEST_StructureDescription.ToString())
                 sw.WriteLine("<Layer> " + aStructure.CITSTEST_SignalLayer.ToString())
                 sw.WriteLine("<Impedance> " + aStructure.CITSTEST_Impedance.ToString())
                 Dim strUnit As String = ""

@@ -273,10 +273,12 @@ Public Class FileJobsTests
     ''' <summary>
     ''' File > Export > CITS as the program runs it: the board record and the records of the
     ''' structures to generate go to the text file, and the converter beside the program (the
-    ''' stand-in here) makes the .cif of the chosen name from it.
+    ''' stand-in here) makes the .cif of the chosen name from it. An INGUN coupon writes its records
+    ''' in launch-pad order, in the same form.
     ''' </summary>
-    <Fact>
-    Public Sub Cits_Export_Writes_The_Cif_File_With_The_Board_And_Generated_Structures()
+    <Theory>
+    <InlineData(eCOUPONSTYLE.STYLE2)> <InlineData(eCOUPONSTYLE.STYLE_INGUN)>
+    Public Sub Cits_Export_Writes_The_Cif_File_With_The_Board_And_Generated_Structures(ByVal eStyle As eCOUPONSTYLE)
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "FileJobsTests_CITS")
         If Directory.Exists(strDir) Then Directory.Delete(strDir, True)
         Directory.CreateDirectory(strDir)
@@ -288,8 +290,12 @@ Public Class FileJobsTests
             New CStructure With {.Structure_ID = 3, .Structure_MainType = eSTRUCTURE_MAINTYPE.SingleEnded_Surf, .ToBeGenerated = True,
                 .CITSTEST_StructureDescription = "SE 50", .CITSTEST_ProbeChannelSelection = eCITS_PROBE_CHANNEL_SELECTION.CH2},
             New CStructure With {.Structure_ID = 4, .ToBeGenerated = False, .CITSTEST_StructureDescription = "Not generated"}}
+        Dim oEngine As CCouponEngine = NewEngine(Metrics.CUnits.eUNITS.INCH, eLAYERTYPE.SIGNAL)
+        oEngine.Current_Coupon_Style_Used = eStyle
+        oEngine.ImpStructuresRef.StructuresUsedList.AddRange(lstStructures)
+        oEngine.AddPad_Signal(3, 1, New Drawing.PointF(0, 0), eSHAPE.ROUND, 0.05F, 1)
         Try
-            Using dlg As New CouponGen.frmCITS_Export(New CCITS_GlobalSettings(), lstStructures, New CCouponEngine())
+            Using dlg As New CouponGen.frmCITS_Export(New CCITS_GlobalSettings(), lstStructures, oEngine)
                 dlg.Show()
                 dlg.txtCustomer.Text = "ACME"
                 AnsweringDialogs(Sub() dlg.btnOk.PerformClick(), Path.Combine(strDir, "Board.cif"))
