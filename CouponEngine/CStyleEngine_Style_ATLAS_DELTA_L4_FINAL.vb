@@ -1725,10 +1725,9 @@ Public NotInheritable Class CStyleEngine_Style_ATLAS_DELTA_L4_FINAL
         Dim sngIndexHoleSize As Single = 0.041! * sngConversionFactor
         Dim sngStitchingHoleSize As Single = 0.05! * sngConversionFactor
 
-        ' This test differs from the left side: here a mixed layer counts only when it is
-        ' processed as signal.
+        ' The same test as the left side: any mixed layer counts, however it is processed.
         If CEngineRef.StackupRef.GetLayerType_ByNumber(pintStructureLayer) = eLAYERTYPE.SIGNAL OrElse
-                CEngineRef.IsMixedLayerProcessedAsSignal(pintStructureLayer) Then
+                CEngineRef.IsMixedlayer(pintStructureLayer) Then
 
 
             For intLayer As Integer = intFirstLayerNumber To intLastLayerNumber

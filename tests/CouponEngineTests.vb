@@ -350,6 +350,23 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' Delta-L 4, the differential structure on a mixed layer processed as a plane: the right
+    ''' launch gets its holes, pads and lead-in traces as the left one does, the same as on a mixed
+    ''' layer processed as signal.
+    ''' </summary>
+    <Fact>
+    Public Sub DeltaL4_StructureOnAMixedPlane_BothLaunchesBuilt()
+        Dim lstCounts As New List(Of String)
+        For Each eProcessing As CConstants.eMixedLayerProcessing In {CConstants.eMixedLayerProcessing.ProcessAsSignal, CConstants.eMixedLayerProcessing.ProcessAsPlane}
+            Dim oEngine As CCouponEngine = MakeEngine(eUNITS.INCH, True)
+            oEngine.StackupRef.ChangeLayerType(5, CConstants.eLAYERTYPE.MIXED, eProcessing)
+            Generate(oEngine, "DL4")
+            lstCounts.Add(oEngine.HoleList.Count & " " & oEngine.SignalPadList.Count & " " & oEngine.TraceList.Where(Function(t) t.TraceType = eTRACETYPE.ATLAS_PROBE_EXIT_OR_LEADIN_TRACK).Count())
+        Next
+        Assert.Equal(lstCounts(0), lstCounts(1))
+    End Sub
+
+    ''' <summary>
     ''' The operations of an RS-274X file as "aperture@x,y,Dnn", with the aperture as defined in
     ''' its %ADD% line (such as "C,1.5240") and coordinates in the 4.4 millimetre format.
     ''' </summary>
