@@ -38,6 +38,7 @@ Partial Public NotInheritable Class frmCouponProperties
 
         ' Create a numberformat object.
         Dim Seperators() As String = New String() {".", ",", ";", ":"}
+        Dim strTyped As String = stringNum
         ' A new NumberFormatInfo starts from invariant settings, so this parse does not follow the
         ' current culture.
         Dim nfi As New System.Globalization.NumberFormatInfo
@@ -53,13 +54,16 @@ Partial Public NotInheritable Class frmCouponProperties
                 If nfi.CurrencyGroupSeparator = Seperators(i) Then nfi.CurrencyGroupSeparator = Seperators(i) Else nfi.CurrencyGroupSeparator = "N/A2"
                 If nfi.CurrencyDecimalSeparator = Seperators(i) Then nfi.CurrencyDecimalSeparator = Seperators(i) Else nfi.CurrencyDecimalSeparator = "N/A3"
                 ' Comma, semicolon and colon become a period, e.g. "2,54" or "2:54" parses as
-                ' 2.54. Text with two separators such as "1.234,5" becomes "1.234.5", and
-                ' Single.Parse throws FormatException.
+                ' 2.54. Text with two separators such as "1.234,5" becomes "1.234.5", which does
+                ' not parse this way.
                 If i > 0 Then stringNum = stringNum.Replace(Seperators(i), Seperators(0))
             Next i
         End If
-        ' Parse the numeric substring.
-        Return Single.Parse(stringNum, nfi)
+        ' Parse the numeric substring. Text that the culture check accepted with a group
+        ' separator and a decimal point, such as "1,234.5", is read as that check reads it.
+        Dim sngValue As Single
+        If Single.TryParse(stringNum, Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands, nfi, sngValue) Then Return sngValue
+        Return CSng(strTyped)
     End Function
 
     ''' <summary>

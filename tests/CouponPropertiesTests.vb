@@ -135,7 +135,8 @@ Public Class CouponPropertiesTests
     End Sub
 
     ''' <summary>
-    ''' Pressing the label of a box the user has cleared starts a drag instead of throwing.
+    ''' Pressing the label of a box the user has cleared starts a drag instead of throwing, and so
+    ''' does a box typed with both a comma and a period: the drag starts from the value they give.
     ''' </summary>
     <Fact>
     Public Sub Pressing_The_Label_Of_A_Cleared_Box_Starts_A_Drag()
@@ -148,6 +149,10 @@ Public Class CouponPropertiesTests
 
             DragLabel(frm, frm.lblCouponOutlineThickness, 0)
             Assert.Equal("", frm.txtCouponOutlineThickness.Text)
+
+            frm.txtCouponOutlineThickness.Text = "1,0.5"
+            DragLabel(frm, frm.lblCouponOutlineThickness, 1)
+            Assert.Equal("20.5", frm.txtCouponOutlineThickness.Text)
         End Using
     End Sub
 
