@@ -22,7 +22,7 @@ Public NotInheritable Class CCouponPad_Signal
 
     ''' <summary>
     ''' Only the parameterized constructor builds this region. Setting PadSize or PadCenterPoint
-    ''' afterwards does not move or resize it.
+    ''' afterwards resizes or moves it about the pad center.
     ''' </summary>
     Private _region As Region
 
@@ -132,7 +132,17 @@ Public NotInheritable Class CCouponPad_Signal
             Return _szePadSize
         End Get
         Set(ByVal Value As SizeF)
+            If _region IsNot Nothing AndAlso _szePadSize.Width > 0 AndAlso _szePadSize.Height > 0 Then
+                Using mScale As New Matrix()
+                    mScale.Translate(_PadCenterPoint.X, _PadCenterPoint.Y)
+                    mScale.Scale(Value.Width / _szePadSize.Width, Value.Height / _szePadSize.Height)
+                    mScale.Translate(-_PadCenterPoint.X, -_PadCenterPoint.Y)
+                    _region.Transform(mScale)
+                End Using
+            End If
             _szePadSize = Value
+            _sngHalfPadWidth = Value.Width / 2
+            _sngHalfPadHeight = Value.Height / 2
         End Set
     End Property
     Property PadCenterPoint() As PointF
@@ -140,6 +150,7 @@ Public NotInheritable Class CCouponPad_Signal
             Return _PadCenterPoint
         End Get
         Set(ByVal Value As PointF)
+            If _region IsNot Nothing Then _region.Translate(Value.X - _PadCenterPoint.X, Value.Y - _PadCenterPoint.Y)
             _PadCenterPoint = Value
         End Set
     End Property
@@ -171,7 +182,7 @@ Public NotInheritable Class CCouponPad_Signal
 
     ''' <summary>
     ''' PadPosition is the pad center, not its top-left corner. Size, shape and position are
-    ''' fixed into the cached halves and the region here.
+    ''' put into the cached halves and the region here.
     ''' </summary>
     Public Sub New(ByVal a_intStructureID As Integer, ByVal a_intSignalID As Integer, ByVal a_pntPadPosition As PointF, ByVal a_ePadShape As eSHAPE, ByVal a_ePadType As ePADTYPE, ByVal a_szePadSize As SizeF, ByVal a_intLayer As Integer)
         'on new instantiation, place default values into all the object's attribute private global variables
@@ -186,7 +197,7 @@ Public NotInheritable Class CCouponPad_Signal
         _ePadType = a_ePadType
         Style = ePAD_AND_TRACE_RENDERING_STYLE.POSITIVE
 
-        ' These halves are cached once and not recomputed when PadSize changes. Example: a 4 x
+        ' These halves are cached, and PadSize recomputes them when it changes. Example: a 4 x
         ' 2 pad gives halves of 2 and 1.
         _sngHalfPadWidth = PadSize.Width / 2
         _sngHalfPadHeight = PadSize.Height / 2
