@@ -411,10 +411,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
 
             For j As Integer = 0 To UBound(_soldermask_CoverlayTracesDCodeArray) - 1
                 strTrace = Build_Soldermask_Coverlay_Traces_DCode_String(j, sngMultiplicationFactor)
-                If _soldermask_CoverlayPads_And_Holes_DCodeArray(j).IsHole = True Then
-                    swTopOutput.WriteLine(strPad)
-                    swBottomOutput.WriteLine(strPad)
-                ElseIf _soldermask_CoverlayTracesDCodeArray(j).Layer = lngFirstLayerNumber Then
+                If _soldermask_CoverlayTracesDCodeArray(j).Layer = lngFirstLayerNumber Then
                     swTopOutput.WriteLine(strTrace)
                 ElseIf _soldermask_CoverlayTracesDCodeArray(j).Layer = lngLastLayerNumber Then
                     swBottomOutput.WriteLine(strTrace)
@@ -471,10 +468,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
 
             For j As Integer = 0 To UBound(_soldermask_CoverlayTracesDCodeArray) - 1
                 strTrace = Build_Soldermask_Coverlay_Traces_DCode_String(j, sngMultiplicationFactor)
-                If _soldermask_CoverlayPads_And_Holes_DCodeArray(j).IsHole = True Then
-                    swTopOutput.WriteLine(strPad)
-                    swBottomOutput.WriteLine(strPad)
-                ElseIf _soldermask_CoverlayTracesDCodeArray(j).Layer = lngFirstLayerNumber Then
+                If _soldermask_CoverlayTracesDCodeArray(j).Layer = lngFirstLayerNumber Then
                     swTopOutput.WriteLine(strTrace)
                 ElseIf _soldermask_CoverlayTracesDCodeArray(j).Layer = lngLastLayerNumber Then
                     swBottomOutput.WriteLine(strTrace)

@@ -790,10 +790,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                 strTraceCurrent_DCode_String = _
                 Build_Soldermask_Coverlay_Traces_DCode_String(intCount_TraceDCodes, sngUnitsMultiplier)
 
-                If _soldermask_CoverlayPads_And_Holes_DCodeArray(intCount_TraceDCodes).IsHole = True Then
-                    Soldermask_Layer_Upper_Output_StreamWriter.WriteLine(strPadCurrent_DCode_String)
-                    Soldermask_Layer_Lower_Output_StreamWriter.WriteLine(strPadCurrent_DCode_String)
-                ElseIf _soldermask_CoverlayTracesDCodeArray(intCount_TraceDCodes).Layer = intFirstLayerNumber Then
+                If _soldermask_CoverlayTracesDCodeArray(intCount_TraceDCodes).Layer = intFirstLayerNumber Then
                     ' Mask trace openings are routed by side the same way as pads: first layer to
                     ' the upper file, last layer to the lower file.
                     Soldermask_Layer_Upper_Output_StreamWriter.WriteLine(strTraceCurrent_DCode_String)
@@ -888,10 +885,7 @@ Public NotInheritable Class CExportEngine_Gerber_B
                 strTraceCurrent_DCode_String = _
                 Build_Soldermask_Coverlay_Traces_DCode_String(intCount_TraceDCodes, sngUnitsMultiplier)
 
-                If _soldermask_CoverlayPads_And_Holes_DCodeArray(intCount_TraceDCodes).IsHole = True Then
-                    Coverlay_Layer_Upper_Output_StreamWriter.WriteLine(strPadCurrent_DCode_String)
-                    Coverlay_Layer_Lower_Output_StreamWriter.WriteLine(strPadCurrent_DCode_String)
-                ElseIf _soldermask_CoverlayTracesDCodeArray(intCount_TraceDCodes).Layer = intFirstLayerNumber Then
+                If _soldermask_CoverlayTracesDCodeArray(intCount_TraceDCodes).Layer = intFirstLayerNumber Then
                     Coverlay_Layer_Upper_Output_StreamWriter.WriteLine(strTraceCurrent_DCode_String)
                 ElseIf _soldermask_CoverlayTracesDCodeArray(intCount_TraceDCodes).Layer = intLastLayerNumber Then
                     Coverlay_Layer_Lower_Output_StreamWriter.WriteLine(strTraceCurrent_DCode_String)
