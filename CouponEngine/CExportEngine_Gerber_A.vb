@@ -1401,7 +1401,7 @@ Public NotInheritable Class CExportEngine_Gerber_A
 
     ''' <summary>
     ''' When suppression is on, pads reported by IsRedundantSignalPad get no entry in the pad list,
-    ''' but their aperture has already been added to the shared table.
+    ''' but their aperture has already been added to the shared table, so its D-code is used up.
     ''' </summary>
     Private Function Process_SignalPads(ByVal a_intDCode As Integer) As Integer
         Dim alCouponPads As List(Of CCouponPad_Signal) = _CEngineRef.SignalPadList
@@ -1438,6 +1438,8 @@ Public NotInheritable Class CExportEngine_Gerber_A
                     _signalPadsDCodeArray(UBound(_signalPadsDCodeArray)).Layer = alCouponPads(j).PadLayer
 
                     ReDim Preserve _signalPadsDCodeArray(UBound(_signalPadsDCodeArray) + 1)
+                ElseIf blnAddNewDCode = True Then
+                    a_intDCode += 1
                 End If
             Else
                 If blnAddNewDCode = True Then

@@ -2143,8 +2143,8 @@ Public NotInheritable Class CExportEngine_Gerber_B
             End If
 
             ' The aperture for this pad's size and shape was registered above, before the
-            ' redundancy test. Its definition is therefore written whether or not the pad itself
-            ' is then skipped.
+            ' redundancy test. Its definition is therefore written, and its D-code used up, whether
+            ' or not the pad itself is then skipped.
             If _blnSuppressRedundantInnerLayerPads Then
                 'if pad is not an anti padded pad and is on an inner layer draw it, if it is an anti padded pad and on an inner layer dont draw it.
                 If IsRedundantSignalPad(intCount) = False Then
@@ -2161,6 +2161,8 @@ Public NotInheritable Class CExportEngine_Gerber_B
                     _signalPadsDCodeArray(UBound(_signalPadsDCodeArray)).Layer = List_SignalPads.Item(intCount).PadLayer
                     'make an additional entry in the signal pad array
                     ReDim Preserve _signalPadsDCodeArray(UBound(_signalPadsDCodeArray) + 1)
+                ElseIf blnNewShapeNeedsAdded = True Then
+                    a_intDCode = a_intDCode + 1
                 End If
             Else
                 If blnNewShapeNeedsAdded = True Then
