@@ -246,7 +246,7 @@ Partial Public Class CCouponEngine
             If HoleList(pindex).HoleType = MConstants_MISC.eHOLE_TYPE.ATLAS_INDEX_HOLE OrElse
                 HoleList(pindex).HoleType = MConstants_MISC.eHOLE_TYPE.ATLAS_LAUNCH_STITCHING_HOLE OrElse
                     HoleList(pindex).HoleType = MConstants_MISC.eHOLE_TYPE.ATLAS_DELTA_L_OUTER_STITCHING_HOLE Then
-                If pintLayerNumber >= HoleList(pindex).StartLayer Or pintLayerNumber <= HoleList(pindex).EndLayer Then
+                If pintLayerNumber >= HoleList(pindex).StartLayer AndAlso pintLayerNumber <= HoleList(pindex).EndLayer Then
                     mHoleCenterPoint = HoleList(pindex).HoleCenterPoint
                     pHoleRectF = New RectangleF(mHoleCenterPoint.X - mHoleHalfSize - CopperThievingMinClearance, mHoleCenterPoint.Y - mHoleHalfSize - CopperThievingMinClearance, mHoleHalfSize * 2 + CopperThievingMinClearance * 2, mHoleHalfSize * 2 + CopperThievingMinClearance * 2)
                     pHoleRegion = New Region(pHoleRectF)
@@ -316,7 +316,7 @@ Partial Public Class CCouponEngine
                         ' which end is the start. Swapping the ends below leaves mDeltaX and
                         ' mDeltaY unchanged.
                         pTrig2.Calc_Triangle_With_a_And_b_Sides(CSng(Math.Abs(mTraceStart.X - mTraceEnd.X)), CSng(Math.Abs(mTraceStart.Y - mTraceEnd.Y)))
-                        Dim mTheta As Single = ToRadian(pTrig2.Get_Angle_A)
+                        Dim mTheta As Single = ToRadian(pTrig2.Get_Angle_B)
                         Dim mDeltaY As Single = CSng((SPP_GroundContactTraceList(pindex).TraceWidth / 2 + CopperThievingMinClearance) * System.Math.Sin(CDbl(mTheta)))
                         Dim mDeltaX As Single = CSng(mDeltaY / System.Math.Tan(CDbl(mTheta)))
                         If mTraceStart.X > mTraceEnd.X Then

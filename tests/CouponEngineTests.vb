@@ -168,6 +168,29 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' Copper thieving keep-outs in mils: an index hole drilled from layer 1 to layer 3 keeps out
+    ''' pads on signal layers 1 and 3 only, and a diagonal ground contact trace 60 wide from
+    ''' (1000, 300) to (1400, 600), a 3-4-5 run, gets a band square to it reaching 30 + 20 of
+    ''' clearance either side: corners (-30, 40) and (30, -40) off each end.
+    ''' </summary>
+    <Fact>
+    Public Sub CopperThievingKeepOuts_PartSpanHole_OnItsLayersOnly_DiagonalGroundContactTrace_SquareToIt()
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS)
+        oEngine.Current_Coupon_Style_Used = eCOUPONSTYLE.STYLE_ATLAS_GGB_SET2DIL_SET2SEIL_REV3
+        oEngine.CouponSize = New SizeF(2000, 1000)
+        oEngine.CopperThievingMinClearance = 20
+        oEngine.AddHole(New PointF(200, 500), 12, 1, 3, eHOLE_TYPE.ATLAS_INDEX_HOLE)
+        oEngine.AddGroundContactTrace(New CCouponGroundContactTrace(0, New PointF(1000, 300), New PointF(1400, 600), 60, 1, eTRACETYPE.ATLAS_SPP_GND_CONTACT_BODY))
+        oEngine.Generate_Copper_Thieving_For_Layers()
+
+        Assert.Equal({1, 3}, oEngine.CopperThievingKeepOut_RegionMasterList.Where(Function(k) k.RegionType = eREGIONTYPE.VIAHOLE).Select(Function(k) k.LayerNumber))
+        Using bmp As New Bitmap(1, 1), gfx As Graphics = Graphics.FromImage(bmp)
+            Dim oTraceKeepOut As CCouponCopperThieving_Keepout = oEngine.CopperThievingKeepOut_RegionMasterList.Single(Function(k) k.RegionType = eREGIONTYPE.SPP_GROUND_CONTACT_TRACE)
+            Assert.Equal(New Rectangle(970, 260, 460, 380), Rectangle.Round(oTraceKeepOut.KeepOutRegion.GetBounds(gfx)))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Whether the rectangle overlaps the band that reaches sngHalfWidth either side of the segment
     ''' from a to b, between its ends (no separating axis among x, y, along and across the segment).
     ''' </summary>
