@@ -546,8 +546,7 @@ Partial Public Class CCouponEngine
                 'Get the assocaited layer with this Stackup record
                 Dim mLayerUnderTest As Integer = StackupRef.LayersList(ctr).LayerNumber
                 Dim mLayerType As CConstants.eLAYERTYPE = StackupRef.LayersList(ctr).LayerType
-                If mLayerType = CConstants.eLAYERTYPE.PLANE OrElse
-                IsMixedLayerProcessedAsPlane(mLayerUnderTest) Then
+                If mLayerType = CConstants.eLAYERTYPE.PLANE Then
                     If pblnIncludeRefs Then
                         'Used to asscoiate a component with a probe.
                         mLayerInfluenceList.Add(mLayerUnderTest)

@@ -191,6 +191,22 @@ Public Class CouponEngineTests
     End Sub
 
     ''' <summary>
+    ''' Styles 2 and 3 count a mixed layer processed as a plane as influenced and walk on past it,
+    ''' upward as downward: from layer 3 or layer 5, either side of such a layer 4, the walk takes
+    ''' layers 3 to 5, between the planes on layers 2 and 6.
+    ''' </summary>
+    <Fact>
+    Public Sub LayersOfInfluence_Style2And3_WalkPastAMixedPlane_UpwardAsDownward()
+        Dim oEngine As CCouponEngine = MakeEngine(eUNITS.MILS)
+        oEngine.StackupRef.ChangeLayerType(4, CConstants.eLAYERTYPE.MIXED, CConstants.eMixedLayerProcessing.ProcessAsPlane)
+        For Each eStyle As eCOUPONSTYLE In {eCOUPONSTYLE.STYLE2, eCOUPONSTYLE.STYLE3}
+            oEngine.Current_Coupon_Style_Used = eStyle
+            Assert.Equal({3, 4, 5}, oEngine.Get_Layers_Of_Influence_All_Other_Styles(3))
+            Assert.Equal({3, 4, 5}, oEngine.Get_Layers_Of_Influence_All_Other_Styles(5))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Whether the rectangle overlaps the band that reaches sngHalfWidth either side of the segment
     ''' from a to b, between its ends (no separating axis among x, y, along and across the segment).
     ''' </summary>
